@@ -1,0 +1,56 @@
+Partial Class Config
+    Inherits Common.DefaultDialog
+
+    Friend WithEvents cbPPPGalleryNotify As CheckBox
+    Friend WithEvents tbPPPGalleryDescription As TextBox
+    Friend WithEvents hyperGalleryCorp As LinkLabel
+    Friend WithEvents hyperGalleryPPP As LinkLabel
+    Friend WithEvents hyperShapeAlignment As LinkLabel
+    Friend WithEvents chkApplyBulletsToIndents As CheckBox
+    Friend WithEvents chkRemindBulletShortcuts As CheckBox
+    Friend WithEvents TextBox2 As TextBox
+    Friend WithEvents LinkParagraphs As LinkLabel
+    Friend WithEvents chkStickyNoteBold As CheckBox
+    Friend WithEvents chkStickyNoteShadow As CheckBox
+    Friend WithEvents lblStickNoteBold As Label
+    Friend WithEvents lblStickNoteShadow As Label
+    Friend WithEvents tbStickyNoteShadow As TextBox
+    Friend WithEvents cbStickyNoteBorderWidth As ComboBox
+    Friend WithEvents lblBorderColor As Label
+    Friend WithEvents lblBorderWidth As Label
+    Friend WithEvents btnStickyNoteBorderColor As Button
+    Friend WithEvents cbStickyNoteShapeType As ComboBox
+    Friend WithEvents Label23 As Label
+    Friend WithEvents chkRedoRepeatShortcut As CheckBox
+    Friend WithEvents chkRedoRepeatShortcut2 As CheckBox
+    Friend WithEvents btnChangeVersion As Button
+    Friend WithEvents btnRemoveLicense As Button
+    Friend WithEvents CheckBoxH As CheckBox
+    Friend WithEvents CheckBoxF As CheckBox
+    Friend WithEvents CheckBoxC As CheckBox
+    Friend WithEvents CheckBoxB As CheckBox
+    Friend WithEvents Label22 As Label
+    Friend WithEvents Button1 As Button
+    Friend WithEvents lblFontSizeStickyNote As Label
+    Friend WithEvents numFontSize As NumericUpDown
+    Friend WithEvents btnStickyNoteColor4 As Button
+    Friend WithEvents btnStickyNoteColor3 As Button
+    Friend WithEvents btnStickyNoteColor2 As Button
+    Friend WithEvents gbStamps As GroupBox
+    Friend WithEvents GridText As DataGridViewTextBoxColumn
+    Friend WithEvents GridPosition As DataGridViewComboBoxColumn
+    Friend WithEvents GridColor As DataGridViewButtonColumn
+    Friend WithEvents GridFont As DataGridViewButtonColumn
+    Friend WithEvents GridBackground As DataGridViewCheckBoxColumn
+    Friend WithEvents GridRotation As DataGridViewTextBoxColumn
+    Friend WithEvents StampText1 As TextBox
+    Friend WithEvents FontDialog1 As FontDialog
+    Friend WithEvents StampText2 As TextBox
+    Friend WithEvents StampText5 As TextBox
+    Friend WithEvents StampText4 As TextBox
+    Friend WithEvents StampText3 As TextBox
+    Friend WithEvents TextBox3 As TextBox
+    Friend WithEvents BtnEditStamp1 As Button
+    Friend WithEvents BtnEditStamp5 As Button
+    Friend WithEvents BtnEditStamp4 As Button
+End Class
