@@ -30,7 +30,7 @@ Partial Public Class CommonBL
 
     Private Shared _AllowSystemUpgradeChecks As Boolean?
 
-    Friend Shared gallery As String
+    Friend Shared gallery As String = "gallery"
 
     Friend Const RegistryBranch As String = "SOFTWARE\QuaveVan"
 

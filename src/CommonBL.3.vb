@@ -357,7 +357,7 @@ Partial Public Class CommonBL
       _MinAdminAlertMonths = value
     End Set
   End Property
-  Private Shared _MinAdminAlertMonths As Integer
+  Private Shared _MinAdminAlertMonths As Integer = posMinShapes
   Public Shared Property MinAdminReAlertMonths() As Integer
     Get
       Return _MinAdminReAlertMonths
@@ -366,7 +366,7 @@ Partial Public Class CommonBL
       _MinAdminReAlertMonths = value
     End Set
   End Property
-  Private Shared _MinAdminReAlertMonths As Integer
+  Private Shared _MinAdminReAlertMonths As Integer = 1
 
 
   Public Sub SuspendDrawing()

@@ -346,7 +346,6 @@ Partial Public Class CommonBL
     Shared MaxDaysBeforeAutoRetryFailed As Integer = 7
 
     Shared templateLocations = "templateLocations"
-    Shared gallery = "gallery"
 
 #End Region
 
@@ -516,7 +515,6 @@ Partial Public Class CommonBL
 #End Region
 #Region "Check Version"
 
-    Shared _version As Decimal = 0
 
 #End Region
 
@@ -527,8 +525,6 @@ Partial Public Class CommonBL
     ''' </summary>
     ''' 
     Shared LogCheckIntervalSeconds As Integer = posMinShapes
-    Shared MinAdminAlertMonths As Integer = posMinShapes
-    Shared MinAdminReAlertMonths As Integer = 1
 
 #Region "Get License Reference"
 

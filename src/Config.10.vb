@@ -470,9 +470,6 @@ Partial Friend Class Config
         Process.Start(NFZHelpURL)
     End Sub
 
-    Private Sub hyperGalleryPPP_Click(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles hyperGalleryPPP.LinkClicked
-        Process.Start(LibraryHelpURL)
-    End Sub
 
     Private Sub LinkStickyNotes_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkStickyNotes.LinkClicked
         Process.Start(StickyNotesHelpURL)

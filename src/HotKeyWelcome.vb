@@ -1,4 +1,3 @@
-<System.Runtime.InteropServices.ComVisible(False)>
 Public Class HotKeyWelcome
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFinish.Click

@@ -17,7 +17,6 @@ Namespace Features
         Inherits UserControl
         Implements IAgenda
 
-        Property lastLine As AgendaLine = Nothing
 #Region "Properties"
         Private m_ParentTaskpane As Form = Nothing
 #End Region
