@@ -1,0 +1,46 @@
+' Stand-in for NetOffice 1.7.3 OfficeApi._CommandBars: ExecuteMso records the built-in command asked for
+' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record.
+
+Namespace NetOffice.OfficeApi
+
+    Partial Public Class _CommandBars
+        ''' <summary>Built-in commands asked for through ExecuteMso, in order.</summary>
+        Public ReadOnly Property ExecutedMso As New List(Of String)
+        ''' <summary>Built-in commands currently pressed (toggled by ExecuteMso).</summary>
+        Public ReadOnly Property PressedMso As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+        ''' <summary>Built-in commands the host reports as disabled.</summary>
+        Public ReadOnly Property DisabledMso As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
+
+        Private ReadOnly _bars As New Dictionary(Of String, CommandBar)(StringComparer.OrdinalIgnoreCase)
+
+        Default Public ReadOnly Property Item(index As Object) As NetOffice.OfficeApi.CommandBar
+            Get
+                Dim key = CStr(index)
+                Dim bar As CommandBar = Nothing
+                If Not _bars.TryGetValue(key, bar) Then
+                    bar = NewChild(Of CommandBar)()
+                    _bars(key) = bar
+                End If
+                Return bar
+            End Get
+        End Property
+
+        Public Sub ExecuteMso(idMso As String)
+            ExecutedMso.Add(idMso)
+            If PressedMso.Contains(idMso) Then PressedMso.Remove(idMso) Else PressedMso.Add(idMso)
+        End Sub
+
+        Public Function GetEnabledMso(idMso As String) As Boolean
+            Return Not DisabledMso.Contains(idMso)
+        End Function
+
+        Public Function GetPressedMso(idMso As String) As Boolean
+            Return PressedMso.Contains(idMso)
+        End Function
+
+        Public Function GetVisibleMso(idMso As String) As Boolean
+            Return True
+        End Function
+    End Class
+
+End Namespace

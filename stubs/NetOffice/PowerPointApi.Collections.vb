@@ -1,0 +1,95 @@
+' Stand-in for NetOffice 1.7.3 PowerPointApi.Collection (base of PowerPoint's collections) and the hand-written
+' parts of Tags and Adjustments. Items are held in lists in memory; indexes are 1-based as in PowerPoint.
+
+Namespace NetOffice.PowerPointApi
+
+    Public Class Collection
+        Inherits NetOffice.COMObject
+        Implements IEnumerable(Of Object)
+
+        Friend ReadOnly InnerList As New List(Of Object)
+
+        Public Overridable ReadOnly Property Count As Integer
+            Get
+                Return InnerList.Count
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator(Of Object) Implements IEnumerable(Of Object).GetEnumerator
+            Return InnerList.ToList().GetEnumerator()
+        End Function
+
+        Private Function GetEnumeratorUntyped() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>Name/value tags of a presentation, slide or shape. Names are kept upper case, as PowerPoint does.</summary>
+    Partial Public Class Tags
+        Private ReadOnly _names As New List(Of String)
+        Private ReadOnly _values As New List(Of String)
+
+        Public Overrides ReadOnly Property Count As Integer
+            Get
+                Return _names.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(name As String) As String
+            Get
+                Dim i = _names.IndexOf(UCase(name))
+                Return If(i < 0, "", _values(i))
+            End Get
+        End Property
+
+        Public Sub Add(name As String, value As String)
+            Dim i = _names.IndexOf(UCase(name))
+            If i < 0 Then
+                _names.Add(UCase(name))
+                _values.Add(value)
+            Else
+                _values(i) = value
+            End If
+        End Sub
+
+        Public Sub Delete(name As String)
+            Dim i = _names.IndexOf(UCase(name))
+            If i >= 0 Then
+                _names.RemoveAt(i)
+                _values.RemoveAt(i)
+            End If
+        End Sub
+
+        Public Function Name(index As Integer) As String
+            Return _names(index - 1)
+        End Function
+
+        Public Function Value(index As Integer) As String
+            Return _values(index - 1)
+        End Function
+    End Class
+
+    ''' <summary>The adjustment values of an autoshape (1-based).</summary>
+    Partial Public Class Adjustments
+        Friend ReadOnly Values As New List(Of Single)
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Values.Count
+            End Get
+        End Property
+
+        Default Public Property Item(index As Integer) As Single
+            Get
+                Return Values(index - 1)
+            End Get
+            Set(value As Single)
+                While Values.Count < index
+                    Values.Add(0)
+                End While
+                Values(index - 1) = value
+            End Set
+        End Property
+    End Class
+
+End Namespace

@@ -1,0 +1,119 @@
+' Stand-in for NetOffice 1.7.3 PowerPointApi.Application events (the Application_*EventHandler delegates and
+' the *Event events). The host raises them through the Raise* methods, as PowerPoint fires its events.
+
+Namespace NetOffice.PowerPointApi
+
+    Public Delegate Sub Application_WindowSelectionChangeEventHandler(Sel As Selection)
+    Public Delegate Sub Application_SlideSelectionChangedEventHandler(SldRange As SlideRange)
+    Public Delegate Sub Application_WindowActivateEventHandler(Pres As Presentation, Wn As DocumentWindow)
+    Public Delegate Sub Application_WindowDeactivateEventHandler(Pres As Presentation, Wn As DocumentWindow)
+    Public Delegate Sub Application_AfterNewPresentationEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_AfterPresentationOpenEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_NewPresentationEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_PresentationOpenEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_PresentationSaveEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_PresentationPrintEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_PresentationCloseEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_PresentationCloseFinalEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_SlideShowEndEventHandler(Pres As Presentation)
+    Public Delegate Sub Application_PresentationBeforeSaveEventHandler(Pres As Presentation, ByRef Cancel As Boolean)
+    Public Delegate Sub Application_PresentationSyncEventHandler(Pres As Presentation, SyncEventType As NetOffice.OfficeApi.Enums.MsoSyncEventType)
+    Public Delegate Sub Application_AfterDragDropOnSlideEventHandler(Sld As Slide, X As Single, Y As Single)
+    Public Delegate Sub Application_SlideShowBeginEventHandler(Wn As SlideShowWindow)
+    Public Delegate Sub Application_ProtectedViewWindowActivateEventHandler(ProtViewWindow As ProtectedViewWindow)
+
+    Partial Public Class Application
+        Public Event WindowSelectionChangeEvent As Application_WindowSelectionChangeEventHandler
+        Public Event SlideSelectionChangedEvent As Application_SlideSelectionChangedEventHandler
+        Public Event WindowActivateEvent As Application_WindowActivateEventHandler
+        Public Event WindowDeactivateEvent As Application_WindowDeactivateEventHandler
+        Public Event AfterNewPresentationEvent As Application_AfterNewPresentationEventHandler
+        Public Event AfterPresentationOpenEvent As Application_AfterPresentationOpenEventHandler
+        Public Event NewPresentationEvent As Application_NewPresentationEventHandler
+        Public Event PresentationOpenEvent As Application_PresentationOpenEventHandler
+        Public Event PresentationSaveEvent As Application_PresentationSaveEventHandler
+        Public Event PresentationPrintEvent As Application_PresentationPrintEventHandler
+        Public Event PresentationCloseEvent As Application_PresentationCloseEventHandler
+        Public Event PresentationCloseFinalEvent As Application_PresentationCloseFinalEventHandler
+        Public Event SlideShowEndEvent As Application_SlideShowEndEventHandler
+        Public Event PresentationBeforeSaveEvent As Application_PresentationBeforeSaveEventHandler
+        Public Event PresentationSyncEvent As Application_PresentationSyncEventHandler
+        Public Event AfterDragDropOnSlideEvent As Application_AfterDragDropOnSlideEventHandler
+        Public Event SlideShowBeginEvent As Application_SlideShowBeginEventHandler
+        Public Event ProtectedViewWindowActivateEvent As Application_ProtectedViewWindowActivateEventHandler
+
+        Public Sub RaiseWindowSelectionChangeEvent(Sel As Selection)
+            RaiseEvent WindowSelectionChangeEvent(Sel)
+        End Sub
+
+        Public Sub RaiseSlideSelectionChangedEvent(SldRange As SlideRange)
+            RaiseEvent SlideSelectionChangedEvent(SldRange)
+        End Sub
+
+        Public Sub RaiseWindowActivateEvent(Pres As Presentation, Wn As DocumentWindow)
+            RaiseEvent WindowActivateEvent(Pres, Wn)
+        End Sub
+
+        Public Sub RaiseWindowDeactivateEvent(Pres As Presentation, Wn As DocumentWindow)
+            RaiseEvent WindowDeactivateEvent(Pres, Wn)
+        End Sub
+
+        Public Sub RaiseAfterNewPresentationEvent(Pres As Presentation)
+            RaiseEvent AfterNewPresentationEvent(Pres)
+        End Sub
+
+        Public Sub RaiseAfterPresentationOpenEvent(Pres As Presentation)
+            RaiseEvent AfterPresentationOpenEvent(Pres)
+        End Sub
+
+        Public Sub RaiseNewPresentationEvent(Pres As Presentation)
+            RaiseEvent NewPresentationEvent(Pres)
+        End Sub
+
+        Public Sub RaisePresentationOpenEvent(Pres As Presentation)
+            RaiseEvent PresentationOpenEvent(Pres)
+        End Sub
+
+        Public Sub RaisePresentationSaveEvent(Pres As Presentation)
+            RaiseEvent PresentationSaveEvent(Pres)
+        End Sub
+
+        Public Sub RaisePresentationPrintEvent(Pres As Presentation)
+            RaiseEvent PresentationPrintEvent(Pres)
+        End Sub
+
+        Public Sub RaisePresentationCloseEvent(Pres As Presentation)
+            RaiseEvent PresentationCloseEvent(Pres)
+        End Sub
+
+        Public Sub RaisePresentationCloseFinalEvent(Pres As Presentation)
+            RaiseEvent PresentationCloseFinalEvent(Pres)
+        End Sub
+
+        Public Sub RaiseSlideShowEndEvent(Pres As Presentation)
+            RaiseEvent SlideShowEndEvent(Pres)
+        End Sub
+
+        Public Sub RaisePresentationBeforeSaveEvent(Pres As Presentation, ByRef Cancel As Boolean)
+            RaiseEvent PresentationBeforeSaveEvent(Pres, Cancel)
+        End Sub
+
+        Public Sub RaisePresentationSyncEvent(Pres As Presentation, SyncEventType As NetOffice.OfficeApi.Enums.MsoSyncEventType)
+            RaiseEvent PresentationSyncEvent(Pres, SyncEventType)
+        End Sub
+
+        Public Sub RaiseAfterDragDropOnSlideEvent(Sld As Slide, X As Single, Y As Single)
+            RaiseEvent AfterDragDropOnSlideEvent(Sld, X, Y)
+        End Sub
+
+        Public Sub RaiseSlideShowBeginEvent(Wn As SlideShowWindow)
+            RaiseEvent SlideShowBeginEvent(Wn)
+        End Sub
+
+        Public Sub RaiseProtectedViewWindowActivateEvent(ProtViewWindow As ProtectedViewWindow)
+            RaiseEvent ProtectedViewWindowActivateEvent(ProtViewWindow)
+        End Sub
+
+    End Class
+
+End Namespace
