@@ -43,6 +43,15 @@ Namespace NetOffice
             Return list(i - 1)
         End Function
 
+        ' NetOffice compares wrapper objects with = and <>: the same object is equal to itself.
+        Public Shared Operator =(objectA As COMObject, objectB As COMObject) As Boolean
+            Return Object.ReferenceEquals(objectA, objectB)
+        End Operator
+
+        Public Shared Operator <>(objectA As COMObject, objectB As COMObject) As Boolean
+            Return Not Object.ReferenceEquals(objectA, objectB)
+        End Operator
+
         Public Overridable Sub Dispose() Implements IDisposable.Dispose
             _disposed = True
         End Sub

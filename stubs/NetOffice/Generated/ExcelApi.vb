@@ -133,3 +133,11 @@ Namespace NetOffice.ExcelApi
     End Class
 
 End Namespace
+
+Namespace NetOffice.ExcelApi.Enums
+
+    Public Enum XlDeleteShiftDirection
+        xlShiftToLeft = -4159
+    End Enum
+
+End Namespace

@@ -2,6 +2,19 @@
 ' Generated from the add-in's use of NetOffice; hand-written behaviour is in the Partial classes beside this folder.
 Namespace NetOffice.OfficeApi.Enums
 
+    Public Enum MsoAlignCmd
+        msoAlignBottoms = 5
+        msoAlignCenters = 1
+        msoAlignLefts = 0
+        msoAlignMiddles = 4
+        msoAlignRights = 2
+        msoAlignTops = 3
+    End Enum
+
+    Public Enum MsoAppLanguageID
+        msoLanguageIDUI = 2
+    End Enum
+
     Public Enum MsoArrowheadLength
         msoArrowheadLengthMedium = 2
         msoArrowheadLengthMixed = -2
@@ -125,6 +138,10 @@ Namespace NetOffice.OfficeApi.Enums
     Public Enum MsoConnectorType
         msoConnectorElbow = 2
         msoConnectorStraight = 1
+    End Enum
+
+    Public Enum MsoControlType
+        msoControlSplitDropdown = 6
     End Enum
 
     Public Enum MsoEditingType
@@ -425,6 +442,47 @@ Namespace NetOffice.OfficeApi.Enums
         msoSendToBack = 1
     End Enum
 
+    Public Enum RibbonControlSize
+        RibbonControlSizeLarge = 1
+        RibbonControlSizeRegular = 0
+    End Enum
+
+    Public Enum XlBorderWeight
+        xlHairline = 1
+    End Enum
+
+    Public Enum XlChartItem
+        xlAxis = 21
+        xlAxisTitle = 17
+        xlChartArea = 2
+        xlChartTitle = 4
+        xlCorners = 6
+        xlDataLabel = 0
+        xlDataTable = 7
+        xlDownBars = 20
+        xlDropLines = 26
+        xlErrorBars = 9
+        xlFloor = 23
+        xlHiLoLines = 25
+        xlLeaderLines = 29
+        xlLegend = 24
+        xlLegendEntry = 12
+        xlLegendKey = 13
+        xlMajorGridlines = 15
+        xlMinorGridlines = 16
+        xlNothing = 28
+        xlPlotArea = 19
+        xlRadarAxisLabels = 27
+        xlSeries = 3
+        xlSeriesLines = 22
+        xlShape = 14
+        xlTrendline = 8
+        xlUpBars = 18
+        xlWalls = 5
+        xlXErrorBars = 10
+        xlYErrorBars = 11
+    End Enum
+
     Public Enum XlChartType
         xl3DArea = -4098
         xl3DAreaStacked100 = 79
@@ -447,6 +505,14 @@ Namespace NetOffice.OfficeApi.Enums
         xlColumnStacked100 = 53
         xlLine = 4
         xlLineStacked100 = 64
+    End Enum
+
+    Public Enum XlConstants
+        xlNone = -4142
+    End Enum
+
+    Public Enum XlTickLabelPosition
+        xlTickLabelPositionNone = -4142
     End Enum
 
 End Namespace

@@ -17,9 +17,13 @@ Namespace NetOffice.OfficeApi
 
     Partial Public Class COMAddIns
         Inherits NetOffice.COMObject
+        Implements System.Collections.Generic.IEnumerable(Of NetOffice.OfficeApi.COMAddIn)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.OfficeApi.COMAddIn)
-        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.OfficeApi.COMAddIn)
-            Return Items.GetEnumerator()
+        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.OfficeApi.COMAddIn) Implements System.Collections.Generic.IEnumerable(Of NetOffice.OfficeApi.COMAddIn).GetEnumerator
+            Return Items.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
         End Function
     End Class
 
@@ -260,7 +264,7 @@ Namespace NetOffice.OfficeApi
 
     Partial Public Class TabStops2
         Inherits NetOffice.COMObject
-        Friend ReadOnly Items As New System.Collections.Generic.List(Of Object)
+        Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.OfficeApi.TabStop2)
         Public Function Add(type As NetOffice.OfficeApi.Enums.MsoTabStopType, position As Single) As NetOffice.OfficeApi.TabStop2
             Return Nothing
         End Function
@@ -270,10 +274,16 @@ Namespace NetOffice.OfficeApi
             End Get
         End Property
         Public Property DefaultSpacing As Single
+        Default Public ReadOnly Property Item(index As Object) As NetOffice.OfficeApi.TabStop2
+            Get
+                Return PickItem(Items, index)
+            End Get
+        End Property
     End Class
 
     Partial Public Class TextRange2
         Inherits NetOffice.COMObject
+        Implements System.Collections.Generic.IEnumerable(Of NetOffice.OfficeApi.TextRange2)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.OfficeApi.TextRange2)
         Private m_Characters As NetOffice.OfficeApi.TextRange2
         Public Property Characters As NetOffice.OfficeApi.TextRange2
@@ -300,8 +310,11 @@ Namespace NetOffice.OfficeApi
                 m_Font = value
             End Set
         End Property
-        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.OfficeApi.TextRange2)
-            Return Items.GetEnumerator()
+        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.OfficeApi.TextRange2) Implements System.Collections.Generic.IEnumerable(Of NetOffice.OfficeApi.TextRange2).GetEnumerator
+            Return Items.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
         End Function
         Default Public ReadOnly Property Item(index As Object) As NetOffice.OfficeApi.TextRange2
             Get

@@ -184,6 +184,14 @@ Namespace NetOffice.PowerPointApi.Enums
         ppPlaceholderVerticalTitle = 5
     End Enum
 
+    Public Enum PpPrintHandoutOrder
+        ppPrintHandoutVerticalFirst = 1
+    End Enum
+
+    Public Enum PpPrintOutputType
+        ppPrintOutputSlides = 1
+    End Enum
+
     Public Enum PpPrintRangeType
         ppPrintCurrent = 3
         ppPrintSelection = 2
@@ -242,8 +250,31 @@ Namespace NetOffice.PowerPointApi.Enums
         ppWindowNormal = 1
     End Enum
 
+    Public Enum XlAxisGroup
+        xlPrimary = 1
+        xlSecondary = 2
+    End Enum
+
+    Public Enum XlAxisType
+        xlCategory = 1
+        xlSeriesAxis = 3
+        xlValue = 2
+    End Enum
+
+    Public Enum XlBorderWeight
+        xlHairline = 1
+    End Enum
+
+    Public Enum XlConstants
+        xlNone = -4142
+    End Enum
+
     Public Enum XlDataLabelPosition
         xlLabelPositionInsideBase = 4
+    End Enum
+
+    Public Enum XlDataLabelsType
+        xlDataLabelsShowValue = 2
     End Enum
 
     Public Enum XlLegendPosition
@@ -255,11 +286,19 @@ Namespace NetOffice.PowerPointApi.Enums
         xlLegendPositionTop = -4160
     End Enum
 
+    Public Enum XlRowCol
+        xlColumns = 2
+    End Enum
+
     Public Enum XlTickLabelPosition
         xlTickLabelPositionHigh = -4127
         xlTickLabelPositionLow = -4134
         xlTickLabelPositionNextToAxis = 4
         xlTickLabelPositionNone = -4142
+    End Enum
+
+    Public Enum XlTickMark
+        xlTickMarkNone = -4142
     End Enum
 
 End Namespace

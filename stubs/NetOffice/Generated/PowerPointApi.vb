@@ -150,6 +150,11 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
         Public Property Smooth As NetOffice.OfficeApi.Enums.MsoTriState
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Items.Count
+            End Get
+        End Property
     End Class
 
     Partial Public Class Application
@@ -182,6 +187,59 @@ Namespace NetOffice.PowerPointApi
                 m_TickLabels = value
             End Set
         End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Public Property HasMajorGridlines As Boolean
+        Public Property HasMinorGridlines As Boolean
+        Private m_MajorGridlines As NetOffice.PowerPointApi.Gridlines
+        Public Property MajorGridlines As NetOffice.PowerPointApi.Gridlines
+            Get
+                If m_MajorGridlines Is Nothing Then m_MajorGridlines = NewChild(Of NetOffice.PowerPointApi.Gridlines)()
+                Return m_MajorGridlines
+            End Get
+            Set(value As NetOffice.PowerPointApi.Gridlines)
+                m_MajorGridlines = value
+            End Set
+        End Property
+        Private m_MinorGridlines As NetOffice.PowerPointApi.Gridlines
+        Public Property MinorGridlines As NetOffice.PowerPointApi.Gridlines
+            Get
+                If m_MinorGridlines Is Nothing Then m_MinorGridlines = NewChild(Of NetOffice.PowerPointApi.Gridlines)()
+                Return m_MinorGridlines
+            End Get
+            Set(value As NetOffice.PowerPointApi.Gridlines)
+                m_MinorGridlines = value
+            End Set
+        End Property
+        Public Property MajorTickMark As NetOffice.PowerPointApi.Enums.XlTickMark
+        Public Property MinorTickMark As NetOffice.PowerPointApi.Enums.XlTickMark
+        Public Property MaximumScale As Double
+        Public Property MajorUnit As Double
+        Public Property MinorUnit As Double
+        Public Property MajorUnitIsAuto As Boolean
+        Public Property MinimumScaleIsAuto As Boolean
+        Public Property MaximumScaleIsAuto As Boolean
+        Public Property DisplayUnit As Integer
+        Public Property Type As NetOffice.PowerPointApi.Enums.XlAxisType
+        Public Property AxisGroup As NetOffice.PowerPointApi.Enums.XlAxisGroup
     End Class
 
     Partial Public Class AxisTitle
@@ -281,12 +339,6 @@ Namespace NetOffice.PowerPointApi
         End Sub
         Public Sub ApplyLayout(layout As Integer, chartType As Object)
         End Sub
-        Public Function Axes(type As Object) As Object
-            Return Nothing
-        End Function
-        Public Function Axes(type As Object, axisGroup As Object) As Object
-            Return Nothing
-        End Function
         Private m_ChartData As NetOffice.PowerPointApi.ChartData
         Public Property ChartData As NetOffice.PowerPointApi.ChartData
             Get
@@ -297,9 +349,6 @@ Namespace NetOffice.PowerPointApi
                 m_ChartData = value
             End Set
         End Property
-        Public Function ChartGroups(index As Object) As Object
-            Return Nothing
-        End Function
         Private m_ChartTitle As NetOffice.PowerPointApi.ChartTitle
         Public Property ChartTitle As NetOffice.PowerPointApi.ChartTitle
             Get
@@ -347,19 +396,70 @@ Namespace NetOffice.PowerPointApi
         Public Property Name As String
         Public Sub SaveChartTemplate(fileName As String)
         End Sub
-        Public Function SeriesCollection() As Object
-            Return Nothing
-        End Function
-        Public Function SeriesCollection(index As Object) As Object
-            Return Nothing
-        End Function
         Public Sub SetSourceData(source As String, plotBy As Object)
         End Sub
+        Private m_PlotArea As NetOffice.PowerPointApi.PlotArea
+        Public Property PlotArea As NetOffice.PowerPointApi.PlotArea
+            Get
+                If m_PlotArea Is Nothing Then m_PlotArea = NewChild(Of NetOffice.PowerPointApi.PlotArea)()
+                Return m_PlotArea
+            End Get
+            Set(value As NetOffice.PowerPointApi.PlotArea)
+                m_PlotArea = value
+            End Set
+        End Property
+        Private m_Floor As NetOffice.PowerPointApi.Floor
+        Public Property Floor As NetOffice.PowerPointApi.Floor
+            Get
+                If m_Floor Is Nothing Then m_Floor = NewChild(Of NetOffice.PowerPointApi.Floor)()
+                Return m_Floor
+            End Get
+            Set(value As NetOffice.PowerPointApi.Floor)
+                m_Floor = value
+            End Set
+        End Property
+        Private m_Walls As NetOffice.PowerPointApi.Walls
+        Public Property Walls As NetOffice.PowerPointApi.Walls
+            Get
+                If m_Walls Is Nothing Then m_Walls = NewChild(Of NetOffice.PowerPointApi.Walls)()
+                Return m_Walls
+            End Get
+            Set(value As NetOffice.PowerPointApi.Walls)
+                m_Walls = value
+            End Set
+        End Property
+        Private m_BackWall As NetOffice.PowerPointApi.Walls
+        Public Property BackWall As NetOffice.PowerPointApi.Walls
+            Get
+                If m_BackWall Is Nothing Then m_BackWall = NewChild(Of NetOffice.PowerPointApi.Walls)()
+                Return m_BackWall
+            End Get
+            Set(value As NetOffice.PowerPointApi.Walls)
+                m_BackWall = value
+            End Set
+        End Property
+        Private m_SideWall As NetOffice.PowerPointApi.Walls
+        Public Property SideWall As NetOffice.PowerPointApi.Walls
+            Get
+                If m_SideWall Is Nothing Then m_SideWall = NewChild(Of NetOffice.PowerPointApi.Walls)()
+                Return m_SideWall
+            End Get
+            Set(value As NetOffice.PowerPointApi.Walls)
+                m_SideWall = value
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class ChartBorder
+        Inherits NetOffice.COMObject
+        Public Property Color As Object
+        Public Property ColorIndex As Object
+        Public Property LineStyle As Object
+        Public Property Weight As Object
     End Class
 
     Partial Public Class ChartData
         Inherits NetOffice.COMObject
-        Public Property Workbook As Object
     End Class
 
     Partial Public Class ChartFont
@@ -401,6 +501,33 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As NetOffice.PowerPointApi.TextFrame2)
                 m_TextFrame2 = value
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class ChartGroup
+        Inherits NetOffice.COMObject
+        Public Property GapWidth As Integer
+        Public Property Overlap As Integer
+        Public Property HasUpDownBars As Boolean
+        Private m_UpBars As NetOffice.PowerPointApi.UpBars
+        Public Property UpBars As NetOffice.PowerPointApi.UpBars
+            Get
+                If m_UpBars Is Nothing Then m_UpBars = NewChild(Of NetOffice.PowerPointApi.UpBars)()
+                Return m_UpBars
+            End Get
+            Set(value As NetOffice.PowerPointApi.UpBars)
+                m_UpBars = value
+            End Set
+        End Property
+        Private m_DownBars As NetOffice.PowerPointApi.DownBars
+        Public Property DownBars As NetOffice.PowerPointApi.DownBars
+            Get
+                If m_DownBars Is Nothing Then m_DownBars = NewChild(Of NetOffice.PowerPointApi.DownBars)()
+                Return m_DownBars
+            End Get
+            Set(value As NetOffice.PowerPointApi.DownBars)
+                m_DownBars = value
             End Set
         End Property
     End Class
@@ -672,6 +799,40 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
+    Partial Public Class DownBars
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
+    End Class
+
     Partial Public Class Effect
         Inherits NetOffice.COMObject
         Private m_Behaviors As NetOffice.PowerPointApi.AnimationBehaviors
@@ -744,6 +905,40 @@ Namespace NetOffice.PowerPointApi
         Public Property FontName As String
         Public Property Relative As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property Size As Single
+    End Class
+
+    Partial Public Class ErrorBars
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
     End Class
 
     Partial Public Class FillFormat
@@ -821,6 +1016,40 @@ Namespace NetOffice.PowerPointApi
         Public Property Type As NetOffice.PowerPointApi.Enums.MsoAnimFilterEffectType
     End Class
 
+    Partial Public Class Floor
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
+    End Class
+
     Partial Public Class Font
         Inherits NetOffice.COMObject
         Public Property AutoRotateNumbers As NetOffice.OfficeApi.Enums.MsoTriState
@@ -862,16 +1091,54 @@ Namespace NetOffice.PowerPointApi
         Inherits NetOffice.PowerPointApi.Collection
     End Class
 
+    Partial Public Class Gridlines
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
+    End Class
+
     Partial Public Class GroupShapes
         Inherits NetOffice.COMObject
+        Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.PowerPointApi.Shape)
         Public ReadOnly Property Count As Integer
             Get
                 Return Items.Count
             End Get
         End Property
-        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Shape)
-            Return Items.GetEnumerator()
+        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Shape) Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape).GetEnumerator
+            Return Items.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
         End Function
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Shape
             Get
@@ -906,6 +1173,47 @@ Namespace NetOffice.PowerPointApi
         Public Property SubAddress As String
     End Class
 
+    Partial Public Class Interior
+        Inherits NetOffice.COMObject
+        Public Property Color As Object
+        Public Property ColorIndex As Object
+        Public Property Pattern As Object
+    End Class
+
+    Partial Public Class LeaderLines
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
+    End Class
+
     Partial Public Class Legend
         Inherits NetOffice.COMObject
         Private m_Format As NetOffice.PowerPointApi.ChartFormat
@@ -918,12 +1226,6 @@ Namespace NetOffice.PowerPointApi
                 m_Format = value
             End Set
         End Property
-        Public Function LegendEntries() As Object
-            Return Nothing
-        End Function
-        Public Function LegendEntries(index As Object) As Object
-            Return Nothing
-        End Function
         Public Property Position As NetOffice.PowerPointApi.Enums.XlLegendPosition
     End Class
 
@@ -955,6 +1257,50 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As NetOffice.PowerPointApi.ChartFont)
                 m_Font = value
+            End Set
+        End Property
+        Private m_LegendKey As NetOffice.PowerPointApi.LegendKey
+        Public Property LegendKey As NetOffice.PowerPointApi.LegendKey
+            Get
+                If m_LegendKey Is Nothing Then m_LegendKey = NewChild(Of NetOffice.PowerPointApi.LegendKey)()
+                Return m_LegendKey
+            End Get
+            Set(value As NetOffice.PowerPointApi.LegendKey)
+                m_LegendKey = value
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class LegendKey
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
             End Set
         End Property
     End Class
@@ -1085,6 +1431,40 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
+    Partial Public Class PlotArea
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
+    End Class
+
     Partial Public Class Point
         Inherits NetOffice.COMObject
         Private m_Format As NetOffice.PowerPointApi.ChartFormat
@@ -1095,6 +1475,26 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As NetOffice.PowerPointApi.ChartFormat)
                 m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
             End Set
         End Property
     End Class
@@ -1362,12 +1762,6 @@ Namespace NetOffice.PowerPointApi
             Return Nothing
         End Function
         Public Property ChartType As NetOffice.OfficeApi.Enums.XlChartType
-        Public Function DataLabels() As Object
-            Return Nothing
-        End Function
-        Public Function DataLabels(index As Object) As Object
-            Return Nothing
-        End Function
         Public Function Delete() As Object
             Return Nothing
         End Function
@@ -1385,6 +1779,48 @@ Namespace NetOffice.PowerPointApi
         Public Property HasDataLabels As Boolean
         Public Property Name As String
         Public Property XValues As Object
+        Private m_ErrorBars As NetOffice.PowerPointApi.ErrorBars
+        Public Property ErrorBars As NetOffice.PowerPointApi.ErrorBars
+            Get
+                If m_ErrorBars Is Nothing Then m_ErrorBars = NewChild(Of NetOffice.PowerPointApi.ErrorBars)()
+                Return m_ErrorBars
+            End Get
+            Set(value As NetOffice.PowerPointApi.ErrorBars)
+                m_ErrorBars = value
+            End Set
+        End Property
+        Private m_LeaderLines As NetOffice.PowerPointApi.LeaderLines
+        Public Property LeaderLines As NetOffice.PowerPointApi.LeaderLines
+            Get
+                If m_LeaderLines Is Nothing Then m_LeaderLines = NewChild(Of NetOffice.PowerPointApi.LeaderLines)()
+                Return m_LeaderLines
+            End Get
+            Set(value As NetOffice.PowerPointApi.LeaderLines)
+                m_LeaderLines = value
+            End Set
+        End Property
+        Public Property HasLeaderLines As Boolean
+        Public Property HasErrorBars As Boolean
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
     End Class
 
     Partial Public Class SetEffect
@@ -1695,6 +2131,7 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class ShapeRange
         Inherits NetOffice.COMObject
+        Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.PowerPointApi.Shape)
         Public Sub Copy()
         End Sub
@@ -1715,8 +2152,11 @@ Namespace NetOffice.PowerPointApi
                 m_Fill = value
             End Set
         End Property
-        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Shape)
-            Return Items.GetEnumerator()
+        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Shape) Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape).GetEnumerator
+            Return Items.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
         End Function
         Public Function Group() As NetOffice.PowerPointApi.Shape
             Return Nothing
@@ -1786,6 +2226,7 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Shapes
         Inherits NetOffice.COMObject
+        Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.PowerPointApi.Shape)
         Public Function AddConnector(type As NetOffice.OfficeApi.Enums.MsoConnectorType, beginX As Single, beginY As Single, endX As Single, endY As Single) As NetOffice.PowerPointApi.Shape
             Return Nothing
@@ -1813,8 +2254,11 @@ Namespace NetOffice.PowerPointApi
                 Return Items.Count
             End Get
         End Property
-        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Shape)
-            Return Items.GetEnumerator()
+        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Shape) Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape).GetEnumerator
+            Return Items.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
         End Function
         Public Property HasTitle As NetOffice.OfficeApi.Enums.MsoTriState
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Shape
@@ -1858,6 +2302,7 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class SlideRange
         Inherits NetOffice.COMObject
+        Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Slide)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.PowerPointApi.Slide)
         Public Sub Copy()
         End Sub
@@ -1866,8 +2311,11 @@ Namespace NetOffice.PowerPointApi
                 Return Items.Count
             End Get
         End Property
-        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Slide)
-            Return Items.GetEnumerator()
+        Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Slide) Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Slide).GetEnumerator
+            Return Items.ToList().GetEnumerator()
+        End Function
+        Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
+            Return GetEnumerator()
         End Function
         Public Property HasNotesPage As NetOffice.OfficeApi.Enums.MsoTriState
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Slide
@@ -2305,6 +2753,74 @@ Namespace NetOffice.PowerPointApi
         Public Property TriggerType As NetOffice.PowerPointApi.Enums.MsoAnimTriggerType
     End Class
 
+    Partial Public Class Trendline
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
+    End Class
+
+    Partial Public Class UpBars
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
+    End Class
+
     Partial Public Class View
         Inherits NetOffice.COMObject
         Public Sub GotoSlide(index As Integer)
@@ -2314,6 +2830,40 @@ Namespace NetOffice.PowerPointApi
         Public Property Slide As Object
         Public Property Type As NetOffice.PowerPointApi.Enums.PpViewType
         Public Property ZoomToFit As NetOffice.OfficeApi.Enums.MsoTriState
+    End Class
+
+    Partial Public Class Walls
+        Inherits NetOffice.COMObject
+        Private m_Format As NetOffice.PowerPointApi.ChartFormat
+        Public Property Format As NetOffice.PowerPointApi.ChartFormat
+            Get
+                If m_Format Is Nothing Then m_Format = NewChild(Of NetOffice.PowerPointApi.ChartFormat)()
+                Return m_Format
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartFormat)
+                m_Format = value
+            End Set
+        End Property
+        Private m_Border As NetOffice.PowerPointApi.ChartBorder
+        Public Property Border As NetOffice.PowerPointApi.ChartBorder
+            Get
+                If m_Border Is Nothing Then m_Border = NewChild(Of NetOffice.PowerPointApi.ChartBorder)()
+                Return m_Border
+            End Get
+            Set(value As NetOffice.PowerPointApi.ChartBorder)
+                m_Border = value
+            End Set
+        End Property
+        Private m_Interior As NetOffice.PowerPointApi.Interior
+        Public Property Interior As NetOffice.PowerPointApi.Interior
+            Get
+                If m_Interior Is Nothing Then m_Interior = NewChild(Of NetOffice.PowerPointApi.Interior)()
+                Return m_Interior
+            End Get
+            Set(value As NetOffice.PowerPointApi.Interior)
+                m_Interior = value
+            End Set
+        End Property
     End Class
 
     Partial Public Class _Application
