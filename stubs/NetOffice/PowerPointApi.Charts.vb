@@ -110,11 +110,12 @@ Namespace NetOffice.PowerPointApi
             Return CType(Trendlines(), Trendlines).Item(index)
         End Function
 
-        ''' <summary>Series deletion removes the series from its chart's collection.</summary>
-        Friend Sub RemoveFromChart()
+        ''' <summary>Removes the series from its chart.</summary>
+        Public Function Delete() As Object
             Dim sc = TryCast(ParentObject, SeriesCollection)
             If sc IsNot Nothing Then sc.Items.Remove(Me)
-        End Sub
+            Return Nothing
+        End Function
     End Class
 
     Partial Public Class DataLabels
@@ -148,6 +149,15 @@ Namespace NetOffice.PowerPointApi
                 Return PickItem(Items, index)
             End Get
         End Property
+    End Class
+
+    Partial Public Class LegendEntry
+        ''' <summary>Removes the entry from its legend.</summary>
+        Public Function Delete() As Object
+            Dim le = TryCast(ParentObject, LegendEntries)
+            If le IsNot Nothing Then le.Items.Remove(Me)
+            Return Nothing
+        End Function
     End Class
 
     Partial Public Class Legend

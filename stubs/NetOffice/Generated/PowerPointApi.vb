@@ -1246,9 +1246,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class LegendEntry
         Inherits NetOffice.COMObject
-        Public Function Delete() As Object
-            Return Nothing
-        End Function
         Private m_Font As NetOffice.PowerPointApi.ChartFont
         Public Property Font As NetOffice.PowerPointApi.ChartFont
             Get
@@ -1762,9 +1759,6 @@ Namespace NetOffice.PowerPointApi
             Return Nothing
         End Function
         Public Property ChartType As NetOffice.OfficeApi.Enums.XlChartType
-        Public Function Delete() As Object
-            Return Nothing
-        End Function
         Private m_Format As NetOffice.PowerPointApi.ChartFormat
         Public Property Format As NetOffice.PowerPointApi.ChartFormat
             Get
