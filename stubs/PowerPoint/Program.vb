@@ -1,0 +1,241 @@
+' Stand-in for PowerPoint itself (the host application of the add-in). It does PowerPoint's part and no more:
+' creates the stand-in Application, opens the deck named on the command line (or a new one), loads the COM add-in
+' "QuaveVan.Addin" and connects it in PowerPoint's order (OnConnection, CTPFactoryAvailable, OnStartupComplete,
+' GetCustomUI, the ribbon's onLoad), runs a WinForms message loop and takes typed commands from standard input,
+' one a line, each run on the UI thread:
+'   ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump
+'   open <file> | save [<file>] | new | quit
+' Shape names holding spaces are written in double quotes.
+
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports NetOffice.PowerPointApi
+Imports NetOffice.OfficeApi.Enums
+
+Public Module Program
+
+    Friend App As NetOffice.PowerPointApi.Application
+    Friend Addin As NetOffice.PowerPointApi.Tools.COMAddin
+    Friend Ribbon As HostRibbon
+    Private _ui As Control
+    Private _quitting As Boolean
+
+    <STAThread>
+    Public Sub Main(args As String())
+        Console.WriteLine("PowerPoint stand-in starting")
+        App = New NetOffice.PowerPointApi.Application()
+        Guard("open deck", Sub()
+                               Dim pres As Presentation
+                               If args.Length > 0 Then
+                                   pres = App.Presentations.Open(Path.GetFullPath(args(0)))
+                               Else
+                                   pres = App.Presentations.Add()
+                               End If
+                               pres.Windows(1).Activate()
+                               Console.WriteLine("deck: " & DeckName(pres))
+                           End Sub)
+
+        Guard("load add-in", Sub() Addin = CreateAddin("QuaveVan.Addin"))
+        If Addin IsNot Nothing Then
+            Dim custom As Array = New Object() {}
+            Guard("OnConnection", Sub() Addin.HostConnection(App, NetOffice.Tools.ext_ConnectMode.ext_cm_Startup, Addin, custom))
+            Guard("CTPFactoryAvailable", Sub() Addin.CTPFactoryAvailable(New NetOffice.OfficeApi.ICTPFactory(App, Nothing)))
+            Guard("OnStartupComplete", Sub() Addin.HostStartupComplete(custom))
+            Guard("GetCustomUI", Sub() Ribbon = New HostRibbon(Addin, Addin.GetCustomUI("Microsoft.PowerPoint.Presentation")))
+            If Ribbon IsNot Nothing Then Guard("ribbon onLoad", Sub() Ribbon.Load())
+        End If
+
+        _ui = New Control()
+        Dim handle = _ui.Handle
+        Dim reader As New Thread(AddressOf ReadCommands) With {.IsBackground = True, .Name = "stdin commands"}
+        reader.Start()
+        System.Windows.Forms.Application.Run()
+        Environment.Exit(0)
+    End Sub
+
+    ''' <summary>Creates the add-in from the class that carries its ProgId, as COM does from the registry.</summary>
+    Private Function CreateAddin(progId As String) As NetOffice.PowerPointApi.Tools.COMAddin
+        Try
+            Assembly.Load("QuaveVan")
+        Catch ex As Exception
+            Report(ex)
+        End Try
+        For Each asm In AppDomain.CurrentDomain.GetAssemblies()
+            Dim types As Type()
+            Try
+                types = asm.GetTypes()
+            Catch ex As ReflectionTypeLoadException
+                types = ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
+            Catch
+                Continue For
+            End Try
+            For Each t In types
+                Dim a = CType(Attribute.GetCustomAttribute(t, GetType(System.Runtime.InteropServices.ProgIdAttribute)), System.Runtime.InteropServices.ProgIdAttribute)
+                If a IsNot Nothing AndAlso String.Equals(a.Value, progId, StringComparison.OrdinalIgnoreCase) Then
+                    Console.WriteLine("add-in: " & t.FullName & " (" & asm.GetName().Name & ")")
+                    Return CType(Activator.CreateInstance(t), NetOffice.PowerPointApi.Tools.COMAddin)
+                End If
+            Next
+        Next
+        Throw New System.Runtime.InteropServices.COMException("Class not registered: " & progId)
+    End Function
+
+    Private Sub ReadCommands()
+        Do
+            Dim line = Console.In.ReadLine()
+            If line Is Nothing Then line = "quit"
+            line = line.Trim()
+            If line = "" OrElse line.StartsWith("#") Then Continue Do
+            Console.WriteLine("> " & line)
+            Try
+                _ui.Invoke(New MethodInvoker(Sub() RunCommand(line)))
+            Catch ex As Exception
+                Report(ex)
+            End Try
+            If _quitting Then Exit Do
+        Loop
+    End Sub
+
+    Private Sub RunCommand(line As String)
+        Dim words = SplitWords(line)
+        Dim rest = line.Substring(words(0).Length).Trim().Trim(""""c)
+        Try
+            Select Case words(0).ToLowerInvariant()
+                Case "ribbon"
+                    Ribbon.List()
+                Case "click"
+                    Ribbon.Click(words(1), If(words.Count > 2, CInt(words(2)), 0))
+                Case "select"
+                    SelectOnSlide(CInt(words(1)), words.Skip(2).ToArray())
+                Case "slide"
+                    GoToSlide(CInt(words(1)))
+                Case "dump"
+                    DeckDump.Write(App)
+                Case "open"
+                    Dim old = CurrentWindow()
+                    Dim pres = App.Presentations.Open(Path.GetFullPath(rest))
+                    App.RaisePresentationOpenEvent(pres)
+                    ActivateWindow(old, pres)
+                    App.RaiseAfterPresentationOpenEvent(pres)
+                    Console.WriteLine("opened " & DeckName(pres))
+                Case "new"
+                    Dim old = CurrentWindow()
+                    Dim pres = App.Presentations.Add()
+                    App.RaiseNewPresentationEvent(pres)
+                    ActivateWindow(old, pres)
+                    App.RaiseAfterNewPresentationEvent(pres)
+                    Console.WriteLine("new " & DeckName(pres))
+                Case "save"
+                    Dim pres = App.ActivePresentation
+                    Dim cancel As Boolean = False
+                    App.RaisePresentationBeforeSaveEvent(pres, cancel)
+                    If cancel Then
+                        Console.WriteLine("save cancelled by the add-in")
+                    Else
+                        App.RaisePresentationSaveEvent(pres)
+                        If rest = "" Then pres.Save() Else pres.SaveAs(Path.GetFullPath(rest))
+                        Console.WriteLine("saved " & DeckName(pres))
+                    End If
+                Case "quit"
+                    Quit()
+                Case Else
+                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | quit")
+            End Select
+        Catch ex As Exception
+            Report(ex)
+        End Try
+    End Sub
+
+    Private Sub Quit()
+        _quitting = True
+        If Addin IsNot Nothing Then
+            Dim custom As Array = New Object() {}
+            Guard("OnBeginShutdown", Sub() Addin.HostBeginShutdown(custom))
+            Guard("OnDisconnection", Sub() Addin.HostDisconnection(NetOffice.Tools.ext_DisconnectMode.ext_dm_HostShutdown, custom))
+        End If
+        Console.WriteLine("PowerPoint stand-in closed")
+        System.Windows.Forms.Application.ExitThread()
+    End Sub
+
+    ' ---- windows, slides and selection ----
+
+    Private Function CurrentWindow() As DocumentWindow
+        Return If(App.Windows.Count > 0, App.ActiveWindow, Nothing)
+    End Function
+
+    Private Sub ActivateWindow(old As DocumentWindow, pres As Presentation)
+        If old IsNot Nothing Then App.RaiseWindowDeactivateEvent(old.Presentation, old)
+        Dim win = pres.Windows(1)
+        win.Activate()
+        App.RaiseWindowActivateEvent(pres, win)
+    End Sub
+
+    Private Function CurrentSlideIndex(win As DocumentWindow) As Integer
+        Try
+            Return CInt(win.View.Slide.SlideIndex)
+        Catch
+            Return 0
+        End Try
+    End Function
+
+    ''' <summary>As a click in the thumbnail pane (no names) or on shapes of a slide (names): the slide is shown
+    ''' and selected, or the named shapes are; PowerPoint then raises its selection events.</summary>
+    Private Sub SelectOnSlide(index As Integer, names As String())
+        Dim win = App.ActiveWindow
+        Dim slideChanged = CurrentSlideIndex(win) <> index
+        If slideChanged Then win.View.GotoSlide(index)
+        Dim sld = win.Presentation.Slides(index)
+        If names.Length = 0 Then
+            sld.Select()
+            App.RaiseSlideSelectionChangedEvent(win.Selection.SlideRange)
+        Else
+            sld.Shapes.Range(names).Select(MsoTriState.msoTrue)
+            If slideChanged Then App.RaiseSlideSelectionChangedEvent(win.Selection.SlideRange)
+        End If
+        App.RaiseWindowSelectionChangeEvent(win.Selection)
+        DeckDump.WriteSelection(win.Selection)
+    End Sub
+
+    Private Sub GoToSlide(index As Integer)
+        Dim win = App.ActiveWindow
+        win.View.GotoSlide(index)
+        App.RaiseSlideSelectionChangedEvent(win.Selection.SlideRange)
+        App.RaiseWindowSelectionChangeEvent(win.Selection)
+        DeckDump.WriteSelection(win.Selection)
+    End Sub
+
+    ' ---- helpers ----
+
+    Friend Function DeckName(pres As Presentation) As String
+        Return pres.Name & If(String.IsNullOrEmpty(pres.FullName) OrElse pres.FullName = pres.Name, "", " (" & pres.FullName & ")") &
+            ", " & pres.Slides.Count & " slide(s)"
+    End Function
+
+    ''' <summary>Splits a command line at spaces; double quotes hold a word with spaces.</summary>
+    Private Function SplitWords(line As String) As List(Of String)
+        Dim words As New List(Of String)
+        For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(line, """([^""]*)""|(\S+)")
+            words.Add(If(m.Groups(1).Success, m.Groups(1).Value, m.Groups(2).Value))
+        Next
+        Return words
+    End Function
+
+    Friend Sub Guard(what As String, action As Action)
+        Try
+            action()
+        Catch ex As Exception
+            Console.Write(what & ": ")
+            Report(ex)
+        End Try
+    End Sub
+
+    Friend Sub Report(ex As Exception)
+        While TypeOf ex Is TargetInvocationException AndAlso ex.InnerException IsNot Nothing
+            ex = ex.InnerException
+        End While
+        Console.WriteLine("! " & ex.GetType().FullName & ": " & ex.Message)
+    End Sub
+
+End Module
