@@ -182,6 +182,29 @@ Partial Public Class CommonBL
     Shared uploadURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/verify", _
        "https://relay-host.example/p.php?hl=e0&q=https://lu.addin-vendor.example" & env & "/v3/verify"}
 
+    ''' <summary>
+    ''' The environment variable QUAVEVAN_SERVICE_URL (e.g. http://127.0.0.1:8085) puts its host in
+    ''' place of the service and relay hosts in the addresses above; the paths stay. Unset, they
+    ''' stay as written. Declared after them, so it runs once they are set.
+    ''' </summary>
+    Shared serviceURL As String = PointServiceAt(Environment.GetEnvironmentVariable("QUAVEVAN_SERVICE_URL"))
+
+    Private Shared Function PointServiceAt(baseURL As String) As String
+        If String.IsNullOrEmpty(baseURL) Then Return Nothing
+        baseURL = baseURL.TrimEnd("/"c)
+        Dim local As Func(Of String, String) = Function(url) url.Replace("https://lu.addin-vendor.example", baseURL).Replace("https://relay-host.example", baseURL).Replace("https://addin-vendor.example", baseURL)
+        For Each urls In {activateURL, registerURL, updateURL, validateURL, listGalleryURL, uploadURL}
+            For i As Integer = 0 To urls.Length - 1
+                urls(i) = local(urls(i))
+            Next
+        Next
+        remoteActivationURL = local(remoteActivationURL)
+        remoteRegisterURL = local(remoteRegisterURL)
+        remoteUpdateURL = local(remoteUpdateURL)
+        remoteValidationURL = local(remoteValidationURL)
+        Return baseURL
+    End Function
+
 #End Region
 
 #Region "Download locations"
