@@ -36,6 +36,8 @@ Namespace MySecurity
             Catch ex As FormatException
                 Throw New CryptographicException("The data is not valid encrypted text.", ex)
             End Try
+            ' Whole 8-byte blocks only; Mono reports other lengths as ArgumentException.
+            If data.Length = 0 OrElse data.Length Mod 8 <> 0 Then Throw New CryptographicException("The encrypted text has an invalid length.")
             Using decryptor As ICryptoTransform = tripleDes.CreateDecryptor()
                 Return Encoding.Unicode.GetString(decryptor.TransformFinalBlock(data, 0, data.Length))
             End Using
