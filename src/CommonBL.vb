@@ -151,7 +151,7 @@ Partial Public Class CommonBL
     ''' remoteUTM has no leading "?" or "&amp;", so the separator must be added where it is joined.
     ''' pptHelpListUTM below already starts with "?".
     ''' </summary>
-    Shared remoteUTM As String = "utm_source=browserlink&utm_medium=app&utm_campaign=remote&utm_term=&utm_content="
+    Friend Shared remoteUTM As String = "utm_source=browserlink&utm_medium=app&utm_campaign=remote&utm_term=&utm_content="
 
     ''' <summary>
     ''' env is concatenated into every URL below when the class initialises. It must stay declared
@@ -198,20 +198,20 @@ Partial Public Class CommonBL
     Shared galleryUserGuideHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library?utm_source=help&utm_medium=app&utm_campaign=gallerytoolbar&utm_term=&utm_content=userguide"
     Shared gallerySettingsGalleryPPPHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_galleryppp"
     Shared gallerySettingsGalleryHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/slide-shape-library-teams?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_gallery"
-    Shared fullHelpURL As String = "https://addin-vendor.example/files/Help.pdf?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=help"
-    Shared overviewHelpURL As String = "https://addin-vendor.example/files/Overview.pdf?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=overview"
+    Friend Shared fullHelpURL As String = "https://addin-vendor.example/files/Help.pdf?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=help"
+    Friend Shared overviewHelpURL As String = "https://addin-vendor.example/files/Overview.pdf?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=overview"
 
 
     Shared shapeAlignmentHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/arrange-align-shapes/align-by-first-selected?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=shape_alignment"
     Shared HarveyBallURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/insert-shapes/harvey-balls?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=harvey_balls"
     Shared bulletsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/manage-bullets-paragraph-styles?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_bullets"
 
-    Shared feedbackURL As String = "https://addin-vendor.example/feedback?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=feedback"
-    Shared upgradeCMURL As String = "https://addin-vendor.example/upgrade?utm_source=help&utm_medium=app&utm_campaign=ribbon_button&utm_term=&utm_content=upgrade"
+    Friend Shared feedbackURL As String = "https://addin-vendor.example/feedback?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=feedback"
+    Friend Shared upgradeCMURL As String = "https://addin-vendor.example/upgrade?utm_source=help&utm_medium=app&utm_campaign=ribbon_button&utm_term=&utm_content=upgrade"
     Shared shareURL As String = "https://addin-vendor.example/?utm_source=help&utm_medium=app&utm_campaign=coolmacros&utm_term=&utm_content=share"
     Shared sendGalleryURL As String = "https://addin-vendor.example/try?utm_source=email&utm_medium=app&utm_campaign=sharegallery&utm_term=&utm_content=sendgallery"
 
-    Shared demoURL As String = "https://addin-vendor.example/demo?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=demo"
+    Friend Shared demoURL As String = "https://addin-vendor.example/demo?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=demo"
 
     Shared fixSlideNumberingURL As String = "https://addin-vendor.example/fix-slide-numbering?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
     Shared slideNumberingOverviewURL As String = "https://addin-vendor.example/slide-numbering-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
@@ -243,9 +243,9 @@ Partial Public Class CommonBL
 
     Shared AgendaHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/agenda-slide-table-of-contents?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
 
-    Shared TrainingPageURL As String = "https://addin-vendor.example/training?utm_source=install&utm_medium=app&utm_campaign=install&utm_term=&utm_content=training"
+    Friend Shared TrainingPageURL As String = "https://addin-vendor.example/training?utm_source=install&utm_medium=app&utm_campaign=install&utm_term=&utm_content=training"
 
-    Shared GettingStartedURL As String = "https://addin-vendor.example/blog/getting-started-ppt-productivity-powerpoint-add-in?utm_source=install&utm_medium=app&utm_campaign=install&utm_term=&utm_content=gettingstarted"
+    Friend Shared GettingStartedURL As String = "https://addin-vendor.example/blog/getting-started-ppt-productivity-powerpoint-add-in?utm_source=install&utm_medium=app&utm_campaign=install&utm_term=&utm_content=gettingstarted"
 
     Shared SlideLibraryAddHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library/save-slides-powerpoint-slide-library?utm_source=help&utm_medium=app&utm_campaign=add-shape&utm_term=&utm_content=add-shape-help"
 
@@ -268,9 +268,9 @@ Partial Public Class CommonBL
     Shared pptFeatureListURL As String = "https://addin-vendor.example/create-faster?utm_source=app&utm_medium=app&utm_campaign=shape-toolbar&utm_term=&utm_content=logo"
 
 
-    Shared pptHelpListUTM As String = "?utm_source=app&utm_medium=app&utm_campaign=shape-toolbar&utm_term=&utm_content=logo"
+    Friend Shared pptHelpListUTM As String = "?utm_source=app&utm_medium=app&utm_campaign=shape-toolbar&utm_term=&utm_content=logo"
 
-    Shared websitehttpsURL As String = "https://" & My.Settings.websiteURL & "/"
+    Friend Shared websitehttpsURL As String = "https://" & My.Settings.websiteURL & "/"
 
     ''' <summary>
     ''' getRedirectURL and discountURL do not include env, so they always point at the live host.

@@ -257,7 +257,7 @@ Public Class ConvertTable
         Try
             If Not CommonBL.CheckWindowIsOpen(False, False, False) Then Return Nothing
 
-            Using progressBar As New Features.MyProgressBar
+            Using progressBar As New MyProgressBar
                 Try
                     Dim prs As Presentation = AddinCore.Appl.ActivePresentation
 
@@ -1344,7 +1344,7 @@ Public Class ConvertTable
         Try
             If Not CommonBL.CheckWindowIsOpen(False, False, False) Then Return
 
-            Using progressBar As New Features.MyProgressBar
+            Using progressBar As New MyProgressBar
                 Try
                     Dim currentSelection As Selection = AddinCore.Appl.ActiveWindow.Selection
 
