@@ -14,7 +14,7 @@ Public Class FlexibleMessageBox
     ''' </summary>
     Private Const MaxScreenShare As Double = 0.7
 
-    Friend WithEvents TxtMessage As TextBox
+    Friend WithEvents TxtMessage As RichTextBox
     Friend WithEvents PicIcon As PictureBox
     Friend WithEvents ChkDontShow As CheckBox
     Friend WithEvents PnlButtons As FlowLayoutPanel
@@ -41,10 +41,9 @@ Public Class FlexibleMessageBox
         Dim sysIcon As Icon = IconFor(icon)
         If sysIcon IsNot Nothing Then PicIcon.Image = sysIcon.ToBitmap() Else PicIcon.Visible = False
 
-        ' Windows line breaks are kept; a lone LF is widened so the TextBox breaks the line.
-        Dim message As String = If(text, "").Replace(vbCrLf, vbLf).Replace(vbLf, vbCrLf)
-        TxtMessage = New TextBox With {.Multiline = True, .ReadOnly = True, .BorderStyle = BorderStyle.None,
-            .BackColor = SystemColors.Window, .ScrollBars = ScrollBars.Vertical, .Dock = DockStyle.Fill,
+        Dim message As String = If(text, "")
+        TxtMessage = New RichTextBox With {.ReadOnly = True, .BorderStyle = BorderStyle.None,
+            .BackColor = SystemColors.Window, .ScrollBars = RichTextBoxScrollBars.Vertical, .Dock = DockStyle.Fill,
             .Text = message, .TabStop = False, .Name = "TxtMessage"}
 
         ChkDontShow = New CheckBox With {.Text = DontShowAgainText, .AutoSize = True, .Visible = showCheckbox,
@@ -91,7 +90,7 @@ Public Class FlexibleMessageBox
         Dim textSize As Size = TextRenderer.MeasureText(message, TxtMessage.Font, New Size(maxWidth - 120, 0), TextFormatFlags.WordBreak)
         Dim buttonsWidth As Integer = PnlButtons.GetPreferredSize(Size.Empty).Width
         Dim width As Integer = Math.Min(maxWidth, Math.Max(textSize.Width + PicIcon.Width + 60, buttonsWidth + 40))
-        Dim height As Integer = Math.Min(maxHeight, textSize.Height + PnlButtons.GetPreferredSize(Size.Empty).Height + 50)
+        Dim height As Integer = Math.Min(maxHeight, textSize.Height + PnlButtons.GetPreferredSize(Size.Empty).Height + 60)
         ClientSize = New Size(Math.Max(width, 280), Math.Max(height, 120))
         MinimumSize = New Size(280, 150)
     End Sub
