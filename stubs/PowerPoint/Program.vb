@@ -102,6 +102,10 @@ Public Module Program
         Dim words = SplitWords(line)
         Dim rest = line.Substring(words(0).Length).Trim().Trim(""""c)
         Try
+            If Ribbon Is Nothing AndAlso {"ribbon", "click"}.Contains(words(0).ToLowerInvariant()) Then
+                Console.WriteLine("no ribbon: the add-in did not load")
+                Return
+            End If
             Select Case words(0).ToLowerInvariant()
                 Case "ribbon"
                     Ribbon.List()
