@@ -49,6 +49,9 @@ Public Module Program
 
         _ui = New Control()
         Dim handle = _ui.Handle
+        Dim watch As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler watch.Tick, AddressOf AnnounceWindows
+        watch.Start()
         Dim reader As New Thread(AddressOf ReadCommands) With {.IsBackground = True, .Name = "stdin commands"}
         reader.Start()
         System.Windows.Forms.Application.Run()
@@ -164,6 +167,33 @@ Public Module Program
     End Sub
 
     ' ---- windows, slides and selection ----
+
+    Private ReadOnly _shown As New HashSet(Of Form)
+
+    ''' <summary>Prints each window the add-in shows (dialogs, task panes) once, with the texts and buttons on it,
+    ''' so a run that waits on a modal dialog says which one.</summary>
+    Private Sub AnnounceWindows(sender As Object, e As EventArgs)
+        Dim open = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+        _shown.RemoveWhere(Function(f) Not open.Contains(f))
+        For Each f In open.Where(Function(x) _shown.Add(x)).ToList()
+            Dim texts As New List(Of String), buttons As New List(Of String)
+            CollectTexts(f, texts, buttons)
+            Console.WriteLine("[window] " & f.GetType().Name & " """ & f.Text & """" & If(f.Modal, " (modal)", "") &
+                              If(texts.Count > 0, ": " & String.Join(" / ", texts), "") & If(buttons.Count > 0, " [" & String.Join("] [", buttons) & "]", ""))
+        Next
+    End Sub
+
+    Private Sub CollectTexts(parent As Control, texts As List(Of String), buttons As List(Of String))
+        For Each c As Control In parent.Controls
+            If Not c.Visible OrElse c.Text.Trim() = "" Then
+            ElseIf TypeOf c Is ButtonBase Then
+                buttons.Add(c.Text.Trim())
+            ElseIf TypeOf c Is Label OrElse TypeOf c Is TextBoxBase Then
+                texts.Add(c.Text.Trim().Replace(vbCrLf, " ").Replace(vbLf, " "))
+            End If
+            CollectTexts(c, texts, buttons)
+        Next
+    End Sub
 
     Private Function CurrentWindow() As DocumentWindow
         Return If(App.Windows.Count > 0, App.ActiveWindow, Nothing)
