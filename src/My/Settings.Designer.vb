@@ -4904,9 +4904,9 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-        Public Property GuidesFixedGutterSize() As Global.ShapeExtensions.RectanglePoint
+        Public Property GuidesFixedGutterSize() As Global.QuaveVan.ShapeExtensions.RectanglePoint
             Get
-                Return CType(Me("GuidesFixedGutterSize"),Global.ShapeExtensions.RectanglePoint)
+                Return CType(Me("GuidesFixedGutterSize"),Global.QuaveVan.ShapeExtensions.RectanglePoint)
             End Get
             Set
                 Me("GuidesFixedGutterSize") = value
@@ -4915,9 +4915,9 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-        Public Property GuidesCustomMargin() As Global.ShapeExtensions.RectangleSingle
+        Public Property GuidesCustomMargin() As Global.QuaveVan.ShapeExtensions.RectangleSingle
             Get
-                Return CType(Me("GuidesCustomMargin"),Global.ShapeExtensions.RectangleSingle)
+                Return CType(Me("GuidesCustomMargin"),Global.QuaveVan.ShapeExtensions.RectangleSingle)
             End Get
             Set
                 Me("GuidesCustomMargin") = value
