@@ -85,14 +85,14 @@ Partial Public Class CommonBL
     Shared ShapeLargePaneHeight As Integer = 687
     Shared ShapeExtraLargePaneHeight As Integer = 800
 
-    Shared ButtonGap As Integer = 6
+    Friend Shared ButtonGap As Integer = 6
 
     ''' <summary>
     ''' VB's RGB packs red into the low byte, which is the layout Office colour properties expect: 0
     ''' + 70*256 + 255*65536 = 16729600. Its green is decimal 70, not &amp;H70 (112) as in
     ''' ColorPPPBlue.
     ''' </summary>
-    Shared PrimaryBlue As Integer = RGB(0, 70, 255)
+    Friend Shared PrimaryBlue As Integer = RGB(0, 70, 255)
 
 
 #End Region
@@ -122,7 +122,7 @@ Partial Public Class CommonBL
 
 #Region "Hyperlinks"
 
-    Shared XMLSpreadsheet As String = "XML Spreadsheet"
+    Friend Shared XMLSpreadsheet As String = "XML Spreadsheet"
 
 #End Region
 
@@ -169,17 +169,17 @@ Partial Public Class CommonBL
     ''' Each array pairs the direct endpoint with the same endpoint passed through the relay host as
     ''' the q query value. Both entries carry env, so they stay in step.
     ''' </summary>
-    Shared activateURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/activate", _
+    Friend Shared activateURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/activate", _
     "https://relay-host.example/p.php?hl=e0&q=https://lu.addin-vendor.example" & env & "/v3/activate"}
-    Shared registerURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/register", _
+    Friend Shared registerURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/register", _
     "https://relay-host.example/p.php?hl=e0&q=https://lu.addin-vendor.example" & env & "/v3/register"}
-    Shared updateURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/update", _
+    Friend Shared updateURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/update", _
     "https://relay-host.example/p.php?hl=e0&q=https://lu.addin-vendor.example" & env & "/v3/update"}
-    Shared validateURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/validate", _
+    Friend Shared validateURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/validate", _
     "https://relay-host.example/p.php?hl=e0&q=https://lu.addin-vendor.example" & env & "/v3/validate"}
-    Shared listGalleryURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/list-gallery", _
+    Friend Shared listGalleryURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/list-gallery", _
         "https://relay-host.example/p.php?hl=e0&q=https://lu.addin-vendor.example" & env & "/v3/list-gallery"}
-    Shared uploadURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/verify", _
+    Friend Shared uploadURL As String() = {"https://lu.addin-vendor.example" & env & "/v3/verify", _
        "https://relay-host.example/p.php?hl=e0&q=https://lu.addin-vendor.example" & env & "/v3/verify"}
 
     ''' <summary>
@@ -239,18 +239,18 @@ Partial Public Class CommonBL
     Shared fixSlideNumberingURL As String = "https://addin-vendor.example/fix-slide-numbering?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
     Shared slideNumberingOverviewURL As String = "https://addin-vendor.example/slide-numbering-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
 
-    Shared proofingToolsURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/powerpoint-proofing-tools-check-slides?utm_source=help&utm_medium=app&utm_campaign=proofing&utm_term=&utm_content=proofing"
-    Shared proofingToolsFeedbackURL As String = "https://addin-vendor.example/survey/proofing?utm_source=button&utm_medium=app&utm_campaign=proofing-feedback&utm_term=&utm_content=proofing"
+    Friend Shared proofingToolsURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/powerpoint-proofing-tools-check-slides?utm_source=help&utm_medium=app&utm_campaign=proofing&utm_term=&utm_content=proofing"
+    Friend Shared proofingToolsFeedbackURL As String = "https://addin-vendor.example/survey/proofing?utm_source=button&utm_medium=app&utm_campaign=proofing-feedback&utm_term=&utm_content=proofing"
 
-    Shared findAndReplaceFeedbackURL As String = "https://addin-vendor.example/survey/find-and-replace-font?utm_source=button&utm_medium=app&utm_campaign=replace-font-feedback&utm_term=&utm_content=find-and-replace-font"
+    Friend Shared findAndReplaceFeedbackURL As String = "https://addin-vendor.example/survey/find-and-replace-font?utm_source=button&utm_medium=app&utm_campaign=replace-font-feedback&utm_term=&utm_content=find-and-replace-font"
 
 
     Shared insertShapeHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-layout-builder/slide-elements-toolbox?utm_source=button&utm_medium=app&utm_campaign=slide-elements&utm_term=&utm_content=insert-shape"
     Shared insertGuidesHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-layout-builder/smart-guides-powerpoint-slide-layout?utm_source=button&utm_medium=app&utm_campaign=guides&utm_term=&utm_content=insert-guides"
 
-    Shared colorPaletteURL As String = "https://addin-vendor.example/training/color-toolbar-for-powerpoint-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
-    Shared replaceFontURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/replace-fonts-powerpoint/replace-fonts-slides-simple?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
-    Shared replaceFontAdvancedURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/replace-fonts-powerpoint/replace-fonts-slides-advanced?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
+    Friend Shared colorPaletteURL As String = "https://addin-vendor.example/training/color-toolbar-for-powerpoint-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
+    Friend Shared replaceFontURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/replace-fonts-powerpoint/replace-fonts-slides-simple?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
+    Friend Shared replaceFontAdvancedURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/replace-fonts-powerpoint/replace-fonts-slides-advanced?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
     Shared settingsURL As String = "https://addin-vendor.example/powerpoint-addin/teams/share-powerpoint-settings-configure?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=settings-general"
     Shared emailURL As String = "https://addin-vendor.example/powerpoint-addin/teams/share-slides-ppt-pdf-format?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=email-method"
 
@@ -260,7 +260,7 @@ Partial Public Class CommonBL
     Shared shortcutsURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/customizable-shortcut-keys?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=shortcuts"
     Shared autoFooterURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/footers-update-automatically-magnify/update-footer-automatically-filename?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
 
-    Shared convertTextToTableURL As String = "https://addin-vendor.example/convert-text-to-table?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=convert-text-to-table"
+    Friend Shared convertTextToTableURL As String = "https://addin-vendor.example/convert-text-to-table?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=convert-text-to-table"
 
     Shared shapeToolsUpgradeURL As String = "https://addin-vendor.example/shape-format-upgrade?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
 
@@ -270,9 +270,9 @@ Partial Public Class CommonBL
 
     Friend Shared GettingStartedURL As String = "https://addin-vendor.example/blog/getting-started-ppt-productivity-powerpoint-add-in?utm_source=install&utm_medium=app&utm_campaign=install&utm_term=&utm_content=gettingstarted"
 
-    Shared SlideLibraryAddHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library/save-slides-powerpoint-slide-library?utm_source=help&utm_medium=app&utm_campaign=add-shape&utm_term=&utm_content=add-shape-help"
+    Friend Shared SlideLibraryAddHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library/save-slides-powerpoint-slide-library?utm_source=help&utm_medium=app&utm_campaign=add-shape&utm_term=&utm_content=add-shape-help"
 
-    Shared FormatPainterHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/format-painter-ppt?utm_source=help&utm_medium=app&utm_campaign=format-painter&utm_term=&utm_content=format-painter-help"
+    Friend Shared FormatPainterHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/format-painter-ppt?utm_source=help&utm_medium=app&utm_campaign=format-painter&utm_term=&utm_content=format-painter-help"
 
     Shared ShapeMarginsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/edit-shape-format/toggle-adjust-margins-padding?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_shapemargins"
     Shared ColorDefaultsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/insert-shapes/status-indicators-arrows?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_colors"
@@ -286,7 +286,7 @@ Partial Public Class CommonBL
 
     Shared TemplateLocationsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/manage-templates/set-default-custom-template?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_templates"
 
-    Shared urlShapeFormatToolbarReleaseNotes As String = "https://addin-vendor.example/help/release-notes/ppt-productivity-upgrade-shape-format-toolbar.pptx"
+    Friend Shared urlShapeFormatToolbarReleaseNotes As String = "https://addin-vendor.example/help/release-notes/ppt-productivity-upgrade-shape-format-toolbar.pptx"
 
     Shared pptFeatureListURL As String = "https://addin-vendor.example/create-faster?utm_source=app&utm_medium=app&utm_campaign=shape-toolbar&utm_term=&utm_content=logo"
 
@@ -303,7 +303,7 @@ Partial Public Class CommonBL
 
     Shared discountURL As String = "https://lu.addin-vendor.example/v3/offer"
 
-    Shared AddinAPIKey As String = "YOUR_ADDIN_API_KEY"
+    Friend Shared AddinAPIKey As String = "YOUR_ADDIN_API_KEY"
 
     Shared IpGeoUrl As String = "https://api.ipregistry.co/"
     ''' <summary>
@@ -313,7 +313,7 @@ Partial Public Class CommonBL
     Shared IpGeoQueryString As String = "key=YOUR_IPREGISTRY_KEY&fields=location.country.name"
 
 
-    Shared EULAUrl As String = "https://addin-vendor.example/EULA"
+    Friend Shared EULAUrl As String = "https://addin-vendor.example/EULA"
 
 
 
@@ -365,8 +365,8 @@ Partial Public Class CommonBL
 
 #Region "Loading"
 
-    Shared MaxFailedWriteFolderRetries As Integer = 3
-    Shared MaxDaysBeforeAutoRetryFailed As Integer = 7
+    Friend Shared MaxFailedWriteFolderRetries As Integer = 3
+    Friend Shared MaxDaysBeforeAutoRetryFailed As Integer = 7
 
     Shared templateLocations = "templateLocations"
 
@@ -377,20 +377,20 @@ Partial Public Class CommonBL
     ''' The leading space is part of the suffix that FontListAll appends, as in "Calibri (Body)".
     ''' Strip the whole suffix to get the font name back.
     ''' </summary>
-    Shared bodyTextIdentifier As String = " (Body)"
-    Shared headingTextIdentifier As String = " (Heading)"
+    Friend Shared bodyTextIdentifier As String = " (Body)"
+    Friend Shared headingTextIdentifier As String = " (Heading)"
 #End Region
 
 #Region "Measuring Helpers"
 
-    Shared MetricString As String = " cm"
+    Friend Shared MetricString As String = " cm"
     ''' <summary>
     ''' """" is a single double-quote character, so inches print as 2" while centimetres print with
     ''' a space, as "2.5 cm".
     ''' </summary>
-    Shared ImperialString As String = """"
+    Friend Shared ImperialString As String = """"
 
-    Shared ImperialStringWord As String = "in"
+    Friend Shared ImperialStringWord As String = "in"
 
 #End Region
 
@@ -448,8 +448,8 @@ Partial Public Class CommonBL
     Shared toolboxGalleryPPTFile As String = "toolboxgallery.pptx"
 
 
-    Shared shapesGalleryPPTFile As String = "shapesgallery.pptx"
-    Shared corporateGalleryPPTFile As String = "corporategallery.pptx"
+    Friend Shared shapesGalleryPPTFile As String = "shapesgallery.pptx"
+    Friend Shared corporateGalleryPPTFile As String = "corporategallery.pptx"
     Shared agendaCoverPPTFile As String = "agendacover.pptx"
     Shared agendaDividerPPTFile As String = "agendadivider.pptx"
     Shared favoriteGalleryPPTFile As String = "favoritegallery.pptx"
@@ -461,28 +461,28 @@ Partial Public Class CommonBL
     ''' <summary>
     ''' This is resolved once, in the roaming ApplicationData folder of the user running PowerPoint.
     ''' </summary>
-    Shared defaultOfficeTemplatesPath As String = My.Computer.FileSystem.CombinePath _
+    Friend Shared defaultOfficeTemplatesPath As String = My.Computer.FileSystem.CombinePath _
         (System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Microsoft\Templates\")
 
     Shared officeTemplatesDefaultPotxFilePath As String = My.Computer.FileSystem.CombinePath _
         (defaultOfficeTemplatesPath, "blank.potx")
 
-    Shared shapesGalleryTempFilePrefix As String = "shapesgallerytmpoutput"
-    Shared shapesGalleryTempFileExt As String = ".pptx"
+    Friend Shared shapesGalleryTempFilePrefix As String = "shapesgallerytmpoutput"
+    Friend Shared shapesGalleryTempFileExt As String = ".pptx"
 
     ''' <summary>
     ''' GetTempPath is per user and is read once. The corporate gallery temp copy keeps the same
     ''' file name as the gallery file.
     ''' </summary>
     Shared tempFileFolder As String = System.IO.Path.GetTempPath
-    Shared shapesGalleryTempFilePathPrefix As String = My.Computer.FileSystem.CombinePath _
+    Friend Shared shapesGalleryTempFilePathPrefix As String = My.Computer.FileSystem.CombinePath _
         (tempFileFolder, shapesGalleryTempFilePrefix)
 
     Shared corporateGalleryTempPathPPTFile As String = My.Computer.FileSystem.CombinePath _
         (tempFileFolder, corporateGalleryPPTFile)
 
-    Shared jsonStampsFilename As String = "stamps.json"
-    Shared jsonStampsTempFilePath As String = My.Computer.FileSystem.CombinePath(tempFileFolder, jsonStampsFilename)
+    Friend Shared jsonStampsFilename As String = "stamps.json"
+    Friend Shared jsonStampsTempFilePath As String = My.Computer.FileSystem.CombinePath(tempFileFolder, jsonStampsFilename)
 
     Shared galleryCacheFile As String = "gallery.cache"
     Shared additionalImageListLoaded As Boolean = False
@@ -515,7 +515,7 @@ Partial Public Class CommonBL
     ''' This is the folder holding this assembly's file, taken from Assembly.Location when the class
     ''' initialises.
     ''' </summary>
-    Shared MasterDLLFolder As String = My.Computer.FileSystem.GetParentPath _
+    Friend Shared MasterDLLFolder As String = My.Computer.FileSystem.GetParentPath _
         (System.Reflection.Assembly.GetExecutingAssembly.Location)
 
     ''' <summary>
@@ -561,7 +561,7 @@ Partial Public Class CommonBL
     ''' AutoReset False makes the timer fire once, 800 ms after each Start. Elapsed is raised on a
     ''' thread-pool thread, not the UI thread.
     ''' </summary>
-    Shared _saveTimer As New System.Timers.Timer() With {.Interval = 800, .AutoReset = False}
+    Friend Shared _saveTimer As New System.Timers.Timer() With {.Interval = 800, .AutoReset = False}
     Shared _saveLock As New Object()
 
 
@@ -570,12 +570,12 @@ Partial Public Class CommonBL
 
 #End Region
 
-    Shared LogMsgs As Boolean = False
+    Friend Shared LogMsgs As Boolean = False
 
     ''' <summary>
     ''' 96 DPI is 100% scaling. For example, 144 DPI / 96 = 1.5, which is 150%.
     ''' </summary>
-    Shared HundredPercentPixelDPI As Integer = 96
+    Friend Shared HundredPercentPixelDPI As Integer = 96
 
 
 #Region "Windows Helpers"

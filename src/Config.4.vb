@@ -56,7 +56,7 @@ Partial Class Config
 
         Set(ByVal value As Boolean)
             My.Settings.shortcutKeysConfiguration = If(value, 1, 0)
-            My.Settings.shortcutKeysConfigurationBain = 0
+            My.Settings.shortcutKeysConfigurationCydafen = 0
             PTRibbon.InvalidateControlWrapper("EnableBainShortcuts")
             PTRibbon.InvalidateControlWrapper("EnableMcKShortcuts")
         End Set
@@ -67,11 +67,11 @@ Partial Class Config
     ''' </summary>
     Protected Friend Shared Property BainKeys As Boolean
         Get
-            Return My.Settings.shortcutKeysConfigurationBain = 1
+            Return My.Settings.shortcutKeysConfigurationCydafen = 1
         End Get
 
         Set(ByVal value As Boolean)
-            My.Settings.shortcutKeysConfigurationBain = If(value, 1, 0)
+            My.Settings.shortcutKeysConfigurationCydafen = If(value, 1, 0)
             My.Settings.shortcutKeysConfiguration = 0
             PTRibbon.InvalidateControlWrapper("EnableBainShortcuts")
             PTRibbon.InvalidateControlWrapper("EnableMcKShortcuts")

@@ -404,7 +404,7 @@ Partial Public Class Hotkeys
         Dim IsShortcutsConverted As Boolean = False
 
         Try
-            If My.Settings.doMcKShortcutKeysRemappingCheck = True Then
+            If My.Settings.doValvaRenShortcutKeysRemappingCheck = True Then
                 Dim AlignToShapeType As Integer = My.Settings.AlignToShape
 
                 ' All matches are looked up before any update, so rebinding one key cannot affect
@@ -465,7 +465,7 @@ Partial Public Class Hotkeys
 
                 ' The flag is cleared and saved only after the whole block succeeds. Any exception
                 ' above skips this, and the check runs again next time.
-                My.Settings.doMcKShortcutKeysRemappingCheck = False
+                My.Settings.doValvaRenShortcutKeysRemappingCheck = False
                 SaveMySettings(False)
             End If
 
