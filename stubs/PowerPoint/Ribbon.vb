@@ -114,6 +114,8 @@ Public Class HostRibbon
             Dim getEnabled = Named(e, "getEnabled")
             Dim enabled = If(getEnabled IsNot Nothing, CBool(CallBack(getEnabled, ctl)), e.Attribute("enabled")?.Value <> "false")
             text &= If(enabled, " enabled", " disabled")
+            Dim getVisible = Named(e, "getVisible")
+            If Not If(getVisible IsNot Nothing, CBool(CallBack(getVisible, ctl)), e.Attribute("visible")?.Value <> "false") Then text &= " hidden"
             If IsToggle(e) OrElse Named(e, "getPressed") IsNot Nothing Then
                 text &= If(Pressed(e, ctl), " pressed", " not-pressed")
             End If
