@@ -24,6 +24,17 @@ Namespace NetOffice
             Return c
         End Function
 
+        ''' <summary>The nearest object of type T up the parent chain (this object included).</summary>
+        Protected Friend Function FindParent(Of T As Class)() As T
+            Dim o As Object = Me
+            While o IsNot Nothing
+                If TypeOf o Is T Then Return DirectCast(o, T)
+                Dim c = TryCast(o, COMObject)
+                o = If(c Is Nothing, Nothing, c.ParentObject)
+            End While
+            Return Nothing
+        End Function
+
         ''' <summary>Picks an item from a list by 1-based position or, for a String index, by its Name.</summary>
         Protected Friend Shared Function PickItem(list As IList, index As Object) As Object
             If TypeOf index Is String Then

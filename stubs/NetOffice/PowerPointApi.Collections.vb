@@ -16,7 +16,12 @@ Namespace NetOffice.PowerPointApi
         End Property
 
         Public Function GetEnumerator() As IEnumerator(Of Object) Implements IEnumerable(Of Object).GetEnumerator
-            Return InnerList.ToList().GetEnumerator()
+            Return EnumItems().GetEnumerator()
+        End Function
+
+        ' The items that enumerating yields (a copy, so the collection may change meanwhile).
+        Protected Friend Overridable Function EnumItems() As List(Of Object)
+            Return InnerList.ToList()
         End Function
 
         Private Function GetEnumeratorUntyped() As IEnumerator Implements IEnumerable.GetEnumerator

@@ -271,28 +271,6 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
-    Partial Public Class BulletFormat
-        Inherits NetOffice.COMObject
-        Public Property Character As Integer
-        Private m_Font As NetOffice.PowerPointApi.Font
-        Public Property Font As NetOffice.PowerPointApi.Font
-            Get
-                If m_Font Is Nothing Then m_Font = NewChild(Of NetOffice.PowerPointApi.Font)()
-                Return m_Font
-            End Get
-            Set(value As NetOffice.PowerPointApi.Font)
-                m_Font = value
-            End Set
-        End Property
-        Public Property RelativeSize As Single
-        Public Property StartValue As Integer
-        Public Property Style As NetOffice.PowerPointApi.Enums.PpNumberedBulletStyle
-        Public Property Type As NetOffice.PowerPointApi.Enums.PpBulletType
-        Public Property UseTextColor As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property UseTextFont As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Visible As NetOffice.OfficeApi.Enums.MsoTriState
-    End Class
-
     Partial Public Class Cell
         Inherits NetOffice.COMObject
         Private m_Borders As NetOffice.PowerPointApi.Borders
@@ -305,11 +283,6 @@ Namespace NetOffice.PowerPointApi
                 m_Borders = value
             End Set
         End Property
-        Public Sub Merge(mergeTo As NetOffice.PowerPointApi.Cell)
-        End Sub
-        Public Sub [Select]()
-        End Sub
-        Public Property Selected As Boolean
         Private m_Shape As NetOffice.PowerPointApi.Shape
         Public Property Shape As NetOffice.PowerPointApi.Shape
             Get
@@ -320,8 +293,6 @@ Namespace NetOffice.PowerPointApi
                 m_Shape = value
             End Set
         End Property
-        Public Sub Split(numRows As Integer, numColumns As Integer)
-        End Sub
     End Class
 
     Partial Public Class CellRange
@@ -546,47 +517,13 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
-    Partial Public Class ColorFormat
-        Inherits NetOffice.COMObject
-        Public Property Brightness As Single
-        Public Property ObjectThemeColor As NetOffice.OfficeApi.Enums.MsoThemeColorIndex
-        Public Property Parent As Object
-            Get
-                Return ParentObject
-            End Get
-            Set(value As Object)
-                ParentObject = value
-            End Set
-        End Property
-        Public Property RGB As Integer
-        Public Property SchemeColor As NetOffice.PowerPointApi.Enums.PpColorSchemeIndex
-        Public Property TintAndShade As Single
-        Public Property Type As NetOffice.OfficeApi.Enums.MsoColorType
-    End Class
-
     Partial Public Class Column
         Inherits NetOffice.COMObject
-        Private m_Cells As NetOffice.PowerPointApi.CellRange
-        Public Property Cells As NetOffice.PowerPointApi.CellRange
-            Get
-                If m_Cells Is Nothing Then m_Cells = NewChild(Of NetOffice.PowerPointApi.CellRange)()
-                Return m_Cells
-            End Get
-            Set(value As NetOffice.PowerPointApi.CellRange)
-                m_Cells = value
-            End Set
-        End Property
         Public Property Width As Single
     End Class
 
     Partial Public Class Columns
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add(beforeColumn As Object) As NetOffice.PowerPointApi.Column
-            Return Nothing
-        End Function
-        Public Function Add() As NetOffice.PowerPointApi.Column
-            Return Nothing
-        End Function
         Default Public ReadOnly Property Item(index As Integer) As NetOffice.PowerPointApi.Column
             Get
                 Return PickItem(InnerList, index)
@@ -612,8 +549,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class CustomLayout
         Inherits NetOffice.COMObject
-        Public Sub Delete()
-        End Sub
         Private m_Design As NetOffice.PowerPointApi.Design
         Public Property Design As NetOffice.PowerPointApi.Design
             Get
@@ -625,8 +560,6 @@ Namespace NetOffice.PowerPointApi
             End Set
         End Property
         Public Property Name As String
-        Public Sub [Select]()
-        End Sub
         Private m_Shapes As NetOffice.PowerPointApi.Shapes
         Public Property Shapes As NetOffice.PowerPointApi.Shapes
             Get
@@ -725,47 +658,7 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class DocumentWindow
         Inherits NetOffice.COMObject
-        Public Sub Activate()
-        End Sub
         Public Property Active As NetOffice.OfficeApi.Enums.MsoTriState
-        Private m_ActivePane As NetOffice.PowerPointApi.Pane
-        Public Property ActivePane As NetOffice.PowerPointApi.Pane
-            Get
-                If m_ActivePane Is Nothing Then m_ActivePane = NewChild(Of NetOffice.PowerPointApi.Pane)()
-                Return m_ActivePane
-            End Get
-            Set(value As NetOffice.PowerPointApi.Pane)
-                m_ActivePane = value
-            End Set
-        End Property
-        Public Sub Close()
-        End Sub
-        Private m_Panes As NetOffice.PowerPointApi.Panes
-        Public Property Panes As NetOffice.PowerPointApi.Panes
-            Get
-                If m_Panes Is Nothing Then m_Panes = NewChild(Of NetOffice.PowerPointApi.Panes)()
-                Return m_Panes
-            End Get
-            Set(value As NetOffice.PowerPointApi.Panes)
-                m_Panes = value
-            End Set
-        End Property
-        Public Function PointsToScreenPixelsX(points As Single) As Integer
-            Return Nothing
-        End Function
-        Public Function PointsToScreenPixelsY(points As Single) As Integer
-            Return Nothing
-        End Function
-        Private m_Presentation As NetOffice.PowerPointApi.Presentation
-        Public Property Presentation As NetOffice.PowerPointApi.Presentation
-            Get
-                If m_Presentation Is Nothing Then m_Presentation = NewChild(Of NetOffice.PowerPointApi.Presentation)()
-                Return m_Presentation
-            End Get
-            Set(value As NetOffice.PowerPointApi.Presentation)
-                m_Presentation = value
-            End Set
-        End Property
         Private m_Selection As NetOffice.PowerPointApi.Selection
         Public Property Selection As NetOffice.PowerPointApi.Selection
             Get
@@ -953,8 +846,6 @@ Namespace NetOffice.PowerPointApi
                 m_BackColor = value
             End Set
         End Property
-        Public Sub Background()
-        End Sub
         Private m_ForeColor As NetOffice.PowerPointApi.ColorFormat
         Public Property ForeColor As NetOffice.PowerPointApi.ColorFormat
             Get
@@ -992,8 +883,6 @@ Namespace NetOffice.PowerPointApi
         Public Sub PresetTextured(presetTexture As NetOffice.OfficeApi.Enums.MsoPresetTexture)
         End Sub
         Public Property RotateWithObject As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Sub Solid()
-        End Sub
         Public Property TextureAlignment As NetOffice.OfficeApi.Enums.MsoTextureAlignment
         Public Property TextureHorizontalScale As Single
         Public Property TextureOffsetX As Single
@@ -1004,8 +893,6 @@ Namespace NetOffice.PowerPointApi
         Public Sub TwoColorGradient(style As NetOffice.OfficeApi.Enums.MsoGradientStyle, [variant] As Integer)
         End Sub
         Public Property Type As NetOffice.OfficeApi.Enums.MsoFillType
-        Public Sub UserPicture(pictureFile As String)
-        End Sub
         Public Property Visible As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
 
@@ -1048,43 +935,6 @@ Namespace NetOffice.PowerPointApi
                 m_Interior = value
             End Set
         End Property
-    End Class
-
-    Partial Public Class Font
-        Inherits NetOffice.COMObject
-        Public Property AutoRotateNumbers As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property BaselineOffset As Single
-        Public Property Bold As NetOffice.OfficeApi.Enums.MsoTriState
-        Private m_Color As NetOffice.PowerPointApi.ColorFormat
-        Public Property Color As NetOffice.PowerPointApi.ColorFormat
-            Get
-                If m_Color Is Nothing Then m_Color = NewChild(Of NetOffice.PowerPointApi.ColorFormat)()
-                Return m_Color
-            End Get
-            Set(value As NetOffice.PowerPointApi.ColorFormat)
-                m_Color = value
-            End Set
-        End Property
-        Public Property Emboss As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Italic As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Name As String
-        Public Property NameAscii As String
-        Public Property NameComplexScript As String
-        Public Property NameFarEast As String
-        Public Property NameOther As String
-        Public Property Parent As Object
-            Get
-                Return ParentObject
-            End Get
-            Set(value As Object)
-                ParentObject = value
-            End Set
-        End Property
-        Public Property Shadow As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Size As Single
-        Public Property Subscript As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Superscript As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Underline As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
 
     Partial Public Class Fonts
@@ -1149,17 +999,12 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Guide
         Inherits NetOffice.COMObject
-        Public Sub Delete()
-        End Sub
         Public Property Orientation As NetOffice.PowerPointApi.Enums.PpGuideOrientation
         Public Property Position As Single
     End Class
 
     Partial Public Class Guides
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add(orientation As NetOffice.PowerPointApi.Enums.PpGuideOrientation, position As Single) As NetOffice.PowerPointApi.Guide
-            Return Nothing
-        End Function
         Default Public ReadOnly Property Item(index As Integer) As NetOffice.PowerPointApi.Guide
             Get
                 Return PickItem(InnerList, index)
@@ -1363,8 +1208,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Pane
         Inherits NetOffice.COMObject
-        Public Sub Activate()
-        End Sub
         Public Property Active As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property ViewType As NetOffice.PowerPointApi.Enums.PpViewType
     End Class
@@ -1376,32 +1219,6 @@ Namespace NetOffice.PowerPointApi
                 Return PickItem(InnerList, index)
             End Get
         End Property
-    End Class
-
-    Partial Public Class ParagraphFormat
-        Inherits NetOffice.COMObject
-        Public Property Alignment As NetOffice.PowerPointApi.Enums.PpParagraphAlignment
-        Public Property BaseLineAlignment As NetOffice.PowerPointApi.Enums.PpBaselineAlignment
-        Private m_Bullet As NetOffice.PowerPointApi.BulletFormat
-        Public Property Bullet As NetOffice.PowerPointApi.BulletFormat
-            Get
-                If m_Bullet Is Nothing Then m_Bullet = NewChild(Of NetOffice.PowerPointApi.BulletFormat)()
-                Return m_Bullet
-            End Get
-            Set(value As NetOffice.PowerPointApi.BulletFormat)
-                m_Bullet = value
-            End Set
-        End Property
-        Public Property FarEastLineBreakControl As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property HangingPunctuation As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property LineRuleAfter As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property LineRuleBefore As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property LineRuleWithin As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property SpaceAfter As Single
-        Public Property SpaceBefore As Single
-        Public Property SpaceWithin As Single
-        Public Property TextDirection As NetOffice.PowerPointApi.Enums.PpDirection
-        Public Property WordWrap As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
 
     Partial Public Class PictureFormat
@@ -1502,23 +1319,11 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Presentations
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add(withWindow As Object) As NetOffice.PowerPointApi.Presentation
-            Return Nothing
-        End Function
-        Public Function Add() As NetOffice.PowerPointApi.Presentation
-            Return Nothing
-        End Function
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Presentation
             Get
                 Return PickItem(InnerList, index)
             End Get
         End Property
-        Public Function Open(fileName As String) As NetOffice.PowerPointApi.Presentation
-            Return Nothing
-        End Function
-        Public Function Open(fileName As String, [readOnly] As Object) As NetOffice.PowerPointApi.Presentation
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class PrintOptions
@@ -1583,29 +1388,11 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Row
         Inherits NetOffice.COMObject
-        Private m_Cells As NetOffice.PowerPointApi.CellRange
-        Public Property Cells As NetOffice.PowerPointApi.CellRange
-            Get
-                If m_Cells Is Nothing Then m_Cells = NewChild(Of NetOffice.PowerPointApi.CellRange)()
-                Return m_Cells
-            End Get
-            Set(value As NetOffice.PowerPointApi.CellRange)
-                m_Cells = value
-            End Set
-        End Property
-        Public Sub Delete()
-        End Sub
         Public Property Height As Single
     End Class
 
     Partial Public Class Rows
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add(beforeRow As Object) As NetOffice.PowerPointApi.Row
-            Return Nothing
-        End Function
-        Public Function Add() As NetOffice.PowerPointApi.Row
-            Return Nothing
-        End Function
         Default Public ReadOnly Property Item(index As Integer) As NetOffice.PowerPointApi.Row
             Get
                 Return PickItem(InnerList, index)
@@ -1681,64 +1468,6 @@ Namespace NetOffice.PowerPointApi
         Public Function SlidesCount(sectionIndex As Integer) As Integer
             Return Nothing
         End Function
-    End Class
-
-    Partial Public Class Selection
-        Inherits NetOffice.COMObject
-        Private m_ChildShapeRange As NetOffice.PowerPointApi.ShapeRange
-        Public Property ChildShapeRange As NetOffice.PowerPointApi.ShapeRange
-            Get
-                If m_ChildShapeRange Is Nothing Then m_ChildShapeRange = NewChild(Of NetOffice.PowerPointApi.ShapeRange)()
-                Return m_ChildShapeRange
-            End Get
-            Set(value As NetOffice.PowerPointApi.ShapeRange)
-                m_ChildShapeRange = value
-            End Set
-        End Property
-        Public Sub Copy()
-        End Sub
-        Public Property HasChildShapeRange As Boolean
-        Private m_ShapeRange As NetOffice.PowerPointApi.ShapeRange
-        Public Property ShapeRange As NetOffice.PowerPointApi.ShapeRange
-            Get
-                If m_ShapeRange Is Nothing Then m_ShapeRange = NewChild(Of NetOffice.PowerPointApi.ShapeRange)()
-                Return m_ShapeRange
-            End Get
-            Set(value As NetOffice.PowerPointApi.ShapeRange)
-                m_ShapeRange = value
-            End Set
-        End Property
-        Private m_SlideRange As NetOffice.PowerPointApi.SlideRange
-        Public Property SlideRange As NetOffice.PowerPointApi.SlideRange
-            Get
-                If m_SlideRange Is Nothing Then m_SlideRange = NewChild(Of NetOffice.PowerPointApi.SlideRange)()
-                Return m_SlideRange
-            End Get
-            Set(value As NetOffice.PowerPointApi.SlideRange)
-                m_SlideRange = value
-            End Set
-        End Property
-        Private m_TextRange As NetOffice.PowerPointApi.TextRange
-        Public Property TextRange As NetOffice.PowerPointApi.TextRange
-            Get
-                If m_TextRange Is Nothing Then m_TextRange = NewChild(Of NetOffice.PowerPointApi.TextRange)()
-                Return m_TextRange
-            End Get
-            Set(value As NetOffice.PowerPointApi.TextRange)
-                m_TextRange = value
-            End Set
-        End Property
-        Private m_TextRange2 As NetOffice.OfficeApi.TextRange2
-        Public Property TextRange2 As NetOffice.OfficeApi.TextRange2
-            Get
-                If m_TextRange2 Is Nothing Then m_TextRange2 = NewChild(Of NetOffice.OfficeApi.TextRange2)()
-                Return m_TextRange2
-            End Get
-            Set(value As NetOffice.OfficeApi.TextRange2)
-                m_TextRange2 = value
-            End Set
-        End Property
-        Public Property Type As NetOffice.PowerPointApi.Enums.PpSelectionType
     End Class
 
     Partial Public Class Sequence
@@ -1884,8 +1613,6 @@ Namespace NetOffice.PowerPointApi
                 m_ConnectorFormat = value
             End Set
         End Property
-        Public Sub Copy()
-        End Sub
         Private m_CustomerData As NetOffice.PowerPointApi.CustomerData
         Public Property CustomerData As NetOffice.PowerPointApi.CustomerData
             Get
@@ -1896,11 +1623,6 @@ Namespace NetOffice.PowerPointApi
                 m_CustomerData = value
             End Set
         End Property
-        Public Sub Delete()
-        End Sub
-        Public Function Duplicate() As NetOffice.PowerPointApi.ShapeRange
-            Return Nothing
-        End Function
         Public Sub Export(pathName As String, filter As NetOffice.PowerPointApi.Enums.PpShapeFormat)
         End Sub
         Private m_Fill As NetOffice.PowerPointApi.FillFormat
@@ -1913,8 +1635,6 @@ Namespace NetOffice.PowerPointApi
                 m_Fill = value
             End Set
         End Property
-        Public Sub Flip(flipCmd As NetOffice.OfficeApi.Enums.MsoFlipCmd)
-        End Sub
         Private m_Glow As NetOffice.OfficeApi.GlowFormat
         Public Property Glow As NetOffice.OfficeApi.GlowFormat
             Get
@@ -1925,25 +1645,12 @@ Namespace NetOffice.PowerPointApi
                 m_Glow = value
             End Set
         End Property
-        Private m_GroupItems As NetOffice.PowerPointApi.GroupShapes
-        Public Property GroupItems As NetOffice.PowerPointApi.GroupShapes
-            Get
-                If m_GroupItems Is Nothing Then m_GroupItems = NewChild(Of NetOffice.PowerPointApi.GroupShapes)()
-                Return m_GroupItems
-            End Get
-            Set(value As NetOffice.PowerPointApi.GroupShapes)
-                m_GroupItems = value
-            End Set
-        End Property
         Public Property HasChart As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property HasDiagram As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property HasDiagramNode As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property HasSmartArt As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property HasTable As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property HasTextFrame As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Height As Single
-        Public Property Id As Integer
-        Public Property Left As Single
         Private m_Line As NetOffice.PowerPointApi.LineFormat
         Public Property Line As NetOffice.PowerPointApi.LineFormat
             Get
@@ -1972,16 +1679,6 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As Object)
                 ParentObject = value
-            End Set
-        End Property
-        Private m_ParentGroup As NetOffice.PowerPointApi.Shape
-        Public Property ParentGroup As NetOffice.PowerPointApi.Shape
-            Get
-                If m_ParentGroup Is Nothing Then m_ParentGroup = NewChild(Of NetOffice.PowerPointApi.Shape)()
-                Return m_ParentGroup
-            End Get
-            Set(value As NetOffice.PowerPointApi.Shape)
-                m_ParentGroup = value
             End Set
         End Property
         Public Sub PickUp()
@@ -2017,10 +1714,6 @@ Namespace NetOffice.PowerPointApi
             End Set
         End Property
         Public Property Rotation As Single
-        Public Sub [Select]()
-        End Sub
-        Public Sub [Select](replace As Object)
-        End Sub
         Private m_Shadow As NetOffice.PowerPointApi.ShadowFormat
         Public Property Shadow As NetOffice.PowerPointApi.ShadowFormat
             Get
@@ -2039,16 +1732,6 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As NetOffice.OfficeApi.SoftEdgeFormat)
                 m_SoftEdge = value
-            End Set
-        End Property
-        Private m_Table As NetOffice.PowerPointApi.Table
-        Public Property Table As NetOffice.PowerPointApi.Table
-            Get
-                If m_Table Is Nothing Then m_Table = NewChild(Of NetOffice.PowerPointApi.Table)()
-                Return m_Table
-            End Get
-            Set(value As NetOffice.PowerPointApi.Table)
-                m_Table = value
             End Set
         End Property
         Private m_Tags As NetOffice.PowerPointApi.Tags
@@ -2091,16 +1774,8 @@ Namespace NetOffice.PowerPointApi
                 m_ThreeD = value
             End Set
         End Property
-        Public Property Top As Single
         Public Property Type As NetOffice.OfficeApi.Enums.MsoShapeType
-        Public Function Ungroup() As NetOffice.PowerPointApi.ShapeRange
-            Return Nothing
-        End Function
         Public Property Visible As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Width As Single
-        Public Sub ZOrder(zOrderCmd As NetOffice.OfficeApi.Enums.MsoZOrderCmd)
-        End Sub
-        Public Property ZOrderPosition As Integer
     End Class
 
     Partial Public Class ShapeNode
@@ -2127,24 +1802,10 @@ Namespace NetOffice.PowerPointApi
         Inherits NetOffice.COMObject
         Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.PowerPointApi.Shape)
-        Public Sub Copy()
-        End Sub
         Public ReadOnly Property Count As Integer
             Get
                 Return Items.Count
             End Get
-        End Property
-        Public Sub Delete()
-        End Sub
-        Private m_Fill As NetOffice.PowerPointApi.FillFormat
-        Public Property Fill As NetOffice.PowerPointApi.FillFormat
-            Get
-                If m_Fill Is Nothing Then m_Fill = NewChild(Of NetOffice.PowerPointApi.FillFormat)()
-                Return m_Fill
-            End Get
-            Set(value As NetOffice.PowerPointApi.FillFormat)
-                m_Fill = value
-            End Set
         End Property
         Public Function GetEnumerator() As System.Collections.Generic.IEnumerator(Of NetOffice.PowerPointApi.Shape) Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape).GetEnumerator
             Return Items.ToList().GetEnumerator()
@@ -2152,28 +1813,11 @@ Namespace NetOffice.PowerPointApi
         Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
-        Public Function Group() As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
-        Private m_GroupItems As NetOffice.PowerPointApi.GroupShapes
-        Public Property GroupItems As NetOffice.PowerPointApi.GroupShapes
-            Get
-                If m_GroupItems Is Nothing Then m_GroupItems = NewChild(Of NetOffice.PowerPointApi.GroupShapes)()
-                Return m_GroupItems
-            End Get
-            Set(value As NetOffice.PowerPointApi.GroupShapes)
-                m_GroupItems = value
-            End Set
-        End Property
-        Public Property HasChart As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property HasTable As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property HasTextFrame As NetOffice.OfficeApi.Enums.MsoTriState
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Shape
             Get
                 Return PickItem(Items, index)
             End Get
         End Property
-        Public Property Left As Single
         Public Property Parent As Object
             Get
                 Return ParentObject
@@ -2182,67 +1826,12 @@ Namespace NetOffice.PowerPointApi
                 ParentObject = value
             End Set
         End Property
-        Public Sub [Select](replace As Object)
-        End Sub
-        Private m_Table As NetOffice.PowerPointApi.Table
-        Public Property Table As NetOffice.PowerPointApi.Table
-            Get
-                If m_Table Is Nothing Then m_Table = NewChild(Of NetOffice.PowerPointApi.Table)()
-                Return m_Table
-            End Get
-            Set(value As NetOffice.PowerPointApi.Table)
-                m_Table = value
-            End Set
-        End Property
-        Private m_Tags As NetOffice.PowerPointApi.Tags
-        Public Property Tags As NetOffice.PowerPointApi.Tags
-            Get
-                If m_Tags Is Nothing Then m_Tags = NewChild(Of NetOffice.PowerPointApi.Tags)()
-                Return m_Tags
-            End Get
-            Set(value As NetOffice.PowerPointApi.Tags)
-                m_Tags = value
-            End Set
-        End Property
-        Private m_TextFrame As NetOffice.PowerPointApi.TextFrame
-        Public Property TextFrame As NetOffice.PowerPointApi.TextFrame
-            Get
-                If m_TextFrame Is Nothing Then m_TextFrame = NewChild(Of NetOffice.PowerPointApi.TextFrame)()
-                Return m_TextFrame
-            End Get
-            Set(value As NetOffice.PowerPointApi.TextFrame)
-                m_TextFrame = value
-            End Set
-        End Property
-        Public Property Type As NetOffice.OfficeApi.Enums.MsoShapeType
-        Public Property Width As Single
     End Class
 
     Partial Public Class Shapes
         Inherits NetOffice.COMObject
         Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Shape)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.PowerPointApi.Shape)
-        Public Function AddConnector(type As NetOffice.OfficeApi.Enums.MsoConnectorType, beginX As Single, beginY As Single, endX As Single, endY As Single) As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
-        Public Function AddLine(beginX As Single, beginY As Single, endX As Single, endY As Single) As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
-        Public Function AddPicture(fileName As String, linkToFile As NetOffice.OfficeApi.Enums.MsoTriState, saveWithDocument As NetOffice.OfficeApi.Enums.MsoTriState, left As Single, top As Single) As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
-        Public Function AddShape(type As NetOffice.OfficeApi.Enums.MsoAutoShapeType, left As Single, top As Single, width As Single, height As Single) As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
-        Public Function AddTable(numRows As Integer, numColumns As Integer, left As Object, top As Object, width As Object, height As Object) As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
-        Public Function AddTable(numRows As Integer, numColumns As Integer, left As Object, top As Object, width As Object) As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
-        Public Function AddTextbox(orientation As NetOffice.OfficeApi.Enums.MsoTextOrientation, left As Single, top As Single, width As Single, height As Single) As NetOffice.PowerPointApi.Shape
-            Return Nothing
-        End Function
         Public ReadOnly Property Count As Integer
             Get
                 Return Items.Count
@@ -2254,39 +1843,10 @@ Namespace NetOffice.PowerPointApi
         Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
-        Public Property HasTitle As NetOffice.OfficeApi.Enums.MsoTriState
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Shape
             Get
                 Return PickItem(Items, index)
             End Get
-        End Property
-        Public Function Paste() As NetOffice.PowerPointApi.ShapeRange
-            Return Nothing
-        End Function
-        Private m_Placeholders As NetOffice.PowerPointApi.Placeholders
-        Public Property Placeholders As NetOffice.PowerPointApi.Placeholders
-            Get
-                If m_Placeholders Is Nothing Then m_Placeholders = NewChild(Of NetOffice.PowerPointApi.Placeholders)()
-                Return m_Placeholders
-            End Get
-            Set(value As NetOffice.PowerPointApi.Placeholders)
-                m_Placeholders = value
-            End Set
-        End Property
-        Public Function Range(index As Object) As NetOffice.PowerPointApi.ShapeRange
-            Return Nothing
-        End Function
-        Public Sub SelectAll()
-        End Sub
-        Private m_Title As NetOffice.PowerPointApi.Shape
-        Public Property Title As NetOffice.PowerPointApi.Shape
-            Get
-                If m_Title Is Nothing Then m_Title = NewChild(Of NetOffice.PowerPointApi.Shape)()
-                Return m_Title
-            End Get
-            Set(value As NetOffice.PowerPointApi.Shape)
-                m_Title = value
-            End Set
         End Property
     End Class
 
@@ -2298,8 +1858,6 @@ Namespace NetOffice.PowerPointApi
         Inherits NetOffice.COMObject
         Implements System.Collections.Generic.IEnumerable(Of NetOffice.PowerPointApi.Slide)
         Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.PowerPointApi.Slide)
-        Public Sub Copy()
-        End Sub
         Public ReadOnly Property Count As Integer
             Get
                 Return Items.Count
@@ -2317,8 +1875,6 @@ Namespace NetOffice.PowerPointApi
                 Return PickItem(Items, index)
             End Get
         End Property
-        Public Sub MoveTo(toPos As Integer)
-        End Sub
         Private m_NotesPage As NetOffice.PowerPointApi.SlideRange
         Public Property NotesPage As NetOffice.PowerPointApi.SlideRange
             Get
@@ -2329,20 +1885,6 @@ Namespace NetOffice.PowerPointApi
                 m_NotesPage = value
             End Set
         End Property
-        Public Sub [Select]()
-        End Sub
-        Private m_Shapes As NetOffice.PowerPointApi.Shapes
-        Public Property Shapes As NetOffice.PowerPointApi.Shapes
-            Get
-                If m_Shapes Is Nothing Then m_Shapes = NewChild(Of NetOffice.PowerPointApi.Shapes)()
-                Return m_Shapes
-            End Get
-            Set(value As NetOffice.PowerPointApi.Shapes)
-                m_Shapes = value
-            End Set
-        End Property
-        Public Property SlideIndex As Integer
-        Public Property SlideNumber As Integer
     End Class
 
     Partial Public Class SlideShowWindow
@@ -2355,26 +1897,11 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Slides
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add(index As Integer, layout As NetOffice.PowerPointApi.Enums.PpSlideLayout) As NetOffice.PowerPointApi.Slide
-            Return Nothing
-        End Function
-        Public Function AddSlide(index As Integer, pCustomLayout As NetOffice.PowerPointApi.CustomLayout) As NetOffice.PowerPointApi.Slide
-            Return Nothing
-        End Function
-        Public Function FindBySlideID(slideID As Integer) As NetOffice.PowerPointApi.Slide
-            Return Nothing
-        End Function
-        Public Function InsertFromFile(fileName As String, index As Integer, slideStart As Object, slideEnd As Object) As Integer
-            Return Nothing
-        End Function
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Slide
             Get
                 Return PickItem(InnerList, index)
             End Get
         End Property
-        Public Function Range(index As Object) As NetOffice.PowerPointApi.SlideRange
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class TabStop
@@ -2401,11 +1928,6 @@ Namespace NetOffice.PowerPointApi
     Partial Public Class Table
         Inherits NetOffice.COMObject
         Public Property AlternativeText As String
-        Public Sub ApplyStyle(styleID As Object, saveFormatting As Object)
-        End Sub
-        Public Function Cell(row As Integer, column As Integer) As NetOffice.PowerPointApi.Cell
-            Return Nothing
-        End Function
         Private m_Columns As NetOffice.PowerPointApi.Columns
         Public Property Columns As NetOffice.PowerPointApi.Columns
             Get
@@ -2466,7 +1988,6 @@ Namespace NetOffice.PowerPointApi
     Partial Public Class TextFrame
         Inherits NetOffice.COMObject
         Public Property AutoSize As NetOffice.PowerPointApi.Enums.PpAutoSize
-        Public Property HasText As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property HorizontalAnchor As NetOffice.OfficeApi.Enums.MsoHorizontalAnchor
         Public Property MarginBottom As Single
         Public Property MarginLeft As Single
@@ -2483,16 +2004,6 @@ Namespace NetOffice.PowerPointApi
                 m_Ruler = value
             End Set
         End Property
-        Private m_TextRange As NetOffice.PowerPointApi.TextRange
-        Public Property TextRange As NetOffice.PowerPointApi.TextRange
-            Get
-                If m_TextRange Is Nothing Then m_TextRange = NewChild(Of NetOffice.PowerPointApi.TextRange)()
-                Return m_TextRange
-            End Get
-            Set(value As NetOffice.PowerPointApi.TextRange)
-                m_TextRange = value
-            End Set
-        End Property
         Public Property VerticalAnchor As NetOffice.OfficeApi.Enums.MsoVerticalAnchor
         Public Property WordWrap As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
@@ -2501,118 +2012,8 @@ Namespace NetOffice.PowerPointApi
         Inherits NetOffice.COMObject
         Public Property AutoSize As NetOffice.OfficeApi.Enums.MsoAutoSize
         Public Property MarginLeft As Single
-        Private m_TextRange As NetOffice.OfficeApi.TextRange2
-        Public Property TextRange As NetOffice.OfficeApi.TextRange2
-            Get
-                If m_TextRange Is Nothing Then m_TextRange = NewChild(Of NetOffice.OfficeApi.TextRange2)()
-                Return m_TextRange
-            End Get
-            Set(value As NetOffice.OfficeApi.TextRange2)
-                m_TextRange = value
-            End Set
-        End Property
         Public Property VerticalAnchor As NetOffice.OfficeApi.Enums.MsoVerticalAnchor
         Public Property WordWrap As NetOffice.OfficeApi.Enums.MsoTriState
-    End Class
-
-    Partial Public Class TextRange
-        Inherits NetOffice.PowerPointApi.Collection
-        Private m_ActionSettings As NetOffice.PowerPointApi.ActionSettings
-        Public Property ActionSettings As NetOffice.PowerPointApi.ActionSettings
-            Get
-                If m_ActionSettings Is Nothing Then m_ActionSettings = NewChild(Of NetOffice.PowerPointApi.ActionSettings)()
-                Return m_ActionSettings
-            End Get
-            Set(value As NetOffice.PowerPointApi.ActionSettings)
-                m_ActionSettings = value
-            End Set
-        End Property
-        Public Property BoundWidth As Single
-        Public Sub ChangeCase(type As NetOffice.PowerPointApi.Enums.PpChangeCase)
-        End Sub
-        Public Function Characters(start As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Characters(start As Object, length As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Characters() As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Sub Copy()
-        End Sub
-        Public Sub Delete()
-        End Sub
-        Public Function Find(findWhat As String, after As Object, matchCase As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Private m_Font As NetOffice.PowerPointApi.Font
-        Public Property Font As NetOffice.PowerPointApi.Font
-            Get
-                If m_Font Is Nothing Then m_Font = NewChild(Of NetOffice.PowerPointApi.Font)()
-                Return m_Font
-            End Get
-            Set(value As NetOffice.PowerPointApi.Font)
-                m_Font = value
-            End Set
-        End Property
-        Public Property IndentLevel As Integer
-        Public Function InsertAfter(newText As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Property Length As Integer
-        Public Function Lines() As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Lines(start As Object, length As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Lines(start As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Private m_ParagraphFormat As NetOffice.PowerPointApi.ParagraphFormat
-        Public Property ParagraphFormat As NetOffice.PowerPointApi.ParagraphFormat
-            Get
-                If m_ParagraphFormat Is Nothing Then m_ParagraphFormat = NewChild(Of NetOffice.PowerPointApi.ParagraphFormat)()
-                Return m_ParagraphFormat
-            End Get
-            Set(value As NetOffice.PowerPointApi.ParagraphFormat)
-                m_ParagraphFormat = value
-            End Set
-        End Property
-        Public Function Paragraphs() As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Paragraphs(start As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Paragraphs(start As Object, length As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Property Parent As Object
-            Get
-                Return ParentObject
-            End Get
-            Set(value As Object)
-                ParentObject = value
-            End Set
-        End Property
-        Public Function Runs() As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Runs(start As Object) As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Sub [Select]()
-        End Sub
-        Public Property Start As Integer
-        Public Property Text As String
-        Public Function TrimText() As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
-        Public Function Words() As NetOffice.PowerPointApi.TextRange
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class TextStyle
@@ -2817,12 +2218,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class View
         Inherits NetOffice.COMObject
-        Public Sub GotoSlide(index As Integer)
-        End Sub
-        Public Sub Paste()
-        End Sub
-        Public Property Slide As Object
-        Public Property Type As NetOffice.PowerPointApi.Enums.PpViewType
         Public Property ZoomToFit As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
 
@@ -2865,16 +2260,6 @@ Namespace NetOffice.PowerPointApi
         Public Sub Activate()
         End Sub
         Public Property Active As NetOffice.OfficeApi.Enums.MsoTriState
-        Private m_ActivePresentation As NetOffice.PowerPointApi.Presentation
-        Public Property ActivePresentation As NetOffice.PowerPointApi.Presentation
-            Get
-                If m_ActivePresentation Is Nothing Then m_ActivePresentation = NewChild(Of NetOffice.PowerPointApi.Presentation)()
-                Return m_ActivePresentation
-            End Get
-            Set(value As NetOffice.PowerPointApi.Presentation)
-                m_ActivePresentation = value
-            End Set
-        End Property
         Private m_ActiveProtectedViewWindow As NetOffice.PowerPointApi.ProtectedViewWindow
         Public Property ActiveProtectedViewWindow As NetOffice.PowerPointApi.ProtectedViewWindow
             Get
@@ -2883,16 +2268,6 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As NetOffice.PowerPointApi.ProtectedViewWindow)
                 m_ActiveProtectedViewWindow = value
-            End Set
-        End Property
-        Private m_ActiveWindow As NetOffice.PowerPointApi.DocumentWindow
-        Public Property ActiveWindow As NetOffice.PowerPointApi.DocumentWindow
-            Get
-                If m_ActiveWindow Is Nothing Then m_ActiveWindow = NewChild(Of NetOffice.PowerPointApi.DocumentWindow)()
-                Return m_ActiveWindow
-            End Get
-            Set(value As NetOffice.PowerPointApi.DocumentWindow)
-                m_ActiveWindow = value
             End Set
         End Property
         Private m_COMAddIns As NetOffice.OfficeApi.COMAddIns
@@ -2951,19 +2326,8 @@ Namespace NetOffice.PowerPointApi
         Public Sub StartNewUndoEntry()
         End Sub
         Public Property Top As Single
-        Public Property Version As String
         Public Property Visible As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property Width As Single
-        Private m_Windows As NetOffice.PowerPointApi.DocumentWindows
-        Public Property Windows As NetOffice.PowerPointApi.DocumentWindows
-            Get
-                If m_Windows Is Nothing Then m_Windows = NewChild(Of NetOffice.PowerPointApi.DocumentWindows)()
-                Return m_Windows
-            End Get
-            Set(value As NetOffice.PowerPointApi.DocumentWindows)
-                m_Windows = value
-            End Set
-        End Property
         Public Property WindowState As NetOffice.PowerPointApi.Enums.PpWindowState
     End Class
 
@@ -2989,7 +2353,6 @@ Namespace NetOffice.PowerPointApi
                 m_Guides = value
             End Set
         End Property
-        Public Property Height As Single
         Private m_Shapes As NetOffice.PowerPointApi.Shapes
         Public Property Shapes As NetOffice.PowerPointApi.Shapes
             Get
@@ -3024,18 +2387,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class _Presentation
         Inherits NetOffice.COMObject
-        Private m_Application As NetOffice.PowerPointApi.Application
-        Public Property Application As NetOffice.PowerPointApi.Application
-            Get
-                If m_Application Is Nothing Then m_Application = NewChild(Of NetOffice.PowerPointApi.Application)()
-                Return m_Application
-            End Get
-            Set(value As NetOffice.PowerPointApi.Application)
-                m_Application = value
-            End Set
-        End Property
-        Public Sub Close()
-        End Sub
         Public Property DefaultLanguageID As NetOffice.OfficeApi.Enums.MsoLanguageID
         Private m_Designs As NetOffice.PowerPointApi.Designs
         Public Property Designs As NetOffice.PowerPointApi.Designs
@@ -3059,7 +2410,6 @@ Namespace NetOffice.PowerPointApi
                 m_Fonts = value
             End Set
         End Property
-        Public Property FullName As String
         Private m_Guides As NetOffice.PowerPointApi.Guides
         Public Property Guides As NetOffice.PowerPointApi.Guides
             Get
@@ -3082,7 +2432,6 @@ Namespace NetOffice.PowerPointApi
         End Property
         Public Property HasHandoutMaster As Boolean
         Public Property HasNotesMaster As Boolean
-        Public Property Name As String
         Private m_NotesMaster As NetOffice.PowerPointApi._Master
         Public Property NotesMaster As NetOffice.PowerPointApi._Master
             Get
@@ -3116,12 +2465,6 @@ Namespace NetOffice.PowerPointApi
         Public Sub PrintOut()
         End Sub
         Public Property [ReadOnly] As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Sub Save()
-        End Sub
-        Public Sub SaveAs(fileName As String)
-        End Sub
-        Public Sub SaveCopyAs(fileName As String)
-        End Sub
         Public Property Saved As NetOffice.OfficeApi.Enums.MsoTriState
         Private m_SectionProperties As NetOffice.PowerPointApi.SectionProperties
         Public Property SectionProperties As NetOffice.PowerPointApi.SectionProperties
@@ -3131,16 +2474,6 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As NetOffice.PowerPointApi.SectionProperties)
                 m_SectionProperties = value
-            End Set
-        End Property
-        Private m_SlideMaster As NetOffice.PowerPointApi._Master
-        Public Property SlideMaster As NetOffice.PowerPointApi._Master
-            Get
-                If m_SlideMaster Is Nothing Then m_SlideMaster = NewChild(Of NetOffice.PowerPointApi.Master)()
-                Return m_SlideMaster
-            End Get
-            Set(value As NetOffice.PowerPointApi._Master)
-                m_SlideMaster = value
             End Set
         End Property
         Private m_Slides As NetOffice.PowerPointApi.Slides
@@ -3187,8 +2520,6 @@ Namespace NetOffice.PowerPointApi
                 m_Background = value
             End Set
         End Property
-        Public Sub Copy()
-        End Sub
         Private m_CustomLayout As NetOffice.PowerPointApi.CustomLayout
         Public Property CustomLayout As NetOffice.PowerPointApi.CustomLayout
             Get
@@ -3199,21 +2530,6 @@ Namespace NetOffice.PowerPointApi
                 m_CustomLayout = value
             End Set
         End Property
-        Public Sub Delete()
-        End Sub
-        Private m_Design As NetOffice.PowerPointApi.Design
-        Public Property Design As NetOffice.PowerPointApi.Design
-            Get
-                If m_Design Is Nothing Then m_Design = NewChild(Of NetOffice.PowerPointApi.Design)()
-                Return m_Design
-            End Get
-            Set(value As NetOffice.PowerPointApi.Design)
-                m_Design = value
-            End Set
-        End Property
-        Public Function Duplicate() As NetOffice.PowerPointApi.SlideRange
-            Return Nothing
-        End Function
         Private m_NotesPage As NetOffice.PowerPointApi.SlideRange
         Public Property NotesPage As NetOffice.PowerPointApi.SlideRange
             Get
@@ -3232,9 +2548,6 @@ Namespace NetOffice.PowerPointApi
                 ParentObject = value
             End Set
         End Property
-        Public Property sectionIndex As Integer
-        Public Sub [Select]()
-        End Sub
         Private m_Shapes As NetOffice.PowerPointApi.Shapes
         Public Property Shapes As NetOffice.PowerPointApi.Shapes
             Get
@@ -3245,9 +2558,6 @@ Namespace NetOffice.PowerPointApi
                 m_Shapes = value
             End Set
         End Property
-        Public Property SlideID As Integer
-        Public Property SlideIndex As Integer
-        Public Property SlideNumber As Integer
         Private m_Tags As NetOffice.PowerPointApi.Tags
         Public Property Tags As NetOffice.PowerPointApi.Tags
             Get
