@@ -46,6 +46,52 @@ Namespace NetOffice.PowerPointApi
         Inherits NetOffice.COMObject
     End Class
 
+    Partial Public Class Chart
+        ''' <summary>
+        ''' Makes the series from a range of the data sheet ("='Sheet1'!$A$1:$C$5"): one series per column
+        ''' (xlColumns) or row (xlRows). A first row (column) of text gives the series names, a first column
+        ''' (row) of text the categories; formulas count as numbers.
+        ''' </summary>
+        Public Sub SetSourceData(source As String, plotBy As Object)
+            Dim sheet = DirectCast(DirectCast(ChartData.Workbook, NetOffice.ExcelApi.Workbook).Worksheets(1), NetOffice.ExcelApi.Worksheet)
+            Dim rng = sheet.Range(source.TrimStart("="c))
+            Dim byCols = plotBy Is Nothing OrElse CInt(plotBy) <> 1
+            Dim isText = Function(r As Integer, c As Integer)
+                             Dim cd = sheet.GetCell(r, c, False)
+                             Return cd IsNot Nothing AndAlso cd.Formula Is Nothing AndAlso cd.Value IsNot Nothing AndAlso Not IsNumeric(cd.Value)
+                         End Function
+            Dim isEmpty = Function(r As Integer, c As Integer) sheet.GetCell(r, c, False) Is Nothing OrElse sheet.GetCell(r, c, False).IsEmpty
+            ' lines: the series direction; heads: the name row/column, cats: the category column/row
+            Dim nLines = If(byCols, rng.C2 - rng.C1 + 1, rng.R2 - rng.R1 + 1)
+            Dim nPoints = If(byCols, rng.R2 - rng.R1 + 1, rng.C2 - rng.C1 + 1)
+            Dim at = Function(line As Integer, point As Integer) If(byCols, {rng.R1 + point, rng.C1 + line}, {rng.R1 + line, rng.C1 + point})
+            Dim hasNames = Enumerable.Range(1, nLines - 1).Any(Function(l) isText(at(l, 0)(0), at(l, 0)(1))) AndAlso
+                           Enumerable.Range(1, nLines - 1).All(Function(l) isText(at(l, 0)(0), at(l, 0)(1)) OrElse isEmpty(at(l, 0)(0), at(l, 0)(1)))
+            Dim hasCats = Enumerable.Range(1, nPoints - 1).Any(Function(p) isText(at(0, p)(0), at(0, p)(1))) AndAlso
+                          Enumerable.Range(1, nPoints - 1).All(Function(p) isText(at(0, p)(0), at(0, p)(1)) OrElse isEmpty(at(0, p)(0), at(0, p)(1)))
+            Dim firstLine = If(hasCats, 1, 0), firstPoint = If(hasNames, 1, 0)
+            Dim sc = DirectCast(SeriesCollection(), SeriesCollection)
+            sc.Items.Clear()
+            Dim entries = DirectCast(Legend.LegendEntries(), LegendEntries)
+            entries.Items.Clear()
+            Dim cats = Enumerable.Range(firstPoint, nPoints - firstPoint).Select(Function(p) If(hasCats, sheet.GetCell(at(0, p)(0), at(0, p)(1), False)?.Value, CObj(p - firstPoint + 1))).ToArray()
+            For l = firstLine To nLines - 1
+                Dim ser = sc.NewSeries()
+                Dim a = at(l, 0)
+                ser.Name = If(hasNames, CStr(sheet.GetCell(a(0), a(1), False)?.Value), "Series" & (l - firstLine + 1))
+                ser.XValues = cats
+                ser.Values = Enumerable.Range(firstPoint, nPoints - firstPoint).Select(Function(p) sheet.GetCell(at(l, p)(0), at(l, p)(1), False)?.Value).ToArray()
+                Dim v1 = at(l, firstPoint), v2 = at(l, nPoints - 1)
+                Dim ref = Function(r1 As Integer, c1 As Integer, r2 As Integer, c2 As Integer) "'" & sheet.Name & "'!" & sheet.Rect(r1, c1, r2, c2).Address
+                ser.Formula = "=SERIES(" & If(hasNames, ref(a(0), a(1), a(0), a(1)), "") & "," &
+                    If(hasCats, ref(at(0, firstPoint)(0), at(0, firstPoint)(1), at(0, nPoints - 1)(0), at(0, nPoints - 1)(1)), "") & "," &
+                    ref(v1(0), v1(1), v2(0), v2(1)) & "," & (l - firstLine + 1) & ")"
+                ser.ChartType = ChartType
+                entries.Items.Add(entries.NewChild(Of LegendEntry)())
+            Next
+        End Sub
+    End Class
+
     ''' <summary>The series of a chart (1-based).</summary>
     Public Class SeriesCollection
         Inherits NetOffice.COMObject
@@ -81,6 +127,9 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class Series
+        ''' <summary>The values of the series' points (from the data sheet).</summary>
+        Public Property Values As Object
+
         Private _labels As DataLabels
         Private _trendlines As Trendlines
         Private ReadOnly _points As New List(Of Point)
@@ -175,6 +224,11 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class ChartData
         Private _workbook As NetOffice.ExcelApi.Workbook
+
+        ''' <summary>Opens the chart's data sheet (here: makes sure the workbook exists).</summary>
+        Public Sub Activate()
+            Dim wb = Workbook
+        End Sub
 
         Public ReadOnly Property Workbook As Object
             Get

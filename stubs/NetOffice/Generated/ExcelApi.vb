@@ -6,59 +6,6 @@ Namespace NetOffice.ExcelApi
         Inherits NetOffice.ExcelApi._Application
     End Class
 
-    Partial Public Class Range
-        Inherits NetOffice.COMObject
-        Friend ReadOnly Items As New System.Collections.Generic.List(Of Object)
-        Private m_Cells As NetOffice.ExcelApi.Range
-        Public Property Cells As NetOffice.ExcelApi.Range
-            Get
-                If m_Cells Is Nothing Then m_Cells = NewChild(Of NetOffice.ExcelApi.Range)()
-                Return m_Cells
-            End Get
-            Set(value As NetOffice.ExcelApi.Range)
-                m_Cells = value
-            End Set
-        End Property
-        Public Function ClearFormats() As Object
-            Return Nothing
-        End Function
-        Private m_Columns As NetOffice.ExcelApi.Range
-        Public Property Columns As NetOffice.ExcelApi.Range
-            Get
-                If m_Columns Is Nothing Then m_Columns = NewChild(Of NetOffice.ExcelApi.Range)()
-                Return m_Columns
-            End Get
-            Set(value As NetOffice.ExcelApi.Range)
-                m_Columns = value
-            End Set
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-        Public Function Delete(shift As Object) As Object
-            Return Nothing
-        End Function
-        Public Function Delete() As Object
-            Return Nothing
-        End Function
-        Public Property Formula As Object
-        Private m_Rows As NetOffice.ExcelApi.Range
-        Public Property Rows As NetOffice.ExcelApi.Range
-            Get
-                If m_Rows Is Nothing Then m_Rows = NewChild(Of NetOffice.ExcelApi.Range)()
-                Return m_Rows
-            End Get
-            Set(value As NetOffice.ExcelApi.Range)
-                m_Rows = value
-            End Set
-        End Property
-        Public Property Text As Object
-        Public Property Value As Object
-        Public Property Value2 As Object
-    End Class
-
     Partial Public Class Sheets
         Inherits NetOffice.COMObject
     End Class
@@ -101,33 +48,6 @@ Namespace NetOffice.ExcelApi
             End Get
             Set(value As NetOffice.ExcelApi.Application)
                 m_Application = value
-            End Set
-        End Property
-        Private m_Cells As NetOffice.ExcelApi.Range
-        Public Property Cells As NetOffice.ExcelApi.Range
-            Get
-                If m_Cells Is Nothing Then m_Cells = NewChild(Of NetOffice.ExcelApi.Range)()
-                Return m_Cells
-            End Get
-            Set(value As NetOffice.ExcelApi.Range)
-                m_Cells = value
-            End Set
-        End Property
-        Public Property Name As String
-        Public Function Range(cell1 As Object, cell2 As Object) As NetOffice.ExcelApi.Range
-            Return Nothing
-        End Function
-        Public Function Range(cell1 As Object) As NetOffice.ExcelApi.Range
-            Return Nothing
-        End Function
-        Private m_UsedRange As NetOffice.ExcelApi.Range
-        Public Property UsedRange As NetOffice.ExcelApi.Range
-            Get
-                If m_UsedRange Is Nothing Then m_UsedRange = NewChild(Of NetOffice.ExcelApi.Range)()
-                Return m_UsedRange
-            End Get
-            Set(value As NetOffice.ExcelApi.Range)
-                m_UsedRange = value
             End Set
         End Property
     End Class

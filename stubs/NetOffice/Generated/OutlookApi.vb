@@ -12,9 +12,6 @@ Namespace NetOffice.OutlookApi
 
     Partial Public Class Attachments
         Inherits NetOffice.COMObject
-        Public Function Add(source As Object) As NetOffice.OutlookApi.Attachment
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class MailItem
@@ -23,9 +20,6 @@ Namespace NetOffice.OutlookApi
 
     Partial Public Class _Application
         Inherits NetOffice.COMObject
-        Public Function CreateItem(itemType As NetOffice.OutlookApi.Enums.OlItemType) As Object
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class _MailItem
@@ -41,8 +35,6 @@ Namespace NetOffice.OutlookApi
             End Set
         End Property
         Public Property BodyFormat As NetOffice.OutlookApi.Enums.OlBodyFormat
-        Public Sub Display()
-        End Sub
         Public Property HTMLBody As String
         Public Property Subject As String
         Public Property [To] As String

@@ -367,8 +367,6 @@ Namespace NetOffice.PowerPointApi
         Public Property Name As String
         Public Sub SaveChartTemplate(fileName As String)
         End Sub
-        Public Sub SetSourceData(source As String, plotBy As Object)
-        End Sub
         Private m_PlotArea As NetOffice.PowerPointApi.PlotArea
         Public Property PlotArea As NetOffice.PowerPointApi.PlotArea
             Get
