@@ -357,7 +357,7 @@ Namespace NetOffice.PowerPointApi
         Public Sub ChangeCase(type As PpChangeCase)
             Dim t = Text
             Select Case CInt(type)
-                Case 1 : t = If(t.Length > 0, t.Substring(0, 1).ToUpper() & t.Substring(1).ToLower(), t)
+                Case 1 : t = System.Text.RegularExpressions.Regex.Replace(t.ToLower(), "(^|[.!?]\s+|\r)(\w)", Function(m) m.Groups(1).Value & m.Groups(2).Value.ToUpper())
                 Case 2 : t = t.ToLower()
                 Case 3 : t = t.ToUpper()
                 Case 4 : t = StrConv(t, VbStrConv.ProperCase)
