@@ -22,6 +22,7 @@ Imports QuaveVan.PTRibbon.HelperClass
 Imports QuaveVan.Features.Agenda
 Imports System.Diagnostics
 Imports QuaveVan.Features.Import
+Imports QuaveVan.Hotkeys
 Imports Office = NetOffice.OfficeApi.Enums
 
 Partial Public Class AddinCore

@@ -301,6 +301,7 @@ Partial Public Class ConfigReader
         Protected Friend Function Export(ByVal file As String,
                                          Optional Filters As Dictionary(Of ConfigReader.ItemFilter, Boolean) = Nothing) As Boolean
             Try
+                Dim RemoveSetting = Function(item As ItemFilter) Filters.ContainsKey(item) AndAlso Not Filters(item)
                 ' if we have specific filters in place
                 If Filters IsNot Nothing AndAlso
                     Filters.Count > 0 Then

@@ -276,7 +276,7 @@ Partial Public Class Hotkeys
     ''' <summary>
     ''' This runs on a thread pool thread, not the UI thread.
     ''' </summary>
-    Private Shared Sub BackgroundWorkerShortcuts_DoWork(sender As Object, e As ComponentModel.DoWorkEventArgs)
+    Private Shared Sub BackgroundWorkerShortcuts_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs)
         SaveAndBackupShortcuts()
     End Sub
 
