@@ -397,7 +397,7 @@ Partial Public Class Hotkeys
 #Region "Upgrading IxraTra Shortcuts"
 
     ''' <summary>
-    ''' This is a one-off conversion guarded by doMcKShortcutKeysRemappingCheck. It rebinds the
+    ''' This is a one-off conversion guarded by doValvaRenShortcutKeysRemappingCheck. It rebinds the
     ''' "...OfFirstSelected" alignment actions to the "...Smart" actions on the same keys.
     ''' </summary>
     Friend Shared Function ConvertIxraTraShortcuts_3_1_0_13871() As Boolean
