@@ -214,7 +214,7 @@ Public Class StampDialog
             If tag = "Middle Center" Then
                 ' On a 1920x1080 screen at 0,0, the 200x200 zone starts at (860,440). Overlap
                 ' moves the dialog to Left 192, which is 10% of the width.
-                Dim centerOfFrmOnScrn = New Point(screenBounds.Left + CInt((screenBounds.Width - tagSize.Width) / 2), screenBounds.Top + CInt((screenBounds.Height - tagSize.Height) / 2))
+                Dim centerOfFrmOnScrn = New System.Drawing.Point(screenBounds.Left + CInt((screenBounds.Width - tagSize.Width) / 2), screenBounds.Top + CInt((screenBounds.Height - tagSize.Height) / 2))
                 Dim noGoZone = New Rectangle(centerOfFrmOnScrn, tagSize)
                 If IsShapeOverlap(noGoZone, Me.Bounds) Then
                     Me.Left = screenBounds.Left + screenBounds.Width * 0.1
@@ -222,7 +222,7 @@ Public Class StampDialog
             ElseIf tag = "Middle Left" Then
                 ' On the same screen, the zone starts at (192,440). Overlap centers the dialog
                 ' horizontally, so Left is (1920 - Width) / 2.
-                Dim centerOfFrmOnScrn = New Point(screenBounds.Left + CInt(screenBounds.Width * 0.1), screenBounds.Top + CInt((screenBounds.Height - tagSize.Height) / 2))
+                Dim centerOfFrmOnScrn = New System.Drawing.Point(screenBounds.Left + CInt(screenBounds.Width * 0.1), screenBounds.Top + CInt((screenBounds.Height - tagSize.Height) / 2))
                 Dim noGoZone = New Rectangle(centerOfFrmOnScrn, tagSize)
                 If IsShapeOverlap(noGoZone, Me.Bounds) Then
                     Me.Left = screenBounds.Left + (screenBounds.Width - Me.Width) / 2

@@ -2,7 +2,6 @@ Option Compare Text
 Imports System.Runtime.InteropServices
 Imports System.Windows.Forms.VisualStyles.VisualStyleElement
 Imports DocumentFormat.OpenXml.Drawing.Charts
-Imports DocumentFormat.OpenXml.Office2010.Excel
 Imports QuaveVan.Shape
 
 <ComVisible(False)>

@@ -506,11 +506,11 @@ Public Partial Class AgendaLine
     ''' </summary>
     Private Sub InitializePositions()
         Me.Size = New Size(_width, _height)
-        LayoutPanel.Location = New Point(0, 0)
+        LayoutPanel.Location = New System.Drawing.Point(0, 0)
         LayoutPanel.Height = _height - 2
         LayoutPanel.Width = _width
 
-        separator.Location = New Point(0, _height - 1)
+        separator.Location = New System.Drawing.Point(0, _height - 1)
         separator.Width = _width - separator.Left
 
         pbRowGrabber.AllowDrop = True
@@ -588,7 +588,7 @@ Public Partial Class AgendaLine
                     If Me.Selected Then
                         Me.Selected = False
                     End If
-                    txtInput.Font = New Font(txtInput.Font, txtInput.Font.Style Or System.Drawing.FontStyle.Italic)
+                    txtInput.Font = New System.Drawing.Font(txtInput.Font, txtInput.Font.Style Or System.Drawing.FontStyle.Italic)
                     labelIndex.Text = ""
                 Else
                     IndexTextShow = True
@@ -596,7 +596,7 @@ Public Partial Class AgendaLine
                     If txtInput.Text <> AgendaItem Then
                         txtInput.Text = AgendaItem
                     End If
-                    txtInput.Font = New Font(txtInput.Font, txtInput.Font.Style And Not System.Drawing.FontStyle.Italic)
+                    txtInput.Font = New System.Drawing.Font(txtInput.Font, txtInput.Font.Style And Not System.Drawing.FontStyle.Italic)
                 End If
                 Me.BackColor = Nothing
             Case AgendaLine.Status.Hovering
@@ -604,7 +604,7 @@ Public Partial Class AgendaLine
             Case AgendaLine.Status.Editing
                 If Me.isLastLine Then
                     'not begin shown from the previous selection
-                    txtInput.Font = New Font(txtInput.Font, txtInput.Font.Style And Not System.Drawing.FontStyle.Italic)
+                    txtInput.Font = New System.Drawing.Font(txtInput.Font, txtInput.Font.Style And Not System.Drawing.FontStyle.Italic)
                     IndexTextShow = True
                     Me.BackColor = Nothing
                     _pane.AutoIndex()
@@ -874,7 +874,7 @@ Public Partial Class AgendaLine
                 ' DragEventArgs.Y is in screen coordinates, so it is compared with the row's
                 ' screen position. The upper half of the first row shows the top line; the lower
                 ' half shows the bottom line.
-                If eY < Me.PointToScreen(Point.Empty).Y + Me.Height / 2 Then
+                If eY < Me.PointToScreen(System.Drawing.Point.Empty).Y + Me.Height / 2 Then
                     separatorTop.Visible = True
                     separatorTop.Height = selectedLineHeight
                     ' With unselectedLineHeight at 0, the line that is not the drop target stays

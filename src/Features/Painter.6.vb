@@ -28,7 +28,7 @@ Namespace Features
             Dim timerTotal = Stopwatch.StartNew
             Try
                 If AttributesToApply.HasFlag(PasteItem.Line) Then
-                    Dim lstBorderTypes As New Collection From {
+                    Dim lstBorderTypes As New Microsoft.VisualBasic.Collection From {
                         {PpBorderType.ppBorderBottom, Nothing},
                         {PpBorderType.ppBorderRight, Nothing}
                     }
