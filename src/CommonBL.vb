@@ -748,6 +748,8 @@ Partial Public Class CommonBL
 
 #Region "Theme Fonts"
 
+    Private Shared systemFonts As List(Of String)
+
     Private Shared Function GetSystemFonts() As List(Of String)
         Try
             If systemFonts Is Nothing Then
