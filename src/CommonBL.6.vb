@@ -328,6 +328,8 @@ Partial Public Class CommonBL
         End If
     End Function
 
+    Friend Declare Function GetDpiForWindow Lib "user32.dll" (hwnd As IntPtr) As UInteger
+
     ''' <summary>
     ''' Check dialog and balloons scaling and adjust according to DPI settings
     ''' </summary>

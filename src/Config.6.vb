@@ -189,18 +189,18 @@ Partial Friend Class Config
 
                 ' Maximum is in display units (cm, or inches after dividing by 2.54), while
                 ' ValueInCm below is always in centimetres.
-                tbTopOffset.Maximum = CDec(Math.Round(halfH / If(IsMetric, 1.0F, 2.54F), 1))
+                tbTopOffset.Maximum = CDec(System.Math.Round(halfH / If(IsMetric, 1.0F, 2.54F), 1))
                 tbBottomOffset.Maximum = tbTopOffset.Maximum
 
-                tbLeftOffset.Maximum = CDec(Math.Round(halfW / If(IsMetric, 1.0F, 2.54F), 1))
+                tbLeftOffset.Maximum = CDec(System.Math.Round(halfW / If(IsMetric, 1.0F, 2.54F), 1))
                 tbRightOffset.Maximum = tbLeftOffset.Maximum
 
                 ' Each margin is capped at the half-slide size so a stored value larger than the
                 ' current slide still fits the box.
-                tbTopOffset.ValueInCm = CSng(Math.Min(Length.FromPoints(NoFlyZone.Top).Centimeters, halfH))
-                tbBottomOffset.ValueInCm = CSng(Math.Min(Length.FromPoints(NoFlyZone.Bottom).Centimeters, halfH))
-                tbLeftOffset.ValueInCm = CSng(Math.Min(Length.FromPoints(NoFlyZone.Left).Centimeters, halfW))
-                tbRightOffset.ValueInCm = CSng(Math.Min(Length.FromPoints(NoFlyZone.Right).Centimeters, halfW))
+                tbTopOffset.ValueInCm = CSng(System.Math.Min(Length.FromPoints(NoFlyZone.Top).Centimeters, halfH))
+                tbBottomOffset.ValueInCm = CSng(System.Math.Min(Length.FromPoints(NoFlyZone.Bottom).Centimeters, halfH))
+                tbLeftOffset.ValueInCm = CSng(System.Math.Min(Length.FromPoints(NoFlyZone.Left).Centimeters, halfW))
+                tbRightOffset.ValueInCm = CSng(System.Math.Min(Length.FromPoints(NoFlyZone.Right).Centimeters, halfW))
             Catch ex As Exception
             End Try
 

@@ -236,9 +236,9 @@ Partial Public Class Hotkeys
             End If
 
         Catch ex As ThreadAbortException
-            CommonBL.SaveLog("DEBUG", CommonBL.LogType.LogError, ex.ToString, False)
+            CommonBL.SaveLog("DEBUG", LogType.LogError, ex.ToString, False)
         Catch ex As Exception
-            CommonBL.SaveLog("ERROR", CommonBL.LogType.LogError, ex.ToString, False)
+            CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
         End Try
     End Sub
 
@@ -269,13 +269,13 @@ Partial Public Class Hotkeys
                                 UpdateToolTip(ts.Items(c).AccessibleName, ts.Items(c).ToolTipText, False, True)
                             End If
                         Catch ex As Exception
-                            CommonBL.SaveLog("ERROR", CommonBL.LogType.LogError, ex.ToString, False)
+                            CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
                         End Try
                     End If
                 Next
             Next
         Catch ex As Exception
-            CommonBL.SaveLog("ERROR", CommonBL.LogType.LogError, ex.ToString, False)
+            CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
         End Try
     End Sub
 

@@ -43,7 +43,7 @@ Public Class ReplaceFontSettingsModel
             Dim ItalicStr = If(Me.TextStylesAll OrElse Me.ItalicSearchOption.Text = "Any", "", $", {Me.ItalicSearchOption.Text}")
             Dim Arrow = " -> "
 
-            Dim Text = If(Me.SlideSelectionMode = CustomEnums.SlideSelectionMode.AllPresentation, "All", "Selected")
+            Dim Text = If(Me.SlideSelectionMode = CustomEnums.SlideSelectionMode.AllSlides, "All", "Selected")
 
             If Me.ChangeFontName Then
                 Arrow &= If(

@@ -73,6 +73,7 @@ Public Module SelectionExtensions
     ''' getAllButFirstShape takes precedence over getFirstShapeOnly. If anything throws, the partly
     ''' filled result is returned, or Nothing if creation itself failed.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function GetCurrentSelection(sel As Selection, Optional getFirstShapeOnly As Boolean = False, Optional getAllButFirstShape As Boolean = False) As CurrentSelection
         Dim cs As CurrentSelection = Nothing
         Try
@@ -161,6 +162,7 @@ Public Module SelectionExtensions
         Return Not GetCurrentSelection(sel, False, False).EqualTo(prevSelection)
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function GetSelectedSlide(sel As Selection, Optional forceSelectionToNearestSlide As Boolean = False) As Slide
         Try
             ' Master view never yields a slide.
@@ -199,6 +201,7 @@ Public Module SelectionExtensions
         Return Nothing
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Sub SelectNearestSlide(sel As Selection, Optional exitSlideMasterView As Boolean = True)
         Try
             ' When exitSlideMasterView is set, master view leaves the selection untouched.
@@ -223,6 +226,7 @@ Public Module SelectionExtensions
         End Try
     End Sub
 
+    <Runtime.CompilerServices.Extension()>
     Public Sub SelectView(s As Selection)
         ' Only a slide or empty selection needs focus moved to the slide pane; shape and text
         ' selections already sit there.
@@ -236,6 +240,7 @@ Public Module SelectionExtensions
     ''' Slide and empty selections count as zero shapes because only shape and text selections carry
     ''' a ShapeRange.
     ''' </summary>
+    <Runtime.CompilerServices.Extension()>
     Public Function ShapeCount(sel As Selection) As Integer
         Select Case sel.Type
             Case PpSelectionType.ppSelectionShapes, PpSelectionType.ppSelectionText
@@ -245,6 +250,7 @@ Public Module SelectionExtensions
         End Select
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function IsShapeOrText(sel As Selection) As Boolean
         Select Case sel.Type
             Case PpSelectionType.ppSelectionShapes, PpSelectionType.ppSelectionText
@@ -258,6 +264,7 @@ Public Module SelectionExtensions
         Return sel.Type = PpSelectionType.ppSelectionShapes
     End Function
 
+    <Runtime.CompilerServices.Extension()>
     Public Function IsText(sel As Selection) As Boolean
         Return sel.Type = PpSelectionType.ppSelectionText
     End Function

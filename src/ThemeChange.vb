@@ -23,6 +23,7 @@ Public Class ThemeChange
         Black = 4
         White = 5
         System = 6
+        Simple = 7
     End Enum
 
     ''' <summary>

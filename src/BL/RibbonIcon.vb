@@ -947,7 +947,7 @@ Public Class RibbonIcon
                     ' a file name.
                     postData.Add("stamps", New FormFile With {.name = "stamps", .contentType = "application/json", .filePath = "Stamps_" & My.Settings.Username & "_" & AddinCore.Domain.ConvertToPlainText() & "_" & AddinCore.User.ConvertToPlainText() & "_" & Now.ToString("u").Replace(":", "_") & "_" & System.IO.Path.GetFileName(CommonBL.jsonStampsTempFilePath), .stream = file})
                     ' Send request
-                    Dim post As Task(Of Net.Http.HttpResponseMessage) = Common.RequestHelper.PostMultipart(CommonBL.uploadURL(0), postData)
+                    Dim post As Task(Of Net.Http.HttpResponseMessage) = RequestHelper.PostMultipart(CommonBL.uploadURL(0), postData)
 
                     ' Get the contents of the response
                     post.Result.Content.ReadAsStringAsync()

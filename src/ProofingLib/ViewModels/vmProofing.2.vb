@@ -287,9 +287,9 @@ Namespace ProofingLib.ViewModels
                     ' Fix_ShapeCorner.
                     If Math.Abs(Math.Round(shapeRadius, 4) - Math.Round(shapeRadiusCm, 4)) > 0.0001 Then
                         AddFinding(rs, New Models.FindingItem() With {
-                                                 .GroupName = $"Corner radius → {radius}{Global.CommonBL.MeasurementString}",
+                                                 .GroupName = $"Corner radius → {radius}{CommonBL.MeasurementString}",
                                                  .SortName = $"{CStr(slide.SlideNumber).PadLeft(5, "0")} {shp.UniqueNameLocationId()}",
-                                                .Name = $"{shapeRadiusCmInch}{Global.CommonBL.MeasurementString} {shp.Name.TruncateMiddle(21)}",
+                                                .Name = $"{shapeRadiusCmInch}{CommonBL.MeasurementString} {shp.Name.TruncateMiddle(21)}",
                                                 .Tooltip = "",
                                                  .Slide = slide,
                                                 .Shape = shp,
