@@ -12,7 +12,6 @@ Imports System.Reflection
 Imports System.Threading
 Imports System.Windows.Forms
 Imports NetOffice.PowerPointApi
-Imports NetOffice.OfficeApi.Enums
 
 Public Module Program
 
@@ -121,30 +120,13 @@ Public Module Program
                 Case "dump"
                     DeckDump.Write(App)
                 Case "open"
-                    Dim old = CurrentWindow()
-                    Dim pres = App.Presentations.Open(Path.GetFullPath(rest))
-                    App.RaisePresentationOpenEvent(pres)
-                    ActivateWindow(old, pres)
-                    App.RaiseAfterPresentationOpenEvent(pres)
-                    Console.WriteLine("opened " & DeckName(pres))
+                    Console.WriteLine("opened " & DeckName(App.Presentations.Open(Path.GetFullPath(rest))))
                 Case "new"
-                    Dim old = CurrentWindow()
-                    Dim pres = App.Presentations.Add()
-                    App.RaiseNewPresentationEvent(pres)
-                    ActivateWindow(old, pres)
-                    App.RaiseAfterNewPresentationEvent(pres)
-                    Console.WriteLine("new " & DeckName(pres))
+                    Console.WriteLine("new " & DeckName(App.Presentations.Add()))
                 Case "save"
                     Dim pres = App.ActivePresentation
-                    Dim cancel As Boolean = False
-                    App.RaisePresentationBeforeSaveEvent(pres, cancel)
-                    If cancel Then
-                        Console.WriteLine("save cancelled by the add-in")
-                    Else
-                        App.RaisePresentationSaveEvent(pres)
-                        If rest = "" Then pres.Save() Else pres.SaveAs(Path.GetFullPath(rest))
-                        Console.WriteLine("saved " & DeckName(pres))
-                    End If
+                    If rest = "" Then pres.Save() Else pres.SaveAs(Path.GetFullPath(rest))
+                    Console.WriteLine("saved " & DeckName(pres))
                 Case "quit"
                     Quit()
                 Case Else
@@ -195,48 +177,18 @@ Public Module Program
         Next
     End Sub
 
-    Private Function CurrentWindow() As DocumentWindow
-        Return If(App.Windows.Count > 0, App.ActiveWindow, Nothing)
-    End Function
-
-    Private Sub ActivateWindow(old As DocumentWindow, pres As Presentation)
-        If old IsNot Nothing Then App.RaiseWindowDeactivateEvent(old.Presentation, old)
-        Dim win = pres.Windows(1)
-        win.Activate()
-        App.RaiseWindowActivateEvent(pres, win)
-    End Sub
-
-    Private Function CurrentSlideIndex(win As DocumentWindow) As Integer
-        Try
-            Return CInt(win.View.Slide.SlideIndex)
-        Catch
-            Return 0
-        End Try
-    End Function
-
-    ''' <summary>As a click in the thumbnail pane (no names) or on shapes of a slide (names): the slide is shown
-    ''' and selected, or the named shapes are; PowerPoint then raises its selection events.</summary>
+    ''' <summary>As a click in the thumbnail pane (no names) or on shapes of a slide (names); the model raises
+    ''' PowerPoint's selection events.</summary>
     Private Sub SelectOnSlide(index As Integer, names As String())
         Dim win = App.ActiveWindow
-        Dim slideChanged = CurrentSlideIndex(win) <> index
-        If slideChanged Then win.View.GotoSlide(index)
         Dim sld = win.Presentation.Slides(index)
-        If names.Length = 0 Then
-            sld.Select()
-            App.RaiseSlideSelectionChangedEvent(win.Selection.SlideRange)
-        Else
-            sld.Shapes.Range(names).Select(MsoTriState.msoTrue)
-            If slideChanged Then App.RaiseSlideSelectionChangedEvent(win.Selection.SlideRange)
-        End If
-        App.RaiseWindowSelectionChangeEvent(win.Selection)
+        If names.Length = 0 Then sld.Select() Else sld.Shapes.Range(names).Select()
         DeckDump.WriteSelection(win.Selection)
     End Sub
 
     Private Sub GoToSlide(index As Integer)
         Dim win = App.ActiveWindow
         win.View.GotoSlide(index)
-        App.RaiseSlideSelectionChangedEvent(win.Selection.SlideRange)
-        App.RaiseWindowSelectionChangeEvent(win.Selection)
         DeckDump.WriteSelection(win.Selection)
     End Sub
 
