@@ -74,7 +74,11 @@ Public Module Program
                 Continue For
             End Try
             For Each t In types
-                Dim a = CType(Attribute.GetCustomAttribute(t, GetType(System.Runtime.InteropServices.ProgIdAttribute)), System.Runtime.InteropServices.ProgIdAttribute)
+                Dim a As System.Runtime.InteropServices.ProgIdAttribute = Nothing
+                Try
+                    a = CType(Attribute.GetCustomAttribute(t, GetType(System.Runtime.InteropServices.ProgIdAttribute)), System.Runtime.InteropServices.ProgIdAttribute)
+                Catch
+                End Try
                 If a IsNot Nothing AndAlso String.Equals(a.Value, progId, StringComparison.OrdinalIgnoreCase) Then
                     Console.WriteLine("add-in: " & t.FullName & " (" & asm.GetName().Name & ")")
                     Return CType(Activator.CreateInstance(t), NetOffice.PowerPointApi.Tools.COMAddin)
