@@ -2,6 +2,7 @@ Option Compare Text
 
 Imports QuaveVan.CommonBL
 
+<System.Runtime.InteropServices.ComVisible(True), System.Runtime.InteropServices.ProgId("QuaveVan.GalleryControl")>
 Partial Public Class GalleryControl
     Inherits System.Windows.Forms.UserControl
 

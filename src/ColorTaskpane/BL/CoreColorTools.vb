@@ -124,7 +124,7 @@ Namespace ColorTaskpane.BL
         End Function
 
         Protected Friend Sub ChangeColor(info As ChangeColorInfo, modifier As Boolean)
-            BL.ColorsLogic.ChangeColor(Me, info, modifier)
+            Global.QuaveVan.BL.ColorsLogic.ChangeColor(Me, info, modifier)
         End Sub
 
         ''' <summary>

@@ -309,9 +309,8 @@ Namespace ShapeTaskpane.BL
                         Next
                     Next
                 ElseIf shp.HasTextFrame = MsoTriState.msoTrue Then
-                    With shp.TextFrame.TextRange
-                        If onlyFrom = -1 OrElse .LanguageID = onlyFrom Then .LanguageID = lang
-                    End With
+                    Dim tr As Object = shp.TextFrame.TextRange
+                    If onlyFrom = -1 OrElse tr.LanguageID = onlyFrom Then tr.LanguageID = lang
                 End If
             Catch ex As Exception
                 CommonBL.SaveLog("ERROR", LogType.ShapeTools, ex.ToString, False)
