@@ -103,7 +103,7 @@ Partial Friend Class Config
                         ' The gallery settings are saved before the check so that it runs against
                         ' the new folder.
                         saveCorporateGallerySettings()
-                        cg.RunCorporateGalleryCheck(True, True)
+                        GalleryControl.cg.RunCorporateGalleryCheck(True, True)
                     Case MsgBoxResult.No
                     Case MsgBoxResult.Cancel
                         SaveConfig = False
@@ -450,7 +450,7 @@ Partial Friend Class Config
             End If
 
             ' The check reads the stored settings, not the controls.
-            cg.RunCorporateGalleryCheck(True, True)
+            GalleryControl.cg.RunCorporateGalleryCheck(True, True)
 
         Catch ex As Exception
 

@@ -159,7 +159,7 @@ Partial Public Class DownloadGallery
 
 
             Dim myrequest As New MyWebRequest()
-            Dim galleryData As Dictionary(Of String, CheckedListBox.GalleryData) = galleryHelper(False)
+            Dim galleryData As Dictionary(Of String, CheckedListBox.GalleryData) = galleryHelper.GetAllGalleries(False)
 
             'Don't allow foldername of Shapes Library or Corporate Library else it overwrites the library Path
             If galleryData.ContainsKey(CommonBL.shapesGalleryPathPPTFile) Then galleryData.Remove(CommonBL.shapesGalleryPathPPTFile)

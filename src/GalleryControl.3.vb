@@ -15,7 +15,7 @@ Imports OpenXmlPowerToolsExtensions
 Partial Public Class GalleryControl
     Inherits UserControl
 
-    Protected Friend Shared galleryHelper As Gallery
+    Protected Friend Shared galleryHelper As New Gallery
     Friend shapesPres As PowerPointApi.Presentation
     Friend personalGallerySize As Integer
     Friend Const shapeOnlyTxt As String = "_closeup"
@@ -27,7 +27,7 @@ Partial Public Class GalleryControl
     Private currentUserPresForAddShapes As PowerPointApi.Presentation
 
 
-    Friend Shared cc As CommsCrypto
+    Friend Shared cc As CommsCrypto = New CommsCrypto
 
     Private Sub PasteCopiedSlidesToPresentation(ByRef newSlide As PowerPointApi.Slide, currentPres As PowerPointApi.Presentation, selSlideIndexes() As Integer, keepSourceFormatting As Boolean)
         Try

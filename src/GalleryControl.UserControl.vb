@@ -23,7 +23,7 @@ Partial Public Class GalleryControl
     ''' <summary>
     ''' Pending slide deletions, drained by FastDelete().
     ''' </summary>
-    Private Shared addSlideUpdateQueue As ConcurrentQueue(Of SlideData)
+    Private Shared addSlideUpdateQueue As New ConcurrentQueue(Of SlideData)
 
 #Region "Declarations"
 
@@ -246,7 +246,7 @@ Partial Public Class GalleryControl
                     ' The smaller factor fits the whole image inside the target and leaves white
                     ' bands on the other axis. For a 200x100 image into 64x64 the factors are 0.32
                     ' and 0.64, so the image is drawn at 64x32 starting at (0, 16).
-                    Dim scaleFactor As Single = Math.Min(widthScaleFactor, heightScaleFactor)
+                    Dim scaleFactor As Single = System.Math.Min(widthScaleFactor, heightScaleFactor)
                     ' Calculate the dimensions of the scaled image
                     Dim scaledWidth As Integer = CInt(sourceImage.Width * scaleFactor)
                     Dim scaledHeight As Integer = CInt(sourceImage.Height * scaleFactor)

@@ -27,7 +27,7 @@ Imports QuaveVan.Common
         Else
             myLayouts = JsonConvert.DeserializeObject(Of DownloadGallery.GalleryItems())(myLayoutsRawData)
         End If
-        Dim galleryList As Dictionary(Of String, CheckedListBox.GalleryData) = CheckedListBox.galleryHelper(True)
+        Dim galleryList As Dictionary(Of String, CheckedListBox.GalleryData) = CheckedListBox.galleryHelper.GetAllGalleries(True)
         ' LoadGalleries runs again after downloads complete, so all three dictionaries are emptied
         ' first; otherwise Add would throw on keys already present.
         CheckedListBox.galleryDictionary.Clear()

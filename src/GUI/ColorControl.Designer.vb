@@ -111,7 +111,7 @@ Partial Class ColorControl
     Friend WithEvents ToolboxNavigationControl As QuaveVan.GUI.ToolboxNavigationView
     Friend UcProofing As QuaveVan.GUI.ucProofing
     Friend UcToolbox As QuaveVan.GUI.GuidesView
-    Friend UcGallery As QuaveVan.GUI.GalleryControl
+    Friend UcGallery As QuaveVan.GalleryControl
     Friend WithEvents ColorPanelControl As GUI.ColorPanelControl2
 End Class
 End Namespace
