@@ -177,7 +177,6 @@ Partial Public Class GalleryControl
         End Using
         If iconType = wholeSlideTxt Then selType = PpSelectionType.ppSelectionSlides
         Dim imgFile As String = prefixPath & imageNumber & iconType & ".png"
-        currentUserPresForAddShapes.Windows(1).Activate()
         SaveSelectionToGallery(selType, CommonBL.shapesGalleryPathPPTFile, iconType, imgFile, description)
 
         Dim item As New GalleryShape With {.Filename = CommonBL.shapesGalleryPathPPTFile, .ShapeType = iconType, .Description = cc.Encrypt(description, False, 0),
