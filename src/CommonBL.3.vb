@@ -342,7 +342,12 @@ Partial Public Class CommonBL
   ''' PowerPoint frame. That need not be the active one.
   ''' </summary>
   Friend Shared Function GetActiveWindowHwnd() As Long
-    Return CLng(NativeMethods.FindWindow(getClassName(), Nothing))
+    Try
+      Return CLng(NativeMethods.FindWindow(getClassName(), Nothing))
+    Catch ex As DllNotFoundException
+      ' No user32 (the stand-in host on Mono): its one frame window is handle 0.
+      Return 0
+    End Try
   End Function
   Friend Shared ReadOnly Property MyProductName()
     Get

@@ -221,8 +221,8 @@ Partial Public Class Hotkeys
                     galleryPane.SetFilterLabelText()
                 End If
             End If
-            If Not IsNothing(coreShapeTools) Then
-                Dim ST = coreShapeTools.GetActiveWindowTaskPaneControl()
+            If Not IsNothing(AddinCore.coreShapeTools) Then
+                Dim ST = AddinCore.coreShapeTools.GetActiveWindowTaskPaneControl()
                 If Not IsNothing(ST) Then UpdateHelpText(ST.ToolGroups)
             End If
             If Not IsNothing(coreColorTools) Then

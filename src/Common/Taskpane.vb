@@ -38,7 +38,12 @@ Namespace Common
             wordWindowClass = "PPTFrameClass" 'This did not change for PowerPoint 2010's release.
          End If
          ' Get the current window's class name so we can ignore all others and get a handle to the main PowerPoint window (not a container window)
-         Return CommonBL.NativeMethods.FindWindow(wordWindowClass, Nothing)
+         Try
+            Return CommonBL.NativeMethods.FindWindow(wordWindowClass, Nothing)
+         Catch ex As DllNotFoundException
+            ' No user32 (the stand-in host on Mono): its one frame window is handle 0.
+            Return 0
+         End Try
       End Function
 
       Protected Friend ReadOnly Property IsActiveWindowProtected()
