@@ -1,0 +1,105 @@
+Imports QuaveVan.Features
+Imports QuaveVan.Features.Colors.ColorExtensions
+
+''' <summary>
+''' Table format options for the selected table (Express/Custom Format). Each box is three-state:
+''' ticked applies the option, cleared removes it, the grey middle state leaves it as it is. The
+''' gap and stripe boxes start from the table's "ColGaps", "RowGaps" and "Stripes" tags, and OK
+''' writes those tags back so the ribbon toggles follow.
+''' </summary>
+<System.Runtime.InteropServices.ComVisible(False)>
+Public Class TableFormatOptions
+    Inherits Common.DefaultDialog
+
+    Friend WithEvents chkHeader As CheckBox
+    Friend WithEvents chkStripes As CheckBox
+    Friend WithEvents chkRowGaps As CheckBox
+    Friend WithEvents chkColGaps As CheckBox
+    Friend WithEvents chkLeftColFill As CheckBox
+    Friend WithEvents chkCellBorder As CheckBox
+    Friend WithEvents ColorHeaderUnderline As ColorPickerButton
+    Friend WithEvents ColorColumnFill As ColorPickerButton
+    Friend WithEvents OK As Button
+    Friend WithEvents Cancel As Button
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Private Sub InitializeComponent()
+        Dim panel As New FlowLayoutPanel With {.FlowDirection = FlowDirection.TopDown, .AutoSize = True, .Padding = New Padding(10), .Location = New Point(0, 0)}
+        chkHeader = NewCheck("Header row", "chkHeader")
+        chkStripes = NewCheck("Stripes", "chkStripes")
+        chkRowGaps = NewCheck("Row gaps", "chkRowGaps")
+        chkColGaps = NewCheck("Column gaps", "chkColGaps")
+        chkLeftColFill = NewCheck("Left column fill", "chkLeftColFill")
+        chkCellBorder = NewCheck("Cell borders", "chkCellBorder")
+        ColorHeaderUnderline = New ColorPickerButton With {.Name = "ColorHeaderUnderline", .Text = "Header line", .Style = ColorPickerButton.ColorType.Outline, .AutoSize = True}
+        ColorColumnFill = New ColorPickerButton With {.Name = "ColorColumnFill", .Text = "Column fill", .AutoSize = True}
+        OK = New Button With {.Name = "OK", .Text = "OK", .DialogResult = DialogResult.OK}
+        Cancel = New Button With {.Name = "Cancel", .Text = "Cancel", .DialogResult = DialogResult.Cancel}
+        Dim buttons As New FlowLayoutPanel With {.AutoSize = True}
+        buttons.Controls.AddRange({OK, Cancel})
+        panel.Controls.AddRange({chkHeader, chkStripes, chkRowGaps, chkColGaps, chkLeftColFill, ColorColumnFill, chkCellBorder, ColorHeaderUnderline, buttons})
+        Controls.Add(panel)
+        AcceptButton = OK
+        CancelButton = Cancel
+        AutoSize = True
+        AutoSizeMode = AutoSizeMode.GrowAndShrink
+        FormBorderStyle = FormBorderStyle.FixedDialog
+        MaximizeBox = False
+        MinimizeBox = False
+        StartPosition = FormStartPosition.CenterParent
+        Name = "TableFormatOptions"
+        Text = "Table Format"
+    End Sub
+
+    Private Shared Function NewCheck(label As String, ctrlName As String) As CheckBox
+        Return New CheckBox With {.Name = ctrlName, .Text = label, .ThreeState = True, .AutoSize = True, .CheckState = CheckState.Indeterminate}
+    End Function
+
+    Private Shared Function TagState(tagName As String) As CheckState
+        Try
+            Select Case AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Tags(tagName)
+                Case "1"
+                    Return CheckState.Checked
+                Case "0"
+                    Return CheckState.Unchecked
+            End Select
+        Catch ex As Exception
+        End Try
+        Return CheckState.Indeterminate
+    End Function
+
+    Private Sub TableFormatOptions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        chkHeader.CheckState = CheckState.Checked
+        chkStripes.CheckState = TagState("Stripes")
+        chkRowGaps.CheckState = TagState("RowGaps")
+        chkColGaps.CheckState = TagState("ColGaps")
+        chkLeftColFill.CheckState = CheckState.Unchecked
+        chkCellBorder.CheckState = CheckState.Unchecked
+        ColorHeaderUnderline.ColorDef = New ColorDef("Dark1")
+        ColorColumnFill.ColorDef = New ColorDef("Light2")
+    End Sub
+
+    Private Sub OK_Click(sender As Object, e As EventArgs) Handles OK.Click
+        ApplyFormat()
+    End Sub
+
+    ''' <summary>
+    ''' Formats the selected table with the chosen options and records the gap and stripe states.
+    ''' </summary>
+    Protected Friend Sub ApplyFormat()
+        CommonBL.SaveUndo()
+        Tables.SetTableFormatAll(chkHeader.CheckState, chkStripes.CheckState, chkRowGaps.CheckState, chkColGaps.CheckState,
+                                 chkLeftColFill.CheckState, ColorHeaderUnderline.ColorDef.Colour, ColorColumnFill.ColorDef.Colour, chkCellBorder.CheckState)
+        Try
+            Dim tags = AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Tags
+            For Each pair In {Tuple.Create("Stripes", chkStripes.CheckState), Tuple.Create("RowGaps", chkRowGaps.CheckState), Tuple.Create("ColGaps", chkColGaps.CheckState)}
+                If pair.Item2 <> CheckState.Indeterminate Then tags.Add(pair.Item1, If(pair.Item2 = CheckState.Checked, "1", "0"))
+            Next
+        Catch ex As Exception
+            CommonBL.SaveLog("DEBUG", LogType.Connect, "Exception: " & ex.ToString)
+        End Try
+    End Sub
+End Class
