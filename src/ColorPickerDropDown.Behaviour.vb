@@ -46,9 +46,9 @@ Partial Public Class ColorPickerDropDown
     End Function
 
     Private Sub FillSwatches()
-        For Each icon In AllIcons()
-            icon.ParentDropdown = Me
-            icon.ResolveValue()
+        For Each swatch In AllIcons()
+            swatch.ParentDropdown = Me
+            swatch.ResolveValue()
         Next
         Dim recentIcons = RecentColorPanel.Controls.OfType(Of ColorPickerColorIcon).ToList()
         For i As Integer = 0 To recentIcons.Count - 1
@@ -67,9 +67,9 @@ Partial Public Class ColorPickerDropDown
         MenuNoFill.Text = If(_Style = ColorPickerButton.ColorType.Fill, "&No Fill", If(_Style = ColorPickerButton.ColorType.Font, "&Automatic", "&No Outline"))
         LineControlUnderCustomColors.Visible = _ShowNoFillMenu
         ' The swatch matching the button's colour is marked.
-        For Each icon In AllIcons()
-            icon.Selected = icon.HasColor AndAlso icon.ColorDef.IsEqual(_selectedColor)
-            If icon.Selected Then selectedIcon = icon
+        For Each swatch In AllIcons()
+            swatch.Selected = swatch.HasColor AndAlso swatch.ColorDef.IsEqual(_selectedColor)
+            If swatch.Selected Then selectedIcon = swatch
         Next
     End Sub
 
@@ -96,9 +96,9 @@ Partial Public Class ColorPickerDropDown
     ''' <summary>
     ''' Called by a swatch when it is clicked.
     ''' </summary>
-    Protected Friend Sub PickColor(icon As ColorPickerColorIcon)
-        selectedIcon = icon
-        ReportColor(icon.ColorDef)
+    Protected Friend Sub PickColor(swatch As ColorPickerColorIcon)
+        selectedIcon = swatch
+        ReportColor(swatch.ColorDef)
     End Sub
 
     Private Sub ReportColor(cd As ColorDef)
