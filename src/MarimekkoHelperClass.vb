@@ -111,9 +111,10 @@ Public Class MarimekkoHelperClass
         Dim originalSource As String = "='" & eWorksheet.Name & "'!$A$1:$" & lastCol & "$" & lastRow
         Dim topRow As Integer = lastRow + cRowOffset
 
-        ' Helper block: header row (series names), then two rows per category at the running
+        ' Helper block: header row (series names, top-left left blank so column A reads as the
+        ' categories, as in the original block), then two rows per category at the running
         ' totals before and after it. Example, totals 40 and 60: rows at 0, 40 | 40, 100.
-        eWorksheet.Cells(topRow, 1).Value = "Width"
+        eWorksheet.Cells(topRow, 1).Value = ""
         For col As Integer = 2 To noOfSeriesCols + 1
             eWorksheet.Cells(topRow, col).Value = eWorksheet.Cells(1, col).Value
         Next
