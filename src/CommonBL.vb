@@ -749,6 +749,8 @@ Partial Public Class CommonBL
 #Region "Theme Fonts"
 
     Private Shared systemFonts As List(Of String)
+    Private Shared cloudFonts As List(Of String)
+    Private Shared allFonts As List(Of String)
 
     Private Shared Function GetSystemFonts() As List(Of String)
         Try

@@ -7,6 +7,7 @@ Imports Newtonsoft.Json
 Imports QuaveVan.Common.Hwnd
 Imports QuaveVan.Features
 Imports QuaveVan.Features.Colors
+Imports QuaveVan.Features.Colors.ColorExtensions
 Imports QuaveVan.Common.Extensions
 
 Namespace BL
