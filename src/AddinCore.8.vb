@@ -243,9 +243,9 @@ Partial Public Class AddinCore
                     SaveMySettings(False)
                 Case "IndentDecrease"
                     ' These are the only cases whose result becomes the method's return value.
-                    ButtonActions = HandleTextIndent(-1, IsControlKeyDown(ControlKeys.Any), fromMouseClick)
+                    ButtonActions = HandleTextIndent(-1, Hotkeys.IsControlKeyDown(ControlKeys.Any), fromMouseClick)
                 Case "IndentIncrease"
-                    ButtonActions = HandleTextIndent(1, IsControlKeyDown(ControlKeys.Any), fromMouseClick)
+                    ButtonActions = HandleTextIndent(1, Hotkeys.IsControlKeyDown(ControlKeys.Any), fromMouseClick)
                 Case "SetTick"
                     SetTick()
                 Case "SetCross"
@@ -487,11 +487,11 @@ Partial Public Class AddinCore
                 Case "SwapHorizontal"
                     ' Ctrl is only read for mouse clicks, so a shortcut never switches to
                     ' centre-based swapping. The "UsingCenters" cases always pass True.
-                    SwapHorizontal(fromMouseClick, fromMouseClick AndAlso IsControlKeyDown(ControlKeys.Any))
+                    SwapHorizontal(fromMouseClick, fromMouseClick AndAlso Hotkeys.IsControlKeyDown(ControlKeys.Any))
                 Case "SwapVertical"
-                    SwapVertical(fromMouseClick, fromMouseClick AndAlso IsControlKeyDown(ControlKeys.Any))
+                    SwapVertical(fromMouseClick, fromMouseClick AndAlso Hotkeys.IsControlKeyDown(ControlKeys.Any))
                 Case "Swap"
-                    SwapPosition(fromMouseClick, fromMouseClick AndAlso IsControlKeyDown(ControlKeys.Any))
+                    SwapPosition(fromMouseClick, fromMouseClick AndAlso Hotkeys.IsControlKeyDown(ControlKeys.Any))
                 Case "SwapHorizontalUsingCenters"
                     SwapHorizontal(fromMouseClick, True)
                 Case "SwapVerticalUsingCenters"
@@ -699,7 +699,7 @@ Partial Public Class AddinCore
                 Case "EquallyDistribute"
                     ' Ctrl and IsAdminEmail("") must both be True for the flag to be passed as
                     ' True.
-                    EquallyDistribute(IsControlKeyDown(ControlKeys.Any) AndAlso IsAdminEmail(""))
+                    EquallyDistribute(Hotkeys.IsControlKeyDown(ControlKeys.Any) AndAlso IsAdminEmail(""))
                 Case "DefaultFormat"
                     DefaultFormat()
                 Case "ExpressFormat", "CustomFormat"

@@ -100,7 +100,7 @@ Namespace Features
 
                         ' Shapes are ordered by distance from the slide's top-left corner; a shape
                         ' at Left 30, Top 40 has key 50.
-                        Dim orderedShapes = shapes.Select(Function(obj) obj).OrderBy(Function(obj) Math.Sqrt(Math.Pow(obj.Shape.Top, 2) + Math.Pow(obj.Shape.Left, 2))).ToList
+                        Dim orderedShapes = shapes.Select(Function(obj) obj).OrderBy(Function(obj) System.Math.Sqrt(System.Math.Pow(obj.Shape.Top, 2) + System.Math.Pow(obj.Shape.Left, 2))).ToList
 
                         For Each swi In orderedShapes
 
@@ -314,9 +314,9 @@ Namespace Features
                             ' reference's bottom to its top. For example, bottom 300 and top 310
                             ' give 10.
                             If trect.Bottom >= referenceRect.Bottom AndAlso trect.Top >= referenceRect.Top Then
-                                Call suitableShapes.Add(shInd, Math.Abs(referenceRect.Bottom - trect.Top))
+                                Call suitableShapes.Add(shInd, System.Math.Abs(referenceRect.Bottom - trect.Top))
                             ElseIf trect.Top <= referenceRect.Top AndAlso trect.Bottom <= referenceRect.Bottom Then
-                                Call suitableShapes.Add(shInd, Math.Abs(referenceRect.Top - trect.Bottom))
+                                Call suitableShapes.Add(shInd, System.Math.Abs(referenceRect.Top - trect.Bottom))
                             End If
                         End If
                     End If

@@ -1,0 +1,121 @@
+Option Compare Text
+
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports System.Xml.Linq
+Imports DocumentFormat.OpenXml.Packaging
+Imports NetOffice.PowerPointApi
+Imports NetOffice.PowerPointApi.Enums
+
+''' <summary>
+''' Locks shapes against moving, resizing, rotating and grouping. PowerPoint keeps such locks but
+''' cannot set them, so the presentation is saved, closed, the locks written into the .pptx file,
+''' and the file opened again.
+''' </summary>
+<ComVisible(False)>
+Public NotInheritable Class ShapeLocker
+
+    Private Shared ReadOnly NsA As XNamespace = "http://schemas.openxmlformats.org/drawingml/2006/main"
+    Private Shared ReadOnly NsP As XNamespace = "http://schemas.openxmlformats.org/presentationml/2006/main"
+
+    ''' <summary>The lock element each kind of non-visual shape properties takes, and its attributes.</summary>
+    Private Shared ReadOnly LockKinds As New Dictionary(Of String, (Name As String, Attributes As String())) From {
+        {"cNvSpPr", ("spLocks", {"noGrp", "noRot", "noMove", "noResize"})},
+        {"cNvPicPr", ("picLocks", {"noGrp", "noRot", "noMove", "noResize", "noCrop"})},
+        {"cNvGraphicFramePr", ("graphicFrameLocks", {"noGrp", "noMove", "noResize"})},
+        {"cNvGrpSpPr", ("grpSpLocks", {"noGrp", "noUngrp", "noRot", "noMove", "noResize"})},
+        {"cNvCxnSpPr", ("cxnSpLocks", {"noGrp", "noRot", "noMove", "noResize"})}}
+
+    Public Shared Sub LockSelectedShapes(app As Application)
+        Dim ids As New List(Of Integer)
+        Dim slideIndex As Integer
+        Try
+            Dim sel = app.ActiveWindow.Selection
+            If sel.Type = PpSelectionType.ppSelectionShapes OrElse sel.Type = PpSelectionType.ppSelectionText Then
+                For Each shp As Shape In sel.ShapeRange
+                    ids.Add(shp.Id)
+                Next
+                slideIndex = sel.SlideRange(1).SlideIndex
+            End If
+        Catch ex As Exception
+            SaveLog("ERROR", LogType.ShapeTools, ex.ToString, False)
+        End Try
+        If ids.Count = 0 Then
+            MyMsgBox("Please select the shapes to lock", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+        Rewrite(app, {slideIndex}, Sub(slide) SetLocks(slide, ids))
+        SaveLog("Lock Shapes", LogType.Action, "", False)
+    End Sub
+
+    Public Shared Sub UnlockSelectedSlide(app As Application)
+        Dim slideIndexes As New List(Of Integer)
+        Try
+            For Each sld As Slide In app.ActiveWindow.Selection.SlideRange
+                slideIndexes.Add(sld.SlideIndex)
+            Next
+        Catch ex As Exception
+            SaveLog("ERROR", LogType.ShapeTools, ex.ToString, False)
+        End Try
+        If slideIndexes.Count = 0 Then
+            MyMsgBox("Please select the slides to unlock", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+        Rewrite(app, slideIndexes, Sub(slide) SetLocks(slide, Nothing))
+        SaveLog("Unlock Shapes", LogType.Action, "", False)
+    End Sub
+
+    ''' <summary>
+    ''' Saves and closes the active presentation, changes the given slides' XML in the file and
+    ''' opens it again at the first of those slides.
+    ''' </summary>
+    Private Shared Sub Rewrite(app As Application, slideIndexes As IEnumerable(Of Integer), change As Action(Of XDocument))
+        Dim pres = app.ActivePresentation
+        If pres.Path = "" Then
+            MyMsgBox("Please save the presentation first", MsgBoxStyle.Information)
+            Exit Sub
+        End If
+        If My.Settings.promptForShapeLocking Then
+            Dim dontAskAgain As Boolean
+            If MyMsgBox("The presentation will be saved, closed and reopened. Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Lock Shapes", True, dontAskAgain) <> MsgBoxResult.Yes Then Exit Sub
+            If dontAskAgain Then
+                My.Settings.promptForShapeLocking = False
+                SaveMySettings(False)
+            End If
+        End If
+        Dim fileName = pres.FullName
+        pres.Save()
+        pres.Close()
+        Using doc = PresentationDocument.Open(fileName, True)
+            Dim slideParts = doc.PresentationPart.Presentation.SlideIdList.Elements(Of DocumentFormat.OpenXml.Presentation.SlideId)().
+                Select(Function(id) CType(doc.PresentationPart.GetPartById(id.RelationshipId), SlidePart)).ToList()
+            For Each index In slideIndexes
+                Dim part = slideParts(index - 1)
+                Dim xml As XDocument
+                Using stream = part.GetStream()
+                    xml = XDocument.Load(stream)
+                End Using
+                change(xml)
+                Using stream = part.GetStream(FileMode.Create)
+                    xml.Save(stream)
+                End Using
+            Next
+        End Using
+        app.Presentations.Open(fileName)
+        app.ActiveWindow.View.GotoSlide(slideIndexes.First)
+    End Sub
+
+    ''' <summary>Locks the shapes with the given ids, or with Nothing removes every lock of the slide.</summary>
+    Private Shared Sub SetLocks(slide As XDocument, ids As List(Of Integer))
+        For Each cNvPr In slide.Descendants(NsP + "cNvPr").ToList()
+            Dim properties = TryCast(cNvPr.NextNode, XElement)
+            If properties Is Nothing OrElse Not LockKinds.ContainsKey(properties.Name.LocalName) Then Continue For
+            Dim kind = LockKinds(properties.Name.LocalName)
+            properties.Elements(NsA + kind.Name).Remove()
+            If ids IsNot Nothing AndAlso ids.Contains(CInt(cNvPr.Attribute("id"))) Then
+                properties.AddFirst(New XElement(NsA + kind.Name, kind.Attributes.Select(Function(a) New XAttribute(a, "1"))))
+            End If
+        Next
+    End Sub
+
+End Class
