@@ -76,7 +76,7 @@ Public NotInheritable Class SlideFlip
         Try
             If shp.HasTextFrame <> MsoTriState.msoTrue OrElse shp.TextFrame.HasText <> MsoTriState.msoTrue Then Exit Sub
             With shp.TextFrame.TextRange
-                For i = 1 To .Paragraphs.Count
+                For i As Integer = 1 To .Paragraphs.Count
                     With .Paragraphs(i).ParagraphFormat
                         .TextDirection = If(.TextDirection = PpDirection.ppDirectionRightToLeft, LeftToRight, PpDirection.ppDirectionRightToLeft)
                         If .Alignment = PpParagraphAlignment.ppAlignLeft Then

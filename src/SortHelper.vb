@@ -10,7 +10,7 @@ Public NotInheritable Class SortHelper
 
     Public Shared Function GetSlideIndexValues(slides As SlideRange) As Object()
         Dim values(slides.Count - 1) As Object
-        For i = 1 To slides.Count
+        For i As Integer = 1 To slides.Count
             values(i - 1) = slides(i).SlideIndex
         Next
         Return values
@@ -28,13 +28,13 @@ Public NotInheritable Class SortHelper
     ''' <summary>Heap sort of the positions 0 to n-1 by their values.</summary>
     Public Shared Function HeapSort(values As IList) As Object()
         Dim order(values.Count - 1) As Object
-        For i = 0 To order.Length - 1
+        For i As Integer = 0 To order.Length - 1
             order(i) = i
         Next
-        For start = order.Length \ 2 - 1 To 0 Step -1
+        For start As Integer = order.Length \ 2 - 1 To 0 Step -1
             SiftDown(values, order, start, order.Length)
         Next
-        For last = order.Length - 1 To 1 Step -1
+        For last As Integer = order.Length - 1 To 1 Step -1
             Dim top = order(0) : order(0) = order(last) : order(last) = top
             SiftDown(values, order, 0, last)
         Next

@@ -146,8 +146,8 @@ Namespace Features
         Private Sub PlaceGrid(shp As Shape, cellWidth As Single, cellHeight As Single, gap As Single, resize As Boolean)
             Dim left = shp.Left, top = shp.Top
             Dim result As New List(Of Shape)
-            For r = 0 To My.Settings.SliceRows - 1
-                For c = 0 To My.Settings.SliceColumns - 1
+            For r As Integer = 0 To My.Settings.SliceRows - 1
+                For c As Integer = 0 To My.Settings.SliceColumns - 1
                     Dim piece = If(result.Count = 0, shp, shp.Duplicate()(1))
                     If resize Then
                         piece.LockAspectRatio = MsoTriState.msoFalse
@@ -275,12 +275,12 @@ Namespace Features
             Dim tbl = tableShape.Table
             Dim lefts As New List(Of Single), tops As New List(Of Single)
             Dim position = tableShape.Left
-            For c = 1 To tbl.Columns.Count
+            For c As Integer = 1 To tbl.Columns.Count
                 lefts.Add(position) : position += tbl.Columns(c).Width
             Next
             lefts.Add(position)
             position = tableShape.Top
-            For r = 1 To tbl.Rows.Count
+            For r As Integer = 1 To tbl.Rows.Count
                 tops.Add(position) : position += tbl.Rows(r).Height
             Next
             tops.Add(position)
@@ -312,7 +312,7 @@ Namespace Features
 
         ''' <summary>The 1-based column (or row) whose span holds the point, the nearest end one outside.</summary>
         Private Function CellIndex(edges As List(Of Single), point As Single) As Integer
-            For i = 1 To edges.Count - 2
+            For i As Integer = 1 To edges.Count - 2
                 If point < edges(i) Then Return i
             Next
             Return edges.Count - 1
@@ -400,7 +400,7 @@ Namespace Features
             Dim columns = If(ctrl AndAlso replaced Is Nothing, 1, CInt(Math.Ceiling(Math.Sqrt(count))))
             Dim rows = If(ctrl AndAlso replaced Is Nothing, 1, CInt(Math.Ceiling(count / columns)))
             Dim gap As Single = My.Settings.SliceGap
-            For i = 0 To count - 1
+            For i As Integer = 0 To count - 1
                 Dim pic = pictures(i)
                 pic.LockAspectRatio = MsoTriState.msoTrue
                 If ctrl AndAlso replaced Is Nothing Then

@@ -68,7 +68,7 @@ Namespace Features
             Dim ids = shapes.Select(Function(s) s.Id).ToList()
             Dim sld = CurrentSlide()
             Dim indexes As New List(Of Integer)
-            For i = 1 To sld.Shapes.Count
+            For i As Integer = 1 To sld.Shapes.Count
                 If ids.Contains(sld.Shapes(i).Id) Then indexes.Add(i)
             Next
             Return sld.Shapes.Range(indexes.ToArray())
@@ -158,7 +158,7 @@ Namespace Features
             Dim mode = If(horizontal, My.Settings.HorizontalMode, My.Settings.VerticalMode)
             Dim total = delta * (ordered.Count - 1)
             Dim offset As Single = If(mode = "Left" OrElse mode = "Top", 0, If(mode = "Right" OrElse mode = "Bottom", -total, -total / 2))
-            For i = 0 To ordered.Count - 1
+            For i As Integer = 0 To ordered.Count - 1
                 MoveTo(ordered(i), horizontal, Lead(bounds(ordered(i)), horizontal) + offset + i * delta, bounds(ordered(i)))
             Next
             SaveLog(If(delta > 0, "Expand", "Squeeze") & If(horizontal, " Horizontally", " Vertically"), LogType.Action, "", False)
