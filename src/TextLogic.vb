@@ -34,9 +34,9 @@ Public Class TextLogic
             If tr.Length > 0 Then
                 tr.Font.Superscript = If(tr.Font.Superscript = MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoTrue)
             Else
-                Dim prompt As New GUI.InsertSuperscriptWindow
-                If prompt.ShowDialog() = True AndAlso Not String.IsNullOrEmpty(prompt.Text) Then
-                    Dim added = tr.InsertAfter(prompt.Text)
+                Dim text = PromptSuperscript()
+                If Not String.IsNullOrEmpty(text) Then
+                    Dim added = tr.InsertAfter(text)
                     added.Font.Superscript = MsoTriState.msoTrue
                 End If
             End If
@@ -46,6 +46,16 @@ Public Class TextLogic
             CommonBL.SaveLog("Set Superscript", LogType.Action, "", False)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Asks for the superscript text (a WPF window, kept apart so the toggle above runs without
+    ''' it). Nothing when cancelled.
+    ''' </summary>
+    Private Shared Function PromptSuperscript() As String
+        Dim prompt As New GUI.InsertSuperscriptWindow
+        If prompt.ShowDialog() = True Then Return prompt.Text
+        Return Nothing
+    End Function
 
 #End Region
 
@@ -141,13 +151,15 @@ Public Class TextLogic
     ''' first shape, and deletes the others.
     ''' </summary>
     Private Shared Sub Merge(shapes As List(Of Shape))
-        Dim target = shapes(0).TextFrame.TextRange
+        ' The first shape's whole text is read afresh for each insert, since a range keeps the
+        ' extent it had when it was taken.
+        Dim targetFrame = shapes(0).TextFrame
         For i As Integer = 1 To shapes.Count - 1
             Dim source = shapes(i).TextFrame.TextRange
             If source.Length = 0 Then Continue For
-            If target.Length > 0 Then target.InsertAfter(vbCr)
+            If targetFrame.TextRange.Length > 0 Then targetFrame.TextRange.InsertAfter(vbCr)
             For Each run As TextRange In source.Runs
-                Dim added = target.InsertAfter(run.Text)
+                Dim added = targetFrame.TextRange.InsertAfter(run.Text)
                 With added.Font
                     .Name = run.Font.Name
                     .Size = run.Font.Size
@@ -157,7 +169,6 @@ Public Class TextLogic
                     .Color.RGB = run.Font.Color.RGB
                 End With
             Next
-            target = shapes(0).TextFrame.TextRange
         Next
         For i As Integer = shapes.Count - 1 To 1 Step -1
             shapes(i).Delete()
