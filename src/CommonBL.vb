@@ -131,7 +131,7 @@ Partial Public Class CommonBL
 
 #Region "Encoding Swapchar"
 
-    Shared ourEmailAddress As String = "hello@addin-vendor.example"
+    Friend Shared ourEmailAddress As String = "hello@addin-vendor.example"
 
     ''' <summary>
     ''' to hold a copy of the cryptography used to validate keys for the registration process
@@ -219,15 +219,15 @@ Partial Public Class CommonBL
 #End Region
 
     Shared galleryUserGuideHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library?utm_source=help&utm_medium=app&utm_campaign=gallerytoolbar&utm_term=&utm_content=userguide"
-    Shared gallerySettingsGalleryPPPHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_galleryppp"
-    Shared gallerySettingsGalleryHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/slide-shape-library-teams?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_gallery"
+    Friend Shared gallerySettingsGalleryPPPHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_galleryppp"
+    Friend Shared gallerySettingsGalleryHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/slide-shape-library-teams?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_gallery"
     Friend Shared fullHelpURL As String = "https://addin-vendor.example/files/Help.pdf?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=help"
     Friend Shared overviewHelpURL As String = "https://addin-vendor.example/files/Overview.pdf?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=overview"
 
 
-    Shared shapeAlignmentHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/arrange-align-shapes/align-by-first-selected?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=shape_alignment"
-    Shared HarveyBallURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/insert-shapes/harvey-balls?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=harvey_balls"
-    Shared bulletsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/manage-bullets-paragraph-styles?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_bullets"
+    Friend Shared shapeAlignmentHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/arrange-align-shapes/align-by-first-selected?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=shape_alignment"
+    Friend Shared HarveyBallURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/insert-shapes/harvey-balls?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=harvey_balls"
+    Friend Shared bulletsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/manage-bullets-paragraph-styles?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_bullets"
 
     Friend Shared feedbackURL As String = "https://addin-vendor.example/feedback?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=feedback"
     Friend Shared upgradeCMURL As String = "https://addin-vendor.example/upgrade?utm_source=help&utm_medium=app&utm_campaign=ribbon_button&utm_term=&utm_content=upgrade"
@@ -237,7 +237,7 @@ Partial Public Class CommonBL
     Friend Shared demoURL As String = "https://addin-vendor.example/demo?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=demo"
 
     Shared fixSlideNumberingURL As String = "https://addin-vendor.example/fix-slide-numbering?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
-    Shared slideNumberingOverviewURL As String = "https://addin-vendor.example/slide-numbering-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
+    Friend Shared slideNumberingOverviewURL As String = "https://addin-vendor.example/slide-numbering-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
 
     Friend Shared proofingToolsURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/powerpoint-proofing-tools-check-slides?utm_source=help&utm_medium=app&utm_campaign=proofing&utm_term=&utm_content=proofing"
     Friend Shared proofingToolsFeedbackURL As String = "https://addin-vendor.example/survey/proofing?utm_source=button&utm_medium=app&utm_campaign=proofing-feedback&utm_term=&utm_content=proofing"
@@ -251,20 +251,20 @@ Partial Public Class CommonBL
     Friend Shared colorPaletteURL As String = "https://addin-vendor.example/training/color-toolbar-for-powerpoint-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
     Friend Shared replaceFontURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/replace-fonts-powerpoint/replace-fonts-slides-simple?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
     Friend Shared replaceFontAdvancedURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/replace-fonts-powerpoint/replace-fonts-slides-advanced?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=color-palette"
-    Shared settingsURL As String = "https://addin-vendor.example/powerpoint-addin/teams/share-powerpoint-settings-configure?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=settings-general"
-    Shared emailURL As String = "https://addin-vendor.example/powerpoint-addin/teams/share-slides-ppt-pdf-format?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=email-method"
+    Friend Shared settingsURL As String = "https://addin-vendor.example/powerpoint-addin/teams/share-powerpoint-settings-configure?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=settings-general"
+    Friend Shared emailURL As String = "https://addin-vendor.example/powerpoint-addin/teams/share-slides-ppt-pdf-format?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=email-method"
 
-    Shared formatURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/format-shapes-toolbar-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=format-toolbar"
+    Friend Shared formatURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/format-shapes-toolbar-overview?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=format-toolbar"
 
-    Shared slideTitleURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/refine-slides/format-slide-title?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-title"
-    Shared shortcutsURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/customizable-shortcut-keys?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=shortcuts"
-    Shared autoFooterURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/footers-update-automatically-magnify/update-footer-automatically-filename?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
+    Friend Shared slideTitleURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/refine-slides/format-slide-title?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-title"
+    Friend Shared shortcutsURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/customizable-shortcut-keys?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=shortcuts"
+    Friend Shared autoFooterURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/footers-update-automatically-magnify/update-footer-automatically-filename?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=slide-numbering"
 
     Friend Shared convertTextToTableURL As String = "https://addin-vendor.example/convert-text-to-table?utm_source=help&utm_medium=app&utm_campaign=help_menu&utm_term=&utm_content=convert-text-to-table"
 
     Shared shapeToolsUpgradeURL As String = "https://addin-vendor.example/shape-format-upgrade?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
 
-    Shared AgendaHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/agenda-slide-table-of-contents?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
+    Friend Shared AgendaHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/agenda-slide-table-of-contents?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
 
     Friend Shared TrainingPageURL As String = "https://addin-vendor.example/training?utm_source=install&utm_medium=app&utm_campaign=install&utm_term=&utm_content=training"
 
@@ -274,17 +274,17 @@ Partial Public Class CommonBL
 
     Friend Shared FormatPainterHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/format-painter-ppt?utm_source=help&utm_medium=app&utm_campaign=format-painter&utm_term=&utm_content=format-painter-help"
 
-    Shared ShapeMarginsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/edit-shape-format/toggle-adjust-margins-padding?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_shapemargins"
-    Shared ColorDefaultsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/insert-shapes/status-indicators-arrows?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_colors"
-    Shared NFZHelpURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/refine-slides/no-fly-zone-slide-layout?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_nfz"
+    Friend Shared ShapeMarginsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/edit-shape-format/toggle-adjust-margins-padding?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_shapemargins"
+    Friend Shared ColorDefaultsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/insert-shapes/status-indicators-arrows?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_colors"
+    Friend Shared NFZHelpURL As String = "https://addin-vendor.example/powerpoint-addin/refine-easier/refine-slides/no-fly-zone-slide-layout?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_nfz"
     Shared LibraryHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/slide-shape-library-teams?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_library"
 
-    Shared StickyNotesHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/review-slides/add-sticky-notes?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_nfz"
+    Friend Shared StickyNotesHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/review-slides/add-sticky-notes?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_nfz"
 
-    Shared StampsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/review-slides/add-status-stamp-draft-confidential-wip?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_stamps"
-    Shared TickCrossHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/format-text/tick-check-mark-cross-styles?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_tickcross"
+    Friend Shared StampsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/teams/review-slides/add-status-stamp-draft-confidential-wip?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_stamps"
+    Friend Shared TickCrossHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/format-text/tick-check-mark-cross-styles?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_tickcross"
 
-    Shared TemplateLocationsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/manage-templates/set-default-custom-template?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_templates"
+    Friend Shared TemplateLocationsHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/manage-templates/set-default-custom-template?utm_source=help&utm_medium=app&utm_campaign=config&utm_term=&utm_content=help_templates"
 
     Friend Shared urlShapeFormatToolbarReleaseNotes As String = "https://addin-vendor.example/help/release-notes/ppt-productivity-upgrade-shape-format-toolbar.pptx"
 

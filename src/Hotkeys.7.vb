@@ -199,17 +199,17 @@ Partial Public Class Hotkeys
         Select Case LeftOrRightKey
             Case 1 ' Left
 
-                Return (NativeMethods.GetKeyState(Keys.LShiftKey) And KEY_MASK)
+                Return (CommonBL.NativeMethods.GetKeyState(Keys.LShiftKey) And KEY_MASK)
             Case 2 ' Right
 
-                Return (NativeMethods.GetKeyState(Keys.RShiftKey) And KEY_MASK)
+                Return (CommonBL.NativeMethods.GetKeyState(Keys.RShiftKey) And KEY_MASK)
             Case 0 ' Be explicit changed from Case Else
 
                 ' The three states are ANDed bitwise, so the result is nonzero only when both
                 ' Shift keys have the high bit set. Case Else ORs them, so either key is enough.
-                Return (NativeMethods.GetKeyState(Keys.LShiftKey) And NativeMethods.GetKeyState(Keys.RShiftKey) And KEY_MASK)
+                Return (CommonBL.NativeMethods.GetKeyState(Keys.LShiftKey) And CommonBL.NativeMethods.GetKeyState(Keys.RShiftKey) And KEY_MASK)
             Case Else ' Default to either
-                Return ((NativeMethods.GetKeyState(Keys.LShiftKey) Or NativeMethods.GetKeyState(Keys.RShiftKey)) And KEY_MASK)
+                Return ((CommonBL.NativeMethods.GetKeyState(Keys.LShiftKey) Or CommonBL.NativeMethods.GetKeyState(Keys.RShiftKey)) And KEY_MASK)
         End Select
     End Function
 
@@ -220,15 +220,15 @@ Partial Public Class Hotkeys
             Select Case LeftOrRightKey
                 Case 1 ' Left
 
-                    keyState = (NativeMethods.GetKeyState(Keys.LControlKey) And KEY_MASK)
+                    keyState = (CommonBL.NativeMethods.GetKeyState(Keys.LControlKey) And KEY_MASK)
                 Case 2 ' Right
 
-                    keyState = (NativeMethods.GetKeyState(Keys.RControlKey) And KEY_MASK)
+                    keyState = (CommonBL.NativeMethods.GetKeyState(Keys.RControlKey) And KEY_MASK)
                 Case 0 ' Be explicit changed from Case Else
 
-                    keyState = (NativeMethods.GetKeyState(Keys.LControlKey) And NativeMethods.GetKeyState(Keys.RControlKey) And KEY_MASK)
+                    keyState = (CommonBL.NativeMethods.GetKeyState(Keys.LControlKey) And CommonBL.NativeMethods.GetKeyState(Keys.RControlKey) And KEY_MASK)
                 Case Else ' Default to either
-                    keyState = ((NativeMethods.GetKeyState(Keys.LControlKey) Or NativeMethods.GetKeyState(Keys.RControlKey)) And KEY_MASK)
+                    keyState = ((CommonBL.NativeMethods.GetKeyState(Keys.LControlKey) Or CommonBL.NativeMethods.GetKeyState(Keys.RControlKey)) And KEY_MASK)
             End Select
 
         Catch ex As Exception
@@ -247,7 +247,7 @@ Partial Public Class Hotkeys
     ''' <param name="key"></param>
     ''' <returns></returns>
     Public Shared Function IsKeyDown(key As Integer) As Boolean
-        Return (NativeMethods.GetKeyState(key) And KEY_MASK) <> 0
+        Return (CommonBL.NativeMethods.GetKeyState(key) And KEY_MASK) <> 0
     End Function
 
     ''' <summary>
@@ -264,14 +264,14 @@ Partial Public Class Hotkeys
         Select Case LeftOrRightKey
 
             Case 1 ' Left
-                Return (NativeMethods.GetKeyState(Keys.LMenu) And KEY_MASK)
+                Return (CommonBL.NativeMethods.GetKeyState(Keys.LMenu) And KEY_MASK)
             Case 2 ' Right
-                Return (NativeMethods.GetKeyState(Keys.RMenu) And KEY_MASK)
+                Return (CommonBL.NativeMethods.GetKeyState(Keys.RMenu) And KEY_MASK)
             Case 0 ' Be explicit changed from Case Else
 
-                Return (NativeMethods.GetKeyState(Keys.LMenu) And NativeMethods.GetKeyState(Keys.RMenu) And KEY_MASK)
+                Return (CommonBL.NativeMethods.GetKeyState(Keys.LMenu) And CommonBL.NativeMethods.GetKeyState(Keys.RMenu) And KEY_MASK)
             Case Else ' Default to either
-                Return ((NativeMethods.GetKeyState(Keys.LMenu) Or NativeMethods.GetKeyState(Keys.RMenu)) And KEY_MASK)
+                Return ((CommonBL.NativeMethods.GetKeyState(Keys.LMenu) Or CommonBL.NativeMethods.GetKeyState(Keys.RMenu)) And KEY_MASK)
         End Select
     End Function
 

@@ -43,7 +43,7 @@ Public Class DefaultDialog
 
         ' The same string always registers to the same message id within a session, so registering
         ' again for each dialog is harmless.
-        NativeMethods.WM_MSO_BROADCASTCHANGE = NativeMethods.RegisterWindowMessage("WM_MSO_BROADCASTCHANGE")
+        CommonBL.NativeMethods.WM_MSO_BROADCASTCHANGE = CommonBL.NativeMethods.RegisterWindowMessage("WM_MSO_BROADCASTCHANGE")
 
         ' Set the title bar text color based on background color
         Try
@@ -71,7 +71,7 @@ Public Class DefaultDialog
     ''' pass through.
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As Message)
-        If m.Msg = NativeMethods.WM_MSO_BROADCASTCHANGE Then
+        If m.Msg = CommonBL.NativeMethods.WM_MSO_BROADCASTCHANGE Then
             CheckAndUpdateThemeColor(Me)
         Else
             MyBase.WndProc(m)
