@@ -264,7 +264,7 @@ Partial Public Class CommonBL
 
     Shared shapeToolsUpgradeURL As String = "https://addin-vendor.example/shape-format-upgrade?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
 
-    Shared AgendaHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/agenda-slide-table-of-contents?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
+    Friend Shared AgendaHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/agenda-slide-table-of-contents?utm_source=upgrade&utm_medium=app&utm_campaign=upgrade&utm_term=&utm_content=shape-format-toolbar"
 
     Friend Shared TrainingPageURL As String = "https://addin-vendor.example/training?utm_source=install&utm_medium=app&utm_campaign=install&utm_term=&utm_content=training"
 

@@ -33,6 +33,11 @@ Public Class AgendaBuilder
     End Sub
 
     Public Shared Sub UpdateSlideNumbers()
+        Try
+            Agenda.RefreshSlideNumbers()
+        Catch ex As Exception
+            CommonBL.SaveLog("ERROR", LogType.Agenda, ex.ToString, False)
+        End Try
     End Sub
 
 End Class

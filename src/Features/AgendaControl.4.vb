@@ -301,7 +301,7 @@ Partial Public Class AgendaControl
         End Set
     End Property
 
-    Friend Property ShowIndexNumbersField() As Boolean
+    Friend Property ShowIndexNumbersField() As Boolean Implements IAgenda.ShowIndexNumbersField
         Get
             Return chkShowAgendaNumber.Checked
         End Get
@@ -450,7 +450,7 @@ Partial Public Class AgendaControl
     End Sub
 
 
-    Friend Property PresentersChecked() As Boolean
+    Friend Property PresentersChecked() As Boolean Implements IAgenda.PresentersChecked
         Get
             Return chkShowPresenter.Checked
         End Get
@@ -469,7 +469,7 @@ Partial Public Class AgendaControl
         End Set
     End Property
 
-    Friend Property TimeSlotsChecked() As Boolean
+    Friend Property TimeSlotsChecked() As Boolean Implements IAgenda.TimeSlotsChecked
         Get
             Return chkShowTimeslot.Checked
         End Get

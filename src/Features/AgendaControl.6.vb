@@ -956,7 +956,7 @@ Partial Public Class AgendaControl
     End Sub
 
     <Browsable(False)>
-    <System.ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)>
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)>
     Public Property MeetingAgenda As Boolean
 
 

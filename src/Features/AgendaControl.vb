@@ -121,11 +121,10 @@ Partial Public Class AgendaControl
     Friend initialised As Boolean
     Friend m_agenda As Agenda
     ''' <summary>
-    ''' These lists start as Nothing and must be created before any Add, or a NullReferenceException
-    ''' follows.
+    ''' Lines deleted since the last build, whose slides Build keeps or deletes.
     ''' </summary>
-    Dim m_DeleteItemsKeepSlides As List(Of Control)
-    Dim m_DeleteItemsWithSlides As List(Of Control)
+    Dim m_DeleteItemsKeepSlides As New List(Of System.Windows.Forms.Control)
+    Dim m_DeleteItemsWithSlides As New List(Of System.Windows.Forms.Control)
     Dim allowLineItemSyncBack As Boolean
 
     ''' <summary>
@@ -157,7 +156,7 @@ Partial Public Class AgendaControl
     Private autoCollapseRowsShown As Boolean
     Private originalConfig As String
     Private originalContent As String
-    Friend previewList As Dictionary(Of PreFill, String)
+    Friend previewList As New Dictionary(Of PreFill, String)
     Private Const autoFit As String = "Autofit"
     Friend EditPage As Integer 'Required when agenda has two levels and you want to edit the second so need to know which page 2 in order to show the selected number
     ''' <summary>

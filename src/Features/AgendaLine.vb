@@ -514,8 +514,8 @@ Public Partial Class AgendaLine
         separator.Width = _width - separator.Left
 
         pbRowGrabber.AllowDrop = True
-        separator.BackColor = CommonBL.ColorZENDENIABlueMid
-        separatorTop.BackColor = CommonBL.ColorZENDENIABlueMid
+        separator.BackColor = CommonBL.ColorPPPBlueMid
+        separatorTop.BackColor = CommonBL.ColorPPPBlueMid
     End Sub
 
     Protected Friend Sub SetItemtextAndIndent(ByVal str As String)

@@ -54,6 +54,9 @@ Public Interface IAgenda
     Property FontSizeAutofit As Boolean
     Property SpacingBetweenLines As Single
     ReadOnly Property SlideNumbersChecked As Boolean
+    Property PresentersChecked As Boolean
+    Property TimeSlotsChecked As Boolean
+    Property ShowIndexNumbersField As Boolean
 
 #End Region 'SETTINGS
 
