@@ -16,7 +16,7 @@ Partial Public Class AddinCore
     ''' <summary>
     ''' The Office UI theme the panes and dialogs paint with.
     ''' </summary>
-    Friend Shared OfficeThemeColor As ThemeChange
+    Friend Shared Property OfficeThemeColor As ThemeChange
     Friend Shared StyleSheet As StyleSheet
     ''' <summary>
     ''' Hidden window that takes the suite's theme broadcast; closed by PTRibbon.StopTasks.
@@ -149,6 +149,31 @@ Partial Public Class AddinCore
 
     Protected Friend Shared Sub InvalidateWrapper()
         PTRibbon.InvalidateWrapper()
+    End Sub
+
+    ''' <summary>
+    ''' Text that narrows the enabled ribbon buttons to those whose label holds it ("" shows all).
+    ''' </summary>
+    Friend Shared SearchText As String = ""
+
+    Friend Shared Function MatchSearchText(senderId As String) As Boolean
+        Dim props As FunctionNames.ControlProperties = Nothing
+        Dim label As String = If(FunctionNames.Controls.TryGetValue(senderId, props), props.Labelname, senderId)
+        Return label.IndexOf(SearchText, StringComparison.OrdinalIgnoreCase) >= 0
+    End Function
+
+    ''' <summary>
+    ''' Imports the settings of an older version's config.xml from the data folder once, then keeps
+    ''' it as config.xml.old.
+    ''' </summary>
+    Private Shared Sub ReadOldConfigXML()
+        Dim oldFile As String = CommonBL.configPathXMLFile
+        If Not IO.File.Exists(oldFile) Then Return
+        Dim reader As New ConfigReader()
+        If reader.LoadFile(oldFile) = DialogResult.OK Then
+            reader.Settings.SaveSettings(False, ConfigFilter.ProcessMode.Import, Nothing, IO.Path.GetDirectoryName(oldFile))
+        End If
+        IO.File.Move(oldFile, oldFile & ".old")
     End Sub
 
 End Class

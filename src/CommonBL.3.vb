@@ -34,7 +34,7 @@ Partial Public Class CommonBL
       ' Any one of these four marker paths turns logging on, and the scan stops at the first one
       ' found. If the scan throws, the value set so far is returned and the next check waits a
       ' full interval.
-      For Each logFile In {Path.Combine(Path.GetTempPath(), "quavevan-enable-logging.txt"),
+      For Each logFile As String In {Path.Combine(Path.GetTempPath(), "quavevan-enable-logging.txt"),
         Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\QuaveVan", "quavevan-enable-addin-logging.txt"),
         Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "quavevan-enable-addin-logging.txt"),
         Path.Combine(Path.GetTempPath(), "quavevan-enable-addin-logging.txt")}

@@ -636,6 +636,8 @@ Partial Public Class CommonBL
         Return Regex.Replace(initialCaps, "(\B[A-Z])", " $1")
     End Function
 
+    Private Declare Function GetGuiResources Lib "user32.dll" (hProcess As IntPtr, uiFlags As Integer) As Integer
+
     Friend Shared Function GetGDIHandleCount() As Integer
         Using curproc As Process = Process.GetCurrentProcess
             ' Flag 0 asks GetGuiResources for this process's GDI object count. Using disposes

@@ -213,9 +213,9 @@ Partial Public Class CommonBL
     ''' reached through a CommonBL instance. downloadUTM starts with "?" because it is appended to a
     ''' path that has no query.
     ''' </summary>
-    Private downloadUTM As String = "?utm_source=download&utm_medium=app&utm_campaign=newversionprompt&utm_term=&utm_content=update"
-    Private downloadLocation As String() = {"https://addin-vendor.example/install32" & downloadUTM}
-    Private downloadLocation64 As String() = {"https://addin-vendor.example/install64" & downloadUTM}
+    Friend downloadUTM As String = "?utm_source=download&utm_medium=app&utm_campaign=newversionprompt&utm_term=&utm_content=update"
+    Friend downloadLocation As String() = {"https://addin-vendor.example/install32" & downloadUTM}
+    Friend downloadLocation64 As String() = {"https://addin-vendor.example/install64" & downloadUTM}
 #End Region
 
     Shared galleryUserGuideHelpURL As String = "https://addin-vendor.example/powerpoint-addin/create-faster/slide-shape-library?utm_source=help&utm_medium=app&utm_campaign=gallerytoolbar&utm_term=&utm_content=userguide"
@@ -488,6 +488,7 @@ Partial Public Class CommonBL
     Shared additionalImageListLoaded As Boolean = False
     Shared additionalImageListLoading As Boolean = False
     Shared shapePrefix As String = ("shape")
+    Shared fileSuffix As String = ".gif"
     ''' <summary>
     ''' Shared fields initialise in declaration order, so shapePrefix must stay above this line. The
     ''' length is 5 for "shape", plus 4 for the number, plus the length of fileSuffix.
@@ -728,6 +729,14 @@ Partial Public Class CommonBL
 
 #Region "Windows Functions"
 
+
+    Private Const GwlExstyle As Integer = -20
+    <Runtime.InteropServices.DllImport("user32.dll", EntryPoint:="GetWindowLong")>
+    Private Shared Function GetWindowLong32(hWnd As IntPtr, nIndex As Integer) As Integer
+    End Function
+    <Runtime.InteropServices.DllImport("user32.dll")>
+    Private Shared Function SetWindowLong(hWnd As IntPtr, nIndex As Integer, dwNewLong As UInteger) As Integer
+    End Function
 
     Friend Shared Sub RemoveFromAltTab(hwnd As IntPtr)
         ' &H80 is WS_EX_TOOLWINDOW, and Windows leaves tool windows out of Alt+Tab. The style is

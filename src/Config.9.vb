@@ -165,7 +165,7 @@ Partial Friend Class Config
                                 ' before stays visible.
                                 QuaveVan.Features.Painter.PerfMonitor.Reset()
                                 QuaveVan.Features.Painter.PerfMonitor.Enabled = True
-                                SaveLog("PerformanceCapture started")
+                                SaveLog("PerformanceCapture started", LogType.Action)
                                 PopupNotification("Performance logging enabled.", ToastMessageType.Info)
 
                             ElseIf input = "stop" Then
@@ -174,8 +174,8 @@ Partial Friend Class Config
                                 ' The performance output is written to the log before the upload
                                 ' so the upload carries it, and capture is switched off only
                                 ' afterwards.
-                                SaveLog(QuaveVan.Features.Painter.PerfMonitor.OutputDebug())
-                                ul(True)
+                                SaveLog(QuaveVan.Features.Painter.PerfMonitor.OutputDebug(), LogType.Action)
+                                PTRibbon.ul(True)
                                 QuaveVan.Features.Painter.PerfMonitor.Enabled = False
 
                             ElseIf IsAdminEmail() Then
@@ -404,7 +404,7 @@ btnStickyNoteColor6.Click, btnStickyNoteColor5.Click
     Private Sub btnUploadLogs_Click(sender As Object, e As EventArgs) Handles btnUploadLog.Click
         ' ul returns a nullable Boolean: Nothing means nothing to upload, otherwise True on
         ' success and False on failure. Settings are exported whatever the upload result.
-        Dim result = ul(True)
+        Dim result = PTRibbon.ul(True)
         AddinCore.ExportSettings(AddinCore.Contents.SettingsConfig Or AddinCore.Contents.SettingsFull, True)
         If result.HasValue Then
             MyMsgBox(If(result.GetValueOrDefault(), "Log upload complete", "Log upload failed"))
@@ -482,7 +482,7 @@ btnStickyNoteColor6.Click, btnStickyNoteColor5.Click
     End Sub
 
     Private Sub lblNotEnabledForThisVersion_Click(sender As Object, e As EventArgs) Handles UpgradeToEnableLink.Click
-        OpenPurchasePage("config", "", "", "upgrade")
+        PTRibbon.OpenPurchasePage("config", "", "", "upgrade")
     End Sub
 
     Private Sub BtnImportPalette_Click(sender As Object, e As EventArgs)

@@ -141,7 +141,7 @@ Partial Public Class GalleryControl
         Return GetGalleryName(filename)
     End Function
 
-    Private Function OpenGallery([readOnly] As Boolean, filename As String, withWindow As MsoTriState) As PowerPointApi.Presentation
+    Friend Function OpenGallery([readOnly] As Boolean, filename As String, withWindow As MsoTriState) As PowerPointApi.Presentation
         Return _application.Presentations.Open(filename, If([readOnly], MsoTriState.msoTrue, MsoTriState.msoFalse), MsoTriState.msoFalse, withWindow)
     End Function
 

@@ -350,4 +350,8 @@ Partial Public Class Hotkeys
 
 #End Region
 
+    Friend Shared Function IsUserLicensedForHotkeys() As Boolean
+        Return LicenceMgt.IsUserLicensedForHotkeys()
+    End Function
+
 End Class

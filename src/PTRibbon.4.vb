@@ -528,7 +528,7 @@ Partial Public Class PTRibbon
             CommonBL.WriteDebug("App_PresentationOpen - sync guides")
 
         Catch ex As Exception
-            CommonBL.SaveLog("ERRORLOG", type:=LogType.LogError, data:=ex.ToString)
+            CommonBL.SaveLog("ERRORLOG", functiontype:=LogType.LogError, pValue:=ex.ToString)
         End Try
         CommonBL.WriteDebug("App_PresentationOpen - end")
     End Sub
@@ -654,7 +654,7 @@ Partial Public Class PTRibbon
                     SetFontColorNextCharacterTyped()
 
                 Catch ex As Exception
-                    CommonBL.SaveLog("ERROR", type:=LogType.LogError, data:=ex.ToString)
+                    CommonBL.SaveLog("ERROR", functiontype:=LogType.LogError, pValue:=ex.ToString)
 
                 End Try
 

@@ -61,4 +61,19 @@ Partial Public Class PTRibbon
         OpenUrl($"{page}?utm_source=help&utm_medium={If(medium = "", "app", medium)}&utm_campaign={campaign}&utm_term={term}&utm_content={content}")
     End Sub
 
+    ''' <summary>
+    ''' Deletes a temporary file after the given number of minutes, so a mail client that opens it
+    ''' later still finds it. A file still in use is left for the temp folder's own clean-up.
+    ''' </summary>
+    Private Shared Sub deleteIt(file As String, minutes As Integer)
+        Task.Delay(TimeSpan.FromMinutes(minutes)).ContinueWith(
+            Sub(t)
+                Try
+                    If IO.File.Exists(file) Then IO.File.Delete(file)
+                Catch ex As Exception
+                    CommonBL.SaveLog("deleteIt", LogType.LogError, ex.Message, False)
+                End Try
+            End Sub)
+    End Sub
+
 End Class

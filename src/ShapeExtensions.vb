@@ -1001,7 +1001,7 @@ Public Module ShapeExtensions
             ElseIf shapes(0).Rotation = 180 Then
                 shapes.Sort(Function(a As Shape, b As Shape) b.Left.CompareTo(a.Left))
             Else
-                TODO = True
+                ' TODO: other rotations keep the order the shapes came in.
             End If
 
 

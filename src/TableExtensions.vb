@@ -5,7 +5,7 @@ Imports DocumentFormat.OpenXml.Drawing.Charts
 Imports QuaveVan.Shape
 
 <ComVisible(False)>
-Module TableExtensions
+Public Module TableExtensions
 
     ''' <summary>
     ''' Row and Col are 1-based; the four flags mark the edges of the selected block, or of the

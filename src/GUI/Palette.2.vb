@@ -305,7 +305,7 @@ Public Class Palette
     ''' </summary>
     ''' <param name="paletteVersion">corresponds to the number of tries to change the colors, increases version when the colors are changed manually</param>
     ''' <returns></returns>
-    Friend ReadOnly Property ToFullThemeColorString(paletteVersion As Long) As String
+    Default Friend ReadOnly Property ToFullThemeColorString(paletteVersion As Long) As String
         Get
             ' Version 42 gives "Version_00042_Theme_" followed by the theme string.
             Return "Version_" & paletteVersion.ToString("D5") & "_Theme_" & ToThemeColorString

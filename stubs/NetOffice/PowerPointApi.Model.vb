@@ -119,6 +119,10 @@ Namespace NetOffice.PowerPointApi
             Return Open(fileName, [readOnly], MsoTriState.msoFalse, MsoTriState.msoTrue)
         End Function
 
+        Public Function Open(fileName As String, [readOnly] As Object, untitled As Object) As Presentation
+            Return Open(fileName, [readOnly], untitled, MsoTriState.msoTrue)
+        End Function
+
         ''' <summary>Reads a .pptx file into a new presentation.</summary>
         Public Function Open(fileName As String, [readOnly] As Object, untitled As Object, withWindow As Object) As Presentation
             Dim app = FindParent(Of _Application)()
@@ -688,10 +692,20 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
-        Public ReadOnly Property Design As Design
+        ''' <summary>Setting it moves the slide to the design's layout of the same name (or its first).</summary>
+        Public Property Design As Design
             Get
                 Return If(CustomLayout?.Design, Pres.Designs.Item(1))
             End Get
+            Set(value As Design)
+                Dim name = CustomLayout?.Name
+                Dim layouts = value.SlideMaster.CustomLayouts
+                Dim match As CustomLayout = Nothing
+                For i = 1 To layouts.Count
+                    If layouts(i).Name = name Then match = layouts(i) : Exit For
+                Next
+                CustomLayout = If(match, layouts(1))
+            End Set
         End Property
 
         ''' <summary>A copy of this slide (shapes, tags, layout) in the given slide collection, not yet placed.</summary>

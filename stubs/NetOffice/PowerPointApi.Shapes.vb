@@ -732,6 +732,15 @@ Namespace NetOffice.PowerPointApi
             If w IsNot Nothing Then w.Selection.SetShapes(Items, replace Is Nothing OrElse Font.IsTrue(replace))
         End Sub
 
+        ''' <summary>Ungroups every group in the range; the range of their shapes (and the other shapes).</summary>
+        Public Function Ungroup() As ShapeRange
+            Dim all As New List(Of Shape)
+            For Each s In Items.ToList()
+                If s.Type = MsoShapeType.msoGroup Then all.AddRange(s.Ungroup().Items) Else all.Add(s)
+            Next
+            Return Create(ParentObject, all)
+        End Function
+
         ''' <summary>Groups the shapes into a new group shape, placed where the topmost of them was.</summary>
         Public Function Group() As Shape
             Dim owner = First.Owner
