@@ -20,7 +20,7 @@ Partial Public Class AddinCore
     ' Objects for running the task panes
 
     ' Global access to toolbox guide functionality
-    Friend Shared ToolboxGuides As Guides
+    Friend Shared ToolboxGuides As Toolbox.Guides
 
     ' Object for monitoring ToolBox snap
     Friend Shared snapMonitor As SnapMovementMonitor

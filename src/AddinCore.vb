@@ -56,7 +56,7 @@ Partial Public Class AddinCore
                     Return Tables.GetShapeIfSorted(Nothing, False) IsNot Nothing
                 Case "ResetShapeElement", "UpdateShapeElement"
                     shapeIndex = -1
-                    Return Guides.GetSelectedItemThumbnail(shapeIndex, 500) IsNot Nothing
+                    Return Toolbox.Guides.GetSelectedItemThumbnail(shapeIndex, 500) IsNot Nothing
             End Select
             ' With either setting off, every remaining button is enabled regardless of selection
             ' or tag.

@@ -115,8 +115,8 @@ Namespace Toolbox
                         If newShapes IsNot Nothing AndAlso newShapes(0).IsAutoShapeType(MsoAutoShapeType.msoShapeChevron) AndAlso newShapes(0).IsTagged("PP_ALIGN_GUIDES", "G") Then
                             SnapToGutter(newShapes(0), newShapes(0).RotatedCoords, True, True)
 
-                            If bSingleSelectedSlideItem AndAlso {PpSelectionType.ppSelectionShapes, PpSelectionType.ppSelectionText}.Contains(CurrentSelection.Type) Then
-                                UpdateLastStatesForSelection(CurrentSelection.ShapeRange, False)
+                            If bSingleSelectedSlideItem AndAlso {PpSelectionType.ppSelectionShapes, PpSelectionType.ppSelectionText}.Contains(AddinCore.CurrentSelection.Type) Then
+                                UpdateLastStatesForSelection(AddinCore.CurrentSelection.ShapeRange, False)
                             End If
 
                         Else
@@ -126,8 +126,8 @@ Namespace Toolbox
                                 If Not item.Override AndAlso Not If(sec?.HasSection, False) Then
                                     PositionByGuide(newShapes, item.Tags("PP_ALIGN_GUIDES"))
                                 End If
-                                If bSingleSelectedSlideItem AndAlso {PpSelectionType.ppSelectionShapes, PpSelectionType.ppSelectionText}.Contains(CurrentSelection.Type) Then
-                                    UpdateLastStatesForSelection(CurrentSelection.ShapeRange, False)
+                                If bSingleSelectedSlideItem AndAlso {PpSelectionType.ppSelectionShapes, PpSelectionType.ppSelectionText}.Contains(AddinCore.CurrentSelection.Type) Then
+                                    UpdateLastStatesForSelection(AddinCore.CurrentSelection.ShapeRange, False)
                                 End If
                             Else
                                 If item.SnapHorizontal AndAlso Not newShapes(0).IsTagged("PP_GUID", "{da87f7da-c0be-4ff7-8444-7949457b32bc}") Then
@@ -333,7 +333,7 @@ Namespace Toolbox
             Dim itemName As String = item?.Name
 
             Try
-                If Not CurrentSelection.IsShapeOrText Then
+                If Not AddinCore.CurrentSelection.IsShapeOrText Then
                     PopupNotification("SlideElementUpdate", ToastMessageType.Warning, {itemName})
                     Exit Sub
                 End If

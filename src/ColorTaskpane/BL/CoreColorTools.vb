@@ -380,11 +380,11 @@ Namespace ColorTaskpane.BL
         End Sub
 
         Protected Friend Sub UpdateShapeElement()
-            GetActiveWindowTaskPaneControl()?.SyncSlideElements()
+            Toolbox.Guides.UpdateShapeFavourite()
         End Sub
 
         Protected Friend Sub ResetShapeElement()
-            GetActiveWindowTaskPaneControl()?.SyncSlideElements()
+            Toolbox.Guides.ResetSlideElement()
         End Sub
 
         Protected Friend Sub RefreshProofingSettingsUI(reloadRules As Boolean, reloadSettings As Boolean)
