@@ -52,7 +52,7 @@ Namespace ShapeJson
                 sd.Line?.ApplyTo(shp.Line)
                 sd.Fill?.ApplyTo(shp.Fill)
                 If sd.Adjustments IsNot Nothing Then
-                    For i As Integer = 1 To Math.Min(sd.Adjustments.Values.Count, shp.Adjustments.Count)
+                    For i As Integer = 1 To sd.Adjustments.Values.Count
                         shp.Adjustments(i) = sd.Adjustments.Values(i - 1)
                     Next
                 End If
