@@ -871,7 +871,7 @@ Partial Public Class AddinCore
                     ' controlComponents must be a colour string that WPF ColorConverter accepts,
                     ' such as "#FF0000". Any other value throws, and the outer catch logs the
                     ' error. Holding either Ctrl key sets the last argument.
-                    coreColorTools.ChangeColor(New GUI.ChangeColorInfo(CoreColorTools.ChangeColorInfoCode(senderId), New GUI.PaletteItem With {.Color = System.Windows.Media.ColorConverter.ConvertFromString(controlComponents)}), (System.Windows.Input.Keyboard.IsKeyDown(System.Windows.Input.Key.LeftCtrl) Or System.Windows.Input.Keyboard.IsKeyDown(System.Windows.Input.Key.RightCtrl)))
+                    ChangeColorById(senderId, controlComponents)
                 Case "AssignColorPaletteAsPresentationTheme"
                     QuaveVan.Features.Colors.ColorHelper.AssignColorPaletteAsColorThemeForCurrentPresentation(Appl.ActiveWindow.Selection.GetSelectedSlide(False))
                 Case "AddShapesWithAllColorTintsAndShades"
@@ -952,13 +952,7 @@ Partial Public Class AddinCore
                                     ' available" message.
                                     If fullSenderId = "InkHighlighter" Then
                                         'https://stackoverflow.com/questions/12167588/checkbox-in-dropdown-menu-c-sharp-cad
-                                        Dim inkHighlighterToggle As AutomationElement = AutomationElement.FromHandle(CommonBL.GetActiveWindowHwnd())
-                                        Dim toogleCondition = New PropertyCondition(AutomationElement.AutomationIdProperty, "InkHighlighter")
-                                        Dim inkHighlighterElement As AutomationElement = inkHighlighterToggle.FindFirst(TreeScope.Descendants, toogleCondition)
-                                        If inkHighlighterElement IsNot Nothing Then
-                                            Dim inkToggle = CType(inkHighlighterElement.GetCurrentPattern(TogglePattern.Pattern), TogglePattern)
-                                            inkToggle.Toggle()
-                                        End If
+                                        ToggleInkHighlighter()
                                     Else
                                         'Loose use of fullSenderID if called by hotkey (in absense of sender)
                                         Appl.CommandBars.ExecuteMso(fullSenderId)
@@ -1014,6 +1008,24 @@ Partial Public Class AddinCore
         WriteDebugDetailed("ButtonActions - Performance track complete")
         Return ButtonActions
     End Function
+
+    ''' <summary>
+    ''' The WPF (colour, keyboard) and UI Automation parts of ButtonActions stand in methods of their
+    ''' own, so ButtonActions itself still runs where those libraries are missing.
+    ''' </summary>
+    Private Shared Sub ChangeColorById(senderId As String, controlComponents As String)
+        coreColorTools.ChangeColor(New GUI.ChangeColorInfo(CoreColorTools.ChangeColorInfoCode(senderId), New GUI.PaletteItem With {.Color = System.Windows.Media.ColorConverter.ConvertFromString(controlComponents)}), (System.Windows.Input.Keyboard.IsKeyDown(System.Windows.Input.Key.LeftCtrl) Or System.Windows.Input.Keyboard.IsKeyDown(System.Windows.Input.Key.RightCtrl)))
+    End Sub
+
+    Private Shared Sub ToggleInkHighlighter()
+        Dim inkHighlighterToggle As AutomationElement = AutomationElement.FromHandle(CommonBL.GetActiveWindowHwnd())
+        Dim toogleCondition = New PropertyCondition(AutomationElement.AutomationIdProperty, "InkHighlighter")
+        Dim inkHighlighterElement As AutomationElement = inkHighlighterToggle.FindFirst(TreeScope.Descendants, toogleCondition)
+        If inkHighlighterElement IsNot Nothing Then
+            Dim inkToggle = CType(inkHighlighterElement.GetCurrentPattern(TogglePattern.Pattern), TogglePattern)
+            inkToggle.Toggle()
+        End If
+    End Sub
 
 #End Region
 

@@ -192,7 +192,7 @@ Public Class GuidesModel
 
         End Sub
 
-        Private lastCursor As Cursor
+        Private lastCursor As System.Windows.Forms.Cursor
         Private lastCursorMapped As Boolean
 
         ''' <summary>
