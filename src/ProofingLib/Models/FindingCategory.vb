@@ -286,7 +286,7 @@ Implements INotifyPropertyChanged
     Public Property HideCommand As System.Windows.Input.ICommand
         Get
             ' Each read builds a new command bound to CloseItem.
-            Return New QuaveVan.ProofingLib.Other.ActionCommand(AddressOf CloseItem)
+            Return New QuaveVan.ProofingLib.Other.ActionCommand(Sub(o) CloseItem())
         End Get
         Set(ByVal value As System.Windows.Input.ICommand)
             _HideCommand = value
@@ -312,7 +312,7 @@ Implements INotifyPropertyChanged
         Get
             If _toggleExpandCommand Is Nothing Then
                 ' Created on first use and then reused.
-                _toggleExpandCommand = New RelayCommand(AddressOf ToggleExpand)
+                _toggleExpandCommand = New RelayCommand(Sub(o) ToggleExpand())
             End If
             Return _toggleExpandCommand
         End Get

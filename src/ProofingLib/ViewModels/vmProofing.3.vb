@@ -174,7 +174,7 @@ Namespace ProofingLib.ViewModels
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
-                                                              Dim groupShapes As Shapes = ShapeExtensions.GroupItems(shp)
+                                                              Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
                                                               Next
                                                           End If
@@ -245,7 +245,7 @@ Namespace ProofingLib.ViewModels
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
-                                                              Dim groupShapes As Shapes = ShapeExtensions.GroupItems(shp)
+                                                              Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
                                                                   CheckShapeLineArrow(rs, sh, slideItem.Slide, arrowConfig)
                                                               Next
@@ -362,7 +362,7 @@ Namespace ProofingLib.ViewModels
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
-                                                              Dim groupShapes As Shapes = ShapeExtensions.GroupItems(shp)
+                                                              Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
                                                               Next
                                                           End If
@@ -389,7 +389,7 @@ Namespace ProofingLib.ViewModels
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
-                                                              Dim groupShapes As Shapes = ShapeExtensions.GroupItems(shp)
+                                                              Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
                                                               Next
                                                           End If
@@ -415,7 +415,7 @@ Namespace ProofingLib.ViewModels
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
-                                                              Dim groupShapes As Shapes = ShapeExtensions.GroupItems(shp)
+                                                              Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
                                                               Next
                                                           End If

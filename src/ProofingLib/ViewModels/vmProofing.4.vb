@@ -205,7 +205,7 @@ Namespace ProofingLib.ViewModels
                             New FindingItem With {
                                 .GroupName = $"{typeDesc} level {entry.Value.IndentLevel} → indent {value}{CommonBL.MeasurementString}",
                                 .GroupSort = $"{typeDesc} Indent level {entry.Value.IndentLevel} → {value}{CommonBL.MeasurementString}",
-                                .Name = $"{CustomControls.Length.FromPoints(entry.Value.CurrentLeftIndent)(2, True)}{copies}",
+                                .Name = $"{CustomControls.Length.FromPoints(entry.Value.CurrentLeftIndent).GetTextString(2, True)}{copies}",
                                 .SortName = $"{CStr(CType(entry.Value.Slide, PowerPointApi.Slide).SlideNumber).PadLeft(5, "0"c)} {ShapeExtensions.UniqueNameLocationId(entry.Value.Shapes(0))} ({ entry.Value.Paragraph.ToString.PadLeft(4, "0"c) }) ",
                                 .ShowMenuOptions = FindingItem.MenuOptions.Fix,
                                 .SlideShapes = entry.Value.Shapes,

@@ -182,7 +182,7 @@ Namespace ProofingLib.ViewModels
                                 If sh.TextFrame.TextRange.Runs.Count() = 0 Then
                                     shapeRunList.Add(sh.TextFrame.TextRange)
                                 Else
-                                    For Each Run In sh.TextFrame.TextRange.Runs.ToList
+                                    For Each Run As TextRange In sh.TextFrame.TextRange.Runs.ToList
                                         If lastRunStart IsNot Nothing Then
                                             If Run.Font.Name <> lastRunStart AndAlso lastRunEnd < Run.Start Then
                                                 Dim r = sh.TextFrame.TextRange.Characters(lastRunEnd, Run.Start - lastRunEnd)

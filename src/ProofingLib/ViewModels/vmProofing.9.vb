@@ -83,7 +83,7 @@ Partial Public Class vmProofing
                 'check for siblings (rules for slides and groups for rules)  before adding it
                 SyncLock slideFindingsLock
                     Dim catSld As FindingCategory = Nothing
-                    If f.Rule.RuleItemItemType = RuleItem.RuleItemType.Slides Then
+                    If f.Rule.RuleItemItemType = RuleItem.RuleItemType.Slide Then
                         ' A slide-scoped finding with no slide leaves the whole Sub here, so it is
                         ' added to neither tree.
                         If f.Slide Is Nothing Then Return
