@@ -252,6 +252,12 @@ Namespace Features
                     End Get
                 End Property
 
+                Default Protected Friend ReadOnly Property Item(sep As String) As String
+                    Get
+                        Return RGBString(sep)
+                    End Get
+                End Property
+
                 Protected Friend ReadOnly Property ARGBString As String
                     Get
                         Return String.Format("{0},{1},{2},{3}", _Colour.A, _Colour.R, _Colour.G, _Colour.B)

@@ -229,6 +229,15 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class Shape
+        Private m_ActionSettings As ActionSettings
+        ''' <summary>The shape's click and mouse-over actions (hyperlinks).</summary>
+        Public ReadOnly Property ActionSettings As ActionSettings
+            Get
+                If m_ActionSettings Is Nothing Then m_ActionSettings = NewChild(Of ActionSettings)()
+                Return m_ActionSettings
+            End Get
+        End Property
+
         Friend Owner As Shapes
         Friend IdValue As Integer
         Friend L, T, W, H As Single
