@@ -229,6 +229,15 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class Shape
+        Private m_ActionSettings As ActionSettings
+        ''' <summary>The shape's click and mouse-over actions (hyperlinks).</summary>
+        Public ReadOnly Property ActionSettings As ActionSettings
+            Get
+                If m_ActionSettings Is Nothing Then m_ActionSettings = NewChild(Of ActionSettings)()
+                Return m_ActionSettings
+            End Get
+        End Property
+
         Friend Owner As Shapes
         Friend IdValue As Integer
         Friend L, T, W, H As Single
@@ -731,6 +740,15 @@ Namespace NetOffice.PowerPointApi
             Dim w = First.Window()
             If w IsNot Nothing Then w.Selection.SetShapes(Items, replace Is Nothing OrElse Font.IsTrue(replace))
         End Sub
+
+        ''' <summary>Ungroups every group in the range; the range of their shapes (and the other shapes).</summary>
+        Public Function Ungroup() As ShapeRange
+            Dim all As New List(Of Shape)
+            For Each s In Items.ToList()
+                If s.Type = MsoShapeType.msoGroup Then all.AddRange(s.Ungroup().Items) Else all.Add(s)
+            Next
+            Return Create(ParentObject, all)
+        End Function
 
         ''' <summary>Groups the shapes into a new group shape, placed where the topmost of them was.</summary>
         Public Function Group() As Shape
