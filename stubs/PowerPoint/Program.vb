@@ -53,7 +53,10 @@ Public Module Program
         watch.Start()
         Dim reader As New Thread(AddressOf ReadCommands) With {.IsBackground = True, .Name = "stdin commands"}
         reader.Start()
-        System.Windows.Forms.Application.Run()
+        ' A modal dialog that fails while it opens can leave a quit message behind; the loop runs until "quit".
+        Do
+            System.Windows.Forms.Application.Run()
+        Loop Until _quitting
         Environment.Exit(0)
     End Sub
 
