@@ -189,13 +189,13 @@ Public Module Program
     Private Sub SelectOnSlide(index As Integer, names As String())
         Dim win = App.ActiveWindow
         Dim sld = win.Presentation.Slides(index)
-        If names.Length = 0 Then sld.Select() Else sld.Shapes.Range(names).Select()
+        Guard("selection events", Sub() If names.Length = 0 Then sld.Select() Else sld.Shapes.Range(names).Select())
         DeckDump.WriteSelection(win.Selection)
     End Sub
 
     Private Sub GoToSlide(index As Integer)
         Dim win = App.ActiveWindow
-        win.View.GotoSlide(index)
+        Guard("selection events", Sub() win.View.GotoSlide(index))
         DeckDump.WriteSelection(win.Selection)
     End Sub
 
@@ -228,7 +228,12 @@ Public Module Program
         While TypeOf ex Is TargetInvocationException AndAlso ex.InnerException IsNot Nothing
             ex = ex.InnerException
         End While
-        Console.WriteLine("! " & ex.GetType().FullName & ": " & ex.Message)
+        Dim text = "! " & ex.GetType().FullName & ": " & ex.Message
+        While ex.InnerException IsNot Nothing
+            ex = ex.InnerException
+            text &= " <- " & ex.GetType().Name & ": " & ex.Message
+        End While
+        Console.WriteLine(text)
     End Sub
 
 End Module

@@ -134,6 +134,7 @@ Public Class HostRibbon
     Private Function Pressed(e As XElement, ctl As HostRibbonControl) As Boolean
         Dim getPressed = Named(e, "getPressed")
         If getPressed IsNot Nothing Then Return CBool(CallBack(getPressed, ctl))
+        If e.Name.LocalName = "command" Then Return Program.App.CommandBars.GetPressedMso(ctl.Id)
         Dim held As Boolean
         Return _pressed.TryGetValue(ctl.Id, held) AndAlso held
     End Function
