@@ -385,6 +385,11 @@ Public Class Addin
         InterceptStandardPowerPointCommands(control, cancelDefault)
     End Sub
 
+    ''' <summary>The WPF mouse check in a method of its own, so the interception runs without WPF.</summary>
+    Private Shared Function IsLeftMouseButtonPressed() As Boolean
+        Return System.Windows.Input.Mouse.LeftButton.HasFlag(System.Windows.Input.MouseButtonState.Pressed)
+    End Function
+
     Sub InterceptStandardPowerPointCommands(control As IRibbonControl, ByRef cancelDefault As Boolean)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
@@ -393,7 +398,7 @@ Public Class Addin
                 ' The modifiers must be exactly Shift. Shift together with Ctrl or Alt falls
                 ' through to normal interception.
                 If System.Windows.Forms.Control.ModifierKeys = Keys.Shift AndAlso My.Settings.enableShortcuts Then
-                    Dim Within_Mouse = System.Windows.Input.Mouse.LeftButton.HasFlag(System.Windows.Input.MouseButtonState.Pressed)
+                    Dim Within_Mouse = IsLeftMouseButtonPressed()
                     Dim fromMouseClick As Short = GetAsyncKeyState(Keys.LButton)
                     SaveLog("DEBUG", LogType.Ribbon, "showShortcutKeyMappingIfRequired fromMouseClick =" & fromMouseClick, False)
                     ' An exact 1 means only the low bit is set, so a button still held down (high

@@ -43,7 +43,11 @@ Public Class DefaultDialog
 
         ' The same string always registers to the same message id within a session, so registering
         ' again for each dialog is harmless.
-        CommonBL.NativeMethods.WM_MSO_BROADCASTCHANGE = CommonBL.NativeMethods.RegisterWindowMessage("WM_MSO_BROADCASTCHANGE")
+        Try
+            CommonBL.NativeMethods.WM_MSO_BROADCASTCHANGE = CommonBL.NativeMethods.RegisterWindowMessage("WM_MSO_BROADCASTCHANGE")
+        Catch ex As DllNotFoundException
+            ' No user32 (the stand-in host on Mono): no broadcast message to listen for.
+        End Try
 
         ' Set the title bar text color based on background color
         Try

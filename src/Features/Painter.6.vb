@@ -245,7 +245,7 @@ Namespace Features
 
             Private state As EventState = EventState.NotStarted
 
-            Private currCursor As System.Windows.Input.Cursor
+            Private currCursor As Object ' a System.Windows.Input.Cursor, held as Object so the class loads without WPF
             Private curHandle As SafeFileHandle
 
             Protected Friend ReadOnly Property Started As Boolean
@@ -400,8 +400,7 @@ Namespace Features
                         ' False, so closing it does not release the shared default cursor.
                         curHandle?.Close()
                         curHandle = New SafeFileHandle(System.Windows.Forms.Cursors.Default.Handle, False)
-                        currCursor = CursorInteropHelper.Create(curHandle)
-                        Mouse.OverrideCursor = currCursor
+                        OverrideCursor()
                     End If
 
                     Select Case state
@@ -435,6 +434,12 @@ Namespace Features
 
 
                 End If
+            End Sub
+
+            ''' <summary>The WPF cursor override in a method of its own, so the tick runs without WPF.</summary>
+            Private Sub OverrideCursor()
+                currCursor = CursorInteropHelper.Create(curHandle)
+                Mouse.OverrideCursor = currCursor
             End Sub
         End Class
 

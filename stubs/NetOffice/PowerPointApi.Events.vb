@@ -1,5 +1,5 @@
 ' Stand-in for NetOffice 1.7.3 PowerPointApi.Application events (the Application_*EventHandler delegates and
-' the *Event events). The host raises them through the Raise* methods, as PowerPoint fires its events.
+' the *Event events). The model raises them through the Raise* methods, as PowerPoint fires its events.
 
 Namespace NetOffice.PowerPointApi
 
@@ -42,76 +42,93 @@ Namespace NetOffice.PowerPointApi
         Public Event SlideShowBeginEvent As Application_SlideShowBeginEventHandler
         Public Event ProtectedViewWindowActivateEvent As Application_ProtectedViewWindowActivateEventHandler
 
+        ''' <summary>
+        ''' Calls each handler on its own, as PowerPoint calls each connected sink: a handler that throws
+        ''' is reported and the others still run.
+        ''' </summary>
+        Private Shared Sub Fire(handlers As [Delegate], ParamArray args As Object())
+            If handlers Is Nothing Then Return
+            For Each h In handlers.GetInvocationList()
+                Try
+                    h.DynamicInvoke(args)
+                Catch ex As System.Reflection.TargetInvocationException
+                    Console.Error.WriteLine("[event] " & h.Method.Name & ": " & ex.InnerException.GetType().Name & ": " & ex.InnerException.Message)
+                End Try
+            Next
+        End Sub
+
         Public Sub RaiseWindowSelectionChangeEvent(Sel As Selection)
-            RaiseEvent WindowSelectionChangeEvent(Sel)
+            Fire(WindowSelectionChangeEventEvent, Sel)
         End Sub
 
         Public Sub RaiseSlideSelectionChangedEvent(SldRange As SlideRange)
-            RaiseEvent SlideSelectionChangedEvent(SldRange)
+            Fire(SlideSelectionChangedEventEvent, SldRange)
         End Sub
 
         Public Sub RaiseWindowActivateEvent(Pres As Presentation, Wn As DocumentWindow)
-            RaiseEvent WindowActivateEvent(Pres, Wn)
+            Fire(WindowActivateEventEvent, Pres, Wn)
         End Sub
 
         Public Sub RaiseWindowDeactivateEvent(Pres As Presentation, Wn As DocumentWindow)
-            RaiseEvent WindowDeactivateEvent(Pres, Wn)
+            Fire(WindowDeactivateEventEvent, Pres, Wn)
         End Sub
 
         Public Sub RaiseAfterNewPresentationEvent(Pres As Presentation)
-            RaiseEvent AfterNewPresentationEvent(Pres)
+            Fire(AfterNewPresentationEventEvent, Pres)
         End Sub
 
         Public Sub RaiseAfterPresentationOpenEvent(Pres As Presentation)
-            RaiseEvent AfterPresentationOpenEvent(Pres)
+            Fire(AfterPresentationOpenEventEvent, Pres)
         End Sub
 
         Public Sub RaiseNewPresentationEvent(Pres As Presentation)
-            RaiseEvent NewPresentationEvent(Pres)
+            Fire(NewPresentationEventEvent, Pres)
         End Sub
 
         Public Sub RaisePresentationOpenEvent(Pres As Presentation)
-            RaiseEvent PresentationOpenEvent(Pres)
+            Fire(PresentationOpenEventEvent, Pres)
         End Sub
 
         Public Sub RaisePresentationSaveEvent(Pres As Presentation)
-            RaiseEvent PresentationSaveEvent(Pres)
+            Fire(PresentationSaveEventEvent, Pres)
         End Sub
 
         Public Sub RaisePresentationPrintEvent(Pres As Presentation)
-            RaiseEvent PresentationPrintEvent(Pres)
+            Fire(PresentationPrintEventEvent, Pres)
         End Sub
 
         Public Sub RaisePresentationCloseEvent(Pres As Presentation)
-            RaiseEvent PresentationCloseEvent(Pres)
+            Fire(PresentationCloseEventEvent, Pres)
         End Sub
 
         Public Sub RaisePresentationCloseFinalEvent(Pres As Presentation)
-            RaiseEvent PresentationCloseFinalEvent(Pres)
+            Fire(PresentationCloseFinalEventEvent, Pres)
         End Sub
 
         Public Sub RaiseSlideShowEndEvent(Pres As Presentation)
-            RaiseEvent SlideShowEndEvent(Pres)
+            Fire(SlideShowEndEventEvent, Pres)
         End Sub
 
         Public Sub RaisePresentationBeforeSaveEvent(Pres As Presentation, ByRef Cancel As Boolean)
-            RaiseEvent PresentationBeforeSaveEvent(Pres, Cancel)
+            Dim args As Object() = {Pres, Cancel}
+            Fire(PresentationBeforeSaveEventEvent, args)
+            Cancel = CBool(args(1))
         End Sub
 
         Public Sub RaisePresentationSyncEvent(Pres As Presentation, SyncEventType As NetOffice.OfficeApi.Enums.MsoSyncEventType)
-            RaiseEvent PresentationSyncEvent(Pres, SyncEventType)
+            Fire(PresentationSyncEventEvent, Pres, SyncEventType)
         End Sub
 
         Public Sub RaiseAfterDragDropOnSlideEvent(Sld As Slide, X As Single, Y As Single)
-            RaiseEvent AfterDragDropOnSlideEvent(Sld, X, Y)
+            Fire(AfterDragDropOnSlideEventEvent, Sld, X, Y)
         End Sub
 
         Public Sub RaiseSlideShowBeginEvent(Wn As SlideShowWindow)
-            RaiseEvent SlideShowBeginEvent(Wn)
+            Fire(SlideShowBeginEventEvent, Wn)
         End Sub
 
         Public Sub RaiseProtectedViewWindowActivateEvent(ProtViewWindow As ProtectedViewWindow)
-            RaiseEvent ProtectedViewWindowActivateEvent(ProtViewWindow)
+            Fire(ProtectedViewWindowActivateEventEvent, ProtViewWindow)
         End Sub
 
     End Class
