@@ -158,8 +158,7 @@ Partial Public Class AddinCore
                 Case FunctionNames.IdInsertShape
                     ToolboxGuides.BuildShape(controlComponents, guidID, Nothing)
                 Case "ReplaceFonts"
-                    Dim rf = New ReplaceFont(Appl)
-                    rf.ShowDialog()
+                    ShowReplaceFonts()
                 Case "GalleryPaneSearch"
                     coreGalleryTools.SelectSearch()
                 Case "ImportImagesToSlides"
@@ -1015,6 +1014,11 @@ Partial Public Class AddinCore
     ''' </summary>
     Private Shared Sub ChangeColorById(senderId As String, controlComponents As String)
         coreColorTools.ChangeColor(New GUI.ChangeColorInfo(CoreColorTools.ChangeColorInfoCode(senderId), New GUI.PaletteItem With {.Color = System.Windows.Media.ColorConverter.ConvertFromString(controlComponents)}), (System.Windows.Input.Keyboard.IsKeyDown(System.Windows.Input.Key.LeftCtrl) Or System.Windows.Input.Keyboard.IsKeyDown(System.Windows.Input.Key.RightCtrl)))
+    End Sub
+
+    Private Shared Sub ShowReplaceFonts()
+        Dim rf = New ReplaceFont(Appl)
+        rf.ShowDialog()
     End Sub
 
     Private Shared Sub ToggleInkHighlighter()

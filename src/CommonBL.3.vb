@@ -344,8 +344,8 @@ Partial Public Class CommonBL
   Friend Shared Function GetActiveWindowHwnd() As Long
     Try
       Return CLng(NativeMethods.FindWindow(getClassName(), Nothing))
-    Catch ex As DllNotFoundException
-      ' No user32 (the stand-in host on Mono): its one frame window is handle 0.
+    Catch ex As TypeLoadException
+      ' No user32 (Dll/EntryPointNotFound: the stand-in host on Mono): its one frame window is handle 0.
       Return 0
     End Try
   End Function

@@ -391,12 +391,17 @@ Partial Public Class CommonBL
                 SaveMySettings()
             End If
 
-            Return ToastNotification.Show(messageType, messageKey, titleKey, timeToAutoClose,
-                  ToastNotification.ToastPosition.BottomRight, backColor, foreColor, foreColorTitle, ButtonBackgroundHover, 5, False, False, images, args)
+            Return ShowToast(messageType, messageKey, titleKey, timeToAutoClose, backColor, foreColor, foreColorTitle, ButtonBackgroundHover, images, args)
         Catch ex As Exception
             ' Failures return False and are not logged.
             Return False
         End Try
+    End Function
+
+    ''' <summary>The toast itself is WPF: it stands in a method of its own so the checks above run everywhere.</summary>
+    Private Shared Function ShowToast(messageType As ToastMessageType, messageKey As String, titleKey As String, timeToAutoClose As Integer, backColor As String, foreColor As String, foreColorTitle As String, ButtonBackgroundHover As String, images As Bitmap(), args As Object()) As Boolean
+        Return ToastNotification.Show(messageType, messageKey, titleKey, timeToAutoClose,
+              ToastNotification.ToastPosition.BottomRight, backColor, foreColor, foreColorTitle, ButtonBackgroundHover, 5, False, False, images, args)
     End Function
 
     Friend Shared Sub ResetNotificationsUsed()

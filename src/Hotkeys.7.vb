@@ -20,11 +20,28 @@ Partial Public Class Hotkeys
         ''' </summary>
         <XmlIgnore>
         Public Property Color As System.Windows.Media.Color
+            Get
+                Return If(_color Is Nothing, Nothing, CType(_color, System.Windows.Media.Color))
+            End Get
+            Set(value As System.Windows.Media.Color)
+                _color = value
+            End Set
+        End Property
+        ' The two colour values are held as Object so a Shortcut can be made where WPF is missing.
+        Private _color As Object
+        Private _colorTag As Object
         ''' <summary>
         ''' Holds the color tag a shortcut submits
         ''' </summary>
         ''' <returns></returns>
         Public Property ColorTag As GUI.ChangeColorInfo
+            Get
+                Return If(_colorTag Is Nothing, Nothing, CType(_colorTag, GUI.ChangeColorInfo))
+            End Get
+            Set(value As GUI.ChangeColorInfo)
+                _colorTag = value
+            End Set
+        End Property
         ''' <summary>
         ''' Identifies type of THE addin color type (only) of an action that uses ColorTag. 
         ''' *Applies only to this one action (not the shortcut)

@@ -222,9 +222,15 @@ Partial Public Class Hotkeys
     ''' Shift+click on a command opens the shortcut manager for that one command, instead of
     ''' running it. Returns True when the manager was opened.
     ''' </summary>
-    Protected Friend Shared Function ShowShortcutKeyMappingDialog(action As String, colorInfo As GUI.ChangeColorInfo, ignoreShortcutKeys As Boolean, fromMouseClick As Boolean, Optional guidId As Guid = Nothing) As Boolean
+    ''' <summary>colorInfo is a GUI.ChangeColorInfo or Nothing; the dialog part stands in a method of its own
+    ''' (the shortcut manager needs WPF), so the checks before it run everywhere.</summary>
+    Protected Friend Shared Function ShowShortcutKeyMappingDialog(action As String, colorInfo As Object, ignoreShortcutKeys As Boolean, fromMouseClick As Boolean, Optional guidId As Guid = Nothing) As Boolean
         If ignoreShortcutKeys OrElse Not fromMouseClick Then Return False
         If Control.ModifierKeys <> Keys.Shift OrElse Not Enabled OrElse Not IsUserLicensedForHotkeys Then Return False
+        Return ShowShortcutManagerFor(action, colorInfo, guidId)
+    End Function
+
+    Private Shared Function ShowShortcutManagerFor(action As String, colorInfo As Object, guidId As Guid) As Boolean
         Try
             If IsNothing(shortcutManager) OrElse shortcutManager.IsDisposed Then shortcutManager = New ShortcutManager
             shortcutManager.ShowSearch = False

@@ -45,8 +45,8 @@ Public Class DefaultDialog
         ' again for each dialog is harmless.
         Try
             CommonBL.NativeMethods.WM_MSO_BROADCASTCHANGE = CommonBL.NativeMethods.RegisterWindowMessage("WM_MSO_BROADCASTCHANGE")
-        Catch ex As DllNotFoundException
-            ' No user32 (the stand-in host on Mono): no broadcast message to listen for.
+        Catch ex As TypeLoadException
+            ' No user32 (Dll/EntryPointNotFound: the stand-in host on Mono): no broadcast message to listen for.
         End Try
 
         ' Set the title bar text color based on background color

@@ -40,8 +40,8 @@ Namespace Common
          ' Get the current window's class name so we can ignore all others and get a handle to the main PowerPoint window (not a container window)
          Try
             Return CommonBL.NativeMethods.FindWindow(wordWindowClass, Nothing)
-         Catch ex As DllNotFoundException
-            ' No user32 (the stand-in host on Mono): its one frame window is handle 0.
+         Catch ex As TypeLoadException
+            ' No user32 (Dll/EntryPointNotFound: the stand-in host on Mono): its one frame window is handle 0.
             Return 0
          End Try
       End Function

@@ -6,7 +6,8 @@ Namespace MarchingAnts
 <System.Runtime.InteropServices.ComVisible(False)> _
 Friend Class ShapeHighlighter
 
-    Protected Friend Shared ShapeWindows As List(Of MarchingAntsWindow) = New List(Of MarchingAntsWindow)
+    ' The MarchingAntsWindow (WPF) instances, held as Object so the class loads without WPF.
+    Protected Friend Shared ShapeWindows As List(Of Object) = New List(Of Object)
     Private Shared deactivateHook As EventHook
     Protected Friend Shared Sub Add(shape As NetOffice.PowerPointApi.Shape, ByRef fixed As Boolean)
         Try
@@ -62,7 +63,7 @@ Friend Class ShapeHighlighter
             Try
                 Dim window = ShapeWindows(i)
                 If window IsNot Nothing Then
-                    Dim vm = CType(window.DataContext, MarchingAntsViewModel)
+                    Dim vm = window.DataContext
                     vm.TrackShapePositionEnd()
                     window.Close()
                 End If

@@ -15,14 +15,33 @@ Imports NetOffice.PowerPointApi
 
 Public Module Program
 
-    Friend App As NetOffice.PowerPointApi.Application
-    Friend Addin As NetOffice.PowerPointApi.Tools.COMAddin
-    Friend Ribbon As HostRibbon
+    Public App As NetOffice.PowerPointApi.Application
+    Public Addin As NetOffice.PowerPointApi.Tools.COMAddin
+    Public Ribbon As HostRibbon
     Private _ui As Control
     Private _quitting As Boolean
 
     <STAThread>
     Public Sub Main(args As String())
+        Start(args)
+
+        _ui = New Control()
+        Dim handle = _ui.Handle
+        Dim watch As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler watch.Tick, AddressOf AnnounceWindows
+        watch.Start()
+        Dim reader As New Thread(AddressOf ReadCommands) With {.IsBackground = True, .Name = "stdin commands"}
+        reader.Start()
+        ' A modal dialog that fails while it opens can leave a quit message behind; the loop runs until "quit".
+        Do
+            System.Windows.Forms.Application.Run()
+        Loop Until _quitting
+        Environment.Exit(0)
+    End Sub
+
+    ''' <summary>PowerPoint's start: the application, the deck (the file named, or a new one) and the add-in,
+    ''' connected in PowerPoint's order. The tests start the program through this too.</summary>
+    Public Sub Start(args As String())
         Console.WriteLine("PowerPoint stand-in starting")
         App = New NetOffice.PowerPointApi.Application()
         Guard("open deck", Sub()
@@ -45,19 +64,6 @@ Public Module Program
             Guard("GetCustomUI", Sub() Ribbon = New HostRibbon(Addin, Addin.GetCustomUI("Microsoft.PowerPoint.Presentation")))
             If Ribbon IsNot Nothing Then Guard("ribbon onLoad", Sub() Ribbon.Load())
         End If
-
-        _ui = New Control()
-        Dim handle = _ui.Handle
-        Dim watch As New System.Windows.Forms.Timer With {.Interval = 300}
-        AddHandler watch.Tick, AddressOf AnnounceWindows
-        watch.Start()
-        Dim reader As New Thread(AddressOf ReadCommands) With {.IsBackground = True, .Name = "stdin commands"}
-        reader.Start()
-        ' A modal dialog that fails while it opens can leave a quit message behind; the loop runs until "quit".
-        Do
-            System.Windows.Forms.Application.Run()
-        Loop Until _quitting
-        Environment.Exit(0)
     End Sub
 
     ''' <summary>Creates the add-in from the class that carries its ProgId, as COM does from the registry.</summary>

@@ -1,0 +1,98 @@
+Imports System.Windows.Forms
+Imports PowerPointHost
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The program as the PowerPoint stand-in starts it (once for all tests), a fresh deck for each test,
+''' the licence state a test sets for itself, and clicks made the way the host makes them.
+''' </summary>
+Public Module Host
+
+    Private _started As Boolean
+
+    Public ReadOnly Property App As NetOffice.PowerPointApi.Application
+        Get
+            If Not _started Then
+                _started = True
+                Program.Start({})
+            End If
+            Return Program.App
+        End Get
+    End Property
+
+    ''' <summary>A new presentation, active in its window, with the given number of blank slides.</summary>
+    Public Function NewDeck(Optional slides As Integer = 1) As Presentation
+        Dim pres = App.Presentations.Add()
+        pres.Windows(1).Activate()
+        For i = 1 To slides
+            pres.Slides.Add(i, NetOffice.PowerPointApi.Enums.PpSlideLayout.ppLayoutBlank)
+        Next
+        If slides > 0 Then pres.Slides(1).Select()
+        Return pres
+    End Function
+
+    Public Function Box(slide As Slide, left As Single, top As Single, width As Single, height As Single, Optional name As String = Nothing) As Shape
+        Dim s = slide.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, left, top, width, height)
+        If name IsNot Nothing Then s.Name = name
+        Return s
+    End Function
+
+    ''' <summary>Selects the shapes in order, as a user does with Shift+click.</summary>
+    Public Sub SelectShapes(ParamArray shapes As Shape())
+        shapes(0).Select(MsoTriState.msoTrue)
+        For Each s In shapes.Skip(1)
+            s.Select(MsoTriState.msoFalse)
+        Next
+    End Sub
+
+    ''' <summary>The licence state the test begins behind (the licence service itself always refuses).</summary>
+    Public Sub Licensed(Optional features As Integer = 1023)
+        Dim a = App
+        LicenceMgt.licenceType = 2
+        LicenceMgt.licenceFeatures = features
+    End Sub
+
+    Public Sub Unlicensed()
+        LicenceMgt.licenceType = 0
+        LicenceMgt.licenceFeatures = 0
+    End Sub
+
+    ''' <summary>Clicks the ribbon control as PowerPoint does: its onAction callback with its id and tag.</summary>
+    Public Sub Click(id As String, Optional itemIndex As Integer = 0)
+        Dim a = App
+        Program.Ribbon.Click(id, itemIndex)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action; each modal window it opens is answered by clicking the button with the given text
+    ''' (or closed), and the texts of those windows are returned.
+    ''' </summary>
+    Public Function Answering(buttonText As String, action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                                   seen.Add(f.Text & ": " & String.Join(" ", AllTexts(f)))
+                                   Dim b = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(x) x.Text.Replace("&", "") = buttonText)
+                                   If b IsNot Nothing Then b.PerformClick() Else f.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Private Function AllTexts(parent As Control) As IEnumerable(Of String)
+        Return AllControls(parent).Where(Function(c) Not String.IsNullOrWhiteSpace(c.Text)).Select(Function(c) c.Text)
+    End Function
+End Module
