@@ -252,12 +252,12 @@ Partial Public Class CommonBL
     Friend Shared Function MyMsgBox(ByVal pPrompt As String, Optional pButtons As MsgBoxStyle = MsgBoxStyle.Information, Optional pTitle As String = "", Optional ByRef showCheckbox As Boolean = False, Optional ByRef checkboxResult As Boolean = False) As MsgBoxResult
         Try
             ' MsgBoxStyle packs three fields, decoded from the top down. For example, YesNo (4) +
-            ' Question (32) + DefaultButton2 (256) = 292. 292 \ 256 * 256 gives 256 (Button2),
-            ' leaving 36. 36 \ 16 * 16 gives 32 (Question), leaving 4. 4 Mod 8 gives 4 (YesNo).
+            ' Question (32) + DefaultButton2 (256) = 292. (292 \ 256) * 256 gives 256 (Button2),
+            ' leaving 36. (36 \ 16) * 16 gives 32 (Question), leaving 4. 4 Mod 8 gives 4 (YesNo).
             ' The Windows Forms enums use the same numbers.
-            Dim msgBoxDefaultButton As MessageBoxDefaultButton = CType(pButtons \ 256 * 256, MessageBoxDefaultButton)
+            Dim msgBoxDefaultButton As MessageBoxDefaultButton = CType((pButtons \ 256) * 256, MessageBoxDefaultButton)
             pButtons = CType(pButtons - msgBoxDefaultButton, MsgBoxStyle)
-            Dim iconSelection As MessageBoxIcon = CType(pButtons \ 16 * 16, MessageBoxIcon)
+            Dim iconSelection As MessageBoxIcon = CType((pButtons \ 16) * 16, MessageBoxIcon)
             pButtons = CType(pButtons - iconSelection, MsgBoxStyle)
             Dim buttons As MessageBoxButtons = CType(pButtons Mod 8, MessageBoxButtons)
             Dim title = ProductName

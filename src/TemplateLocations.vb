@@ -95,7 +95,7 @@ Public Class TemplateLocations
         End Set
     End Property
     Private Shared _locationList As New List(Of String)
-    Private Shared _Locations As New Dictionary(Of TemplateLocations.Source, TemplateData)
+    Private Shared _Locations As Dictionary(Of TemplateLocations.Source, TemplateData)
 
     Private Sub TemplateLocations_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         LoadConfiguredLocations()

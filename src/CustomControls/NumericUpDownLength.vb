@@ -68,8 +68,9 @@ Public Class NumericUpDownLength
       ' Reaches the private upDownEdit text box by reflection. This handler is added after the
       ' base constructor's own, and resetting Handled lets characters such as unit letters be
       ' typed.
-      AddHandler CType(Me.GetType.GetField("upDownEdit", _
-                     System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).GetValue(Me), _
+      ' (Mono's NumericUpDown holds the box in its field txtView.)
+      AddHandler CType(If(Me.GetType.GetField("upDownEdit", _
+                     System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic), Me.GetType.GetField("txtView", System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic)).GetValue(Me), _
                  System.Windows.Forms.TextBox).KeyPress, AddressOf TextKeypress
 
    End Sub

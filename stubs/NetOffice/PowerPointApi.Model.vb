@@ -133,6 +133,12 @@ Namespace NetOffice.PowerPointApi
             PptxFile.Load(p, full)
             p.FilePath = full
             p.PresName = System.IO.Path.GetFileName(full)
+            If untitled IsNot Nothing AndAlso Font.IsTrue(untitled) Then
+                ' An untitled copy: a new, unsaved presentation with the file's content.
+                p.FilePath = ""
+                app.PresentationCounter += 1
+                p.PresName = "Presentation" & app.PresentationCounter
+            End If
             p.ReadOnly = If([readOnly] IsNot Nothing AndAlso Font.IsTrue([readOnly]), MsoTriState.msoTrue, MsoTriState.msoFalse)
             p.Saved = MsoTriState.msoTrue
             InnerList.Add(p)

@@ -1,0 +1,155 @@
+Imports System.IO
+Imports System.Windows.Forms
+
+' J14-J16 settings dialog, settings import/export/reset, new presentation from a template;
+' J84-J87 keyboard shortcuts: dispatch, editor, presets, cheat sheet.
+Public Class SettingsAndShortcutTests
+
+    <Fact>
+    Public Sub TheSettingsDialogOpensOnEveryPageAndOKSavesAChangedSetting()
+        NewDeck()
+        Licensed()
+        InstalledSettingsWhereBlank()
+        QuaveVan.My.Settings.firstTitleFontSize = 24
+        Dim pages As New List(Of String), shown As New List(Of GroupBox)
+        Dim seen = Driving(Sub() Click("ShowConfigForm"),
+                           Sub(f As Form)
+                               Dim cf = DirectCast(f, Config)
+                               For i = 0 To cf.ListOfSettings.Items.Count - 1
+                                   cf.SelectIndex(i)
+                                   pages.Add(cf.ListOfSettings.SelectedItem.ToString())
+                                   shown.Add(cf.FlowLayoutPanel1.Controls.OfType(Of GroupBox)().Single(Function(g) g.Visible))
+                               Next
+                               cf.SelectIndex(Config.Tabs.FormatTitle)
+                               cf.txtFirstFontSize.Value = 31
+                               cf.btnOK.PerformClick()
+                           End Sub)
+        Assert.Equal(22, pages.Count)
+        Assert.Equal(21, shown.Take(21).Distinct().Count())
+        Assert.Same(shown(0), shown(21))
+        Assert.Equal(31.0F, CSng(QuaveVan.My.Settings.firstTitleFontSize))
+    End Sub
+
+    <Fact>
+    Public Sub SettingsResetPutsBackTheChosenSectionsOnly()
+        NewDeck()
+        Licensed()
+        InstalledSettingsWhereBlank()
+        QuaveVan.My.Settings.firstTitleFontSize = 33
+        QuaveVan.My.Settings.FooterSize = 9
+        Dim seen = Driving(Sub() Click("ShowConfigForm"),
+                           Sub(f) DirectCast(f, Config).btnReset.PerformClick(),
+                           Sub(f)
+                               AllControls(f).OfType(Of CheckBox)().Single(Function(c) c.Name = "ChkFormatTitle").Checked = True
+                               Press(f, "OK")
+                           End Sub,
+                           Sub(f) Press(f, "Yes"),
+                           Sub(f) Press(f, "OK"),
+                           Sub(f) DirectCast(f, Config).btnOK.PerformClick())
+        Assert.Contains(seen, Function(s) s.Contains("reverted to factory default"))
+        Assert.Equal(24.0F, CSng(QuaveVan.My.Settings.firstTitleFontSize))
+        Assert.Equal(9.0F, CSng(QuaveVan.My.Settings.FooterSize))
+    End Sub
+
+    <Fact>
+    Public Sub ANewPresentationOpensFromATemplateInTheTemplateFolders()
+        Dim folder = Path.Combine(Path.GetTempPath(), "qv-templates")
+        Directory.CreateDirectory(folder)
+        Dim template = Path.Combine(folder, "corporate.pptx")
+        Dim source = NewDeck()
+        Box(source.Slides(1), 10, 10, 50, 40, "TemplateBox")
+        source.SaveAs(template)
+        source.Close()
+        NewDeck()
+        Licensed()
+        InstalledSettingsWhereBlank()
+        Driving(Sub() Click("ShowConfigForm"),
+                Sub(f)
+                    DirectCast(f, Config).SelectIndex(Config.Tabs.TemplateLocations)
+                    DirectCast(f, Config).BtnTemplateLocations.PerformClick()
+                End Sub,
+                Sub(f)
+                    Dim tl = DirectCast(f, TemplateLocations)
+                    tl.cbAdditionalTemplates.Checked = True
+                    tl.tbAdditionalTemplates.Text = folder
+                    tl.btnOK.PerformClick()
+                End Sub,
+                Sub(f) DirectCast(f, Config).btnOK.PerformClick())
+        Dim before = App.Presentations.Count
+        Dim lookIn As String = Nothing
+        Driving(Sub() Click("FileNewTemplate"),
+                Sub(f)
+                    lookIn = AllControls(f).Single(Function(c) c.GetType().Name = "DirComboBox").Text
+                    ChooseFile(f, template)
+                End Sub)
+        Assert.Equal("qv-templates", lookIn)
+        Assert.Equal(before + 1, App.Presentations.Count)
+        Dim made = App.Presentations(App.Presentations.Count)
+        Assert.Equal("", made.Path)
+        Assert.Equal("TemplateBox", made.Slides(1).Shapes(1).Name)
+    End Sub
+
+    ''' <summary>
+    ''' Mono's settings store saves a setting that was not read yet as blank and later reads it back
+    ''' blank; put such settings back to their installed defaults before the dialog reads them.
+    ''' </summary>
+    Private Shared Sub InstalledSettingsWhereBlank()
+        Dim s = QuaveVan.My.Settings
+        For Each p As Configuration.SettingsProperty In s.Properties
+            If p.PropertyType Is GetType(String) AndAlso CStr(s(p.Name)) = "" AndAlso CStr(p.DefaultValue) <> "" Then s(p.Name) = p.DefaultValue
+        Next
+    End Sub
+
+    Private Shared Sub Press(f As Form, text As String)
+        AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
+    End Sub
+
+    ''' <summary>Types the file's full name into a file dialog and presses its Save (or Open) button.</summary>
+    Private Shared Sub ChooseFile(f As Form, file As String)
+        Dim names = AllControls(f).OfType(Of ComboBox)().Where(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).ToList()
+        names.Last().Text = file
+        AllControls(f).OfType(Of Button)().First(Function(b) {"Save", "Open"}.Contains(b.Text.Replace("&", ""))).PerformClick()
+    End Sub
+
+    ' ---- helpers ----
+
+    ''' <summary>
+    ''' Runs the action; each modal window it opens is handed, in order, to the next step (a step
+    ''' may open further windows, handed on to the steps after it). A window left over once the
+    ''' steps are used up is closed. Returns the titles of the windows, in the order met.
+    ''' </summary>
+    Private Function Driving(action As Action, ParamArray steps As Action(Of Form)()) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim nextStep = 0
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal AndAlso x.DialogResult = DialogResult.None)
+                               If top Is Nothing Then Return
+                               seen.Add(top.Text & ": " & String.Join(" ", AllControls(top).Where(Function(c) TypeOf c Is Label OrElse TypeOf c Is TextBoxBase).Select(Function(l) l.Text)).Replace(vbLf, " "))
+                               If nextStep < steps.Length Then
+                                   ' Run after this tick, so windows the step opens are ticked on too.
+                                   Dim [step] = steps(nextStep)
+                                   nextStep += 1
+                                   top.BeginInvoke(New MethodInvoker(Sub() [step](top)))
+                               Else
+                                   top.Close()
+                               End If
+                           End Sub
+        ' A window that failed as it opened may have left a quit message behind, which would end the
+        ' next modal loop at once; let the queue settle first.
+        Application.DoEvents()
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+End Class
