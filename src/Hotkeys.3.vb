@@ -43,7 +43,7 @@ Partial Public Class Hotkeys
                                 smallIcon = DirectCast(My.Resources.ResourceManager.GetObject(name & "Print"), Bitmap)
                             End If
 
-                            smallIcon = ColorTaskpane.BL.Toolkit.GetColorizedIconAsBitmap(shortcutsByAction(shortcut.Key).Color, smallIcon)
+                            smallIcon = ColorizedIcon(shortcut.Key, smallIcon)
                         Catch ex As Exception
                         End Try
 
@@ -102,6 +102,14 @@ Partial Public Class Hotkeys
         Next
     End Sub
 
+
+    ''' <summary>
+    ''' The WPF colour step of ConvertResourcesToFiles, in a method of its own so the icons are
+    ''' written where WPF is missing.
+    ''' </summary>
+    Private Shared Function ColorizedIcon(key As String, smallIcon As Bitmap) As Bitmap
+        Return ColorTaskpane.BL.Toolkit.GetColorizedIconAsBitmap(shortcutsByAction(key).Color, smallIcon)
+    End Function
 
     Private Shared Sub DeleteResourceFiles()
         Try

@@ -248,9 +248,7 @@ Partial Public Class Hotkeys
             ' ColorFont is added three times under the same action name. The entries differ only
             ' in key and in the palette color passed through ChangeColorInfo. Here R maps to RGB
             ' 255,0,0, W to 255,255,255 and B to 0,0,0.
-            Hotkeys.Add(New Shortcut(True, False, True, Keys.R, "ColorFont", False, New QuaveVan.GUI.ChangeColorInfo(GUI.ChangeColorInfoType.Font, New QuaveVan.GUI.PaletteItem("Red", GUI.PaletteItemType.Standard, QuaveVan.ColorTaskpane.BL.Toolkit.GetColorFromRgb(CByte(255), CByte(0), CByte(0)), False, False))), , , IsDefaultShortcuts)
-            Hotkeys.Add(New Shortcut(True, False, True, Keys.W, "ColorFont", False, New QuaveVan.GUI.ChangeColorInfo(GUI.ChangeColorInfoType.Font, New QuaveVan.GUI.PaletteItem("White", GUI.PaletteItemType.Standard, QuaveVan.ColorTaskpane.BL.Toolkit.GetColorFromRgb(CByte(255), CByte(255), CByte(255)), False, False))), , , IsDefaultShortcuts)
-            Hotkeys.Add(New Shortcut(True, False, True, Keys.B, "ColorFont", False, New QuaveVan.GUI.ChangeColorInfo(GUI.ChangeColorInfoType.Font, New QuaveVan.GUI.PaletteItem("Black", GUI.PaletteItemType.Standard, QuaveVan.ColorTaskpane.BL.Toolkit.GetColorFromRgb(CByte(0), CByte(0), CByte(0)), False, False))), , , IsDefaultShortcuts)
+            AddColorFontShortcuts(IsDefaultShortcuts)
 
             'Load all additional code which are defined in ColorShapeHotkeys.xaml
             LoadAdditonalCodes(True)
@@ -259,6 +257,16 @@ Partial Public Class Hotkeys
             ' added before the failure stay registered.
             CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The WPF colour step of ResetShortcutCodes, in a method of its own so the other defaults are
+    ''' set where WPF is missing.
+    ''' </summary>
+    Private Shared Sub AddColorFontShortcuts(IsDefaultShortcuts As Boolean)
+            Hotkeys.Add(New Shortcut(True, False, True, Keys.R, "ColorFont", False, New QuaveVan.GUI.ChangeColorInfo(GUI.ChangeColorInfoType.Font, New QuaveVan.GUI.PaletteItem("Red", GUI.PaletteItemType.Standard, QuaveVan.ColorTaskpane.BL.Toolkit.GetColorFromRgb(CByte(255), CByte(0), CByte(0)), False, False))), , , IsDefaultShortcuts)
+            Hotkeys.Add(New Shortcut(True, False, True, Keys.W, "ColorFont", False, New QuaveVan.GUI.ChangeColorInfo(GUI.ChangeColorInfoType.Font, New QuaveVan.GUI.PaletteItem("White", GUI.PaletteItemType.Standard, QuaveVan.ColorTaskpane.BL.Toolkit.GetColorFromRgb(CByte(255), CByte(255), CByte(255)), False, False))), , , IsDefaultShortcuts)
+            Hotkeys.Add(New Shortcut(True, False, True, Keys.B, "ColorFont", False, New QuaveVan.GUI.ChangeColorInfo(GUI.ChangeColorInfoType.Font, New QuaveVan.GUI.PaletteItem("Black", GUI.PaletteItemType.Standard, QuaveVan.ColorTaskpane.BL.Toolkit.GetColorFromRgb(CByte(0), CByte(0), CByte(0)), False, False))), , , IsDefaultShortcuts)
     End Sub
 
     Friend Shared Sub ExportAsync()

@@ -127,10 +127,8 @@ Partial Public Class Hotkeys
                     ' shortcut uncoloured.
                     If ctag.Type <> Nothing Then
                         Me.ColorTag = CType(_colorTag, GUI.ChangeColorInfo)
-                        Me.Color = ctag.PaletteItem.Color
+                        LoadColor(ctag)
                         Me.Colortype = ctag.Type
-                        SaveLog("DEBUG", LogType.LogError, "New _colortag " &
-                                    Me._Action & " Color: " & Me.Color.ToString, False)
                         SaveLog("DEBUG", LogType.LogError, "New _colortag " &
                                     Me._Action & " Colortype: " & Me.Colortype.ToString, False)
                     End If
@@ -139,6 +137,16 @@ Partial Public Class Hotkeys
                                     Me._Action & " Error: " & ex.ToString, False)
                 End Try
             End If
+        End Sub
+
+        ''' <summary>
+        ''' The WPF colour step of LoadColorTag, in a method of its own so a Shortcut can be made
+        ''' where WPF is missing.
+        ''' </summary>
+        Private Sub LoadColor(ctag As GUI.ChangeColorInfo)
+            Me.Color = ctag.PaletteItem.Color
+            SaveLog("DEBUG", LogType.LogError, "New _colortag " &
+                        Me._Action & " Color: " & Me.Color.ToString, False)
         End Sub
 
     End Class

@@ -19,7 +19,7 @@ Namespace GUI
         ''' Gets or sets the neutral color for icons
         ''' </summary>
         ''' <returns></returns>
-        Public Shared IconNeutralColor As Color = Color.FromRgb(0, 0, 0)
+        Public Shared IconNeutralColor As Object = Color.FromRgb(0, 0, 0) ' a WPF Color, held as Object so the class loads where WPF is missing
 
         ''' <summary>
         ''' Gets or sets if this item is preceded by a divider line
@@ -466,7 +466,7 @@ Namespace GUI
             Private _G As Byte
             Private _B As Byte
 
-            Private __color As Color
+            Private __color As Object ' a WPF Color, held as Object so the class loads where WPF is missing
             Private isColor As Boolean = True
             ''' <summary>
             ''' In colour mode the WPF Color is the source. After any byte setter the value is
