@@ -35,11 +35,6 @@ Public NotInheritable Class ChartSelection
     Public Shared Property LeaderLines As LeaderLines
     Public Shared Property Format As ChartFormat
 
-    ''' <summary>
-    ''' Name of the selected chart element as the ribbon shows it, e.g. "Series ""Sales""" or
-    ''' "Vertical (Value) Axis Major Gridlines"; "" when it cannot be read.
-    ''' </summary>
-    Friend Shared ElementNameReader As Func(Of String) = AddressOf ReadElementNameFromRibbon
 
     Private Shared Sub Clear()
         Chart = Nothing : Series = Nothing : Datalabel = Nothing : BackWall = Nothing : SideWall = Nothing
@@ -66,7 +61,7 @@ Public NotInheritable Class ChartSelection
 
         Dim elementName As String = ""
         Try
-            elementName = If(ElementNameReader(), "").Trim()
+            elementName = If(ReadElementNameFromRibbon(), "").Trim()
         Catch ex As Exception
             elementName = ""
         End Try
