@@ -19,7 +19,8 @@ Namespace GUI
         ''' Gets or sets the neutral color for icons
         ''' </summary>
         ''' <returns></returns>
-        Public Shared IconNeutralColor As Color = Color.FromRgb(0, 0, 0)
+        ' Held as Object (a WPF Color) so the item loads where WPF is missing.
+        Public Shared IconNeutralColor As Object = Color.FromRgb(0, 0, 0)
 
         ''' <summary>
         ''' Gets or sets if this item is preceded by a divider line

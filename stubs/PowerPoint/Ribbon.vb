@@ -153,7 +153,9 @@ Public Class HostRibbon
 
     Private Function Find(id As String) As XElement
         Dim match = Function(c As XElement) String.Equals(New HostRibbonControl(c).Id, id, StringComparison.OrdinalIgnoreCase)
-        Dim found = Controls(_xml.Root).FirstOrDefault(match)
+        ' The add-in's own control comes before a built-in command it repurposes under the same name
+        ' (PowerPoint keeps id and idMso apart).
+        Dim found = Controls(_xml.Root).OrderBy(Function(c) If(c.Attribute("id") Is Nothing, 1, 0)).FirstOrDefault(match)
         If found IsNot Nothing Then Return found
         For Each menu In _xml.Root.Descendants().Where(Function(d) d.Name.LocalName = "dynamicMenu")
             Dim content = DynamicContent(menu)

@@ -73,13 +73,18 @@ Namespace ColorTaskpane.BL
             If save Then _palette.Save(True)
             For Each pane In _customTaskPanes.Values
                 Try
-                    Dim ctl As ColorControl = CType(pane.ContentControl, ColorControl)
-                    If setPalette Then ctl.SetPaletteObject(_palette)
-                    ctl.RefreshPalette(_palette, force)
+                    RefreshPanePalette(pane, setPalette, force)
                 Catch ex As Exception
                     CommonBL.SaveLog("ERROR", LogType.ColorTools, ex.ToString, False)
                 End Try
             Next
+        End Sub
+
+        ''' <summary>The step on the (WPF-hosting) pane in a method of its own, so the palette loads where WPF is missing.</summary>
+        Private Sub RefreshPanePalette(pane As NetOffice.OfficeApi._CustomTaskPane, setPalette As Boolean, force As Boolean)
+            Dim ctl As ColorControl = CType(pane.ContentControl, ColorControl)
+            If setPalette Then ctl.SetPaletteObject(_palette)
+            ctl.RefreshPalette(_palette, force)
         End Sub
 
         ''' <summary>
