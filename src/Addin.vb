@@ -435,10 +435,7 @@ Public Class Addin
                             ' Needs Power or above. Holding Ctrl lets the built-in Replace Fonts
                             ' dialog run. The dialog object is created once and reused.
                             If LicenceMgt.IsPowerOrAbove() AndAlso System.Windows.Forms.Control.ModifierKeys <> Keys.Control Then
-                                If rf Is Nothing Then
-                                    rf = New QuaveVan.ReplaceFont(AddinCore.Appl)
-                                End If
-                                rf.ShowDialog()
+                                ShowReplaceFont()
                                 cancelDefault = True
                             End If
                         Case "ObjectsUngroup"
@@ -461,6 +458,52 @@ Public Class Addin
                                 End If
                             End If
                         Case "Paste"
+                            InterceptPaste(cancelDefault)
+                        Case "IndentIncrease", "IndentDecrease"
+                            ' The undo point is saved before the indent changes the text.
+                            CommonBL.SaveUndo()
+                            ' +1 increases and -1 decreases the indent. Whether the built-in
+                            ' command is cancelled is decided by HandleTextIndent.
+                            cancelDefault = Hotkeys.HandleTextIndent(If(control.Id = "IndentIncrease", 1, -1), False, False)
+                        Case "ViewSlideShowReadingView", "ViewSlideShowView", "ViewFullScreenView"
+                        Case "ReadingView"
+                    End Select
+                    ' Every intercepted command except RedoOrRepeat clears the remembered command,
+                    ' so a repeat cannot replay an older add-in action.
+                    If control.Id <> "RedoOrRepeat" Then
+                        LastPPPCommand = ""
+                    End If
+                End If
+            Catch ex As Exception
+                ' The innermost exception holds the most specific message, so that one is shown.
+                Dim inx As Exception = ex
+                Do Until inx.InnerException Is Nothing
+                    inx = inx.InnerException
+                Loop
+                CommonBL.MyMsgBox(inx.Message, MsgBoxStyle.Information, "", False, False)
+            Finally
+                ' Usage is counted only when the add-in took over the command (cancelDefault True)
+                ' and no other add-in command is in progress.
+                If AddinCore.CommandInProgress = False Then
+                    If cancelDefault = True Then
+                        ' GetSystemMetrics(SM_SWAPBUTTON) is non-zero when the mouse buttons are
+                        ' swapped, so this reads whichever physical button is the primary one.
+                        ' Only an exact 1 counts as a mouse use.
+                        Dim mouseDown As Boolean = GetAsyncKeyState(If(GetSystemMetrics(SM_SWAPBUTTON) <> 0, Keys.RButton, Keys.LButton)) = 1
+                        Hotkeys.UpdateFunctionCount(control.Id, mouseDown)
+                    End If
+                End If
+            End Try
+        Catch ex As Exception
+            SaveLog("ERRORLOG", LogType.Ribbon, ex.ToString, False)
+        Finally
+            ' Elapsed time is recorded even when the handler throws.
+            Features.Painter.PerfMonitor.AddTime(System.Reflection.MethodBase.GetCurrentMethod().Name, sw.ElapsedMilliseconds)
+        End Try
+    End Sub
+
+    ''' <summary>The paste interception (WPF clipboard formats) in a step of its own, so the other intercepts run without WPF.</summary>
+    Private Sub InterceptPaste(ByRef cancelDefault As Boolean)
                             Try
                                 ' Nothing means the clipboard holds no tabular data. Otherwise the
                                 ' value is a single separator character or a format name, and it
@@ -550,47 +593,14 @@ Public Class Addin
                                 End If
                             Catch
                             End Try
-                        Case "IndentIncrease", "IndentDecrease"
-                            ' The undo point is saved before the indent changes the text.
-                            CommonBL.SaveUndo()
-                            ' +1 increases and -1 decreases the indent. Whether the built-in
-                            ' command is cancelled is decided by HandleTextIndent.
-                            cancelDefault = Hotkeys.HandleTextIndent(If(control.Id = "IndentIncrease", 1, -1), False, False)
-                        Case "ViewSlideShowReadingView", "ViewSlideShowView", "ViewFullScreenView"
-                        Case "ReadingView"
-                    End Select
-                    ' Every intercepted command except RedoOrRepeat clears the remembered command,
-                    ' so a repeat cannot replay an older add-in action.
-                    If control.Id <> "RedoOrRepeat" Then
-                        LastPPPCommand = ""
-                    End If
-                End If
-            Catch ex As Exception
-                ' The innermost exception holds the most specific message, so that one is shown.
-                Dim inx As Exception = ex
-                Do Until inx.InnerException Is Nothing
-                    inx = inx.InnerException
-                Loop
-                CommonBL.MyMsgBox(inx.Message, MsgBoxStyle.Information, "", False, False)
-            Finally
-                ' Usage is counted only when the add-in took over the command (cancelDefault True)
-                ' and no other add-in command is in progress.
-                If AddinCore.CommandInProgress = False Then
-                    If cancelDefault = True Then
-                        ' GetSystemMetrics(SM_SWAPBUTTON) is non-zero when the mouse buttons are
-                        ' swapped, so this reads whichever physical button is the primary one.
-                        ' Only an exact 1 counts as a mouse use.
-                        Dim mouseDown As Boolean = GetAsyncKeyState(If(GetSystemMetrics(SM_SWAPBUTTON) <> 0, Keys.RButton, Keys.LButton)) = 1
-                        Hotkeys.UpdateFunctionCount(control.Id, mouseDown)
-                    End If
-                End If
-            End Try
-        Catch ex As Exception
-            SaveLog("ERRORLOG", LogType.Ribbon, ex.ToString, False)
-        Finally
-            ' Elapsed time is recorded even when the handler throws.
-            Features.Painter.PerfMonitor.AddTime(System.Reflection.MethodBase.GetCurrentMethod().Name, sw.ElapsedMilliseconds)
-        End Try
+    End Sub
+
+    ''' <summary>The font window (WPF) in a step of its own, so the other intercepts run without WPF.</summary>
+    Private Sub ShowReplaceFont()
+                                If rf Is Nothing Then
+                                    rf = New QuaveVan.ReplaceFont(AddinCore.Appl)
+                                End If
+                                rf.ShowDialog()
     End Sub
 
     Public Shared Sub Unauthorized()

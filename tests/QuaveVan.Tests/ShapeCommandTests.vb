@@ -128,6 +128,19 @@ Public Class ShapeCommandTests
         Assert.Equal({left, top}, {boxes(shape).Left, boxes(shape).Top})
     End Sub
 
+    ' J29: PowerPoint's own align buttons are taken over.
+    <Fact>
+    Public Sub TheBuiltInAlignButtonAlignsAsTheAddinDoes()
+        Dim boxes = ThreeBoxes()
+        Settings.AlignToShape = 3
+        SelectShapes(boxes)
+        ' What PowerPoint calls for its own button, which the add-in's ribbon repurposes (a command idMso).
+        Dim cancelDefault As Boolean
+        CType(PowerPointHost.Program.Addin, Global.QuaveVan.Addin).captureShortcutAssignment_button(New PowerPointHost.HostRibbonControl(<command idMso="ObjectsAlignTopSmart"/>), cancelDefault)
+        Assert.True(cancelDefault)
+        Assert.Equal({150.0F, 150.0F, 150.0F}, boxes.Select(Function(b) b.Top))
+    End Sub
+
     ' J30
     <Fact>
     Public Sub AlignmentOptionsAreStoredAndAnOppositeChoiceOffersToChangeTheOther()
