@@ -281,6 +281,9 @@ Public Class ShapeCommandTests
         Click("ObjectsRegroup")
         Assert.Equal(2, sld.Shapes.Count)
         Assert.Contains(sld.Shapes.Cast(Of Shape), Function(s) s.Name = name AndAlso s.Type = MsoShapeType.msoGroup)
+        SelectShapes(sld.Shapes.Cast(Of Shape).ToArray())
+        Click("ObjectsGroup")
+        Assert.Equal({1, 2}, {sld.Shapes.Count, sld.Shapes(1).GroupItems.Count})
     End Sub
 
     ' J38
@@ -331,7 +334,7 @@ Public Class ShapeCommandTests
 
     ' J45
     <Fact>
-    Public Sub SlideFlipMirrorsTheSelectedShapesOrTheWholeSlide()
+    Public Sub SlideFlipMirrorsTheSelectedShapesOrTheWholeSlideAndTurnsText()
         Dim boxes = ThreeBoxes()
         SelectShapes(boxes(1))
         Click("SlideFlipShapeLocation")
@@ -339,6 +342,15 @@ Public Class ShapeCommandTests
         App.ActivePresentation.Slides(1).Select()
         Click("SlideFlipShapeLocation")
         Assert.Equal({900.0F, 100.0F, 680.0F}, boxes.Select(Function(b) b.Left))
+        With boxes(0).TextFrame.TextRange
+            .Text = "Text"
+            .ParagraphFormat.Alignment = PpParagraphAlignment.ppAlignLeft
+            SelectShapes(boxes(0))
+            Click("SlideFlipTextDirection")
+            Assert.Equal(PpParagraphAlignment.ppAlignRight, .Paragraphs(1).ParagraphFormat.Alignment)
+            Assert.Equal(PpDirection.ppDirectionRightToLeft, .Paragraphs(1).ParagraphFormat.TextDirection)
+        End With
+        Assert.Equal(900.0F, boxes(0).Left)
     End Sub
 
     ' J46
