@@ -16,6 +16,8 @@ Public Module Host
             If Not _started Then
                 _started = True
                 Program.Start({})
+                ' The start leaves a window message behind that would close the first modal window.
+                Application.DoEvents()
             End If
             Return Program.App
         End Get

@@ -25,8 +25,6 @@ Public Class ShapeCommandTests
         For Each name In Touched
             _saved(name) = Settings(name)
         Next
-        ' The start leaves a quit message behind that would close the next modal window at once.
-        Application.DoEvents()
         ' The no-fly zone from the settings: 35 left and right, 125 top, 20 bottom of the 960 x 540 slide.
         Settings.AutoNoFlyZone = False
         Settings.noFlyZoneLeftOffset = 35
