@@ -259,7 +259,12 @@ Namespace Features
             Public Function IsMouseDown() As Boolean
                 ' GetAsyncKeyState sets the high bit (&H8000) while the key is down. Virtual key 1
                 ' is the left button and 2 the right.
-                Return ((Addin.GetAsyncKeyState(primaryMouseButton) And pressed) = pressed)
+                Try
+                    Return ((Addin.GetAsyncKeyState(primaryMouseButton) And pressed) = pressed)
+                Catch ex As TypeLoadException
+                    ' No user32 (Dll/EntryPointNotFound: the stand-in host on Mono): no button is held.
+                    Return False
+                End Try
             End Function
 
             ''' <summary>

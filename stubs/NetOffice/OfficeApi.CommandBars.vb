@@ -1,5 +1,5 @@
 ' Stand-in for NetOffice 1.7.3 OfficeApi._CommandBars: ExecuteMso records the built-in command asked for
-' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record.
+' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record (Close Master View is enabled only in a master view).
 
 Namespace NetOffice.OfficeApi
 
@@ -31,7 +31,16 @@ Namespace NetOffice.OfficeApi
         End Sub
 
         Public Function GetEnabledMso(idMso As String) As Boolean
+            If String.Equals(idMso, "MasterViewClose", StringComparison.OrdinalIgnoreCase) AndAlso Not InMasterView() Then Return False
             Return Not DisabledMso.Contains(idMso)
+        End Function
+
+        ''' <summary>Whether the active window shows a master (where "Close Master View" is enabled).</summary>
+        Private Function InMasterView() As Boolean
+            Dim app = FindParent(Of NetOffice.PowerPointApi._Application)()
+            If app Is Nothing OrElse app.Windows.Count = 0 Then Return False
+            Return {NetOffice.PowerPointApi.Enums.PpViewType.ppViewSlideMaster, NetOffice.PowerPointApi.Enums.PpViewType.ppViewTitleMaster,
+                    NetOffice.PowerPointApi.Enums.PpViewType.ppViewHandoutMaster, NetOffice.PowerPointApi.Enums.PpViewType.ppViewNotesMaster}.Contains(app.ActiveWindow.ViewType)
         End Function
 
         Public Function GetPressedMso(idMso As String) As Boolean

@@ -201,6 +201,11 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class LineFormat
+        ''' <summary>A line is drawn solid until a dash is chosen.</summary>
+        Public Sub New()
+            DashStyle = MsoLineDashStyle.msoLineSolid
+        End Sub
+
         Friend Sub CopyFrom(o As LineFormat)
             Visible = o.Visible : Weight = o.Weight : DashStyle = o.DashStyle : Style = o.Style : Transparency = o.Transparency
             BeginArrowheadStyle = o.BeginArrowheadStyle : EndArrowheadStyle = o.EndArrowheadStyle

@@ -595,6 +595,11 @@ Namespace NetOffice.PowerPointApi
             s.SlideIdValue = p.NextSlideId
             p.NextSlideId += 1
             s.CustomLayout = layout
+            ' The background: a shape of its own (not among the slide's shapes), filled in the theme's background colour.
+            Dim bg As New Shape With {.ParentObject = s, .Name = "Background"}
+            bg.Fill.Solid()
+            bg.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorBackground1
+            s.Background = ShapeRange.Create(s, {bg})
             Return s
         End Function
 
@@ -677,6 +682,13 @@ Namespace NetOffice.PowerPointApi
         Public ReadOnly Property SlideNumber As Integer
             Get
                 Return SlideIndex
+            End Get
+        End Property
+
+        ''' <summary>Whether the slide has a notes page (the stand-in's notes page holds one once made).</summary>
+        Public ReadOnly Property HasNotesPage As MsoTriState
+            Get
+                Return If(NotesPage.Count > 0, MsoTriState.msoTrue, MsoTriState.msoFalse)
             End Get
         End Property
 

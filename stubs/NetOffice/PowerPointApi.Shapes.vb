@@ -200,6 +200,31 @@ Namespace NetOffice.PowerPointApi
             Return ShapeRange.Create(ParentObject, added)
         End Function
 
+        ''' <summary>Pastes the clipboard as the data type given (PpPasteDataType): as a picture (bitmap, metafiles,
+        ''' GIF, JPG, PNG) each copied slide or shape becomes one picture of its size; other types paste as Paste.</summary>
+        Public Function PasteSpecial(Optional dataType As Integer = 0) As ShapeRange
+            If dataType < 1 OrElse dataType > 6 Then Return Paste()
+            Dim clip = FindParent(Of _Application)().Clipboard
+            Dim added As New List(Of Shape)
+            If clip.Slides IsNot Nothing Then
+                For Each sld In clip.Slides
+                    added.Add(NewShape(MsoShapeType.msoPicture, CType(-2, MsoAutoShapeType), "Picture", 0, 0, sld.Pres.PageSetup.SlideWidth, sld.Pres.PageSetup.SlideHeight))
+                Next
+            ElseIf clip.Shapes IsNot Nothing Then
+                For Each src In clip.Shapes
+                    added.Add(NewShape(MsoShapeType.msoPicture, CType(-2, MsoAutoShapeType), "Picture", src.Left, src.Top, src.Width, src.Height))
+                Next
+            Else
+                Throw New COMException("Shapes.PasteSpecial : Invalid request.  Clipboard is empty or contains data which may not be pasted here.")
+            End If
+            For Each pic In added
+                pic.HasTextFrame = MsoTriState.msoFalse
+                pic.LockAspectRatio = MsoTriState.msoTrue
+            Next
+            Changed()
+            Return ShapeRange.Create(ParentObject, added)
+        End Function
+
         Public ReadOnly Property Placeholders As Placeholders
             Get
                 Dim p = New Placeholders With {.ParentObject = Me}

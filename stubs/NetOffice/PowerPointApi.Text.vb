@@ -174,7 +174,9 @@ Namespace NetOffice.PowerPointApi
             Dim s = If(start Is Nothing OrElse CInt(start) < 0, 1, CInt(start))
             Dim n = If(length Is Nothing OrElse CInt(length) < 0, If(start Is Nothing OrElse CInt(start) < 0, parts.Count, 1), CInt(length))
             If s = 0 Then s = 1
-            If s > parts.Count OrElse n = 0 Then Return Create(ParentObject, Store, StartPos + Len, 0, unit)
+            If s > parts.Count Then Return Create(ParentObject, Store, StartPos + Len, 0, unit)
+            ' No length: the insertion point before piece s.
+            If n = 0 Then Return Create(ParentObject, Store, parts(s - 1)(0), 0, unit)
             Dim last = Math.Min(parts.Count, s + n - 1)
             Dim b = parts(s - 1)(0)
             Return Create(ParentObject, Store, b, parts(last - 1)(0) + parts(last - 1)(1) - b, unit)
@@ -303,6 +305,19 @@ Namespace NetOffice.PowerPointApi
             Set(value As Integer)
                 For Each p In ParaFormats()
                     p.IndentLevel = value
+                Next
+            End Set
+        End Property
+
+        ''' <summary>The proofing language of the characters: mixed when they differ.</summary>
+        Public Property LanguageID As MsoLanguageID
+            Get
+                Dim vals = CharFormats().Select(Function(f) If(f.Extra.ContainsKey("LanguageID"), CInt(f.Extra("LanguageID")), CInt(MsoLanguageID.msoLanguageIDEnglishUS))).Distinct().ToList()
+                Return If(vals.Count > 1, MsoLanguageID.msoLanguageIDMixed, CType(vals(0), MsoLanguageID))
+            End Get
+            Set(value As MsoLanguageID)
+                For Each f In CharFormats()
+                    f.Extra("LanguageID") = CInt(value)
                 Next
             End Set
         End Property

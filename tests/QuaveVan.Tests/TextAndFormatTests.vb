@@ -1,0 +1,729 @@
+Imports NetOffice.PowerPointApi.Enums
+
+' J40-J44, J48-J68: formatting, inserted shapes and text commands, each clicked as the ribbon does.
+Public Class TextAndFormatTests
+    Implements IDisposable
+
+    ''' <summary>The text settings these commands read; each test starts from their declared defaults and
+    ''' they are put back after it (on Mono a settings save blanks the string settings not read before it).</summary>
+    Private Shared ReadOnly Touched As String() = {"firstTitleFontSize", "restTitleFontSize", "TickCharacter", "TickFont", "TickSize",
+        "TickColor", "CrossCharacter", "CrossFont", "CrossSize"}
+    Private ReadOnly _saved As New Dictionary(Of String, Object)
+
+    Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
+        Get
+            Return Global.QuaveVan.My.MySettings.Default
+        End Get
+    End Property
+
+    Public Sub New()
+        For Each name In Touched
+            _saved(name) = Settings(name)
+            Settings(name) = Settings.Properties(name).DefaultValue
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each name In Touched
+            Settings(name) = _saved(name)
+        Next
+    End Sub
+
+    Private Shared Function Text(slide As Slide, value As String, Optional left As Single = 50, Optional top As Single = 50) As Shape
+        Dim s = slide.Shapes.AddTextbox(MsoTextOrientation.msoTextOrientationHorizontal, left, top, 200, 50)
+        s.TextFrame.TextRange.Text = value
+        Return s
+    End Function
+
+    ''' <summary>Runs the action; a file dialog it opens is given the file, other modal windows are closed.</summary>
+    Private Shared Sub ChoosingFile(file As String, action As Action)
+        Dim t As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                                   Dim all = Controls(f).ToList()
+                                   Dim name = all.OfType(Of Windows.Forms.ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(Windows.Forms.ComboBox) AndAlso c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown)
+                                   If name Is Nothing Then f.Close() : Continue For
+                                   name.Text = file
+                                   all.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Function Controls(parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        Return parent.Controls.Cast(Of Windows.Forms.Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
+    End Function
+
+    Private Shared Function Tagged(slide As Slide, tag As String) As List(Of Shape)
+        Return slide.Shapes.Cast(Of Shape)().Where(Function(s) s.Tags(tag) <> "").ToList()
+    End Function
+
+    ' J40
+    <Fact>
+    Public Sub SetArrowsPutsAnArrowheadOnTheLineEnd()
+        Dim pres = NewDeck()
+        Dim ln = pres.Slides(1).Shapes.AddLine(10, 10, 200, 10)
+        ln.Select()
+        Licensed()
+        Click("SetArrows")
+        Assert.Equal(MsoArrowheadStyle.msoArrowheadTriangle, ln.Line.EndArrowheadStyle)
+        Assert.Equal(MsoArrowheadStyle.msoArrowheadNone, ln.Line.BeginArrowheadStyle)
+    End Sub
+
+    ' J40
+    <Fact>
+    Public Sub SameAngleGivesTheSecondChevronTheFirstOnesAngle()
+        Dim pres = NewDeck()
+        Dim a = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeChevron, 10, 10, 100, 50)
+        Dim b = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeChevron, 200, 10, 100, 50)
+        a.Adjustments(1) = 0.3F
+        b.Adjustments(1) = 0.5F
+        SelectShapes(a, b)
+        Licensed()
+        Click("SameAngle")
+        Assert.Equal(0.3F, b.Adjustments(1), 3)
+    End Sub
+
+    ' J41
+    <Fact>
+    Public Sub RememberPositionThenSetPositionMovesAndSizesTheTarget()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 20, 50, 40)
+        Dim b = Box(pres.Slides(1), 200, 200, 80, 90)
+        a.Select()
+        Licensed()
+        Click("RememberPosition")
+        b.Select()
+        Click("SetPosition")
+        Assert.Equal({10.0F, 20.0F, 50.0F, 40.0F}, {b.Left, b.Top, b.Width, b.Height})
+    End Sub
+
+    ' J42
+    <Fact>
+    Public Sub PaintStylePaintsTheNextSelectedShape()
+        Dim pres = NewDeck()
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50)
+        Dim dst = Box(pres.Slides(1), 100, 10, 50, 50)
+        src.Fill.ForeColor.RGB = RGB(200, 10, 10)
+        src.Line.Weight = 4
+        src.Select()
+        Licensed()
+        Click("PaintStyle")
+        dst.Select()
+        Assert.Equal(RGB(200, 10, 10), dst.Fill.ForeColor.RGB)
+        Assert.Equal(4.0F, dst.Line.Weight)
+    End Sub
+
+    ' J43
+    <Fact>
+    Public Sub ResizeShapeLargerScalesBy110Percent()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 10, 100, 50)
+        a.Select()
+        Licensed()
+        Click("ResizeShapeLarger")
+        Assert.Equal(110.0F, a.Width, 1)
+        Assert.Equal(55.0F, a.Height, 1)
+    End Sub
+
+    ' J44
+    <Fact>
+    Public Sub LineWeightStepsUpAndBackDown()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 10, 100, 50)
+        a.Line.Weight = 1
+        a.Select()
+        Licensed()
+        Click("LineWeightIncrease")
+        Assert.Equal(1.5F, a.Line.Weight)
+        Click("LineWeightDecrease")
+        Assert.Equal(1.0F, a.Line.Weight)
+    End Sub
+
+    ' J44
+    <Fact>
+    Public Sub ToggleDashedBordersDashesTheLine()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 10, 100, 50)
+        a.Select()
+        Licensed()
+        Click("ToggleDashedBorders")
+        Assert.NotEqual(MsoLineDashStyle.msoLineSolid, a.Line.DashStyle)
+    End Sub
+
+    ' J44
+    <Fact>
+    Public Sub GreyscaleSetsTheBlackAndWhiteModeOfTheSlidesShapes()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 10, 100, 50)
+        Licensed()
+        Click("BlackAndWhiteGrayscale")
+        Assert.Equal(MsoBlackWhiteMode.msoBlackWhiteGrayScale, a.BlackWhiteMode)
+    End Sub
+
+    ' J48
+    <Fact>
+    Public Sub ShapeChevronInsertsAChevron()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("ShapeChevron")
+        Assert.Equal(MsoAutoShapeType.msoShapeChevron, pres.Slides(1).Shapes(1).AutoShapeType)
+    End Sub
+
+    ' J48 (first group: PowerPoint's own insert command)
+    <Fact>
+    Public Sub ShapeRectangleRunsPowerPointsInsertCommand()
+        Dim pres = NewDeck()
+        Licensed()
+        App.CommandBars.ExecutedMso.Clear()
+        Click("ShapeRectangle")
+        Assert.Equal({"ShapeRectangle"}, App.CommandBars.ExecutedMso)
+    End Sub
+
+    ' J49
+    <Fact>
+    Public Sub HarveyBallInsertsAndToggleStepsIt()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("HarveyBall50")
+        Dim balls = Tagged(pres.Slides(1), "PP_HARVEYBALL")
+        Assert.Single(balls)
+        Assert.Equal("HarveyBall50", balls(0).Tags("PP_HARVEYBALLTYPE"))
+        Click("HarveyBallToggle")
+        balls = Tagged(pres.Slides(1), "PP_HARVEYBALL")
+        Assert.Single(balls)
+        Assert.Equal("HarveyBall75", balls(0).Tags("PP_HARVEYBALLTYPE"))
+    End Sub
+
+    ' J50
+    <Fact>
+    Public Sub StatusArrowInsertsAndToggleTurnsIt()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("Arrow4")
+        Dim arrows = Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE")
+        Assert.Equal("Arrow4", arrows.Single().Tags("PP_SHAPEIMAGETYPE"))
+        Assert.Equal(45.0F, arrows(0).Rotation)
+        Click("ToggleShape")
+        Assert.Equal("Arrow5", Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE").Single().Tags("PP_SHAPEIMAGETYPE"))
+    End Sub
+
+    ' J51
+    <Fact>
+    Public Sub StickyNoteIsAddedAndDeleted()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("AddStickyNote")
+        Assert.Contains(pres.Slides(1).Shapes.Cast(Of Shape)(), Function(s) s.IsStickyNote)
+        Click("DeleteStickyNote")
+        Assert.DoesNotContain(pres.Slides(1).Shapes.Cast(Of Shape)(), Function(s) s.IsStickyNote)
+    End Sub
+
+    ' J52
+    <Fact>
+    Public Sub StampTogglesAndDeleteRemovesIt()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("AddStamp1")
+        Assert.Single(pres.Slides(1).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp))
+        Click("AddStamp1")
+        Assert.Empty(pres.Slides(1).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp))
+        Click("AddStamp1")
+        Click("DeleteStamp")
+        Assert.Empty(pres.Slides(1).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp))
+    End Sub
+
+    ' J53
+    <Fact>
+    Public Sub FootnoteMagnifierEnlargesTheFootnoteAndRestoresIt()
+        Dim pres = NewDeck()
+        Dim note = Text(pres.Slides(1), "Source: a study", 20, pres.PageSetup.SlideHeight - 30)
+        note.Height = 20
+        note.TextFrame.TextRange.Font.Size = 10
+        Licensed()
+        Click("SetFootnotesButton")
+        Assert.Equal(30.0F, note.TextFrame.TextRange.Font.Size)
+        Assert.Equal("ON", pres.Slides(1).Tags("ENLARGED_FOOTNOTE"))
+        Click("SetFootnotesButton")
+        Assert.Equal(10.0F, note.TextFrame.TextRange.Font.Size)
+        Assert.Equal(20.0F, note.Height)
+    End Sub
+
+    ' J54
+    <Fact>
+    Public Sub CamouflageCoversTheFirstSlideAndIsRemovedAgain()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("Camouflage")
+        Assert.Single(Tagged(pres.Slides(1), "CAMOUFLAGE"))
+        Assert.Equal("Y", pres.Tags("CAMOUFLAGE"))
+        Click("Camouflage")
+        Assert.Empty(Tagged(pres.Slides(1), "CAMOUFLAGE"))
+    End Sub
+
+    ' J55
+    <Fact>
+    Public Sub ImportImagesAddsASlideTitledWithEachImage()
+        Dim pres = NewDeck()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "QuaveVanPicture.png")
+        Using bmp As New Drawing.Bitmap(40, 30)
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Licensed()
+        ChoosingFile(file, Sub() Click("ImportImagesToSlides"))
+        Assert.Equal(2, pres.Slides.Count)
+        Assert.Equal("QuaveVanPicture", pres.Slides(2).Shapes.Title.TextFrame.TextRange.Text)
+        Assert.Single(pres.Slides(2).Shapes.Cast(Of Shape)().Where(Function(s) s.Type = MsoShapeType.msoPicture))
+    End Sub
+
+    ' J56
+    <Fact>
+    Public Sub CreateMiniSlideTilesTheCopiedSlidesAsPictures()
+        Dim pres = NewDeck(3)
+        pres.Slides.Range({2, 3}).Copy()
+        pres.Slides(1).Select()
+        Licensed()
+        Click("CreateMiniSlide")
+        Dim pics = pres.Slides(1).Shapes.Cast(Of Shape)().Where(Function(s) s.Type = MsoShapeType.msoPicture).ToList()
+        Assert.Equal(2, pics.Count)
+        Assert.True(pics(1).Left >= pics(0).Left + pics(0).Width)
+    End Sub
+
+    ' J57
+    <Fact>
+    Public Sub WrapAndResizeButtonsSetTheTextFrame()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Hello")
+        t.Select()
+        Licensed()
+        Click("AutosizeToggle")
+        Assert.Equal(MsoAutoSize.msoAutoSizeTextToFitShape, t.TextFrame2.AutoSize)
+        Click("NoWordWrap")
+        Assert.Equal(MsoTriState.msoFalse, t.TextFrame.WordWrap)
+        Click("WordWrap")
+        Assert.Equal(MsoTriState.msoTrue, t.TextFrame.WordWrap)
+        Click("NoResize")
+        Assert.Equal(PpAutoSize.ppAutoSizeNone, t.TextFrame.AutoSize)
+        Click("Resize")
+        Assert.Equal(PpAutoSize.ppAutoSizeShapeToFitText, t.TextFrame.AutoSize)
+    End Sub
+
+    ' J58
+    <Fact>
+    Public Sub TextAlignBottomAnchorsTheText()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Hello")
+        t.Select()
+        Licensed()
+        Click("TextAlignBottom")
+        Assert.Equal(MsoVerticalAnchor.msoAnchorBottom, t.TextFrame.VerticalAnchor)
+    End Sub
+
+    ' J59
+    <Fact>
+    Public Sub SetBullets2AppliesTheSecondSavedStyle()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Point")
+        Licensed()
+        Dim kept = AddinCore.PTR.savedBullets(1)
+        AddinCore.PTR.savedBullets(1) = New BulletItem With {.IndentLevel = 2, .Character = 8211, .LeftIndent = 54, .FirstLineIndent = -18}
+        Try
+            t.Select()
+            Click("SetBullets2")
+        Finally
+            AddinCore.PTR.savedBullets(1) = kept
+        End Try
+        Dim para = t.TextFrame.TextRange.Paragraphs(1)
+        Assert.Equal(2, para.IndentLevel)
+        Assert.Equal(8211, para.ParagraphFormat.Bullet.Character)
+        Assert.Equal(54.0F, t.TextFrame2.TextRange.Paragraphs(1).ParagraphFormat.LeftIndent)
+    End Sub
+
+    ' J60
+    <Fact>
+    Public Sub SetTickPutsATickBulletAndSetCrossACross()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Done")
+        t.Select()
+        Licensed()
+        Click("SetTick")
+        Dim bullet = t.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet
+        Assert.Equal(MsoTriState.msoTrue, bullet.Visible)
+        Assert.Equal(CInt(Settings.TickCharacter), bullet.Character)
+        Click("SetCross")
+        Assert.Equal(CInt(Settings.CrossCharacter), t.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.Character)
+    End Sub
+
+    ' J61
+    <Fact>
+    Public Sub ChangeCaseChangesTheText()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "hello world")
+        t.Select()
+        Licensed()
+        Click("ChangeCase")
+        Assert.NotEqual("hello world", t.TextFrame.TextRange.Text)
+        Assert.Equal("hello world", t.TextFrame.TextRange.Text.ToLower())
+    End Sub
+
+    ' J62
+    <Fact>
+    Public Sub SetSuperscriptTogglesTheSelectedCharacter()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "x2")
+        t.TextFrame.TextRange.Characters(2, 1).Select()
+        Licensed()
+        Click("SetSuperscript")
+        Assert.Equal(MsoTriState.msoTrue, t.TextFrame.TextRange.Characters(2, 1).Font.Superscript)
+        Assert.Equal(MsoTriState.msoFalse, t.TextFrame.TextRange.Characters(1, 1).Font.Superscript)
+        Click("SetSuperscript")
+        Assert.Equal(MsoTriState.msoFalse, t.TextFrame.TextRange.Characters(2, 1).Font.Superscript)
+    End Sub
+
+    ' J62
+    <Fact>
+    Public Sub MergeTextJoinsTwoShapesIntoOne()
+        Dim pres = NewDeck()
+        Dim a = Text(pres.Slides(1), "A")
+        Dim b = Text(pres.Slides(1), "B", 50, 150)
+        SelectShapes(a, b)
+        Licensed()
+        Click("MergeText")
+        Assert.Equal(1, pres.Slides(1).Shapes.Count)
+        Assert.Equal("A" & vbCr & "B", pres.Slides(1).Shapes(1).TextFrame.TextRange.Text)
+    End Sub
+
+    ' J62
+    <Fact>
+    Public Sub SplitJoinSplitsParagraphsIntoShapes()
+        Dim pres = NewDeck()
+        Dim a = Text(pres.Slides(1), "One" & vbCr & "Two")
+        a.Select()
+        Licensed()
+        Click("SplitJoin")
+        Dim texts = pres.Slides(1).Shapes.Cast(Of Shape)().Select(Function(s) s.TextFrame.TextRange.Text).OrderBy(Function(x) x).ToList()
+        Assert.Equal({"One", "Two"}, texts)
+    End Sub
+
+    ' J62
+    <Fact>
+    Public Sub DeleteTextBlanksTheSelectedShapesText()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Secret")
+        t.Select()
+        Licensed()
+        ' The start leaves a quit message behind that would close the next modal window at once.
+        Windows.Forms.Application.DoEvents()
+        Answering("OK", Sub() Click("DeleteText"))
+        Assert.Equal("", t.TextFrame.TextRange.Text)
+    End Sub
+
+    ' J63
+    <Fact>
+    Public Sub ColorBoldTextColoursOnlyTheBoldRun()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "plain bold")
+        t.TextFrame.TextRange.Font.Color.RGB = 0
+        t.TextFrame.TextRange.Characters(7, 4).Font.Bold = MsoTriState.msoTrue
+        t.Select()
+        Licensed()
+        Click("ColorBoldTextAccent2")
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent2, t.TextFrame.TextRange.Characters(7, 4).Font.Color.ObjectThemeColor)
+        Assert.Equal(0, t.TextFrame.TextRange.Characters(1, 5).Font.Color.RGB)
+    End Sub
+
+    ' J64
+    <Fact>
+    Public Sub AlignTopAndGroupAlignsAndGroups()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 30, 50, 50)
+        Dim b = Box(pres.Slides(1), 100, 80, 50, 50)
+        SelectShapes(a, b)
+        Licensed()
+        Click("AlignTopAndGroup")
+        Assert.Equal(1, pres.Slides(1).Shapes.Count)
+        Assert.Equal(MsoShapeType.msoGroup, pres.Slides(1).Shapes(1).Type)
+        Assert.Equal(30.0F, pres.Slides(1).Shapes(1).Top)
+    End Sub
+
+    ' J64
+    <Fact>
+    Public Sub PasteUnformattedAddsTheClipboardTextToTheShape()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Start ")
+        Windows.Forms.Clipboard.SetText("pasted")
+        t.Select()
+        Licensed()
+        Click("PasteUnformatted")
+        Assert.Equal("Start pasted", t.TextFrame.TextRange.Text)
+    End Sub
+
+    ' J65
+    <Fact>
+    Public Sub SetLanguageAllSetsTheDefaultLanguageOnTheText()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Colour")
+        t.TextFrame.TextRange.LanguageID = MsoLanguageID.msoLanguageIDFrench
+        pres.DefaultLanguageID = MsoLanguageID.msoLanguageIDEnglishUK
+        Licensed()
+        Click("SetLanguageAll")
+        Assert.Equal(MsoLanguageID.msoLanguageIDEnglishUK, t.TextFrame.TextRange.LanguageID)
+    End Sub
+
+    ' J66: the Replace Fonts window is WPF; its find/replace engine (ReplaceFont.FindReplace) is reached
+    ' only from that window's view model, so the job is followed through the code.
+
+    ' J67
+    <Fact>
+    Public Sub FormatTitleSetsTheTitleSizeFromTheSettings()
+        Dim pres = NewDeck(0)
+        Dim sld = pres.Slides.Add(1, PpSlideLayout.ppLayoutTitleOnly)
+        sld.Select()
+        sld.Shapes.Title.TextFrame.TextRange.Text = "A title"
+        Licensed()
+        Click("FormatTitle")
+        Assert.Equal(CSng(Val(Settings.firstTitleFontSize)), sld.Shapes.Title.TextFrame.TextRange.Font.Size)
+    End Sub
+
+    ' J68
+    <Fact>
+    Public Sub MarginsNoneClearsTheTextFrameMargins()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Hello")
+        t.Select()
+        Licensed()
+        Click("MarginsNone")
+        Assert.Equal({0.0F, 0.0F, 0.0F, 0.0F}, {t.TextFrame.MarginLeft, t.TextFrame.MarginRight, t.TextFrame.MarginTop, t.TextFrame.MarginBottom})
+    End Sub
+    ' ---- The rules these commands rest on ----
+
+    <Fact>
+    Public Sub TextCommandsStayBehindTheLicenceChecks()
+        Dim pres = NewDeck()
+        Dim a = Text(pres.Slides(1), "A")
+        Dim b = Text(pres.Slides(1), "B", 50, 150)
+        SelectShapes(a, b)
+        Unlicensed()
+        Windows.Forms.Application.DoEvents()
+        Dim prompts = Answering("No", Sub() Click("MergeText"))
+        Assert.Contains(prompts, Function(p) p.Contains("not available"))
+        Licensed()
+        LicenceMgt.licenceType = 0
+        Assert.Empty(Answering("No", Sub() Click("MergeText")))
+        Assert.Equal(2, pres.Slides(1).Shapes.Count)
+        Assert.Equal("A", a.TextFrame.TextRange.Text)
+    End Sub
+
+    <Fact>
+    Public Sub LineWeightStepsAMixedSelectionTogetherAndBelowTheLadderHidesTheLine()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 10, 50, 50)
+        Dim b = Box(pres.Slides(1), 100, 10, 50, 50)
+        Dim hidden = Box(pres.Slides(1), 200, 10, 50, 50)
+        a.Line.Weight = 1
+        b.Line.Weight = 3
+        hidden.Line.Visible = MsoTriState.msoFalse
+        SelectShapes(a, b, hidden)
+        Licensed()
+        Click("LineWeightIncrease")
+        Assert.Equal({1.5F, 1.5F}, {a.Line.Weight, b.Line.Weight})
+        Assert.Equal(MsoTriState.msoFalse, hidden.Line.Visible)
+        a.Line.Weight = 0.25F
+        a.Select()
+        Click("LineWeightDecrease")
+        Assert.Equal(0.0F, a.Line.Weight)
+        Assert.Equal(MsoTriState.msoFalse, a.Line.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub SetArrowsCyclesEndBeginBothNone()
+        Dim pres = NewDeck()
+        Dim ln = pres.Slides(1).Shapes.AddLine(10, 10, 200, 10)
+        ln.Select()
+        Licensed()
+        Dim seen As New List(Of String)
+        For i = 1 To 4
+            Click("SetArrows")
+            seen.Add(CInt(ln.Line.BeginArrowheadStyle) & "," & CInt(ln.Line.EndArrowheadStyle))
+        Next
+        Dim tri = CInt(MsoArrowheadStyle.msoArrowheadTriangle), none = CInt(MsoArrowheadStyle.msoArrowheadNone)
+        Assert.Equal({none & "," & tri, tri & "," & none, tri & "," & tri, none & "," & none}, seen)
+    End Sub
+
+    <Fact>
+    Public Sub HarveyBallToggleWrapsAndReplacesInPlace()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("HarveyBall100")
+        Dim full = Tagged(pres.Slides(1), "PP_HARVEYBALL").Single()
+        full.Left = 100
+        full.Top = 200
+        full.Select()
+        Click("HarveyBallToggle")
+        Dim empty = Tagged(pres.Slides(1), "PP_HARVEYBALL").Single()
+        Assert.Equal("HarveyBall00", empty.Tags("PP_HARVEYBALLTYPE"))
+        Assert.Equal({110.0F, 210.0F}, {empty.Left + empty.Width / 2, empty.Top + empty.Height / 2})
+    End Sub
+
+    <Fact>
+    Public Sub ToggleShapeLeavesOtherShapesAlone()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 10, 50, 50)
+        a.Select()
+        Licensed()
+        Windows.Forms.Application.DoEvents()
+        Dim seen = Answering("OK", Sub() Click("ToggleShape"))
+        Assert.Contains(seen, Function(x) x.Contains("Harvey ball or status indicator"))
+        Assert.Equal(1, pres.Slides(1).Shapes.Count)
+        Assert.Equal(MsoAutoShapeType.msoShapeRectangle, pres.Slides(1).Shapes(1).AutoShapeType)
+    End Sub
+
+    <Fact>
+    Public Sub ThePainterPaintsOneTargetAndAnotherCommandStopsIt()
+        Dim pres = NewDeck()
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50)
+        Dim first = Box(pres.Slides(1), 100, 10, 50, 50)
+        Dim second = Box(pres.Slides(1), 200, 10, 50, 50)
+        Dim third = Box(pres.Slides(1), 300, 10, 50, 50)
+        src.Fill.ForeColor.RGB = RGB(200, 10, 10)
+        src.Select()
+        Licensed()
+        Click("PaintStyle")
+        first.Select()
+        second.Select()
+        Assert.Equal(RGB(200, 10, 10), first.Fill.ForeColor.RGB)
+        Assert.NotEqual(RGB(200, 10, 10), second.Fill.ForeColor.RGB)
+        src.Select()
+        Click("PaintStyle")
+        Click("SetArrows")
+        third.Select()
+        Assert.NotEqual(RGB(200, 10, 10), third.Fill.ForeColor.RGB)
+    End Sub
+
+    <Fact>
+    Public Sub ThePainterFromTheKeyboardPaintsTheFirstSelectedOntoTheOthersAtOnce()
+        Dim pres = NewDeck()
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50)
+        Dim dst = Box(pres.Slides(1), 100, 10, 50, 50)
+        src.Fill.ForeColor.RGB = RGB(10, 200, 10)
+        src.Line.Weight = 5
+        SelectShapes(src, dst)
+        Licensed()
+        AddinCore.ButtonActions("PaintStyle")
+        Assert.Equal(RGB(10, 200, 10), dst.Fill.ForeColor.RGB)
+        Assert.Equal(5.0F, dst.Line.Weight)
+        Assert.False(Features.Painter.StickyPainter)
+    End Sub
+
+    <Fact>
+    Public Sub SplitJoinAtTheCursorSplitsTheShapeThereAndMergeKeepsRunFormat()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "One" & vbCr & "Two")
+        t.TextFrame.TextRange.Characters(5, 0).Select()
+        Licensed()
+        Click("SplitJoin")
+        Assert.Equal(2, pres.Slides(1).Shapes.Count)
+        Dim lower = pres.Slides(1).Shapes(2)
+        Assert.Equal("One", t.TextFrame.TextRange.Text)
+        Assert.Equal("Two", lower.TextFrame.TextRange.Text)
+        Assert.Equal(t.Top + t.Height, lower.Top)
+        lower.TextFrame.TextRange.Font.Bold = MsoTriState.msoTrue
+        SelectShapes(t, lower)
+        Click("MergeText")
+        Assert.Equal("One" & vbCr & "Two", t.TextFrame.TextRange.Text)
+        Assert.Equal(MsoTriState.msoFalse, t.TextFrame.TextRange.Paragraphs(1).Font.Bold)
+        Assert.Equal(MsoTriState.msoTrue, t.TextFrame.TextRange.Paragraphs(2).Font.Bold)
+    End Sub
+
+    <Fact>
+    Public Sub RememberedParagraphStylesApplyToAnotherShapeAndToIndentIncrease()
+        Dim pres = NewDeck()
+        Dim model = Text(pres.Slides(1), "Level one" & vbCr & "Level two")
+        model.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.Visible = MsoTriState.msoTrue
+        model.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.Character = 9632
+        model.TextFrame.TextRange.Paragraphs(2).IndentLevel = 2
+        model.TextFrame2.TextRange.Paragraphs(2).ParagraphFormat.LeftIndent = 40
+        Dim target = Text(pres.Slides(1), "Point", 50, 200)
+        Dim kept = AddinCore.PTR.savedBullets.ToList()
+        Dim keptOverride = Settings.changeBulletLevelsWhenSettingIndents
+        Licensed()
+        Try
+            model.Select()
+            Click("RememberBullets")
+            target.Select()
+            Click("SetBullets1")
+            Assert.Equal(9632, target.TextFrame.TextRange.ParagraphFormat.Bullet.Character)
+            Settings.changeBulletLevelsWhenSettingIndents = True
+            Click("IndentIncrease")
+            Assert.Equal(2, target.TextFrame.TextRange.IndentLevel)
+            Assert.Equal(40.0F, target.TextFrame2.TextRange.ParagraphFormat.LeftIndent)
+        Finally
+            Settings.changeBulletLevelsWhenSettingIndents = keptOverride
+            AddinCore.PTR.savedBullets.Clear()
+            AddinCore.PTR.savedBullets.AddRange(kept)
+            AddinCore.PTR.savedBullets.SaveSettings()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SetTickTwiceTakesTheTickAway()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Done")
+        t.Select()
+        Licensed()
+        Click("SetTick")
+        Click("SetTick")
+        Assert.Equal(MsoTriState.msoFalse, t.TextFrame.TextRange.ParagraphFormat.Bullet.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ColorBoldTextOnASlideLeavesTheTitleAlone()
+        Dim pres = NewDeck(0)
+        Dim sld = pres.Slides.Add(1, PpSlideLayout.ppLayoutTitleOnly)
+        sld.Shapes.Title.TextFrame.TextRange.Text = "Title"
+        sld.Shapes.Title.TextFrame.TextRange.Font.Bold = MsoTriState.msoTrue
+        Dim body = Text(sld, "Bold")
+        body.TextFrame.TextRange.Font.Bold = MsoTriState.msoTrue
+        sld.Select()
+        Licensed()
+        Click("ColorBoldTextAccent3")
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent3, body.TextFrame.TextRange.Font.Color.ObjectThemeColor)
+        Assert.NotEqual(MsoThemeColorIndex.msoThemeColorAccent3, sld.Shapes.Title.TextFrame.TextRange.Font.Color.ObjectThemeColor)
+    End Sub
+
+    <Fact>
+    Public Sub SetPositionGivesExtraTargetsTheLastRememberedPlace()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 20, 50, 40)
+        Dim b = Box(pres.Slides(1), 100, 120, 60, 30)
+        Dim c = Box(pres.Slides(1), 300, 300, 10, 10)
+        Dim d = Box(pres.Slides(1), 400, 300, 10, 10)
+        Dim e = Box(pres.Slides(1), 500, 300, 10, 10)
+        SelectShapes(a, b)
+        Licensed()
+        Click("RememberPosition")
+        SelectShapes(c, d, e)
+        Click("SetPosition")
+        Assert.Equal({10.0F, 20.0F, 50.0F, 40.0F}, {c.Left, c.Top, c.Width, c.Height})
+        Assert.Equal({100.0F, 120.0F, 60.0F, 30.0F}, {d.Left, d.Top, d.Width, d.Height})
+        Assert.Equal({100.0F, 120.0F, 60.0F, 30.0F}, {e.Left, e.Top, e.Width, e.Height})
+    End Sub
+
+    <Fact>
+    Public Sub DeleteStampRemovesTheStampsOfEverySlide()
+        Dim pres = NewDeck(2)
+        pres.Slides.Range({1, 2}).Select()
+        Licensed()
+        Click("AddStamp2")
+        Assert.All({1, 2}, Sub(i) Assert.Single(pres.Slides(i).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp)))
+        pres.Slides(1).Select()
+        Click("DeleteStamp")
+        Assert.All({1, 2}, Sub(i) Assert.Empty(pres.Slides(i).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp)))
+    End Sub
+End Class
