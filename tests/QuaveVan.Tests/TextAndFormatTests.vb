@@ -4,10 +4,10 @@ Imports NetOffice.PowerPointApi.Enums
 Public Class TextAndFormatTests
     Implements IDisposable
 
-    ''' <summary>The text settings these commands read; each test starts from their declared defaults and
-    ''' they are put back after it (on Mono a settings save blanks the string settings not read before it).</summary>
+    ''' <summary>The text settings these commands read; they are put back after each test, which starts from
+    ''' the declared defaults of the text ones (on Mono a settings save blanks the string settings not read before it).</summary>
     Private Shared ReadOnly Touched As String() = {"firstTitleFontSize", "restTitleFontSize", "TickCharacter", "TickFont", "TickSize",
-        "TickColor", "CrossCharacter", "CrossFont", "CrossSize"}
+        "TickColor", "CrossCharacter", "CrossFont", "CrossSize", "ReplaceTextMode", "ReplaceTextRedactChar"}
     Private ReadOnly _saved As New Dictionary(Of String, Object)
 
     Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
@@ -19,7 +19,7 @@ Public Class TextAndFormatTests
     Public Sub New()
         For Each name In Touched
             _saved(name) = Settings(name)
-            Settings(name) = Settings.Properties(name).DefaultValue
+            If Settings.Properties(name).PropertyType Is GetType(String) Then Settings(name) = Settings.Properties(name).DefaultValue
         Next
     End Sub
 
@@ -316,13 +316,16 @@ Public Class TextAndFormatTests
 
     ' J58
     <Fact>
-    Public Sub TextAlignBottomAnchorsTheText()
+    Public Sub TextAlignBottomAnchorsTheTextAndAlignLeftRunsPowerPointsOwn()
         Dim pres = NewDeck()
         Dim t = Text(pres.Slides(1), "Hello")
         t.Select()
         Licensed()
         Click("TextAlignBottom")
         Assert.Equal(MsoVerticalAnchor.msoAnchorBottom, t.TextFrame.VerticalAnchor)
+        App.CommandBars.ExecutedMso.Clear()
+        Click("AlignLeft")
+        Assert.Equal({"AlignLeft"}, App.CommandBars.ExecutedMso)
     End Sub
 
     ' J59
@@ -726,4 +729,35 @@ Public Class TextAndFormatTests
         Click("DeleteStamp")
         Assert.All({1, 2}, Sub(i) Assert.Empty(pres.Slides(i).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp)))
     End Sub
+    <Fact>
+    Public Sub DeleteTextRedactsLetterByLetterAndKeepsTheSpaces()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Top secret")
+        t.Select()
+        Settings.ReplaceTextMode = 4
+        Licensed()
+        Windows.Forms.Application.DoEvents()
+        Answering("OK", Sub() Click("DeleteText"))
+        Assert.Equal("xxx xxxxxx", t.TextFrame.TextRange.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindNextStickyNoteGoesThroughTheSlidesAndWrapsRound()
+        Dim pres = NewDeck(2)
+        Licensed()
+        pres.Slides(1).Select()
+        Click("AddStickyNote")
+        pres.Slides(2).Select()
+        Click("AddStickyNote")
+        Dim notes = {1, 2}.Select(Function(i) pres.Slides(i).Shapes.Cast(Of Shape)().Single(Function(s) s.IsStickyNote)).ToList()
+        pres.Slides(1).Select()
+        Dim found As New List(Of Shape)
+        Windows.Forms.Application.DoEvents()
+        For i = 1 To 3
+            Answering("OK", Sub() Click("FindNextStickyNote"))
+            found.Add(App.ActiveWindow.Selection.ShapeRange(1))
+        Next
+        Assert.Equal({notes(0), notes(1), notes(0)}, found)
+    End Sub
+
 End Class
