@@ -60,6 +60,11 @@ Public Class TextAndFormatTests
         Return parent.Controls.Cast(Of Windows.Forms.Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
     End Function
 
+    ''' <summary>The stamps load in the background at the start; waits until they are there.</summary>
+    Private Shared Sub StampsLoaded()
+        Threading.SpinWait.SpinUntil(Function() BL.RibbonIcon.Stamps.Count > 0, 5000)
+    End Sub
+
     Private Shared Function Tagged(slide As Slide, tag As String) As List(Of Shape)
         Return slide.Shapes.Cast(Of Shape)().Where(Function(s) s.Tags(tag) <> "").ToList()
     End Function
@@ -230,6 +235,7 @@ Public Class TextAndFormatTests
     Public Sub StampTogglesAndDeleteRemovesIt()
         Dim pres = NewDeck()
         Licensed()
+        StampsLoaded()
         Click("AddStamp1")
         Assert.Single(pres.Slides(1).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp))
         Click("AddStamp1")
@@ -723,6 +729,7 @@ Public Class TextAndFormatTests
         Dim pres = NewDeck(2)
         pres.Slides.Range({1, 2}).Select()
         Licensed()
+        StampsLoaded()
         Click("AddStamp2")
         Assert.All({1, 2}, Sub(i) Assert.Single(pres.Slides(i).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp)))
         pres.Slides(1).Select()
@@ -758,6 +765,55 @@ Public Class TextAndFormatTests
             found.Add(App.ActiveWindow.Selection.ShapeRange(1))
         Next
         Assert.Equal({notes(0), notes(1), notes(0)}, found)
+    End Sub
+
+    <Fact>
+    Public Sub TheTablePainterCopiesCellFillsAndRememberedTablesGiveTheirColumnWidths()
+        Dim pres = NewDeck()
+        Dim src = pres.Slides(1).Shapes.AddTable(2, 2, 10, 10, 200, 80)
+        Dim dst = pres.Slides(1).Shapes.AddTable(2, 2, 10, 200, 300, 80)
+        src.Table.Cell(1, 1).Shape.Fill.ForeColor.RGB = RGB(255, 0, 0)
+        src.Table.Columns(1).Width = 150
+        src.Table.Columns(2).Width = 50
+        src.Select()
+        Licensed()
+        Click("PaintTableFormat")
+        dst.Select()
+        Assert.Equal(RGB(255, 0, 0), dst.Table.Cell(1, 1).Shape.Fill.ForeColor.RGB)
+        src.Select()
+        Click("RememberPosition")
+        dst.Select()
+        Click("SetPosition")
+        Assert.Equal({150.0F, 50.0F}, {dst.Table.Columns(1).Width, dst.Table.Columns(2).Width})
+    End Sub
+
+    <Fact>
+    Public Sub ColorBoldTextSkipsAShapeFilledInThatColour()
+        Dim pres = NewDeck()
+        Dim filled = Box(pres.Slides(1), 10, 10, 200, 50)
+        filled.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent2
+        filled.TextFrame.TextRange.Text = "Bold"
+        filled.TextFrame.TextRange.Font.Bold = MsoTriState.msoTrue
+        filled.TextFrame.TextRange.Font.Color.RGB = 0
+        filled.Select()
+        Licensed()
+        Click("ColorBoldTextAccent2")
+        Assert.Equal(0, filled.TextFrame.TextRange.Font.Color.RGB)
+        Click("ColorBoldTextAccent3")
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent3, filled.TextFrame.TextRange.Font.Color.ObjectThemeColor)
+    End Sub
+
+    <Fact>
+    Public Sub ReapplyInsertsTheLastHarveyBallAndArrowChosen()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("HarveyBall25")
+        Click("Arrow2")
+        pres.Slides(1).Select()
+        Click("HarveyBallReapply")
+        Click("ArrowReapply")
+        Assert.Equal(2, Tagged(pres.Slides(1), "PP_HARVEYBALL").Where(Function(s) s.Tags("PP_HARVEYBALLTYPE") = "HarveyBall25").Count())
+        Assert.Equal(2, Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE").Where(Function(s) s.Tags("PP_SHAPEIMAGETYPE") = "Arrow2").Count())
     End Sub
 
 End Class
