@@ -15,6 +15,10 @@ Public Module Host
         Get
             If Not _started Then
                 _started = True
+                ' Mono saves a setting that was never read as empty: read them all once first.
+                For Each p As System.Configuration.SettingsProperty In QuaveVan.My.MySettings.Default.Properties
+                    Dim v = QuaveVan.My.MySettings.Default(p.Name)
+                Next
                 Program.Start({})
                 ' The start leaves a window message behind that would close the first modal window.
                 Application.DoEvents()
