@@ -467,7 +467,7 @@ Namespace GUI
             Private _G As Byte
             Private _B As Byte
 
-            Private __color As Object ' a WPF Color, held as Object so the class loads where WPF is missing
+            Private __color As Color
             Private isColor As Boolean = True
             ''' <summary>
             ''' In colour mode the WPF Color is the source. After any byte setter the value is
