@@ -169,9 +169,9 @@ Partial Public Class AddinCore
                     End Try
                     ' Reached only after the exception above has been logged.
                     GoTo windowIsNothing
-                Case "EnableValvaRenShortcuts"
+                Case "EnableMcKShortcuts"
                     Return Config.IxraTraKeys
-                Case "EnableCydafenShortcuts"
+                Case "EnableBainShortcuts"
                     Return Config.CydafenKeys
                 Case "AlignOptionSlideEdge"
                     Return ShapeTaskpane.BL.CoreShapeTools.AlignToSlide = ShapeTaskpane.BL.CoreShapeTools.AlignToSlideOptions.Slide

@@ -172,7 +172,7 @@ Partial Public Class AddinCore
                             GetEnabled = LicenceMgt.IsChartsEnabled()
                         Case "ChartPaneToggle", "ChartPaneToggle2"
                             GetEnabled = LicenceMgt.IsChartsEnabled()
-                        Case "Shortcuts", "ShowShortcutConfig", "ShowShortcutConfig2", "ShortcutHelp", "EnableValvaRenShortcuts", "EnableCydafenShortcuts"
+                        Case "Shortcuts", "ShowShortcutConfig", "ShowShortcutConfig2", "ShortcutHelp", "EnableMcKShortcuts", "EnableBainShortcuts"
                             GetEnabled = Hotkeys.FeatureToggle
                         Case "ShowShortcutOutput", "EditShortcuts"
                             Select Case LicenceMgt.GetLicenceMode

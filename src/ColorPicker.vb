@@ -11,7 +11,7 @@ Public Class ColorPicker
 
     Private bActivePicking As Boolean = True
     Friend _ScreenShot As Bitmap = Nothing
-    Dim selectedColor As Object ' a WPF Color, held as Object so the form (and My.Forms) loads where WPF is missing
+    Dim selectedColor As System.Windows.Media.Color
     Dim drawingColor As Color
 
     Const selectedMsg = vbCrLf & "Selected color:"

@@ -89,9 +89,139 @@ Public Class SettingsAndShortcutTests
         Assert.Equal("TemplateBox", made.Slides(1).Shapes(1).Name)
     End Sub
 
+    <Fact>
+    Public Sub ADefaultShortcutKeyRunsItsCommandOnTheSelectedShapes()
+        Dim pres = NewDeck()
+        Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
+        SelectShapes(r1, r2)
+        Licensed()
+        QuaveVan.My.Settings.enableShortcuts = True
+        Assert.True(Hotkeys.KeyPressed(Keys.L, alt:=True, ctrl:=True, shift:=True))
+        Assert.Equal(10.0F, r2.Left)
+    End Sub
+
+    <Fact>
+    Public Sub AKeyAssignedInTheShortcutManagerRunsItsCommand()
+        Dim pres = NewDeck()
+        Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
+        SelectShapes(r1, r2)
+        Licensed(LicenceMgt.LicenceMode.Plus)
+        QuaveVan.My.Settings.enableShortcuts = True
+        Driving(Sub() Click("EditShortcuts"))
+        Dim sm = Application.OpenForms.OfType(Of ShortcutManager)().Single(Function(f) f.Visible)
+        sm.tbSearch.Text = "StackHorizontal"
+        WaitFor(Function() sm.lbFilteredList.Items.Count > 0)
+        sm.lbFilteredList.SelectedIndex = sm.lbFilteredList.Items.Cast(Of Object)().ToList().FindIndex(Function(i) i.ToString().EndsWith("[StackHorizontal]"))
+        sm.tbNewShortcutKeys.Focus()
+        WaitFor(Function() Hotkeys.CaptureNewKeys)
+        Assert.True(Hotkeys.KeyPressed(Keys.F9, alt:=True, ctrl:=True, shift:=True))
+        Assert.Equal(100.0F, r2.Left)
+        Assert.Equal("Ctrl+Alt+Shift+F9", sm.tbNewShortcutKeys.Text)
+        ' A click moves the focus to the button, out of the key box.
+        sm.btnAssignShortcut.Focus()
+        WaitFor(Function() Not Hotkeys.CaptureNewKeys)
+        Driving(Sub() sm.btnAssignShortcut.PerformClick())
+        sm.btnClose.PerformClick()
+        Assert.True(Hotkeys.KeyPressed(Keys.F9, alt:=True, ctrl:=True, shift:=True))
+        Assert.Equal(60.0F, r2.Left)
+    End Sub
+
+    <Fact>
+    Public Sub TheBainKeySetMapsItsKeysShowsOnTheRibbonAndTheManagersResetBringsTheDefaultsBack()
+        Dim pres = NewDeck()
+        Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
+        SelectShapes(r1, r2)
+        Licensed(LicenceMgt.LicenceMode.Plus)
+        QuaveVan.My.Settings.enableShortcuts = True
+        Config.BainKeys = False
+        Dim seen = Driving(Sub() Click("EnableBainShortcuts"), Sub(f) Press(f, "Yes"))
+        Assert.Contains(seen, Function(s) s.Contains("Enable the Bain shortcut keys?"))
+        Assert.True(RibbonPressed("EnableBainShortcuts"))
+        Assert.True(Hotkeys.KeyPressed(Keys.D1, alt:=False, ctrl:=True, shift:=True))
+        Assert.Equal(10.0F, r2.Left)
+
+        Driving(Sub() Click("EnableBainShortcuts"), Sub(f) Press(f, "Yes"))
+        Assert.False(RibbonPressed("EnableBainShortcuts"))
+        r2.Left = 100
+        Assert.False(Hotkeys.KeyPressed(Keys.D1, alt:=False, ctrl:=True, shift:=True))
+        ' The set took align left's default keys; they stay free until the shortcuts are reset.
+        Assert.False(Hotkeys.KeyPressed(Keys.L, alt:=True, ctrl:=True, shift:=True))
+
+        Driving(Sub() Click("EditShortcuts"))
+        Dim sm = Application.OpenForms.OfType(Of ShortcutManager)().Single(Function(f) f.Visible)
+        Driving(Sub() sm.btnResetShortcuts.PerformClick(), Sub(f) Press(f, "Yes"))
+        sm.btnClose.PerformClick()
+        Assert.Equal(100.0F, r2.Left)
+        Assert.True(Hotkeys.KeyPressed(Keys.L, alt:=True, ctrl:=True, shift:=True))
+        Assert.Equal(10.0F, r2.Left)
+    End Sub
+
+    <Fact>
+    Public Sub ModifierAndUnmappedKeysGoToPowerPointAndSwitchedOffKeysRunNothing()
+        Dim pres = NewDeck()
+        Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
+        SelectShapes(r1, r2)
+        Licensed()
+        InstalledSettingsWhereBlank()
+        Assert.False(Hotkeys.KeyPressed(Keys.ShiftKey, alt:=False, ctrl:=True, shift:=True))
+        Assert.False(Hotkeys.KeyPressed(Keys.F11, alt:=True, ctrl:=True, shift:=True))
+        Dim switchKeys = Sub(enabled As Boolean)
+                             Driving(Sub() Click("ShowShortcutConfig"),
+                                     Sub(f)
+                                         DirectCast(f, Config).cbShortcutEnabled.Checked = enabled
+                                         DirectCast(f, Config).btnOK.PerformClick()
+                                     End Sub)
+                         End Sub
+        switchKeys(False)
+        Assert.False(Hotkeys.KeyPressed(Keys.L, alt:=True, ctrl:=True, shift:=True))
+        Assert.Equal(100.0F, r2.Left)
+        switchKeys(True)
+        Assert.True(Hotkeys.KeyPressed(Keys.L, alt:=True, ctrl:=True, shift:=True))
+        Assert.Equal(10.0F, r2.Left)
+    End Sub
+
+    ''' <summary>The pressed state PowerPoint asks the add-in for (the ribbon's getPressed callback).</summary>
+    Private Shared Function RibbonPressed(id As String) As Boolean
+        Dim control As New PowerPointHost.HostRibbonControl(New XElement("checkBox", New XAttribute("id", id)))
+        Return DirectCast(PowerPointHost.Program.Addin, QuaveVan.Addin).GetButtonPressed(control)
+    End Function
+
+    <Fact>
+    Public Sub TheShortcutCheatSheetListsTheKeysInATableOfANewPresentation()
+        NewDeck()
+        Licensed(LicenceMgt.LicenceMode.Plus)
+        QuaveVan.My.Settings.enableShortcuts = True
+        Dim before = App.Presentations.Count
+        Driving(Sub() Click("ShowShortcutOutput"))
+        Assert.Equal(before + 1, App.Presentations.Count)
+        Dim sheet = App.Presentations(App.Presentations.Count)
+        Dim table = sheet.Slides(1).Shapes("MainTable").Table
+        Dim texts As New List(Of String)
+        For r = 1 To table.Rows.Count
+            For c = 1 To table.Columns.Count
+                texts.Add(table.Cell(r, c).Shape.TextFrame.TextRange.Text)
+            Next
+        Next
+        Assert.Contains("Shapes Group", texts)
+        Assert.Contains("Ctrl+Alt+Shift+L", texts)
+    End Sub
+
+    ''' <summary>Lets the message loop run until the condition holds (or five seconds pass).</summary>
+    Private Shared Sub WaitFor(condition As Func(Of Boolean))
+        Dim sw = Diagnostics.Stopwatch.StartNew()
+        While Not condition() AndAlso sw.ElapsedMilliseconds < 5000
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
     ''' <summary>
-    ''' Mono's settings store saves a setting that was not read yet as blank and later reads it back
-    ''' blank; put such settings back to their installed defaults before the dialog reads them.
+    ''' Mono's settings store saves a setting still at its default as empty and reads it back so;
+    ''' put such settings back to their installed defaults before the settings dialog reads them.
     ''' </summary>
     Private Shared Sub InstalledSettingsWhereBlank()
         Dim s = QuaveVan.My.Settings
@@ -135,9 +265,6 @@ Public Class SettingsAndShortcutTests
                                    top.Close()
                                End If
                            End Sub
-        ' A window that failed as it opened may have left a quit message behind, which would end the
-        ' next modal loop at once; let the queue settle first.
-        Application.DoEvents()
         t.Start()
         Try
             action()
