@@ -390,6 +390,28 @@ Public Class Addin
         Return System.Windows.Input.Mouse.LeftButton.HasFlag(System.Windows.Input.MouseButtonState.Pressed)
     End Function
 
+    ''' <summary>The Replace Fonts window (WPF) in a method of its own, so the interception runs without WPF.</summary>
+    Private Sub ShowReplaceFont()
+        If rf Is Nothing Then
+            rf = New QuaveVan.ReplaceFont(AddinCore.Appl)
+        End If
+        rf.ShowDialog()
+    End Sub
+
+    ''' <summary>The WPF clipboard steps of the Paste interception in methods of their own, so the interception runs without WPF.</summary>
+    Private Shared Function CsvDataFormat() As String
+        Return System.Windows.DataFormats.CommaSeparatedValue
+    End Function
+
+    Private Shared Function HtmlDataFormat() As String
+        Return System.Windows.DataFormats.Html
+    End Function
+
+    Private Shared Function ClipboardFormats() As String()
+        Dim iData As System.Windows.IDataObject = System.Windows.Clipboard.GetDataObject()
+        Return iData.GetFormats()
+    End Function
+
     Sub InterceptStandardPowerPointCommands(control As IRibbonControl, ByRef cancelDefault As Boolean)
         Dim sw As Stopwatch = Stopwatch.StartNew()
         Try
@@ -435,10 +457,7 @@ Public Class Addin
                             ' Needs Power or above. Holding Ctrl lets the built-in Replace Fonts
                             ' dialog run. The dialog object is created once and reused.
                             If LicenceMgt.IsPowerOrAbove() AndAlso System.Windows.Forms.Control.ModifierKeys <> Keys.Control Then
-                                If rf Is Nothing Then
-                                    rf = New QuaveVan.ReplaceFont(AddinCore.Appl)
-                                End If
-                                rf.ShowDialog()
+                                ShowReplaceFont()
                                 cancelDefault = True
                             End If
                         Case "ObjectsUngroup"
@@ -477,7 +496,7 @@ Public Class Addin
                                             confirmTableConvMsg = "Paste '" & tbstr & "' separated clipboard data into table and overwrite any existing data?"
                                         ElseIf tbstr = XMLSpreadsheet Then
                                             confirmTableConvMsg = "Paste Excel clipboard data into table (data only, no formatting)?"
-                                        ElseIf tbstr = System.Windows.DataFormats.CommaSeparatedValue Then
+                                        ElseIf tbstr = CsvDataFormat() Then
                                             confirmTableConvMsg = "Paste CSV clipboard data into table (data only, no formatting)?"
                                         Else
                                             confirmTableConvMsg = "Paste " & tbstr & " clipboard data into table and overwrite existing data (no format changes)?"
@@ -493,7 +512,7 @@ Public Class Addin
                                         ' separators, HTML, XMLSpreadsheet and ", " offer
                                         ' conversion. Other formats, such as CSV, get the normal
                                         ' paste.
-                                        If tbstr.Length = 1 OrElse {System.Windows.DataFormats.Html, XMLSpreadsheet, ", "}.Contains(tbstr) Then 'to see html format you must select the table in ppt and paste into a message window. the Table html will be shown but not the whole <html>
+                                        If tbstr.Length = 1 OrElse {HtmlDataFormat(), XMLSpreadsheet, ", "}.Contains(tbstr) Then 'to see html format you must select the table in ppt and paste into a message window. the Table html will be shown but not the whole <html>
                                             Dim showMsg As Boolean = My.Settings.showAutoconvertTableMsg
                                             Dim msgresult As MsgBoxResult = vbYes
                                             If showMsg Then
@@ -533,9 +552,8 @@ Public Class Addin
                                     End If
                                 ElseIf AddinCore.Appl.ActiveWindow.Selection.Type = PpSelectionType.ppSelectionSlides AndAlso AddinCore.Appl.ActiveWindow.Selection.SlideRange.Count > 1 Then
                                     'for multislide selection paste and no table data in clipboard, paste all slides 
-                                    Dim iData As System.Windows.IDataObject = System.Windows.Clipboard.GetDataObject()
                                     Dim pastingSlides As Boolean = False
-                                    For Each format As String In iData.GetFormats() ' Check for slide data to paste
+                                    For Each format As String In ClipboardFormats() ' Check for slide data to paste
                                         If format.IndexOf("Slide", StringComparison.OrdinalIgnoreCase) <> -1 Then
                                             pastingSlides = True
                                             Exit For

@@ -89,24 +89,7 @@ Partial Public Class AddinCore
                     labelText = "v" & CommonBL.ProductVersion & ""
                     Return labelText
                 Case "ColorFill", "ColorFill", "ColorOutline"
-                    Try
-                        ' controltag is expected to carry a ChangeColorInfo. When it is Nothing,
-                        ' an empty one is used. Any failure here is logged at DEBUG level only,
-                        ' and the label stays "".
-                        Dim colorInfo As GUI.ChangeColorInfo = If(controltag, New GUI.ChangeColorInfo)
-
-                        If FunctionNames.Controls.ContainsKey(controlid) Then
-                            ' The palette item name is appended only when it is non-empty.
-                            ' Otherwise the plain label from FunctionNames is used.
-                            If (colorInfo.PaletteItem.Name <> "") Then
-                                labelText = FunctionNames.Controls(controlid).Labelname & " - " & colorInfo.PaletteItem.Name
-                            Else
-                                labelText = FunctionNames.Controls(controlid).Labelname
-                            End If
-                        End If
-                    Catch ex As Exception
-                        CommonBL.SaveLog("DEBUG", LogType.Ribbon, ex.ToString, False)
-                    End Try
+                    labelText = ColorLabelText(controlid, controltag)
 
                 Case "AddStickyNote", "AddStickyNote1a", "AddStickyNote1"
                     ' The colour name is computed and stored in settings only while it is empty.
@@ -175,12 +158,7 @@ Partial Public Class AddinCore
                         labelText = FunctionNames.Controls(controlid).Labelname & ": " & My.Settings.HandDrawnCircleColorName4
                     End If
                 Case "LockPalette"
-                    ' When coreColorTools is Nothing neither branch runs, so the label stays "".
-                    If coreColorTools IsNot Nothing AndAlso coreColorTools._palette.IsLocked Then
-                        labelText = "Unlock and sync Color Palette"
-                    ElseIf coreColorTools IsNot Nothing Then
-                        labelText = "Lock Color Palette"
-                    End If
+                    labelText = LockPaletteLabelText()
                 Case "ContextMenuTableButtonPasteTableWithSourceFormatting", "ContextMenuTableWholeButtonPasteTableWithSourceFormatting", "ContextMenuTextEditButtonPasteTableWithSourceFormatting", "ContextMenuFrameButtonPasteTableWithSourceFormatting", "ContextMenuShapeButtonPasteTableWithSourceFormatting"
                     ' clipboardData is read once and drives both label families. A null value
                     ' gives the generic label. vbTab is named "Tab". Any other single character is
@@ -350,6 +328,42 @@ Partial Public Class AddinCore
             CommonBL.SaveLog("ERROR", LogType.LogError, $"{controlid} " & ex.ToString, False)
 
         End Try
+        Return labelText
+    End Function
+
+    ''' <summary>The colour label's palette step (WPF-typed) in a method of its own, so the other labels are read without WPF.</summary>
+    Private Shared Function ColorLabelText(controlid As String, controltag As Object) As String
+        Dim labelText As String = ""
+        Try
+            ' controltag is expected to carry a ChangeColorInfo. When it is Nothing,
+            ' an empty one is used. Any failure here is logged at DEBUG level only,
+            ' and the label stays "".
+            Dim colorInfo As GUI.ChangeColorInfo = If(controltag, New GUI.ChangeColorInfo)
+
+            If FunctionNames.Controls.ContainsKey(controlid) Then
+                ' The palette item name is appended only when it is non-empty.
+                ' Otherwise the plain label from FunctionNames is used.
+                If (colorInfo.PaletteItem.Name <> "") Then
+                    labelText = FunctionNames.Controls(controlid).Labelname & " - " & colorInfo.PaletteItem.Name
+                Else
+                    labelText = FunctionNames.Controls(controlid).Labelname
+                End If
+            End If
+        Catch ex As Exception
+            CommonBL.SaveLog("DEBUG", LogType.Ribbon, ex.ToString, False)
+        End Try
+        Return labelText
+    End Function
+
+    ''' <summary>The palette lock label (the palette is WPF-typed) in a method of its own.</summary>
+    Private Shared Function LockPaletteLabelText() As String
+        Dim labelText As String = ""
+        ' When coreColorTools is Nothing neither branch runs, so the label stays "".
+        If coreColorTools IsNot Nothing AndAlso coreColorTools._palette.IsLocked Then
+            labelText = "Unlock and sync Color Palette"
+        ElseIf coreColorTools IsNot Nothing Then
+            labelText = "Lock Color Palette"
+        End If
         Return labelText
     End Function
 

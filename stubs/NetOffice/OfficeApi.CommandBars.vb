@@ -1,5 +1,6 @@
 ' Stand-in for NetOffice 1.7.3 OfficeApi._CommandBars: ExecuteMso records the built-in command asked for
 ' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record.
+' CommandBar.FindControl gives the bar's control of that id, kept with the caption set on it.
 
 Namespace NetOffice.OfficeApi
 
@@ -40,6 +41,21 @@ Namespace NetOffice.OfficeApi
 
         Public Function GetVisibleMso(idMso As String) As Boolean
             Return True
+        End Function
+    End Class
+
+    Partial Public Class CommandBar
+        Private ReadOnly _controls As New Dictionary(Of String, CommandBarControl)(StringComparer.OrdinalIgnoreCase)
+
+        ''' <summary>The bar's control with that id (made when first asked for, then kept).</summary>
+        Public Function FindControl(type As Object, id As Object) As NetOffice.OfficeApi.CommandBarControl
+            Dim key = CStr(id)
+            Dim ctl As CommandBarControl = Nothing
+            If Not _controls.TryGetValue(key, ctl) Then
+                ctl = NewChild(Of CommandBarControl)()
+                _controls(key) = ctl
+            End If
+            Return ctl
         End Function
     End Class
 

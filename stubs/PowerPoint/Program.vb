@@ -44,6 +44,8 @@ Public Module Program
     Public Sub Start(args As String())
         Console.WriteLine("PowerPoint stand-in starting")
         App = New NetOffice.PowerPointApi.Application()
+        ' Started by the user, not through automation: PowerPoint's window shows.
+        App.Visible = NetOffice.OfficeApi.Enums.MsoTriState.msoTrue
         Guard("open deck", Sub()
                                Dim pres As Presentation
                                If args.Length > 0 Then

@@ -23,9 +23,6 @@ Namespace NetOffice.OfficeApi
 
     Partial Public Class CommandBar
         Inherits NetOffice.COMObject
-        Public Function FindControl(type As Object, id As Object) As NetOffice.OfficeApi.CommandBarControl
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class CommandBarControl

@@ -1,0 +1,187 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports PowerPointHost
+
+' J02-J05, J12, J13: the ribbon XML and its callbacks, built-in commands, the licence gate and the help links.
+Public Class LicenceAndRibbonTests
+
+    ' The licence tiers (LicenceMgt.LicenceMode) and a business licence with the tool bits it bought.
+    Private Const Personal = 1, Basic = 10, BaseLevel = 26, Power = 58, Plus = 250, FreePro = 62, FullTrial = 766, Business = 762
+    ' The licence digits that start the ribbon tags, by kind of command.
+    Private Const Activation = "000", SettingsAndHelp = "061", TextTools = "045", StandardTools = "044", Library = "048", PowerTools = "032"
+
+    <Fact>
+    Public Sub TheRibbonXmlKeepsTheSetupGroupOnlyBelowThePowerTiers()
+        Unlicensed()
+        Dim xml = Ribbon()
+        Assert.NotNull(Find(xml, "registerGroup"))
+        Assert.Null(Find(xml, "QuaveVanContextMenus"))
+        Assert.Contains(xml.Descendants().Where(Function(e) e.Name.LocalName = "command"),
+                        Function(e) e.@idMso = "RedoOrRepeat" AndAlso e.@onAction = "captureShortcutAssignment_button")
+        Licensed(Basic)
+        Assert.NotNull(Find(Ribbon(), "registerGroup"))
+        Licensed(Power)
+        Assert.Null(Find(Ribbon(), "registerGroup"))
+        Assert.NotNull(Find(Ribbon(), "ObjectsAlignLeft"))
+        Licensed(Business)
+        Assert.Null(Find(Ribbon(), "registerGroup"))
+    End Sub
+
+    <Fact>
+    Public Sub TheRibbonAsksTheAddinForLabelsTipsPressedAndEnabledStates()
+        Dim pres = NewDeck()
+        Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
+        Licensed()
+        Assert.Equal(FunctionNames.Controls("ObjectsAlignLeft").Labelname, TheAddin.GetRibbonLabel(Ctl("ObjectsAlignLeft")))
+        Assert.Equal("v" & CommonBL.ProductVersion, TheAddin.GetRibbonLabel(Ctl("helpGroup")))
+        Assert.Equal("Vertically align text To Top", TheAddin.GetSupertip(Ctl("TextAlignTop")))
+        Assert.NotEqual(TheAddin.GetButtonPressed(Ctl("AlignOptionSlideEdge")), TheAddin.GetButtonPressed(Ctl("AlignOptionSlideNoFlyZone")))
+        Dim contextSensitive = Settings.contextSensitiveButtonEnabled
+        Try
+            ' Off: every button is enabled whatever is selected.
+            Settings.contextSensitiveButtonEnabled = False
+            pres.Slides(1).Select()
+            Assert.True(TheAddin.GetEnabled(Ctl("ObjectsAlignLeftOfFirstSelected")))
+            ' On: the tag's selection flags (slides "N", shapes "Y") and shape counts (2 to 999) decide.
+            Settings.contextSensitiveButtonEnabled = True
+            Assert.False(TheAddin.GetEnabled(Ctl("ObjectsAlignLeftOfFirstSelected")))
+            SelectShapes(r1)
+            Assert.False(TheAddin.GetEnabled(Ctl("ObjectsAlignLeftOfFirstSelected")))
+            Assert.True(TheAddin.GetEnabled(Ctl("ObjectsAlignLeft")))
+            SelectShapes(r1, r2)
+            Assert.True(TheAddin.GetEnabled(Ctl("ObjectsAlignLeftOfFirstSelected")))
+        Finally
+            Settings.contextSensitiveButtonEnabled = contextSensitive
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ACommandTheAddinDoesNotHandleRunsTheBuiltInOne()
+        Dim pres = NewDeck()
+        SelectShapes(Box(pres.Slides(1), 10, 10, 50, 40))
+        Licensed()
+        Dim ran = App.CommandBars.ExecutedMso.Count
+        Click("PicturesCompress")
+        Assert.Equal({"PicturesCompress"}, App.CommandBars.ExecutedMso.Skip(ran))
+        ' A repurposed built-in the add-in does not take over goes on to PowerPoint.
+        Click("RedoOrRepeat")
+        Assert.Equal({"PicturesCompress", "RedoOrRepeat"}, App.CommandBars.ExecutedMso.Skip(ran))
+    End Sub
+
+    <Fact>
+    Public Sub RepeatRunsTheLastAddinCommandAgain()
+        Dim pres = NewDeck()
+        Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
+        SelectShapes(r1, r2)
+        Licensed()
+        Click("ObjectsAlignLeft")
+        Assert.Equal(10.0F, r2.Left)
+        r2.Left = 100
+        Assert.True(Hotkeys.KeyPressed(Keys.F4, False, False, False))
+        Assert.Equal(10.0F, r2.Left)
+    End Sub
+
+    <Fact>
+    Public Sub EachLicensedTierReachesItsCommandsAndTheActivationOnesOnlyWhileUnlicensed()
+        Dim controls = Ribbon().Descendants().Where(Function(e) e.@tag IsNot Nothing).Select(Function(e) New HostRibbonControl(e)).ToList()
+        Dim reached = Function(features As Integer, prefix As String)
+                          Licensed(features)
+                          Return controls.Where(Function(c) c.Tag.StartsWith(prefix)).All(AddressOf Allowed)
+                      End Function
+        ' Settings, help and licence commands for every tier; text tools from Personal up; standard tools from
+        ' Basic up; the library from Base Level up; the power tools from Power up (and in the trials).
+        For Each tier In {Personal, Basic, BaseLevel, Power, Plus, FreePro, FullTrial, Business}
+            Assert.True(reached(tier, SettingsAndHelp), "settings and help for " & tier)
+            Assert.True(reached(tier, TextTools), "text tools for " & tier)
+        Next
+        For Each tier In {Basic, BaseLevel, Power, Plus, FreePro, FullTrial, Business}
+            Assert.True(reached(tier, StandardTools), "standard tools for " & tier)
+        Next
+        Assert.False(reached(Personal, StandardTools))
+        Assert.True(reached(BaseLevel, Library))
+        Assert.False(reached(Basic, Library))
+        Assert.False(reached(BaseLevel, PowerTools))
+        For Each tier In {Power, Plus, FreePro, FullTrial, Business}
+            Assert.True(reached(tier, PowerTools), "power tools for " & tier)
+        Next
+        ' The activation commands: only while unlicensed; everything else is refused then.
+        Assert.False(reached(Basic, Activation))
+        Unlicensed()
+        Assert.True(controls.Where(Function(c) c.Tag.StartsWith(Activation)).All(AddressOf Allowed))
+        Assert.False(controls.Where(Function(c) Not c.Tag.StartsWith(Activation)).Any(AddressOf Allowed))
+    End Sub
+
+    <Fact>
+    Public Sub ClearLicenseLeavesTheAddinUnlicensed()
+        Dim pres = NewDeck()
+        Licensed()
+        Settings.Licencekey = "stored key"
+        Click("ClearLicense")
+        Assert.Equal(0, LicenceMgt.licenceType)
+        Assert.Equal(0, LicenceMgt.licenceFeatures)
+        Assert.Equal("", Settings.Licencekey)
+        Assert.True(Allowed(Ctl("ActivateProduct")))
+    End Sub
+
+    <Fact>
+    Public Sub EachHelpLinkOpensItsPage()
+        NewDeck()
+        Licensed()
+        Dim pages As New Dictionary(Of String, String) From {
+            {"ReleaseNotes", CommonBL.websitehttpsURL & "help/release-notes?" & CommonBL.remoteUTM & "help"},
+            {"OpenOverview", CommonBL.overviewHelpURL}, {"GetHelp", CommonBL.fullHelpURL},
+            {"GetStarted", CommonBL.GettingStartedURL}, {"OpenDemo", CommonBL.demoURL},
+            {"ReferFriend", CommonBL.ReferFriendURL}, {"WatchDemo", CommonBL.TrainingPageURL},
+            {"SendFeedback", CommonBL.feedbackURL}, {"OpenAbout", CommonBL.websitehttpsURL & CommonBL.pptHelpListUTM}}
+        For Each page In pages
+            Assert.Contains(",Open link," & page.Value, Logged(Sub() Click(page.Key)))
+        Next
+    End Sub
+
+    ' ---- helpers ----
+
+    Private ReadOnly Property TheAddin As QuaveVan.Addin
+        Get
+            Dim a = App
+            Return CType(Program.Addin, QuaveVan.Addin)
+        End Get
+    End Property
+
+    Private Shared ReadOnly Property Settings As QuaveVan.My.MySettings
+        Get
+            Return QuaveVan.My.MySettingsProperty.Settings
+        End Get
+    End Property
+
+    ''' <summary>The ribbon XML as PowerPoint asks for it now (it depends on the licence tier).</summary>
+    Private Function Ribbon() As XDocument
+        Return XDocument.Parse(TheAddin.GetCustomUI("Microsoft.PowerPoint.Presentation"))
+    End Function
+
+    Private Shared Function Find(xml As XDocument, id As String) As XElement
+        Return xml.Descendants().FirstOrDefault(Function(e) e.@id = id)
+    End Function
+
+    ''' <summary>The control PowerPoint hands to the callbacks: its id and tag from the ribbon XML.</summary>
+    Private Function Ctl(id As String) As HostRibbonControl
+        Return New HostRibbonControl(Find(Ribbon(), id))
+    End Function
+
+    ''' <summary>The licence check of a click (Addin.ButtonActions): Nothing lets the command run too.</summary>
+    Private Shared Function Allowed(c As HostRibbonControl) As Boolean
+        Return Not (QuaveVan.Addin.CheckCoreAuthorised(c) = False).GetValueOrDefault()
+    End Function
+
+    ''' <summary>What the add-in wrote to its log while the action ran.</summary>
+    Private Shared Function Logged(action As Action) As String
+        Dim log = CommonBL.LogFileFullPath
+        Dim before = If(File.Exists(log), New FileInfo(log).Length, 0)
+        action()
+        Using s As New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            s.Position = before
+            Return New StreamReader(s).ReadToEnd()
+        End Using
+    End Function
+End Class
