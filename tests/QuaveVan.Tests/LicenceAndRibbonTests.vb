@@ -140,7 +140,110 @@ Public Class LicenceAndRibbonTests
         Next
     End Sub
 
+    <Fact>
+    Public Sub AnUnlicensedClickOffersTheUpgradeAndDoesNothing()
+        Dim pres = NewDeck()
+        Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
+        SelectShapes(r1, r2)
+        Unlicensed()
+        Dim seen = Answering("No", Sub() Click("ObjectsAlignLeft"))
+        Assert.Contains(seen, Function(s) s.Contains("This feature is not available in your Free License"))
+        Assert.Equal(100.0F, r2.Left)
+        ' Yes opens the upgrade page.
+        Dim logged = Me.Logged(Sub() Answering("Yes", Sub() Click("ObjectsAlignLeft")))
+        Assert.Contains(",Open link," & CommonBL.upgradeCMURL.Split("?"c)(0) & "?utm_source=help&utm_medium=app&utm_campaign=unauthorized", logged)
+        Assert.Equal(100.0F, r2.Left)
+    End Sub
+
+    <Fact>
+    Public Sub ActivationByKeyEndsUnlicensedWhenTheLicenceServiceCannotBeReached()
+        NewDeck()
+        Unlicensed()
+        Dim logged = Me.Logged(Sub() Dialogs(Sub(f)
+                                                 Dim info = TryCast(f, LicenceInfo)
+                                                 If info Is Nothing Then Return
+                                                 ' A whole activation code with the licence agreed starts the activation.
+                                                 info.strLicenceKey.Text = "ABCDE-FGHIJ-KLMNO-PQRST-UVWXY-Z"
+                                                 info.cbEULA.Checked = True
+                                                 info.btnCancel.PerformClick()
+                                             End Sub, Sub() Click("ActivateProduct")))
+        Assert.Contains("LicenceMgt.GetLicenceValidityss", logged)
+        Assert.Contains(",Activate License,", logged)
+        Assert.Equal(0, LicenceMgt.licenceType)
+        Assert.Equal(0, LicenceMgt.licenceFeatures)
+    End Sub
+
+    <Fact>
+    Public Sub ActivationByEmailEndsUnlicensedWithTheValidationError()
+        NewDeck()
+        Unlicensed()
+        Dim user = Settings.Username
+        Dim seen As List(Of String)
+        Try
+            seen = Dialogs(Sub(f)
+                               Dim check = TryCast(f, CheckEmail)
+                               If check IsNot Nothing Then
+                                   check.tbEmail.Text = "someone@company.example"
+                                   check.cbEULA.Checked = True
+                                   check.btnActivate.PerformClick()
+                                   check.btnCancel.PerformClick()
+                               Else
+                                   f.Close()
+                               End If
+                           End Sub, Sub() Click("ActivateByUsername"))
+            ' The e-mail is kept for the next try.
+            Assert.Equal("someone@company.example", Settings.Username)
+        Finally
+            Settings.Username = user
+        End Try
+        Assert.Contains(seen, Function(s) s.Contains("Error with online validation of License information."))
+        Assert.Equal(0, LicenceMgt.licenceType)
+    End Sub
+
+    <Fact>
+    Public Sub TheFreeTrialAsksForTheEmailAndAValidationThatFailsEndsTheLicence()
+        NewDeck()
+        Unlicensed()
+        Dim seen = Answering("Cancel", Sub() Click("StartFreeTrial"))
+        Assert.Contains(seen, Function(s) s.Contains("Enter your email address"))
+        Assert.Equal(0, LicenceMgt.licenceType)
+        ' A licensed user's own check with the licence service, when it cannot be reached.
+        Licensed()
+        seen = Answering("OK", Sub() Click("CheckLicense"))
+        Assert.Contains(seen, Function(s) s.Contains("Error with online validation of License information."))
+        Assert.Equal(0, LicenceMgt.licenceType)
+    End Sub
+
     ' ---- helpers ----
+
+    ''' <summary>
+    ''' Runs the action; each modal window it opens is handed once to answer (which fills it in and clicks
+    ''' its buttons), and the texts of those windows are returned.
+    ''' </summary>
+    Private Shared Function Dialogs(answer As Action(Of Form), action As Action) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal AndAlso handled.Add(x)).ToList()
+                                   seen.Add(f.Text & ": " & String.Join(" ", Texts(f)))
+                                   f.BeginInvoke(Sub() answer(f))
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    Private Shared Function Texts(parent As Control) As IEnumerable(Of String)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(String.IsNullOrWhiteSpace(c.Text), {}, {c.Text}).Concat(Texts(c)))
+    End Function
 
     Private ReadOnly Property TheAddin As QuaveVan.Addin
         Get
@@ -175,7 +278,7 @@ Public Class LicenceAndRibbonTests
     End Function
 
     ''' <summary>What the add-in wrote to its log while the action ran.</summary>
-    Private Shared Function Logged(action As Action) As String
+    Private Function Logged(action As Action) As String
         Dim log = CommonBL.LogFileFullPath
         Dim before = If(File.Exists(log), New FileInfo(log).Length, 0)
         action()
