@@ -616,14 +616,6 @@ Public Class Addin
                             End Try
     End Sub
 
-    ''' <summary>The font window (WPF) in a step of its own, so the other intercepts run without WPF.</summary>
-    Private Sub ShowReplaceFont()
-                                If rf Is Nothing Then
-                                    rf = New QuaveVan.ReplaceFont(AddinCore.Appl)
-                                End If
-                                rf.ShowDialog()
-    End Sub
-
     Public Shared Sub Unauthorized()
         Dim strLicVer As String = LicenceMgt.GetLicenceModeDescription()
         ' Only Yes opens the purchase page. No and Cancel do nothing.

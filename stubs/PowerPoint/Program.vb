@@ -43,6 +43,11 @@ Public Module Program
     ''' connected in PowerPoint's order. The tests start the program through this too.</summary>
     Public Sub Start(args As String())
         Console.WriteLine("PowerPoint stand-in starting")
+        ' The add-in's install records its data folder (SettingsPath); Public Documents, which it falls back
+        ' to, doesn't exist on this system, so the stand-in records one in the user's home as an install would.
+        Using key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\QuaveVan")
+            If key.GetValue("SettingsPath") Is Nothing Then key.SetValue("SettingsPath", Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "QuaveVan"))
+        End Using
         App = New NetOffice.PowerPointApi.Application()
         ' Started by the user, not through automation: PowerPoint's window shows.
         App.Visible = NetOffice.OfficeApi.Enums.MsoTriState.msoTrue
