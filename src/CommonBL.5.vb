@@ -564,7 +564,7 @@ CantGetSelection:
                     ' Sales,Andy,12
                     ' Engineering, "Jenny, Paul & Co", 10
                     ' = there are 5 commas in this data set
-                    Dim count = (From line As String In lines Let lineCount = Regex.Matches(line, currDelim).Count Select lineCount).Sum
+                    Dim count = (From line As String In lines Let lineCount = Regex.Matches(line, Regex.Escape(currDelim)).Count Select lineCount).Sum
                     ' A delimiter listed twice makes Add throw, and the method returns Nothing.
                     dictDelimiters.Add(currDelim, count)
                 End Sub)

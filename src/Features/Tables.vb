@@ -809,7 +809,7 @@ Public Class Tables
                 End If
                 tbl = AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Table
                 'Determine which row is selected
-                For i As Integer = 1 To tbl.Rows.Count
+                For i As Integer = 1 To tbl.Columns.Count
                     If selectedRow = -1 Then
 
                         For j As Integer = 1 To tbl.Columns(i).Cells.Count
@@ -1036,7 +1036,8 @@ Public Class Tables
                     ' HorizontalResolution of a new bitmap divided by HundredPercentPixelDPI gives
                     ' the scale factor; if that throws, the registry's AppliedDPI is used, with
                     ' HundredPercentPixelDPI as its default.
-                    zoomFactor = g.HorizontalResolution / CommonBL.HundredPercentPixelDPI
+                    ' A bitmap without a resolution (0 under Mono's libgdiplus) keeps the 100% default.
+                    If g.HorizontalResolution > 0 Then zoomFactor = g.HorizontalResolution / CommonBL.HundredPercentPixelDPI
                 Catch ex As Exception
                     If zoomFactor = 1 Then  'If we haven't been able to determine it then check the registry for the screen DPI
                         zoomFactor = CSng(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Control Panel\Desktop\WindowMetrics", "AppliedDPI", CommonBL.HundredPercentPixelDPI))

@@ -280,6 +280,7 @@ Namespace NetOffice.PowerPointApi
         End Property
 
         Private Function Bounds() As Single()
+            If TypeOf ParentObject Is Cell Then Return DirectCast(ParentObject, Cell).Bounds()
             If Children.Count = 0 Then Return {L, T, L + W, T + H}
             Dim bs = Children.Select(Function(c) c.Bounds()).ToList()
             Return {bs.Min(Function(b) b(0)), bs.Min(Function(b) b(1)), bs.Max(Function(b) b(2)), bs.Max(Function(b) b(3))}

@@ -1,6 +1,7 @@
 ' Stand-in for PowerPoint's tables behind NetOffice 1.7.3 PowerPointApi.Table/Rows/Columns/Row/Column/Cell/
 ' CellRange: a grid of cells, each with a text shape and four borders; rows have heights, columns widths.
 ' Merging keeps the cells and records which cell they are merged into (the text goes to the first one).
+' A cell's shape has the cell's (or its merged block's) rectangle; Cell.Select puts the cursor in the cell.
 
 Imports System.Runtime.InteropServices
 Imports NetOffice.OfficeApi.Enums
@@ -187,6 +188,57 @@ Namespace NetOffice.PowerPointApi
         End Sub
     End Class
 
+    Partial Public Class CellRange
+        ''' <summary>The borders of all the range's cells at once: a border setting made here is made on each cell.</summary>
+        Public ReadOnly Property Borders As RangeBorders
+            Get
+                Return New RangeBorders With {.Cells = InnerList.Cast(Of Cell)().ToList()}
+            End Get
+        End Property
+    End Class
+
+    Public Class RangeBorders
+        Friend Cells As List(Of Cell)
+
+        Default Public ReadOnly Property Item(borderType As PpBorderType) As RangeBorder
+            Get
+                Return New RangeBorder With {.Lines = Cells.Select(Function(c) c.Borders(borderType)).ToList()}
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>One border of each cell of a range: reads the first, sets them all.</summary>
+    Public Class RangeBorder
+        Friend Lines As List(Of LineFormat)
+
+        Public Property Visible As MsoTriState
+            Get
+                Return Lines(0).Visible
+            End Get
+            Set(value As MsoTriState)
+                Lines.ForEach(Sub(l) l.Visible = value)
+            End Set
+        End Property
+
+        Public Property Weight As Single
+            Get
+                Return Lines(0).Weight
+            End Get
+            Set(value As Single)
+                Lines.ForEach(Sub(l) l.Weight = value)
+            End Set
+        End Property
+
+        Public Property Transparency As Single
+            Get
+                Return Lines(0).Transparency
+            End Get
+            Set(value As Single)
+                Lines.ForEach(Sub(l) l.Transparency = value)
+            End Set
+        End Property
+    End Class
+
     Partial Public Class Cell
         ''' <summary>The cell this one is merged into (Nothing when not merged).</summary>
         Friend MergedInto As Cell
@@ -250,25 +302,65 @@ Namespace NetOffice.PowerPointApi
                 Next
                 Return
             End If
+            ' As in PowerPoint, the new column (row) is split only here: in the other rows (columns) the new
+            ' cell is merged into its neighbour, so splitting that neighbour next undoes the merge.
             Dim p = Position()
+            Dim cols = Table.Columns.InnerList, rows = Table.Rows.InnerList
+            Dim colW = DirectCast(cols(p(1)), Column).Width / numColumns, rowH = DirectCast(rows(p(0)), Row).Height / numRows
             For i = 2 To numColumns
                 Table.Columns.Add(p(1) + 2)
+                For r = 0 To Table.Grid.Count - 1
+                    If r <> p(0) Then Table.Grid(r)(p(1) + 1).MergedInto = If(Table.Grid(r)(p(1)).MergedInto, Table.Grid(r)(p(1)))
+                Next
             Next
             For i = 2 To numRows
                 Table.Rows.Add(p(0) + 2)
+                For c = 0 To Table.Grid(0).Count - 1
+                    If c <> p(1) Then Table.Grid(p(0) + 1)(c).MergedInto = If(Table.Grid(p(0))(c).MergedInto, Table.Grid(p(0))(c))
+                Next
+            Next
+            For i = 0 To numColumns - 1
+                DirectCast(cols(p(1) + i), Column).Width = colW
+            Next
+            For i = 0 To numRows - 1
+                DirectCast(rows(p(0) + i), Row).Height = rowH
             Next
         End Sub
 
+        ''' <summary>True while the cursor is in this cell (the window's selection is this cell's text).</summary>
         Public ReadOnly Property Selected As Boolean
             Get
-                Return False
+                Dim shp = FindParent(Of Shape)()
+                Dim w = If(shp Is Nothing, Nothing, shp.Window())
+                If w Is Nothing OrElse w.Selection.Type <> PpSelectionType.ppSelectionText Then Return False
+                Return w.Selection.TextRange.FindParent(Of Cell)() Is Me
             End Get
         End Property
 
+        ''' <summary>Puts the cursor in the cell: the selection becomes the cell's text in the table's shape.</summary>
         Public Sub [Select]()
             Dim shp = FindParent(Of Shape)()
-            If shp IsNot Nothing Then shp.Select()
+            Dim w = If(shp Is Nothing, Nothing, shp.Window())
+            If w IsNot Nothing Then w.Selection.SetText(Shape.TextFrame.TextRange, shp)
         End Sub
+
+        ''' <summary>The cell's rectangle on the slide {left, top, right, bottom}; a merged block's cells all give the block's.</summary>
+        Friend Function Bounds() As Single()
+            Dim root = If(MergedInto, Me)
+            Dim grid = Table.Grid
+            Dim rs As New List(Of Integer), cs As New List(Of Integer)
+            For r = 0 To grid.Count - 1
+                For c = 0 To grid(r).Count - 1
+                    If grid(r)(c) Is root OrElse grid(r)(c).MergedInto Is root Then rs.Add(r) : cs.Add(c)
+                Next
+            Next
+            If rs.Count = 0 Then Return {0, 0, 0, 0}
+            Dim widths = Table.Columns.InnerList.Cast(Of Column)().Select(Function(x) x.Width).ToList()
+            Dim heights = Table.Rows.InnerList.Cast(Of Row)().Select(Function(x) x.Height).ToList()
+            Dim frame = DirectCast(Table.ParentObject, Shape)
+            Dim l = frame.Left + widths.Take(cs.Min()).Sum(), t = frame.Top + heights.Take(rs.Min()).Sum()
+            Return {l, t, frame.Left + widths.Take(cs.Max() + 1).Sum(), frame.Top + heights.Take(rs.Max() + 1).Sum()}
+        End Function
     End Class
 
 End Namespace
