@@ -89,15 +89,22 @@ Partial Public Class AddinCore
     Protected Friend Shared Sub SetupTaskPanes(factory As ICTPFactory, startup As Boolean)
         If factory Is Nothing Then Return
         myTaskPaneFactory = factory
-        If coreColorTools Is Nothing Then coreColorTools = New CoreColorTools(_addinInstance, Appl, factory)
-        If coreShapeTools Is Nothing Then coreShapeTools = New CoreShapeTools(_addinInstance, Appl, factory)
-        If coreGalleryTools Is Nothing Then coreGalleryTools = New CoreGalleryTools(_addinInstance, Appl, factory)
-        If coreChartTools Is Nothing Then coreChartTools = New CoreChartTools(_addinInstance, Appl, factory)
+        ' Each core in its own step: one that cannot be created leaves the others standing.
+        For Each create As Action In {Sub() If coreColorTools Is Nothing Then coreColorTools = New CoreColorTools(_addinInstance, Appl, factory),
+                                      Sub() If coreShapeTools Is Nothing Then coreShapeTools = New CoreShapeTools(_addinInstance, Appl, factory),
+                                      Sub() If coreGalleryTools Is Nothing Then coreGalleryTools = New CoreGalleryTools(_addinInstance, Appl, factory),
+                                      Sub() If coreChartTools Is Nothing Then coreChartTools = New CoreChartTools(_addinInstance, Appl, factory)}
+            Try
+                create()
+            Catch ex As Exception
+                CommonBL.SaveLog("ERROR", LogType.Connect, "SetupTaskPanes " & ex.ToString, False)
+            End Try
+        Next
         If taskPaneStateReadingView Is Nothing Then taskPaneStateReadingView = New Dictionary(Of Long, WindowState)
         If myRibbon IsNot Nothing Then SetPaneRibbons(myRibbon)
         If Appl.Windows.Count = 0 Then Return
-        For Each refresh As Action In {New Action(AddressOf coreColorTools.RefreshPane), New Action(AddressOf coreShapeTools.refreshPane),
-                                       New Action(AddressOf coreGalleryTools.RefreshPane), New Action(AddressOf coreChartTools.RefreshPane)}
+        For Each refresh As Action In {Sub() coreColorTools.RefreshPane(), Sub() coreShapeTools.refreshPane(),
+                                       Sub() coreGalleryTools.RefreshPane(), Sub() coreChartTools.RefreshPane()}
             Try
                 refresh()
             Catch ex As Exception

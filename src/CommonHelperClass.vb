@@ -194,7 +194,7 @@ Public Class CommonHelperClass
             Dim isMarimekko As Boolean = chartType = "Marimekko"
             Dim isWaterfall As Boolean = chartType = "Waterfall"
             ' Bars only: leader lines (xlLine series) take no labels and no part in the totals.
-            Dim bars = pChart.SeriesCollection.Cast(Of PowerPointApi.Series).Where(Function(s) s.ChartType <> OfficeApi.Enums.XlChartType.xlLine).ToList()
+            Dim bars = CType(pChart.SeriesCollection, IEnumerable).Cast(Of PowerPointApi.Series).Where(Function(s) s.ChartType <> OfficeApi.Enums.XlChartType.xlLine).ToList()
             If isWaterfall AndAlso bars.Count > 0 Then
                 bars.Last().HasDataLabels = showTotals
                 bars.RemoveAt(bars.Count - 1)

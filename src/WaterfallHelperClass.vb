@@ -289,7 +289,7 @@ Public Class WaterfallHelperClass
         'set total  headings
         Sheet.Range(getExcelColumnName(iColumnCount + 1) & (iRowCount + cRowOffset - 1)).Value = "Transparent series"
         Sheet.Range(secondTotalColumn & (iRowCount + cRowOffset - 1)).Value = "Transparent series"
-        Sheet.Range(series1Column + (iRowCount + cRowOffset - 1)).Formula = "Total Series"
+        Sheet.Range(series1Column & (iRowCount + cRowOffset - 1)).Formula = "Total Series"
         For i As Integer = 1 To noOfSeriesCols
             Dim rowCnt As Integer = (iRowCount + cRowOffset)
             ' Series i owns three adjacent columns starting at iColumnCount + 1 + 3 * (i - 1):

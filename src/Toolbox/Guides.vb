@@ -418,22 +418,7 @@ Namespace Toolbox
                 ' and each pane has its own handler so one failure does not stop the rest.
                 For Each kvp As KeyValuePair(Of Int64, NetOffice.OfficeApi._CustomTaskPane) In coreColorTools._customTaskPanes
                     Try
-                        ' When alsoUpdateCurrentPres is False, the active window's pane only has
-                        ' its flag cleared. Every other pane is flagged and refreshed at once.
-                        If Not alsoUpdateCurrentPres AndAlso kvp.Key = currentPresHwnd Then
-                            Dim cc As GUI.ColorControl = TryCast(kvp.Value.ContentControl, GUI.ColorControl)
-                            If cc IsNot Nothing Then
-                                cc.refreshShapeElements = False
-                            End If
-                        Else
-                            ' update all of the tool windows except for the current pres, since they are currently displaying the stale My.Settings.ToolkitShapes 
-                            ' which has just been replaced with newly saved state.
-                            Dim cc As GUI.ColorControl = TryCast(kvp.Value.ContentControl, GUI.ColorControl)
-                            If cc IsNot Nothing Then
-                                cc.refreshShapeElements = True
-                                cc.CheckShapeElementRefresh()
-                            End If
-                        End If
+                        RefreshPaneShapeElements(kvp, alsoUpdateCurrentPres, currentPresHwnd)
                     Catch ex As Exception
 
                     End Try
@@ -442,6 +427,26 @@ Namespace Toolbox
                 SaveLog("ERROR", LogType.LogError, ex.ToString, False)
             End Try
 
+        End Sub
+
+        ''' <summary>The step on the (WPF-hosting) pane in a method of its own, so the save runs where WPF is missing.</summary>
+        Private Shared Sub RefreshPaneShapeElements(kvp As KeyValuePair(Of Int64, NetOffice.OfficeApi._CustomTaskPane), alsoUpdateCurrentPres As Boolean, currentPresHwnd As Int64)
+            ' When alsoUpdateCurrentPres is False, the active window's pane only has
+            ' its flag cleared. Every other pane is flagged and refreshed at once.
+            If Not alsoUpdateCurrentPres AndAlso kvp.Key = currentPresHwnd Then
+                Dim cc As GUI.ColorControl = TryCast(kvp.Value.ContentControl, GUI.ColorControl)
+                If cc IsNot Nothing Then
+                    cc.refreshShapeElements = False
+                End If
+            Else
+                ' update all of the tool windows except for the current pres, since they are currently displaying the stale My.Settings.ToolkitShapes 
+                ' which has just been replaced with newly saved state.
+                Dim cc As GUI.ColorControl = TryCast(kvp.Value.ContentControl, GUI.ColorControl)
+                If cc IsNot Nothing Then
+                    cc.refreshShapeElements = True
+                    cc.CheckShapeElementRefresh()
+                End If
+            End If
         End Sub
 
 #Region "Painter"

@@ -1,6 +1,7 @@
 ' Stand-in for NetOffice 1.7.3 PowerPoint chart objects: the members that NetOffice returns As Object
 ' (Chart.Axes, ChartGroups, SeriesCollection, Series.DataLabels/Points/Trendlines, Legend.LegendEntries,
-' ChartData.Workbook), which the add-in then uses late-bound, and the collections behind them.
+' ChartData.Workbook), which the add-in then uses late-bound, and the collections behind them; and a chart
+' shape's CustomerData: Office's CustomXMLPart/CustomXMLNode over an XML document.
 
 Namespace NetOffice.PowerPointApi
 
@@ -42,6 +43,15 @@ Namespace NetOffice.PowerPointApi
         End Function
     End Class
 
+    Partial Public Class Axis
+        ''' <summary>A new chart's axes show no tick marks.</summary>
+        Public Property MajorTickMark As NetOffice.PowerPointApi.Enums.XlTickMark = NetOffice.PowerPointApi.Enums.XlTickMark.xlTickMarkNone
+    End Class
+
+    Partial Public Class AxisTitle
+        Public Property Caption As String = ""
+    End Class
+
     Public Class ChartGroup
         Inherits NetOffice.COMObject
     End Class
@@ -50,7 +60,8 @@ Namespace NetOffice.PowerPointApi
         ''' <summary>
         ''' Makes the series from a range of the data sheet ("='Sheet1'!$A$1:$C$5"): one series per column
         ''' (xlColumns) or row (xlRows). A first row (column) of text gives the series names, a first column
-        ''' (row) of text the categories; formulas count as numbers.
+        ''' (row) of text the categories; formulas count as numbers. A blank top-left cell makes the first
+        ''' row and column the names and categories whatever they hold (as Excel reads such a block).
         ''' </summary>
         Public Sub SetSourceData(source As String, plotBy As Object)
             Dim sheet = DirectCast(DirectCast(ChartData.Workbook, NetOffice.ExcelApi.Workbook).Worksheets(1), NetOffice.ExcelApi.Worksheet)
@@ -69,6 +80,10 @@ Namespace NetOffice.PowerPointApi
                            Enumerable.Range(1, nLines - 1).All(Function(l) isText(at(l, 0)(0), at(l, 0)(1)) OrElse isEmpty(at(l, 0)(0), at(l, 0)(1)))
             Dim hasCats = Enumerable.Range(1, nPoints - 1).Any(Function(p) isText(at(0, p)(0), at(0, p)(1))) AndAlso
                           Enumerable.Range(1, nPoints - 1).All(Function(p) isText(at(0, p)(0), at(0, p)(1)) OrElse isEmpty(at(0, p)(0), at(0, p)(1)))
+            If nLines > 1 AndAlso nPoints > 1 AndAlso isEmpty(rng.R1, rng.C1) Then
+                hasNames = True
+                hasCats = True
+            End If
             Dim firstLine = If(hasCats, 1, 0), firstPoint = If(hasNames, 1, 0)
             Dim sc = DirectCast(SeriesCollection(), SeriesCollection)
             sc.Items.Clear()
@@ -134,9 +149,20 @@ Namespace NetOffice.PowerPointApi
         Private _trendlines As Trendlines
         Private ReadOnly _points As New List(Of Point)
 
+        ''' <summary>One label per point of the series.</summary>
         Public Function DataLabels() As Object
             If _labels Is Nothing Then _labels = NewChild(Of DataLabels)()
+            Dim n = If(TypeOf Values Is Array, DirectCast(Values, Array).Length, 0)
+            While _labels.Items.Count < n
+                _labels.Items.Add(_labels.NewChild(Of DataLabel)())
+            End While
             Return _labels
+        End Function
+
+        ''' <summary>Shows the series' data labels.</summary>
+        Public Function ApplyDataLabels(type As Object, legendKey As Object, autoText As Object, hasLeaderLines As Object, showSeriesName As Object, showCategoryName As Object, showValue As Object, showPercentage As Object, showBubbleSize As Object, separator As Object) As Object
+            HasDataLabels = True
+            Return Nothing
         End Function
 
         Public Function DataLabels(index As Object) As Object
@@ -200,6 +226,19 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
+    Partial Public Class DataLabel
+        Public Property Text As String = ""
+    End Class
+
+    ''' <summary>The custom XML parts stored with a shape.</summary>
+    Partial Public Class CustomerData
+        Public Function Add() As NetOffice.OfficeApi.CustomXMLPart
+            Dim part = NewChild(Of NetOffice.OfficeApi.CustomXMLPart)()
+            InnerList.Add(part)
+            Return part
+        End Function
+    End Class
+
     Partial Public Class LegendEntry
         ''' <summary>Removes the entry from its legend.</summary>
         Public Function Delete() As Object
@@ -235,6 +274,52 @@ Namespace NetOffice.PowerPointApi
                 If _workbook Is Nothing Then _workbook = NewChild(Of NetOffice.ExcelApi.Workbook)()
                 Return _workbook
             End Get
+        End Property
+    End Class
+
+End Namespace
+
+Namespace NetOffice.OfficeApi
+
+    ''' <summary>A custom XML part: an XML document; nodes are found by XPath.</summary>
+    Partial Public Class _CustomXMLPart
+        Private ReadOnly _doc As New System.Xml.XmlDocument
+
+        Public Function LoadXML(xML As String) As Boolean
+            Try
+                _doc.LoadXml(xML)
+                Return True
+            Catch ex As System.Xml.XmlException
+                Return False
+            End Try
+        End Function
+
+        Public ReadOnly Property XML As String
+            Get
+                Return _doc.OuterXml
+            End Get
+        End Property
+
+        Public Function SelectSingleNode(xPath As String) As NetOffice.OfficeApi.CustomXMLNode
+            Dim n = _doc.SelectSingleNode(xPath)
+            If n Is Nothing Then Return Nothing
+            Dim node = NewChild(Of CustomXMLNode)()
+            node.Node = n
+            Return node
+        End Function
+    End Class
+
+    Partial Public Class CustomXMLNode
+        Friend Node As System.Xml.XmlNode
+
+        ''' <summary>The node's text, as stored in its part.</summary>
+        Public Property Text As String
+            Get
+                Return Node.InnerText
+            End Get
+            Set(value As String)
+                Node.InnerText = value
+            End Set
         End Property
     End Class
 

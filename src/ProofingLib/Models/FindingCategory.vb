@@ -14,6 +14,14 @@ Inherits BaseModel
     Sub New()
         Items = New ConcurrentObservableCollection(Of T)
         AddHandler Items.CollectionChanged, AddressOf Items_CollectionChanged
+        ' WPF's binding library may be missing (no WPF view to bind then).
+        Try
+            HandleCollectionRegistering()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub HandleCollectionRegistering()
         ' WPF raises this shared event for every collection it binds. Only this instance's Items
         ' gets the lock, which lets it be changed off the UI thread while it is bound.
         AddHandler System.Windows.Data.BindingOperations.CollectionRegistering, AddressOf BindingOperations_CollectionRegistering

@@ -95,25 +95,35 @@ Public Class ActionCommand
         Return True
     End Function
 
+    Private Function CloseSplitButton(parameter As Object) As Boolean
+        Dim done As Boolean = False
+        'Close the SplitButton if we clicked a menu option for it
+        If parameter IsNot Nothing AndAlso parameter.GetType.FullName = GetType(Xceed.Wpf.Toolkit.SplitButton).FullName Then
+            Try
+                If TypeOf parameter Is Xceed.Wpf.Toolkit.SplitButton Then
+                    ' Late-bound member access on Object. A failure here is swallowed and
+                    ' leaves done False, so the colour branch below applies nothing.
+                    parameter.IsOpen = False
+                    parameter.Content = ActionName
+                    done = True
+                End If
+            Catch ex As Exception
+
+            End Try
+        End If
+        Return done
+    End Function
+
     Public Sub Execute(ByVal parameter As Object) Implements ICommand.Execute
         Try
             Dim f As Boolean = True
             Dim done As New Boolean 'denotes if we executed a command on say the underlying SplitButton
             done = False
-            'Close the SplitButton if we clicked a menu option for it
-            If parameter IsNot Nothing AndAlso parameter.GetType.FullName = GetType(Xceed.Wpf.Toolkit.SplitButton).FullName Then
-                Try
-                    If TypeOf parameter Is Xceed.Wpf.Toolkit.SplitButton Then
-                        ' Late-bound member access on Object. A failure here is swallowed and
-                        ' leaves done False, so the colour branch below applies nothing.
-                        parameter.IsOpen = False
-                        parameter.Content = ActionName
-                        done = True
-                    End If
-                Catch ex As Exception
-
-                End Try
-            End If
+            ' The SplitButton is WPF; where WPF is missing, no parameter is one.
+            Try
+                done = CloseSplitButton(parameter)
+            Catch ex As Exception
+            End Try
 
 
             '--------------------------------ROWBUTTON

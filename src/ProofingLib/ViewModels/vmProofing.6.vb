@@ -103,11 +103,12 @@ Partial Public Class vmProofing
             AddHandler Rules.CollectionChanged, AddressOf Rules_CollectionChanged
             OfficeThemeColor = AddinCore.OfficeThemeColor
 
-            'Create a lock to prevent accidental dual access to Findings
-            BindingOperations.EnableCollectionSynchronization(FindingsByRules, ruleFindingsLock)
-            ' Lets WPF bindings accept changes made on other threads. Code that changes these
-            ' collections off the UI thread must lock on the same object.
-            BindingOperations.EnableCollectionSynchronization(FindingsBySlides, slideFindingsLock)
+            ' WPF's binding library may be missing (no WPF view to bind then).
+            Try
+                EnableFindingsSynchronization()
+            Catch ex As Exception
+                CommonBL.SaveLog("ERROR", LogType.Ribbon, String.Format("ProofingNew {0}", ex.ToString), False)
+            End Try
 
             CloseControl = New Other.ActionCommand(AddressOf SyncVisualStatus)
             HelpControl = New Other.ActionCommand(AddressOf LearnMore)
@@ -130,6 +131,14 @@ Partial Public Class vmProofing
             ' stays Nothing.
             CommonBL.SaveLog("ERROR", LogType.Ribbon, String.Format("ProofingNew {0}", ex.ToString), False)
         End Try
+    End Sub
+
+    Private Sub EnableFindingsSynchronization()
+        'Create a lock to prevent accidental dual access to Findings
+        BindingOperations.EnableCollectionSynchronization(FindingsByRules, ruleFindingsLock)
+        ' Lets WPF bindings accept changes made on other threads. Code that changes these
+        ' collections off the UI thread must lock on the same object.
+        BindingOperations.EnableCollectionSynchronization(FindingsBySlides, slideFindingsLock)
     End Sub
 
     Public Property Visible As Boolean

@@ -12,6 +12,10 @@ Namespace ProofingLib.ViewModels
     ''' exception is logged and swallowed, so callers must accept a result of Nothing or a partly
     ''' filled list.
     ''' </summary>
+    Private Sub SetTransparentBackground(c As ConfigItem)
+      c.BackgroundBrush = RGBColorExtensions.ToSolidColorBrush(Drawing.Color.Transparent, True, 0)
+    End Sub
+
     Private Function SetupConfig() As ObservableCollection(Of ConfigItem)
       ' Stays Nothing if anything fails before the collection is built. That includes
       ' FromCurrentSynchronizationContext, which throws when the calling thread has no
@@ -123,7 +127,11 @@ Namespace ProofingLib.ViewModels
           ' makes new ConfigItem objects, so one item never gets the handler twice. Items from an
           ' earlier call keep their handler to this view model.
           AddHandler c.PropertyChanged, AddressOf OnFirstItemPropertyChanged
-          c.BackgroundBrush = RGBColorExtensions.ToSolidColorBrush(Drawing.Color.Transparent, True, 0)
+          ' The brush is WPF; where WPF is missing the row has none.
+          Try
+            SetTransparentBackground(c)
+          Catch ex As Exception
+          End Try
           ' This is where saved values reach the rows. Keys are looked up exactly as set on each
           ' row, so every Key above needs an entry in ConfigDictionary.
           c.Value = ConfigDictionary(c.Key)

@@ -87,7 +87,7 @@ Partial Public Class vmProofing
                         ' A slide-scoped finding with no slide leaves the whole Sub here, so it is
                         ' added to neither tree.
                         If f.Slide Is Nothing Then Return
-                        catSld = FindingsBySlides.FirstOrDefault(Function(a) a.Equals(f.Slide))
+                        catSld = FindingsBySlides.FirstOrDefault(Function(a) a.Slide = f.Slide)
                         If catSld Is Nothing Then 'slide doesn't exist yet
                             ' Initializer assignments run in order, so .SlideName is read after
                             ' .Slide has been set.

@@ -39,7 +39,6 @@ Namespace NetOffice.OfficeApi
 
     Partial Public Class CustomXMLNode
         Inherits NetOffice.COMObject
-        Public Property Text As String
     End Class
 
     Partial Public Class CustomXMLPart
@@ -213,13 +212,6 @@ Namespace NetOffice.OfficeApi
 
     Partial Public Class _CustomXMLPart
         Inherits NetOffice.COMObject
-        Public Function LoadXML(xML As String) As Boolean
-            Return Nothing
-        End Function
-        Public Function SelectSingleNode(xPath As String) As NetOffice.OfficeApi.CustomXMLNode
-            Return Nothing
-        End Function
-        Public Property XML As String
     End Class
 
 End Namespace

@@ -229,7 +229,6 @@ Namespace NetOffice.PowerPointApi
                 m_MinorGridlines = value
             End Set
         End Property
-        Public Property MajorTickMark As NetOffice.PowerPointApi.Enums.XlTickMark
         Public Property MinorTickMark As NetOffice.PowerPointApi.Enums.XlTickMark
         Public Property MaximumScale As Double
         Public Property MajorUnit As Double
@@ -581,9 +580,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class CustomerData
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add() As NetOffice.OfficeApi.CustomXMLPart
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class DataLabel
@@ -1482,9 +1478,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Series
         Inherits NetOffice.COMObject
-        Public Function ApplyDataLabels(type As Object, legendKey As Object, autoText As Object, hasLeaderLines As Object, showSeriesName As Object, showCategoryName As Object, showValue As Object, showPercentage As Object, showBubbleSize As Object, separator As Object) As Object
-            Return Nothing
-        End Function
         Public Property ChartType As NetOffice.OfficeApi.Enums.XlChartType
         Private m_Format As NetOffice.PowerPointApi.ChartFormat
         Public Property Format As NetOffice.PowerPointApi.ChartFormat

@@ -1,0 +1,453 @@
+Imports System.Windows.Forms
+Imports NetOffice.OfficeApi
+Imports NetOffice.PowerPointApi.Enums
+Imports QuaveVan.ProofingLib.Models
+Imports QuaveVan.ProofingLib.ViewModels
+Imports Shape = NetOffice.PowerPointApi.Shape
+
+' J09, J17-J21, J26, J27: the task panes, the colour commands and picker, the charts and their pane,
+' the proofing run and the slide-elements toolbox with its guides.
+Public Class PaneColourChartTests
+
+    Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
+        Get
+            Return Global.QuaveVan.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>The chart pane needs a licence whose mode is Power (58).</summary>
+    Private Shared Sub LicensedForCharts()
+        Licensed(58)
+        Settings.Licencetype = 2
+    End Sub
+
+    ''' <summary>A clustered column chart of two series (Sales, Costs) over four quarters.</summary>
+    Private Shared Function ChartShape(slide As Slide, Optional costs As Double() = Nothing) As Shape
+        Dim shp = Box(slide, 50, 50, 400, 300, "Chart 1")
+        shp.HasChart = MsoTriState.msoTrue
+        shp.Chart.ChartType = XlChartType.xlColumnClustered
+        Dim sheet As NetOffice.ExcelApi.Worksheet = shp.Chart.ChartData.Workbook.Worksheets(1)
+        sheet.Range("B1").Value = "Sales"
+        sheet.Range("C1").Value = "Costs"
+        Dim sales = {10.0, 20.0, 15.0, 5.0}
+        costs = If(costs, {5.0, 4.0, 3.0, 2.0})
+        For i = 0 To 3
+            sheet.Range("A" & (i + 2)).Value = "Q" & (i + 1)
+            sheet.Range("B" & (i + 2)).Value = sales(i)
+            sheet.Range("C" & (i + 2)).Value = costs(i)
+        Next
+        shp.Chart.SetSourceData("='Sheet1'!$A$1:$C$5", XlRowCol.xlColumns)
+        Return shp
+    End Function
+
+    Private Shared Function AllSeries(shp As Shape) As List(Of Series)
+        Return CType(shp.Chart.SeriesCollection, IEnumerable).Cast(Of Series).ToList()
+    End Function
+
+    Private Shared Function Labels(ser As Series) As List(Of String)
+        Dim dl As DataLabels = ser.DataLabels()
+        Return Enumerable.Range(1, dl.Count).Select(Function(i) dl(i).Text).ToList()
+    End Function
+
+    Private Shared Function ControlsOf(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(ControlsOf(c)))
+    End Function
+
+    ''' <summary>Pumps the program's own timers until the condition holds (or the time is up).</summary>
+    Private Shared Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 3000) As Boolean
+        Dim sw = Stopwatch.StartNew()
+        While Not condition() AndAlso sw.ElapsedMilliseconds < ms
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
+
+#Region "Panes (J20, issue 10; J09)"
+    <Fact>
+    Public Sub ThePaneTogglesShowAndHideTheirPanes()
+        NewDeck()
+        LicensedForCharts()
+        For Each t In {("ShapesPaneToggle", New Func(Of _CustomTaskPane)(Function() AddinCore.coreShapeTools.GetActiveWindowTaskPane())),
+                       ("GalleryPaneToggle", New Func(Of _CustomTaskPane)(Function() AddinCore.coreGalleryTools.GetActiveWindowTaskPane())),
+                       ("ChartPaneToggle", New Func(Of _CustomTaskPane)(Function() AddinCore.coreChartTools.GetActiveWindowTaskPane()))}
+            Click(t.Item1)
+            Dim first = t.Item2()?.Visible
+            Click(t.Item1)
+            Dim second = t.Item2()?.Visible
+            Click(t.Item1)
+            Assert.True(first.HasValue, t.Item1)
+            Assert.NotEqual(first, second)
+            Assert.Equal(first, t.Item2()?.Visible)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ASlideShowHidesThePanesAndTheNextSelectionBringsThemBack()
+        Dim pres = NewDeck()
+        Dim r = Box(pres.Slides(1), 10, 10, 50, 40)
+        LicensedForCharts()
+        Dim shapesPane = Function() AddinCore.coreShapeTools.GetActiveWindowTaskPane()
+        ' The pane was made before the licence was set: the first click may only line it up.
+        For i = 1 To 2
+            If Not If(shapesPane()?.Visible, False) Then Click("ShapesPaneToggle")
+        Next
+        Assert.True(shapesPane().Visible)
+
+        App.RaiseSlideShowBeginEvent(Nothing)
+        Assert.False(shapesPane().Visible)
+
+        SelectShapes(r)
+        Assert.True(shapesPane().Visible)
+    End Sub
+#End Region
+
+#Region "Colour commands (J19) and the colour picker"
+    <Fact>
+    Public Sub CycleAccentColorGivesTheFillTheNextAccent()
+        Dim pres = NewDeck()
+        Dim r = Box(pres.Slides(1), 10, 10, 50, 40)
+        r.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent3
+        SelectShapes(r)
+        Licensed()
+        Click("CycleAccentColor")
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent4, r.Fill.ForeColor.ObjectThemeColor)
+    End Sub
+
+    <Fact>
+    Public Sub CycleAccentColorStartsAgainAfterTheSixthAccentAndFromAnyOtherColour()
+        Dim pres = NewDeck()
+        Dim last = Box(pres.Slides(1), 10, 10, 50, 40)
+        last.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent6
+        Dim plain = Box(pres.Slides(1), 100, 10, 50, 40)
+        plain.Fill.ForeColor.RGB = &H123456
+        SelectShapes(last, plain)
+        Licensed()
+        Click("CycleAccentColor")
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent1, last.Fill.ForeColor.ObjectThemeColor)
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent1, plain.Fill.ForeColor.ObjectThemeColor)
+    End Sub
+
+    <Fact>
+    Public Sub AddShapesWithAllColorTintsAndShadesDrawsAComputedAndAThemeBoundGrid()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("AddShapesWithAllColorTintsAndShades")
+        Dim shapes = pres.Slides(1).Shapes.Cast(Of Shape).ToList()
+        Assert.Equal(144, shapes.Count)
+        ' Column 0 is Dark 1: at the top its untinted colour, at y=300 bound to the theme slot.
+        Dim dark1 = pres.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeDark1).RGB
+        Dim computed = shapes.Single(Function(s) s.Left = 100 AndAlso s.Top = 100)
+        Dim bound = shapes.Single(Function(s) s.Left = 100 AndAlso s.Top = 300)
+        Assert.Equal(dark1, computed.Fill.ForeColor.RGB)
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorDark1, bound.Fill.ForeColor.ObjectThemeColor)
+        ' Twelve columns 30pt apart, six rows in each grid.
+        Assert.Equal(Enumerable.Range(0, 12).Select(Function(i) 100.0F + 30 * i), shapes.Select(Function(s) s.Left).Distinct().OrderBy(Function(v) v))
+        Assert.Equal(Enumerable.Range(0, 6).Select(Function(i) 100.0F + 30 * i).Concat(Enumerable.Range(0, 6).Select(Function(i) 300.0F + 30 * i)),
+                     shapes.Select(Function(s) s.Top).Distinct().OrderBy(Function(v) v))
+    End Sub
+
+    <Fact>
+    Public Sub TheColourPickerDropDownPicksTheColourOfItsButton()
+        Dim pres = NewDeck()
+        Dim tshp = pres.Slides(1).Shapes.AddTable(3, 3, 50, 50, 300, 120)
+        SelectShapes(tshp)
+        Licensed()
+        Dim changed As New List(Of String)
+        Dim picked As Boolean
+        Dim t As New Timer With {.Interval = 150}
+        AddHandler t.Tick, Sub()
+                               Dim dlg = Application.OpenForms.OfType(Of TableFormatOptions)().FirstOrDefault(Function(f) f.Visible)
+                               If dlg Is Nothing Then Return
+                               Dim btn = ControlsOf(dlg).OfType(Of ColorPickerButton)().Single(Function(b) b.Name = "ColorHeaderUnderline")
+                               Dim dd = Application.OpenForms.OfType(Of ColorPickerDropDown)().FirstOrDefault(Function(f) f.Visible)
+                               If picked Then
+                                   dlg.AcceptButton.PerformClick()
+                               ElseIf dd Is Nothing Then
+                                   AddHandler btn.ColorChanged, Sub() changed.Add(btn.ColorDef.ToText(False, False, True))
+                                   btn.PerformClick()
+                               Else
+                                   ' A click on the Accent 2 swatch, as the user makes it.
+                                   Dim swatch = ControlsOf(dd).OfType(Of ColorPickerColorIcon)().First(Function(i) i.Value = "Accent2,0")
+                                   GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(swatch, {EventArgs.Empty})
+                                   picked = True
+                               End If
+                           End Sub
+        ' The start leaves a quit message behind that would close the next modal window at once.
+        Application.DoEvents()
+        t.Start()
+        Try
+            Click("ExpressFormat")
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Assert.Equal({"Accent2"}, changed)
+        Assert.False(Application.OpenForms.OfType(Of ColorPickerDropDown)().Any(Function(f) f.Visible))
+        Dim accent2 = pres.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent2).RGB
+        Assert.Equal(accent2, tshp.Table.Cell(1, 2).Borders(PpBorderType.ppBorderBottom).ForeColor.RGB)
+    End Sub
+#End Region
+
+#Region "Charts (J21)"
+    <Fact>
+    Public Sub TheWaterfallButtonTurnsTheSelectedChartIntoAWaterfall()
+        Dim pres = NewDeck()
+        Dim shp = ChartShape(pres.Slides(1))
+        SelectShapes(shp)
+        LicensedForCharts()
+        Click("waterfall_4")
+        Assert.Equal("Waterfall", shp.Tags("CHARTTYPE"))
+        Assert.Equal(XlChartType.xlColumnStacked, shp.Chart.ChartType)
+        Dim part As CustomXMLPart = shp.CustomerData.Cast(Of CustomXMLPart).Single()
+        Assert.Equal("Waterfall", part.SelectSingleNode("//ChartType").Text)
+        ' Three stacked columns per series (base, bar, total) and the rest leader lines.
+        Dim series = AllSeries(shp)
+        Assert.Equal(6, series.Where(Function(s) s.ChartType = XlChartType.xlColumnStacked).Count())
+        Assert.True(series.Skip(6).All(Function(s) s.ChartType = XlChartType.xlLine))
+        Assert.Equal(MsoTriState.msoFalse, series(0).Format.Fill.Visible)
+        ' The pane's waterfall defaults: tick marks on the value axis.
+        Assert.Equal(CType(3, XlTickMark), CType(shp.Chart.Axes(XlAxisType.xlValue), Axis).MajorTickMark) ' xlTickMarkOutside
+    End Sub
+
+    <Fact>
+    Public Sub TheMarimekkoButtonTurnsTheSelectedChartIntoAMarimekkoWithLabels()
+        Dim pres = NewDeck()
+        Dim shp = ChartShape(pres.Slides(1))
+        SelectShapes(shp)
+        LicensedForCharts()
+        Click("marimekko_4")
+        Assert.Equal("Marimekko", shp.Tags("CHARTTYPE"))
+        Assert.Equal("='Sheet1'!$A$1:$C$5", shp.Tags("ORIGINALSOURCE"))
+        Assert.Equal(CType(77, XlChartType), shp.Chart.ChartType)
+        Dim series = AllSeries(shp)
+        Assert.Equal({"Sales", "Costs"}, series.Select(Function(s) s.Name))
+        ' Each category spans its running total: Q1 15, Q2 24, Q3 18, Q4 7.
+        Assert.Equal({0.0, 15.0, 15.0, 39.0, 39.0, 57.0, 57.0, 64.0}, CType(series(0).XValues, Object()).Select(Function(v) CDbl(v)))
+        ' The pane's "Abs.0 (%)" labels, the category total heading the last series.
+        Assert.Equal("10.0 (67%)", Labels(series(0))(0))
+        Assert.Equal("", Labels(series(0))(1))
+        Assert.Equal("15.0" & vbCr & "5.0 (33%)", Labels(series(1))(0))
+    End Sub
+
+    <Fact>
+    Public Sub ResetChartPointsAConvertedChartBackAtItsOriginalData()
+        Dim pres = NewDeck()
+        Dim shp = ChartShape(pres.Slides(1))
+        SelectShapes(shp)
+        LicensedForCharts()
+        Click("marimekko_4")
+        Click("resetChart")
+        Dim series = AllSeries(shp)
+        Assert.Equal({"Sales", "Costs"}, series.Select(Function(s) s.Name))
+        Assert.Equal({"Q1", "Q2", "Q3", "Q4"}, CType(series(0).XValues, Object()).Select(Function(v) CStr(v)))
+    End Sub
+
+    <Fact>
+    Public Sub TheChartPaneControlsFormatTheSelectedChart()
+        Dim pres = NewDeck()
+        Dim shp = ChartShape(pres.Slides(1))
+        SelectShapes(shp)
+        LicensedForCharts()
+        Click("waterfall_4")
+        Dim cc = AddinCore.coreChartTools.GetActiveWindowTaskPaneControl()
+        cc.GridlinesY.Checked = Not cc.GridlinesY.Checked
+        cc.AxisLabelY.Text = "EUR m"
+        cc.cbLegend.Text = "Top"
+        cc.trckBarGap.Value = 3
+        cc.GetType().GetMethod("trckBarGap_Scroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cc, {cc.trckBarGap, EventArgs.Empty})
+        Dim y As Axis = shp.Chart.Axes(XlAxisType.xlValue)
+        Assert.Equal(cc.GridlinesY.Checked, y.HasMajorGridlines)
+        Assert.True(y.HasTitle)
+        Assert.Equal("EUR m", y.AxisTitle.Caption)
+        Assert.Equal(XlLegendPosition.xlLegendPositionTop, shp.Chart.Legend.Position)
+        Assert.Equal(150, CType(shp.Chart.ChartGroups(1), ChartGroup).GapWidth)
+        Assert.Equal("150", shp.CustomerData.Cast(Of CustomXMLPart).Single().SelectSingleNode("//BarGap").Text)
+    End Sub
+
+    ''' <summary>The texts of the message boxes the click shows.</summary>
+    Private Shared Function Said(id As String) As List(Of String)
+        ' The start leaves a quit message behind that would close the next modal window at once.
+        Application.DoEvents()
+        Return Answering("OK", Sub() Click(id))
+    End Function
+
+    <Fact>
+    Public Sub ChartConversionsRefuseDataTheyCannotDrawAndSaySo()
+        Dim pres = NewDeck()
+        ' Costs as negative steps that take the running total below zero.
+        Dim shp = ChartShape(pres.Slides(1), {-15.0, -30.0, -20.0, -10.0})
+        SelectShapes(shp)
+        LicensedForCharts()
+        Assert.Contains(Said("waterfall_4"), Function(s) s.Contains("sum goes below zero"))
+        Assert.Contains(Said("marimekko_4"), Function(s) s.Contains("negative values"))
+        Assert.Equal("", shp.Tags("CHARTTYPE"))
+        Assert.Equal(XlChartType.xlColumnClustered, shp.Chart.ChartType)
+
+        Dim other = NewDeck()
+        Box(other.Slides(1), 10, 10, 50, 40)
+        Assert.Contains(Said("waterfall_4"), Function(s) s.Contains("Waterfall"))
+    End Sub
+#End Region
+
+#Region "Proofing (J26)"
+    ''' <summary>An empty shape and an invisible one on slide 1; a 6pt run and a sticky note on slide 2.</summary>
+    Private Shared Function DeckWithFaults(ByRef small As Shape) As Presentation
+        ' Mono's settings store loses unchanged values over repeated saves (see the report).
+        If Settings.LastSessionMeasurementMetricSet = "" Then Settings.LastSessionMeasurementMetricSet = "False"
+        Dim pres = NewDeck(2)
+        Dim empty = Box(pres.Slides(1), 10, 10, 50, 40, "Empty box")
+        empty.Fill.Visible = MsoTriState.msoFalse
+        empty.Line.Visible = MsoTriState.msoFalse
+        Dim hidden = Box(pres.Slides(1), 100, 10, 50, 40, "Hidden box")
+        hidden.TextFrame.TextRange.Text = "secret"
+        hidden.Visible = MsoTriState.msoFalse
+        small = Box(pres.Slides(2), 10, 100, 200, 40, "Small text")
+        small.TextFrame.TextRange.Text = "Tiny words"
+        small.TextFrame.TextRange.Font.Size = 6
+        SelectShapes(small)
+        Licensed()
+        Click("AddStickyNote")
+        Return pres
+    End Function
+
+    ''' <summary>The view model as the proofing view makes it, run by the view's Run button.</summary>
+    Private Shared Function Run() As vmProofing
+        Dim vm As New vmProofing With {.ShowFindingsBySlide = True}
+        vm.AllSlidesOption = True
+        vm.RunProofFindings.Execute(Nothing)
+        Return vm
+    End Function
+
+    Private Shared Function Groups(cat As FindingCategory) As IEnumerable(Of FindingGroupItem)
+        Return cat.Items.SelectMany(Function(s) s.Items)
+    End Function
+
+    <Fact>
+    Public Sub TheProofingRunListsTheFindingsBySlideAndByRule()
+        Dim small As Shape = Nothing
+        DeckWithFaults(small)
+        Dim vm = Run()
+
+        Assert.Equal({"Slide 1", "Slide 2"}, vm.FindingsBySlides.Select(Function(c) c.Name))
+        Dim slide1 = Groups(vm.FindingsBySlides(0)).ToList()
+        Dim slide2 = Groups(vm.FindingsBySlides(1)).ToList()
+        Assert.Equal("Empty box", slide1.Single(Function(g) g.Name = "Empty shape → delete").Items.Single().Name)
+        Assert.StartsWith("Hidden box", slide1.Single(Function(g) g.Name = "Invisible shape → delete").Items.Single().Name)
+        Assert.Contains(slide2, Function(g) g.Name.StartsWith("Body font size 6pt → "))
+        Assert.Contains(slide2, Function(g) g.Name = "Sticky note → delete")
+
+        Dim byRule = vm.FindingsByRules.ToDictionary(Function(c) c.Name, Function(c) Groups(c).Select(Function(g) g.Name).ToList())
+        Assert.Contains("Empty shape → delete", byRule("Confidentiality"))
+        Assert.Contains("Invisible shape → delete", byRule("Confidentiality"))
+        Assert.Contains("Sticky note → delete", byRule("Confidentiality"))
+        Assert.Contains(byRule("Fonts & Titles"), Function(n) n.StartsWith("Body font size 6pt → "))
+    End Sub
+
+    <Fact>
+    Public Sub AProofingFixSetsTheSmallTextToTheMinimumSizeAndAgainUndoesIt()
+        Dim small As Shape = Nothing
+        DeckWithFaults(small)
+        Dim vm = Run()
+        Dim finding = Groups(vm.FindingsBySlides.Single(Function(c) c.Name = "Slide 2")).
+            Single(Function(g) g.Name.StartsWith("Body font size 6pt")).Items.Single()
+
+        ' The Fix button: the finding's command with the finding as parameter.
+        finding.FixCommand.Execute(finding)
+        Assert.True(finding.Fixed)
+        Assert.True(CSng(finding.After) >= 10)
+        Assert.Equal(CSng(finding.After), small.TextFrame.TextRange.Font.Size)
+
+        finding.FixCommand.Execute(finding)
+        Assert.False(finding.Fixed)
+        Assert.Equal(6.0F, small.TextFrame.TextRange.Font.Size)
+    End Sub
+#End Region
+
+#Region "Slide elements toolbox and guides (J27)"
+    <Fact>
+    Public Sub GuidesToggleSwitchesTheToolboxAndItsSwitchTurnsTheGuidesOnAndOff()
+        Dim pres = NewDeck()
+        Licensed()
+        Settings.ProofingToolsShow = True
+        Dim before = Settings.GuidesShow
+        Click("GuidesToggle")
+        Assert.NotEqual(before, Settings.GuidesShow)
+        If Not Settings.GuidesShow Then Click("GuidesToggle")
+        Assert.True(Settings.GuidesShow)
+        Assert.False(Settings.ProofingToolsShow)
+
+        ' The toolbox view's guides switch (its view model as the view makes it).
+        Dim vm As New Global.QuaveVan.Guides.GuidesViewModel()
+        vm.IsGuidesOn = True
+        Assert.Equal(MsoTriState.msoTrue, App.DisplayGuides)
+        Assert.Equal(4, pres.Guides.Count)
+        vm.IsGuidesOn = False
+        Assert.Equal(MsoTriState.msoFalse, App.DisplayGuides)
+        Click("GuidesToggle")
+        Assert.False(Settings.GuidesShow)
+    End Sub
+
+    <Fact>
+    Public Sub ASavedSlideElementIsRebuiltOnAnotherSlide()
+        Dim pres = NewDeck(2)
+        Dim a = Box(pres.Slides(1), 40, 60, 120, 50, "Callout")
+        a.TextFrame.TextRange.Text = "Key point"
+        a.Fill.ForeColor.RGB = &H3366CC
+        Dim b = Box(pres.Slides(1), 200, 60, 80, 50, "Side")
+        SelectShapes(a, b)
+        Licensed()
+        ' An empty element slot; the ribbon button is only on for an element's own shapes, the
+        ' shortcut saves the selection into the slot.
+        Settings.ToolkitShapes = "[null]"
+        Click("UpdateShapeElement")
+        Assert.Equal("[null]", Settings.ToolkitShapes)
+        AddinCore.ButtonActions("UpdateShapeElement")
+
+        pres.Slides(2).Select()
+        AddinCore.ButtonActions("InsertShape#Callout")
+        Dim made = pres.Slides(2).Shapes.Cast(Of Shape).ToList()
+        Assert.Equal(2, made.Count)
+        For Each pair In {(a, made(0)), (b, made(1))}
+            Assert.Equal(pair.Item1.Name, pair.Item2.Name)
+            Assert.Equal({pair.Item1.Left, pair.Item1.Top, pair.Item1.Width, pair.Item1.Height},
+                         {pair.Item2.Left, pair.Item2.Top, pair.Item2.Width, pair.Item2.Height})
+            Assert.Equal(pair.Item1.Fill.ForeColor.RGB, pair.Item2.Fill.ForeColor.RGB)
+            Assert.Equal(pair.Item1.TextFrame.TextRange.Text, pair.Item2.TextFrame.TextRange.Text)
+        Next
+        Assert.NotEqual("", made(0).Tags("PP_GUID"))
+    End Sub
+
+    <Fact>
+    Public Sub AShapeLeftNearAGuideSnapsOntoIt()
+        Dim pres = NewDeck()
+        Settings.GuidesSnap = True
+        pres.Guides.Add(PpGuideOrientation.ppGuideVertical, 100)
+        Dim s = Box(pres.Slides(1), 300, 200, 120, 50, "Element")
+        s.Tags.Add("PP_GUID", Guid.NewGuid().ToString("B"))
+        Licensed()
+        SelectShapes(s)
+        s.Left = 94
+        Assert.True(WaitFor(Function() s.Left = 100))
+    End Sub
+
+    <Fact>
+    Public Sub SnappingLeavesShapesFarFromGuidesAndAllShapesWhileSnapIsOff()
+        Dim pres = NewDeck()
+        pres.Guides.Add(PpGuideOrientation.ppGuideVertical, 100)
+        Dim s = Box(pres.Slides(1), 300, 200, 120, 50, "Element")
+        s.Tags.Add("PP_GUID", Guid.NewGuid().ToString("B"))
+        Licensed()
+        Settings.GuidesSnap = True
+        SelectShapes(s)
+        s.Left = 80
+        Assert.False(WaitFor(Function() s.Left <> 80, 1500))
+
+        Settings.GuidesSnap = False
+        SelectShapes(s)
+        s.Left = 95
+        Assert.False(WaitFor(Function() s.Left <> 95, 1500))
+        Settings.GuidesSnap = True
+    End Sub
+#End Region
+End Class
