@@ -148,6 +148,25 @@ Public Class PaneColourChartTests
     End Sub
 
     <Fact>
+    Public Sub LockPaletteLocksThePaletteAndToggleIconsSizeStepsThroughTheSizes()
+        NewDeck()
+        Licensed()
+        Dim locked = AddinCore.coreColorTools._palette.IsLocked
+        Click("LockPalette")
+        Assert.Equal(Not locked, AddinCore.coreColorTools._palette.IsLocked)
+        Click("LockPalette")
+        Assert.Equal(locked, AddinCore.coreColorTools._palette.IsLocked)
+
+        Settings.PanelIconsSize = Global.QuaveVan.GUI.PanelIconsSizes.Small
+        Dim sizes As New List(Of Global.QuaveVan.GUI.PanelIconsSizes)
+        For i = 1 To 3
+            Click("ToggleIconsSize")
+            sizes.Add(Settings.PanelIconsSize)
+        Next
+        Assert.Equal({Global.QuaveVan.GUI.PanelIconsSizes.Large, Global.QuaveVan.GUI.PanelIconsSizes.Medium, Global.QuaveVan.GUI.PanelIconsSizes.Small}, sizes.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub TheColourPickerDropDownPicksTheColourOfItsButton()
         Dim pres = NewDeck()
         Dim tshp = pres.Slides(1).Shapes.AddTable(3, 3, 50, 50, 300, 120)
