@@ -49,9 +49,9 @@ Public NotInheritable Class SlideFlip
             Exit Sub
         End If
         If My.Settings.showSlideFlipThinkCellWarning AndAlso shapes.Any(Function(s) s.IsThinkCellObject()) Then
-            Dim dontShowAgain As Boolean
-            MyMsgBox("think-cell objects are moved but not mirrored; please check them after the flip.", MsgBoxStyle.Information, "Flip", True, dontShowAgain)
-            If dontShowAgain Then
+            Dim showAgain As Boolean = True
+            MyMsgBox("think-cell objects are moved but not mirrored; please check them after the flip.", MsgBoxStyle.Information, "Flip", True, showAgain)
+            If Not showAgain Then
                 My.Settings.showSlideFlipThinkCellWarning = False
                 SaveMySettings(False)
             End If

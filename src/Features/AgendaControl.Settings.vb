@@ -185,7 +185,7 @@ Partial Public Class AgendaControl
     ''' first style. refresh redraws the style previews and layout.
     ''' </summary>
     Private Sub LoadStyleDefaults(refresh As Boolean)
-        If Not StyleDefinition.Styles.ContainsKey(CoverStyleName) Then CoverStyleName = StyleDefinition.Styles.Keys.First
+        If CoverStyleName = "" OrElse Not StyleDefinition.Styles.ContainsKey(CoverStyleName) Then CoverStyleName = StyleDefinition.Styles.Keys.First
         Dim st As Style = StyleDefinition.Styles(CoverStyleName)
         If Not st.DefaultPrimaryFontColor.IsEmpty Then PrimaryFontColorCover = st.DefaultPrimaryFontColor
         If Not st.DefaultPrimaryFillColor.IsEmpty Then PrimaryFillColorCover = st.DefaultPrimaryFillColor
@@ -202,7 +202,7 @@ Partial Public Class AgendaControl
     ''' Applies the divider style's default colours, columns and divider type.
     ''' </summary>
     Private Sub LoadDividerStyles(refresh As Boolean)
-        If Not StyleDefinition.Styles.ContainsKey(DividerStyleName) Then DividerStyleName = StyleDefinition.Styles.Keys.First
+        If DividerStyleName = "" OrElse Not StyleDefinition.Styles.ContainsKey(DividerStyleName) Then DividerStyleName = StyleDefinition.Styles.Keys.First
         Dim st As Style = StyleDefinition.Styles(DividerStyleName)
         If Not st.DefaultPrimaryFontColor.IsEmpty Then PrimaryFontColorDivider = st.DefaultPrimaryFontColor
         If Not st.DefaultPrimaryFillColor.IsEmpty Then PrimaryFillColorDivider = st.DefaultPrimaryFillColor

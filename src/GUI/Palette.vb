@@ -19,7 +19,7 @@ Namespace GUI
         ''' Gets or sets the neutral color for icons
         ''' </summary>
         ''' <returns></returns>
-        Public Shared IconNeutralColor As Color = Color.FromRgb(0, 0, 0)
+        Public Shared IconNeutralColor As Object = Color.FromRgb(0, 0, 0) ' Object: a WPF-typed field stops the class loading without WPF
 
         ''' <summary>
         ''' Gets or sets if this item is preceded by a divider line

@@ -1,5 +1,5 @@
 ' Stand-in for NetOffice 1.7.3 OfficeApi._CommandBars: ExecuteMso records the built-in command asked for
-' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record.
+' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record (MasterViewClose: whether a master view is shown).
 
 Namespace NetOffice.OfficeApi
 
@@ -31,7 +31,20 @@ Namespace NetOffice.OfficeApi
         End Sub
 
         Public Function GetEnabledMso(idMso As String) As Boolean
+            ' Closing the master view is offered only while a master view is shown.
+            If String.Equals(idMso, "MasterViewClose", StringComparison.OrdinalIgnoreCase) Then Return InMasterView()
             Return Not DisabledMso.Contains(idMso)
+        End Function
+
+        Private Function InMasterView() As Boolean
+            Dim app = FindParent(Of NetOffice.PowerPointApi._Application)()
+            If app Is Nothing OrElse app.Windows.Count = 0 Then Return False
+            Select Case app.ActiveWindow.ViewType
+                Case PowerPointApi.Enums.PpViewType.ppViewSlideMaster, PowerPointApi.Enums.PpViewType.ppViewTitleMaster, PowerPointApi.Enums.PpViewType.ppViewHandoutMaster,
+                     PowerPointApi.Enums.PpViewType.ppViewNotesMaster, PowerPointApi.Enums.PpViewType.ppViewMasterThumbnails
+                    Return True
+            End Select
+            Return False
         End Function
 
         Public Function GetPressedMso(idMso As String) As Boolean

@@ -73,13 +73,17 @@ Namespace ColorTaskpane.BL
             If save Then _palette.Save(True)
             For Each pane In _customTaskPanes.Values
                 Try
-                    Dim ctl As ColorControl = CType(pane.ContentControl, ColorControl)
-                    If setPalette Then ctl.SetPaletteObject(_palette)
-                    ctl.RefreshPalette(_palette, force)
+                    RefreshPane(pane, setPalette, force)
                 Catch ex As Exception
                     CommonBL.SaveLog("ERROR", LogType.ColorTools, ex.ToString, False)
                 End Try
             Next
+        End Sub
+
+        Private Sub RefreshPane(pane As NetOffice.OfficeApi._CustomTaskPane, setPalette As Boolean, force As Boolean)
+            Dim ctl As ColorControl = CType(pane.ContentControl, ColorControl)
+            If setPalette Then ctl.SetPaletteObject(_palette)
+            ctl.RefreshPalette(_palette, force)
         End Sub
 
         ''' <summary>

@@ -2396,8 +2396,6 @@ Namespace NetOffice.PowerPointApi
                 m_Designs = value
             End Set
         End Property
-        Public Sub ExportAsFixedFormat(path As String, fixedFormatType As NetOffice.PowerPointApi.Enums.PpFixedFormatType, intent As Object, frameSlides As Object, handoutOrder As Object, outputType As Object, printHiddenSlides As Object, printRange As Object, rangeType As Object, slideShowName As Object, includeDocProperties As Object, keepIRMSettings As Object, docStructureTags As Object, bitmapMissingFonts As Object, useISO19005_1 As Object)
-        End Sub
         Private m_Fonts As NetOffice.PowerPointApi.Fonts
         Public Property Fonts As NetOffice.PowerPointApi.Fonts
             Get
@@ -2460,8 +2458,6 @@ Namespace NetOffice.PowerPointApi
                 m_PrintOptions = value
             End Set
         End Property
-        Public Sub PrintOut()
-        End Sub
         Public Property [ReadOnly] As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property Saved As NetOffice.OfficeApi.Enums.MsoTriState
         Private m_SectionProperties As NetOffice.PowerPointApi.SectionProperties

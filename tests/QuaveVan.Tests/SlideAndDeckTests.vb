@@ -1,0 +1,331 @@
+Imports System.Windows.Forms
+Imports PowerPointHost
+
+' J06-J08 (presentation, save/print and selection handlers), J76-J83 (agenda, slide numbers, footer, file-name
+' stamps, appendix, summary slide, save/print/e-mail/PDF of selected slides) and MyMsgBox's don't-show-again rule.
+Public Class SlideAndDeckTests
+
+    Private Const NumberTag As String = "PPSLIDENUMBER"
+
+    ''' <summary>The numbers written on the slides, in slide order.</summary>
+    Private Shared Function Numbers(pres As Presentation) As String
+        Return String.Join(",", pres.Slides.Cast(Of Slide)().Select(
+            Function(s) s.Shapes.Cast(Of Shape)().Where(Function(x) x.Tags(NumberTag) = "Y").Select(Function(x) x.TextFrame.TextRange.Text).FirstOrDefault()))
+    End Function
+
+    Private Shared Function Ids(pres As Presentation) As String
+        Return String.Join(",", pres.Slides.Cast(Of Slide)().Select(Function(s) s.SlideID))
+    End Function
+
+    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>A modal loop that ends itself: takes up a quit message that a dialog which failed while the program
+    ''' started may have left behind (it would end the next dialog at once).</summary>
+    Private Shared Sub Drain()
+        Dim a = App
+        Using f As New Form With {.ShowInTaskbar = False}
+            Dim t As New Timer With {.Interval = 50}
+            AddHandler t.Tick, Sub() f.Close()
+            t.Start()
+            f.ShowDialog()
+            t.Dispose()
+        End Using
+    End Sub
+
+    ''' <summary>Runs the action; each modal window it opens is handed to the user's part (or closed after 10 s);
+    ''' returns the texts of the windows seen.</summary>
+    Private Shared Function Answer(user As Action(Of Form), action As Action) As List(Of String)
+        Drain()
+        Dim seen As New List(Of String)
+        Dim sw = Stopwatch.StartNew()
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                                   seen.Add(f.Text & ": " & String.Join(" ", AllControls(f).Select(Function(c) c.Text)))
+                                   If sw.ElapsedMilliseconds < 10000 Then user(f) Else f.Close()
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>In each window, clicks the first of the buttons that is shown and enabled, as a user goes through a
+    ''' wizard.</summary>
+    Private Shared Function Clicking(buttons As String(), action As Action) As List(Of String)
+        Return Answer(Sub(f)
+                          Dim shown = AllControls(f).OfType(Of Button)().Where(Function(b) b.Visible AndAlso b.Enabled).ToList()
+                          Dim hit = buttons.Select(Function(n) shown.FirstOrDefault(Function(b) b.Text.Replace("&", "") = n)).FirstOrDefault(Function(b) b IsNot Nothing)
+                          If hit IsNot Nothing Then hit.PerformClick() Else f.Close()
+                      End Sub, action)
+    End Function
+
+    ''' <summary>Answers the save dialog with the file name, typed into its name box, and Save.</summary>
+    Private Shared Function SavingAs(file As String, action As Action) As List(Of String)
+        Return Answer(Sub(f)
+                          Dim name = AllControls(f).OfType(Of ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                          Dim save = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text = "Save")
+                          If name Is Nothing OrElse save Is Nothing Then f.Close() : Return
+                          name.Text = file
+                          save.PerformClick()
+                      End Sub, action)
+    End Function
+
+    Private Shared Function TempFile(name As String) As String
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Return file
+    End Function
+
+    Private Shared Function NewestMail(since As Date) As String
+        Dim file = IO.Directory.GetFiles(IO.Path.GetTempPath(), "mail-*.txt").Where(Function(m) IO.File.GetLastWriteTime(m) >= since).OrderBy(Function(m) m).LastOrDefault()
+        Return If(file Is Nothing, "", IO.File.ReadAllText(file))
+    End Function
+
+    ''' <summary>A deck numbered through the Slide Numbering dialog (Apply to All).</summary>
+    Private Shared Function NumberedDeck(slides As Integer) As Presentation
+        Dim pres = NewDeck(slides)
+        Licensed()
+        Answer(Sub(f) AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Apply to All").PerformClick(), Sub() Click("SlideNumbering"))
+        Return pres
+    End Function
+
+    ' ---- J06-J08 ----
+
+    <Fact>
+    Public Sub ANewDeckShowsTheAddinTabAndAnOpenedOneIsRenumbered()
+        Licensed(LicenceMgt.LicenceMode.Power)
+        Program.Ribbon.UI.Requests.Clear()
+        Dim pres = NumberedDeck(3)
+        Assert.Contains("ActivateTab TabQuaveVan", Program.Ribbon.UI.Requests)
+
+        pres.Slides(1).MoveTo(3)
+        Assert.Equal("2,3,1", Numbers(pres))
+        Dim file = TempFile("opened-numbers.pptx")
+        pres.SaveCopyAs(file)
+        Dim opened = App.Presentations.Open(file)
+        Assert.Equal("1,2,3", Numbers(opened))
+        opened.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SavingRenumbersInTheTrialModesOnly()
+        Dim pres = NumberedDeck(3)
+        pres.Slides(1).MoveTo(3)
+        Licensed(LicenceMgt.LicenceMode.Power)
+        pres.SaveAs(TempFile("save-hook.pptx"))
+        Assert.Equal("2,3,1", Numbers(pres))
+
+        Licensed(LicenceMgt.LicenceMode.FullTrial)
+        pres.SaveAs(TempFile("save-hook.pptx"))
+        Assert.Equal("1,2,3", Numbers(pres))
+    End Sub
+
+    <Fact>
+    Public Sub ASelectionChangeRenumbersAndReturnsToTheTabAfterAnInsertedShape()
+        Dim pres = NumberedDeck(3)
+        pres.Slides(1).MoveTo(3)
+        pres.Slides(2).Select()
+        Assert.Equal("1,2,3", Numbers(pres))
+
+        Licensed(LicenceMgt.LicenceMode.Power)
+        Click("ShapeRectangle")
+        Program.Ribbon.UI.Requests.Clear()
+        Threading.Thread.Sleep(600) ' past the pane check's half-second throttle, so the panes are checked
+        pres.Slides(1).Select()
+        Assert.Contains("ActivateTab TabQuaveVan", Program.Ribbon.UI.Requests)
+    End Sub
+
+    ' ---- J76-J81 ----
+
+    <Fact>
+    Public Sub TheAgendaWizardBuildsCoverAndDividersAndUpdatesThemInPlace()
+        Dim pres = NewDeck(3)
+        Licensed()
+        Dim seen = Clicking({"Create", "Next >>"}, Sub() Click("Agenda"))
+        Assert.Contains(seen, Function(s) s.StartsWith("Generate Agenda"))
+        Assert.Equal(7, pres.Slides.Count)
+        Dim cover = pres.Slides(2)
+        Assert.NotEqual("", cover.Tags("PPAGENDACONTENT"))
+        Assert.All({3, 4, 5}, Sub(i) Assert.NotEqual("", pres.Slides(i).Tags("PPAGENDAITEMCONTENT")))
+
+        Dim before = Ids(pres)
+        Clicking({"Update", "Next >>"}, Sub() Click("Agenda"))
+        Assert.Equal(before, Ids(pres))
+
+        ' The third divider moved to the end: the cover's slide number follows on the next slide change.
+        pres.Slides(5).MoveTo(7)
+        pres.Slides(1).Select()
+        Dim numbers = cover.Shapes.Cast(Of Shape)().Where(Function(s) s.Tags("ASNS") <> "").Select(Function(s) s.TextFrame.TextRange.Text)
+        Assert.Equal({"3", "4", "7"}, numbers)
+    End Sub
+
+    <Fact>
+    Public Sub SlideNumberingNumbersEverySlideAndFollowsAMove()
+        Dim pres = NumberedDeck(4)
+        Assert.Equal("1,2,3,4", Numbers(pres))
+        Dim moved = pres.Slides(1).SlideID
+        pres.Slides(1).MoveTo(3)
+        AddinCore.PTR.UpdatePageNumbering(UpdateMode.OnChangeEvent)
+        Assert.Equal("1,2,3,4", Numbers(pres))
+        Assert.Equal(moved, pres.Slides(3).SlideID)
+    End Sub
+
+    <Fact>
+    Public Sub TheFooterToggleWritesTheFileNameOnTheMasterAndRemovesIt()
+        Dim pres = NewDeck(1)
+        pres.SaveAs(TempFile("footer-deck.pptx"))
+        FooterFileName.AutoUpdate = False
+        Licensed()
+        Dim footer = Function() pres.SlideMaster.Shapes.Cast(Of Shape)().FirstOrDefault(Function(s) s.Name = QuaveVan.My.MySettings.Default.footerName)
+        Click("FooterUpdate")
+        Assert.Equal("footer-deck.pptx", footer()?.TextFrame.TextRange.Text)
+        Click("FooterUpdate")
+        Assert.Null(footer())
+    End Sub
+
+    <Fact>
+    Public Sub SetFilenameStampsTheSelectedSlideAndSelectFindsIt()
+        Dim pres = NewDeck(3)
+        pres.Slides(2).Select()
+        Licensed()
+        Click("SetFilename")
+        Assert.Equal(pres.Name & " - slide 2", pres.Slides(2).Shapes("Filename comment").TextFrame.TextRange.Text)
+        pres.Slides(1).Select()
+        Click("SelectFilenameTaggedSlides")
+        Assert.Equal(pres.Slides(2).SlideID, App.ActiveWindow.Selection.SlideRange(1).SlideID)
+        Assert.Equal(1, App.ActiveWindow.Selection.SlideRange.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SendToAppendixMovesTheSlideBehindAnAppendixDivider()
+        Dim pres = NewDeck(4)
+        Dim sent = pres.Slides(2).SlideID
+        pres.Slides(2).Select()
+        Licensed()
+        Click("SendToAppendix")
+        Assert.Equal(5, pres.Slides.Count)
+        Assert.Equal(sent, pres.Slides(5).SlideID)
+        Assert.Equal("TRUE", pres.Slides(4).Tags("APPENDIX"))
+    End Sub
+
+    <Fact>
+    Public Sub TheSummarySlideListsTheSelectedTitles()
+        Dim pres = NewDeck(0)
+        For Each title In {"Alpha", "Beta", "Gamma"}
+            pres.Slides.Add(pres.Slides.Count + 1, NetOffice.PowerPointApi.Enums.PpSlideLayout.ppLayoutTitleOnly).Shapes.Title.TextFrame.TextRange.Text = title
+        Next
+        pres.Slides.Range({2, 3}).Select()
+        Licensed()
+        Click("CreateSummarySlidesFromSelectedLeadins")
+        Assert.Equal(4, pres.Slides.Count)
+        Dim summary = pres.Slides(2)
+        Assert.Equal("Summary of selected slides", summary.Shapes.Title.TextFrame.TextRange.Text)
+        Assert.Equal({"Beta", "Gamma"}, summary.Shapes(2).TextFrame.TextRange.Text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
+    End Sub
+
+    ' ---- J82, J83 ----
+
+    <Fact>
+    Public Sub SaveSelectedWritesAFileWithOnlyTheSelectedSlide()
+        Dim pres = NewDeck(3)
+        pres.Slides(2).Shapes.AddTextbox(MsoTextOrientation.msoTextOrientationHorizontal, 10, 10, 100, 20).TextFrame.TextRange.Text = "Second"
+        pres.Slides(2).Select()
+        Licensed()
+        Dim file = TempFile("selected-slides.pptx")
+        SavingAs(file, Sub() Click("SaveSelected"))
+        Dim saved = App.Presentations.Open(file)
+        Assert.Equal(1, saved.Slides.Count)
+        Assert.Contains(saved.Slides(1).Shapes.Cast(Of Shape)(), Function(s) s.HasTextFrame = MsoTriState.msoTrue AndAlso s.TextFrame.TextRange.Text = "Second")
+        saved.Close()
+        Assert.Equal(3, pres.Slides.Count)
+    End Sub
+
+    <Fact>
+    Public Sub PrintSelectedPrintsTheSelectedSlides()
+        Dim pres = NewDeck(3)
+        pres.Slides.Range({2, 3}).Select()
+        Licensed()
+        Click("PrintSelected")
+        Assert.Equal({2, 3}, pres.PrintedSlides.Last())
+    End Sub
+
+    <Fact>
+    Public Sub EmailSelectedWritesAMessageWithTheSlidesAttached()
+        Dim pres = NewDeck(3)
+        pres.Slides(2).Select()
+        Licensed()
+        Dim since = Date.Now.AddSeconds(-1)
+        Click("SendMailWithSubject")
+        Dim mail = NewestMail(since)
+        Assert.Contains("Subject: Slide 2 from """ & pres.Name & """", mail)
+        Assert.Contains("Attachment: " & IO.Path.Combine(IO.Path.GetTempPath(), pres.Name & ".pptx"), mail)
+    End Sub
+
+    <Fact>
+    Public Sub ThePdfOfTheSelectionIsSavedOrMailed()
+        Dim pres = NewDeck(3)
+        pres.Slides(3).Select()
+        Licensed()
+        Dim file = TempFile("selected-slides.pdf")
+        SavingAs(file, Sub() Click("ExportPdf"))
+        Dim pdf = IO.File.ReadAllText(file)
+        Assert.StartsWith("%PDF", pdf)
+        Assert.Contains("/Count 1 ", pdf)
+
+        Dim since = Date.Now.AddSeconds(-1)
+        Click("MailPdf")
+        Assert.Contains("Attachment: " & IO.Path.Combine(IO.Path.GetTempPath(), pres.Name & ".pdf"), NewestMail(since))
+    End Sub
+
+    ' ---- Rules ----
+
+    <Fact>
+    Public Sub TickingDontShowAgainStopsTheMessage()
+        Dim settings = QuaveVan.My.MySettings.Default
+        Dim pres = NewDeck(1)
+        Dim chart = Box(pres.Slides(1), 10, 10, 100, 50)
+        chart.Tags.Add("thinkcellShapeDoNotDelete", "1")
+        SelectShapes(chart)
+        Licensed()
+        settings.showSlideFlipThinkCellWarning = True
+        Try
+            Dim seen = Answer(Sub(f)
+                                  AllControls(f).OfType(Of CheckBox)().First(Function(c) c.Text = "Don't show this message again").Checked = True
+                                  AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "&OK").PerformClick()
+                              End Sub, Sub() Click("SlideFlipShapeLocation"))
+            Assert.Contains("think-cell", Assert.Single(seen))
+            Assert.Equal(850.0F, chart.Left)
+            Assert.False(settings.showSlideFlipThinkCellWarning)
+            Assert.Empty(Answering("OK", Sub() Click("SlideFlipShapeLocation")))
+            Assert.Equal(10.0F, chart.Left)
+        Finally
+            settings.showSlideFlipThinkCellWarning = True
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RepeatedStampsAndAppendixSendsDoNotPileUp()
+        Dim pres = NewDeck(4)
+        Licensed()
+        pres.Slides(2).Select()
+        Click("SetFilename")
+        Click("SetFilename")
+        Assert.Equal("", pres.Slides(2).Tags("Filename comment"))
+        Assert.Empty(pres.Slides(2).Shapes.Cast(Of Shape)())
+
+        pres.Slides(2).Select()
+        Click("SendToAppendix")
+        pres.Slides(1).Select()
+        Click("SendToAppendix")
+        Assert.Equal(1, pres.Slides.Cast(Of Slide)().Count(Function(s) s.Tags("APPENDIX") = "TRUE"))
+        Assert.Equal(5, pres.Slides.Count)
+    End Sub
+
+End Class
