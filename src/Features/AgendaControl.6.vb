@@ -486,7 +486,7 @@ Partial Public Class AgendaControl
     Private Sub chkShowSlideNumbers_MouseMove2(sender As Object, e As MouseEventArgs) Handles _
             Me.MouseMove
         sender = GetChildAtPoint(e.Location)
-        If sender = chkShowSlideNumbers AndAlso sender.Enabled = False Then
+        If sender Is chkShowSlideNumbers AndAlso sender.Enabled = False Then
 
             Dim str As String = ToolTip1.GetToolTip(sender)
             ToolTip1.ShowAlways = True

@@ -259,7 +259,11 @@ Namespace Features
             Public Function IsMouseDown() As Boolean
                 ' GetAsyncKeyState sets the high bit (&H8000) while the key is down. Virtual key 1
                 ' is the left button and 2 the right.
-                Return ((Addin.GetAsyncKeyState(primaryMouseButton) And pressed) = pressed)
+                Try
+                    Return ((Addin.GetAsyncKeyState(primaryMouseButton) And pressed) = pressed)
+                Catch ex As TypeLoadException
+                    Return False ' no user32 (not Windows): no button is reported held
+                End Try
             End Function
 
             ''' <summary>

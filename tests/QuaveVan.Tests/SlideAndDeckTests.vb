@@ -142,6 +142,24 @@ Public Class SlideAndDeckTests
         Assert.Contains("ActivateTab TabQuaveVan", Program.Ribbon.UI.Requests)
     End Sub
 
+    <Fact>
+    Public Sub APickedUpStyleIsPaintedOnTheNextSelectedShape()
+        Dim pres = NewDeck(1)
+        Dim source = Box(pres.Slides(1), 10, 10, 50, 40)
+        Dim target = Box(pres.Slides(1), 100, 100, 30, 60)
+        source.Fill.ForeColor.RGB = 255
+        target.Fill.ForeColor.RGB = 0
+        SelectShapes(source)
+        Licensed()
+        Try
+            Click("PaintStyle")
+            SelectShapes(target)
+            Assert.Equal(255, target.Fill.ForeColor.RGB)
+        Finally
+            Features.Painter.ResetMultiPainter()
+        End Try
+    End Sub
+
     ' ---- J76-J81 ----
 
     <Fact>
