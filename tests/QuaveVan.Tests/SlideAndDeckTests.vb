@@ -115,7 +115,7 @@ Public Class SlideAndDeckTests
     End Sub
 
     <Fact>
-    Public Sub SavingRenumbersInTheTrialModesOnly()
+    Public Sub SavingAndPrintingRenumberInTheTrialModesOnly()
         Dim pres = NumberedDeck(3)
         pres.Slides(1).MoveTo(3)
         Licensed(LicenceMgt.LicenceMode.Power)
@@ -124,6 +124,10 @@ Public Class SlideAndDeckTests
 
         Licensed(LicenceMgt.LicenceMode.FullTrial)
         pres.SaveAs(TempFile("save-hook.pptx"))
+        Assert.Equal("1,2,3", Numbers(pres))
+
+        pres.Slides(1).MoveTo(3)
+        Click("PrintSelected")
         Assert.Equal("1,2,3", Numbers(pres))
     End Sub
 
@@ -182,6 +186,24 @@ Public Class SlideAndDeckTests
         pres.Slides(1).Select()
         Dim numbers = cover.Shapes.Cast(Of Shape)().Where(Function(s) s.Tags("ASNS") <> "").Select(Function(s) s.TextFrame.TextRange.Text)
         Assert.Equal({"3", "4", "7"}, numbers)
+    End Sub
+
+    <Fact>
+    Public Sub ASelectedSlideIsAddedToTheAgendaCoverStyles()
+        Dim pres = NewDeck(2)
+        pres.Slides(2).Shapes.AddTextbox(MsoTextOrientation.msoTextOrientationHorizontal, 10, 10, 100, 20).TextFrame.TextRange.Text = "Cover style"
+        pres.Slides(2).Select()
+        Licensed()
+        Dim file = CommonBL.agendaCoverPathPPTFile
+        If IO.File.Exists(file) Then IO.File.Delete(file)
+        Try
+            Click("SlideNumberingMenuAgendaAddCover")
+            Dim styles = App.Presentations.Open(file)
+            Assert.Equal("Cover style", Assert.Single(styles.Slides.Cast(Of Slide)()).Shapes(1).TextFrame.TextRange.Text)
+            styles.Close()
+        Finally
+            IO.File.Delete(file)
+        End Try
     End Sub
 
     <Fact>
