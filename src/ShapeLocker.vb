@@ -76,9 +76,9 @@ Public NotInheritable Class ShapeLocker
             Exit Sub
         End If
         If My.Settings.promptForShapeLocking Then
-            Dim dontAskAgain As Boolean
-            If MyMsgBox("The presentation will be saved, closed and reopened. Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Lock Shapes", True, dontAskAgain) <> MsgBoxResult.Yes Then Exit Sub
-            If dontAskAgain Then
+            Dim askAgain As Boolean = True
+            If MyMsgBox("The presentation will be saved, closed and reopened. Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Lock Shapes", True, askAgain) <> MsgBoxResult.Yes Then Exit Sub
+            If Not askAgain Then
                 My.Settings.promptForShapeLocking = False
                 SaveMySettings(False)
             End If

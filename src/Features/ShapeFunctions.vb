@@ -346,9 +346,9 @@ Namespace Features
                 Exit Sub
             End If
             If fromMouseClick AndAlso Not useCenters AndAlso My.Settings.SwapShapesCenterShowMessage Then
-                Dim dontShowAgain As Boolean
-                MyMsgBox("To swap using the centre points as reference, Ctrl+Click the button or map a shortcut key to the 'Center' swap functions.", MsgBoxStyle.Information, "Swap", True, dontShowAgain)
-                If dontShowAgain Then
+                Dim showAgain As Boolean = True
+                MyMsgBox("To swap using the centre points as reference, Ctrl+Click the button or map a shortcut key to the 'Center' swap functions.", MsgBoxStyle.Information, "Swap", True, showAgain)
+                If Not showAgain Then
                     My.Settings.SwapShapesCenterShowMessage = False
                     SaveMySettings(False)
                 End If
