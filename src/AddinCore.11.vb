@@ -91,8 +91,8 @@ Partial Public Class AddinCore
 
 #Region "Export Settings to disk"
 
-    Private Shared WithEvents BackgroundWorker1 As BackgroundWorker
-    Private Shared WithEvents BackgroundWorker2 As BackgroundWorker
+    Private Shared WithEvents BackgroundWorker1 As New BackgroundWorker
+    Private Shared WithEvents BackgroundWorker2 As New BackgroundWorker
     Private Shared forceUpload1 As Boolean
     Private Shared forceUpload2 As Boolean
     Private Shared loadContents1 As Contents
@@ -482,7 +482,7 @@ Partial Public Class AddinCore
 
 #End Region
 
-    Protected Friend Shared ReadOnly Domain As String
-    Protected Friend Shared ReadOnly User As String
+    Protected Friend Shared ReadOnly Domain As String = Environment.UserDomainName
+    Protected Friend Shared ReadOnly User As String = Environment.UserName
 
 End Class

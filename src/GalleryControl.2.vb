@@ -375,6 +375,7 @@ Partial Public Class GalleryControl
                     Dim fileExists As Boolean = My.Computer.FileSystem.FileExists(CommonBL.taskShapes(selectedIndex).Filename)
 
                     If Not fileExists Then
+                        If newShape IsNot Nothing Then newShape.Delete()
                         CommonBL.MyMsgBox("Library file is no longer available from " & vbNewLine &
                           CommonBL.taskShapes(selectedIndex).Filename & vbNewLine & vbNewLine &
                            "Check if the file moved after the Library was opened, or if the drive is still accessible.", MsgBoxStyle.Exclamation, "Library no longer available", False, False)

@@ -155,7 +155,12 @@ Class NativeMethods
             Dim description As Integer = 0
             ' The connection flags are discarded. Only the Boolean result is used, and no host is
             ' contacted.
-            Return InternetGetConnectedState(description, 0)
+            Try
+                Return InternetGetConnectedState(description, 0)
+            Catch ex As TypeLoadException
+                ' No wininet (not Windows): the framework's own check of the network interfaces.
+                Return System.Net.NetworkInformation.NetworkInterface.GetIsNetworkAvailable()
+            End Try
         End Get
     End Property
 

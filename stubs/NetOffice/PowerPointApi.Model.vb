@@ -680,6 +680,13 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
+        ''' <summary>True once the slide's notes page has been made (it is made when first read).</summary>
+        Public ReadOnly Property HasNotesPage As MsoTriState
+            Get
+                Return If(m_NotesPage IsNot Nothing, MsoTriState.msoTrue, MsoTriState.msoFalse)
+            End Get
+        End Property
+
         Public ReadOnly Property sectionIndex As Integer
             Get
                 Return 1

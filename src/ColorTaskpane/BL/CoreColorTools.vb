@@ -38,7 +38,12 @@ Namespace ColorTaskpane.BL
             _application = application
             _taskPaneFactory = taskPaneFactory
             PanelName = _PanelName
-            InitializePalette()
+            ' The palette is WPF; where it cannot load, the core still serves its other views.
+            Try
+                InitializePalette()
+            Catch ex As Exception
+                CommonBL.SaveLog("ERROR", LogType.ColorTools, "InitializePalette " & ex.ToString, False)
+            End Try
             Try
                 AddHandler _application.WindowActivateEvent, AddressOf WindowActivateHandler
             Catch ex As Exception

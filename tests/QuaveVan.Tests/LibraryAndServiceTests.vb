@@ -1,0 +1,448 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Windows.Forms
+
+' The add-in reads QUAVEVAN_SERVICE_URL once, when CommonBL first loads: this framework sets it, to a
+' free port of this machine, before any test starts the program. The tests that need the service
+' start the web-service stand-in on that port.
+<Assembly: Xunit.TestFramework("QuaveVan.Tests.LocalServiceFramework", "QuaveVan.Tests")>
+
+Public Class LocalServiceFramework
+    Inherits Xunit.Sdk.XunitTestFramework
+
+    Public Sub New(sink As Xunit.Abstractions.IMessageSink)
+        MyBase.New(sink)
+        If Environment.GetEnvironmentVariable("QUAVEVAN_SERVICE_URL") IsNot Nothing Then Return
+        Dim free As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        free.Start()
+        Dim port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
+        free.Stop()
+        Environment.SetEnvironmentVariable("QUAVEVAN_SERVICE_URL", "http://127.0.0.1:" & port)
+    End Sub
+End Class
+
+''' <summary>Shared steps of the library and web-service tests.</summary>
+Friend Module LibraryTestSteps
+
+    Friend ReadOnly Property Settings As Global.QuaveVan.My.MySettings
+        Get
+            Return Global.QuaveVan.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>A library file (one slide per name, each holding a shape of that name) as the library tags describe it.</summary>
+    Friend Sub MakeLibrary(file As String, ParamArray names As String())
+        Dim library = App.Presentations.Add()
+        For i = 1 To names.Length
+            library.Slides.Add(i, NetOffice.PowerPointApi.Enums.PpSlideLayout.ppLayoutBlank)
+            Box(library.Slides(i), 10, 10, 50, 40, names(i - 1))
+            library.Slides(i).Tags.Add("QUAVEVAN_GALLERY_TYPE", GalleryControl.wholeSlideTxt)
+            library.Slides(i).Tags.Add("QUAVEVAN_GALLERY_NAME", GalleryControl.cc.Encrypt(names(i - 1)))
+        Next
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        library.SaveAs(file)
+        library.Close()
+    End Sub
+
+    ''' <summary>The items of a library file, one per slide: its type tag and its decrypted name tag.</summary>
+    Friend Function LibraryItems(file As String) As List(Of String)
+        Dim library = App.Presentations.Open(file, MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoFalse)
+        Try
+            Return library.Slides.Cast(Of Slide).Select(Function(s) s.Tags("QUAVEVAN_GALLERY_TYPE") & " " & GalleryControl.cc.Decrypt(s.Tags("QUAVEVAN_GALLERY_NAME"))).ToList()
+        Finally
+            library.Close()
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' A new deck with the licensed program's library pane shown, listing what the library folder
+    ''' holds now: the library cache is cleared (as Settings does) and the pane shown again.
+    ''' </summary>
+    Friend Function PaneOnNewDeck(ParamArray libraries As String()) As GalleryControl
+        ' The list of library files is itself cached and read again from the folder at most twice a second.
+        Dim until = Now.AddSeconds(5)
+        While libraries.Any(Function(f) Not GalleryControl.galleryHelper.GetAllGalleries(True).ContainsKey(f)) AndAlso Now < until
+            Threading.Thread.Sleep(100)
+        End While
+        NewDeck()
+        Licensed()
+        AddinCore.coreGalleryTools.ClearGalleryCache()
+        If AddinCore.coreGalleryTools.PaneVisible = MsoTriState.msoTrue Then Click("GalleryPaneToggle")
+        Click("GalleryPaneToggle")
+        Return AddinCore.coreGalleryTools.GetActiveWindowTaskPaneControl()
+    End Function
+
+    ''' <summary>The text typed into the box: the box raises TextUpdate.</summary>
+    Friend Sub Typed(box As ComboBox, text As String)
+        box.Text = text
+        GetType(ComboBox).GetMethod("OnTextUpdate", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Host.Answering, after clearing a quit that a dialog failing at the start may have left behind.</summary>
+    Friend Function Pressing(buttonText As String, action As Action) As List(Of String)
+        Application.DoEvents()
+        Return Host.Answering(buttonText, action)
+    End Function
+
+    Friend Function Listed(pane As GalleryControl) As List(Of String)
+        Return Enumerable.Range(0, pane.ShapeGallery.VirtualListSize).Select(Function(i) pane.ShapeGallery.Items(i).Text).ToList()
+    End Function
+
+    Friend Sub SelectItem(pane As GalleryControl, text As String)
+        pane.ShapeGallery.SelectedIndices.Clear()
+        pane.ShapeGallery.SelectedIndices.Add(Listed(pane).IndexOf(text))
+    End Sub
+
+    Friend Sub Delete(ParamArray files As String())
+        For Each f In files
+            If File.Exists(f) Then File.Delete(f)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action; the newest modal window open is handed to reply, after the timer's tick
+    ''' (so a window that reply opens gets its own answer), and the titles seen are returned.
+    ''' </summary>
+    Friend Function Replying(action As Action, reply As Action(Of Form)) As List(Of String)
+        ' A dialog failing at the program's start can leave a quit behind, which would end the
+        ' first dialog at once.
+        Application.DoEvents()
+        Dim seen As New List(Of String)
+        Dim t As New Timer With {.Interval = 150}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                               If f Is Nothing Then Return
+                               If Not seen.Contains(f.Text) Then seen.Add(f.Text)
+                               f.BeginInvoke(Sub() reply(f))
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+            t.Dispose()
+        End Try
+        Return seen
+    End Function
+
+    ''' <summary>Replies to a window by typing text in its first text box and clicking OK.</summary>
+    Friend Function Typing(text As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim box = AllControls(f).OfType(Of TextBox)().FirstOrDefault()
+                   Dim ok = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                   If box Is Nothing OrElse ok Is Nothing Then f.Close() : Return
+                   box.Text = text
+                   ok.PerformClick()
+               End Sub
+    End Function
+
+    Friend Function AllControls(parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    Friend Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 20)
+        Dim until = Now.AddSeconds(seconds)
+        While Not condition() AndAlso Now < until
+            Application.DoEvents()
+            Threading.Thread.Sleep(100)
+        End While
+    End Sub
+
+    ''' <summary>A folder of its own under the test run's temp folder.</summary>
+    Friend Function NewFolder(name As String) As String
+        Dim folder = Path.Combine(Path.GetTempPath(), name & "-" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>
+    ''' Starts the web-service stand-in (stubs/WebService) serving folder, on the address the
+    ''' program was pointed at; disposing it stops it.
+    ''' </summary>
+    Friend Function StartService(folder As String) As IDisposable
+        Dim url As New Uri(Environment.GetEnvironmentVariable("QUAVEVAN_SERVICE_URL"))
+        Dim exe = Path.Combine(Path.GetDirectoryName(New Uri(GetType(LibraryTestSteps).Assembly.CodeBase).LocalPath), "WebService.exe")
+        Dim p = Process.Start(New ProcessStartInfo("mono", $"""{exe}"" ""{folder}"" {url.Port}") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim line = p.StandardOutput.ReadLine()
+        Assert.StartsWith("Listening", line)
+        Return New Service(p)
+    End Function
+
+    Private Class Service
+        Implements IDisposable
+        Private ReadOnly _p As Process
+        Public Sub New(p As Process)
+            _p = p
+        End Sub
+        Public Sub Dispose() Implements IDisposable.Dispose
+            If Not _p.HasExited Then _p.Kill()
+            _p.WaitForExit(5000)
+            _p.Dispose()
+        End Sub
+    End Class
+End Module
+
+' J22-J25: the library pane (insert, save, search/rename/delete/pin, corporate sync and vendor
+' downloads); J10 and J11: uploads to and updates from the web service.
+Public Class LibraryAndServiceTests
+
+    <Fact>
+    Public Sub ClickingALibraryItemInsertsItsSlideWithoutTheLibraryTags()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover")
+        Try
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            Dim pres = App.ActivePresentation
+            SelectItem(pane, "Cover")
+            pane.MenuPaste.PerformClick()
+            Assert.Equal(2, pres.Slides.Count)
+            Assert.Equal("Cover", pres.Slides(2).Shapes(1).Name)
+            Assert.Equal("", pres.Slides(2).Tags("QUAVEVAN_GALLERY_TYPE") & pres.Slides(2).Tags("QUAVEVAN_GALLERY_NAME"))
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SavingTheSelectedShapeAddsANamedItemToThePersonalLibrary()
+        Dim a = App
+        Delete(CommonBL.shapesGalleryPathPPTFile)
+        Try
+            Dim pane = PaneOnNewDeck()
+            Dim logo = Box(App.ActivePresentation.Slides(1), 100, 100, 60, 40, "Logo")
+            SelectShapes(logo)
+            Replying(Sub() pane.BtnSaveShape.PerformClick(), Typing("Company logo"))
+            Assert.Equal({"_closeup Company logo"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
+            Assert.Contains("Company logo", Listed(pane))
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SearchingTheLibraryListsTheItemsHoldingEveryWord()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Red circle", "Blue square", "Red square")
+        Try
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            Click("GalleryPaneSearch")
+            Typed(pane.tbSearch, "red SQ")
+            Assert.Equal({"Red square"}, Listed(pane))
+            Typed(pane.tbSearch, "")
+            Assert.Equal({"Red circle", "Blue square", "Red square"}, Listed(pane))
+        Finally
+            Typed(AddinCore.coreGalleryTools.GetActiveWindowTaskPaneControl().tbSearch, "")
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RenamingALibraryItemRewritesItsNameTag()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover", "Agenda")
+        Try
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            SelectItem(pane, "Cover")
+            Replying(Sub() pane.MenuRename.PerformClick(), Typing("Zoë's 50% & <plan>"))
+            Assert.Equal({"_whole Zoë's 50% & <plan>", "_whole Agenda"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
+            Assert.Equal({"Zoë's 50% & <plan>", "Agenda"}, Listed(pane))
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeletingALibraryItemRemovesItsSlide()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover", "Agenda")
+        Try
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            SelectItem(pane, "Cover")
+            Dim seen = Pressing("Yes", Sub() pane.MenuDelete.PerformClick())
+            Assert.Contains("Delete 'Cover' from the Library?", String.Join(" ", seen))
+            Assert.Equal({"_whole Agenda"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
+            Assert.Equal({"Agenda"}, Listed(pane))
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PinningPutsAnItemFirstAndUnpinningTakesItAway()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover", "Agenda")
+        Try
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            SelectItem(pane, "Agenda")
+            pane.MenuPin.PerformClick()
+            Assert.Equal({"Agenda", "Cover", "Agenda"}, Listed(pane))
+            Assert.Equal(1, GalleryControl.PinCount)
+            pane.ShapeGallery.SelectedIndices.Clear()
+            pane.ShapeGallery.SelectedIndices.Add(0)
+            pane.MenuPin.PerformClick()
+            Assert.Equal({"Cover", "Agenda"}, Listed(pane))
+            Assert.Equal(0, GalleryControl.PinCount)
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile, CommonBL.favoriteGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CheckCorpGalleryCopiesTheCorporateLibraryIntoTheDataFolder()
+        Dim a = App
+        Dim server = NewFolder("corporate")
+        Dim copy = Path.Combine(CommonBL.CommonDataFolder, "Org", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(Path.Combine(server, "Org", CommonBL.corporateGalleryPPTFile), "Org chart")
+        Dim before = Settings.corpGalleryServerLocation
+        Try
+            Settings.corpGalleryServerLocation = server
+            NewDeck()
+            Licensed()
+            Dim seen = Pressing("OK", Sub() Click("CheckCorpGallery"))
+            Assert.Contains("1 Corporate Library file(s) updated.", String.Join(" ", seen))
+            Assert.Equal({"_whole Org chart"}, LibraryItems(copy))
+        Finally
+            Settings.corpGalleryServerLocation = before
+            If Directory.Exists(Path.GetDirectoryName(copy)) Then Directory.Delete(Path.GetDirectoryName(copy), True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DownloadingAVendorLibraryPutsItInTheDataFolderAndThePane()
+        Dim a = App
+        Dim root = NewFolder("service")
+        Dim folder = Path.Combine(CommonBL.CommonDataFolder, "Maps")
+        Dim built = NewFolder("maps")
+        MakeLibrary(Path.Combine(built, CommonBL.corporateGalleryPPTFile), "World map")
+        Directory.CreateDirectory(Path.Combine(root, "libraries", "Maps"))
+        ZipFile.CreateFromDirectory(built, Path.Combine(root, "libraries", "Maps", "Maps.zip"))
+        Try
+            Using StartService(root)
+                Dim pane = PaneOnNewDeck()
+                Dim clicked As Boolean
+                Dim giveUp = Now.AddSeconds(60)
+                ' Select libraries ... > Download new libraries ... > tick Maps > OK; then leave the filter as it was.
+                Dim seen = Replying(Sub() pane.BtnSelectGallery.PerformClick(),
+                                    Sub(f)
+                                        Dim chooser = TryCast(f, GalleryDownloadSelector)
+                                        Dim filter = TryCast(f, GalleryFilterSelector)
+                                        If chooser IsNot Nothing Then
+                                            chooser.DownloadCheckedListBox.SetItemChecked(0, True)
+                                            chooser.DownloadCheckedListBox.SelectedIndex = 0
+                                            chooser.BtnOK.PerformClick()
+                                        ElseIf filter IsNot Nothing AndAlso Not clicked Then
+                                            clicked = True
+                                            filter.btnDownloadGalleries.PerformClick()
+                                        ElseIf filter IsNot Nothing AndAlso (filter.SyncComplete OrElse Now > giveUp) Then
+                                            filter.BtnCancel.PerformClick()
+                                        ElseIf filter Is Nothing Then
+                                            f.Close()
+                                        End If
+                                    End Sub)
+                Assert.Contains("Select Slide Libraries to Download", seen)
+                Assert.True(File.Exists(Path.Combine(folder, CommonBL.corporateGalleryPPTFile)))
+                Assert.Contains("World map", Listed(PaneOnNewDeck(Path.Combine(folder, CommonBL.corporateGalleryPPTFile))))
+            End Using
+        Finally
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CheckVersionFetchesTheNewerVersionAndShowsTheReleaseWindow()
+        Dim a = App
+        Dim root = NewFolder("service")
+        Directory.CreateDirectory(Path.Combine(root, "upgrade", "99.1.0.0"))
+        File.WriteAllText(Path.Combine(root, "upgrade", "99.1.0.0", "QuaveVan.Release.txt"), "release 99.1")
+        Dim fetched = Path.Combine(CommonBL.MasterDLLFolder, "QuaveVan.Release.txt")
+        Try
+            Using StartService(root)
+                NewDeck()
+                Licensed()
+                Dim seen = Pressing("OK", Sub() Click("CheckVersion"))
+                Assert.Contains("A new version of QuaveVan is available!", String.Join(" ", seen))
+                Assert.Equal("release 99.1", File.ReadAllText(fetched))
+                Assert.True(Settings.upgradePending)
+            End Using
+        Finally
+            Settings.upgradePending = False
+            Delete(fetched)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SwitchingToTheBetaUploadsTheChoiceToTheService()
+        Dim a = App
+        Dim root = NewFolder("service")
+        Dim uploads = Path.Combine(root, "uploads")
+        Dim before = Settings.BetaProgram
+        Try
+            Using StartService(root)
+                NewDeck()
+                Licensed()
+                ' Switch? OK; then the check for the newest version of the other release: up to date, OK.
+                Dim seen = Pressing("OK", Sub() Click("SwitchAddinVersion"))
+                Assert.Contains("Your software is up to date", String.Join(" ", seen))
+                WaitFor(Function() Directory.Exists(uploads) AndAlso Directory.GetFiles(uploads, "*beta.txt").Any())
+                Dim sent = File.ReadAllText(Directory.GetFiles(uploads, "*beta.txt").Single())
+                Assert.Contains($"""Settings.BetaProgram"": {(Not before).ToString().ToLower()}", sent)
+            End Using
+        Finally
+            Settings.BetaProgram = before
+        End Try
+    End Sub
+End Class
+
+' The rules under the library jobs: a cancelled save, a library file gone from under the pane, a
+' corporate library already up to date.
+Public Class LibraryRuleTests
+
+    <Fact>
+    Public Sub CancellingTheSaveDialogAddsNothing()
+        Dim a = App
+        Delete(CommonBL.shapesGalleryPathPPTFile)
+        Dim pane = PaneOnNewDeck()
+        Dim logo = Box(App.ActivePresentation.Slides(1), 100, 100, 60, 40, "Logo")
+        SelectShapes(logo)
+        Dim seen = Pressing("Cancel", Sub() pane.BtnSaveShape.PerformClick())
+        Assert.Contains("Enter Shape or Slide details for the Library", String.Join(" ", seen))
+        Assert.False(File.Exists(CommonBL.shapesGalleryPathPPTFile))
+        Assert.Equal(1, App.ActivePresentation.Slides(1).Shapes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub InsertingFromALibraryFileThatIsGoneSaysSoAndLeavesTheDeckAlone()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover")
+        Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+        Dim pres = App.ActivePresentation
+        Delete(CommonBL.shapesGalleryPathPPTFile)
+        SelectItem(pane, "Cover")
+        Dim seen = Pressing("OK", Sub() pane.MenuPaste.PerformClick())
+        Assert.Contains("Library file is no longer available", String.Join(" ", seen))
+        Assert.Equal(1, pres.Slides.Count)
+        Assert.Equal(0, pres.Slides(1).Shapes.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ASecondCorporateCheckFindsTheLibraryUpToDate()
+        Dim a = App
+        Dim server = NewFolder("corporate")
+        Dim copy = Path.Combine(CommonBL.CommonDataFolder, "Org", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(Path.Combine(server, "Org", CommonBL.corporateGalleryPPTFile), "Org chart")
+        Dim before = Settings.corpGalleryServerLocation
+        Try
+            Settings.corpGalleryServerLocation = server
+            NewDeck()
+            Licensed()
+            Pressing("OK", Sub() Click("CheckCorpGallery"))
+            Dim copied = File.GetLastWriteTimeUtc(copy)
+            Dim seen = Pressing("OK", Sub() Click("CheckCorpGallery"))
+            Assert.Contains("The Corporate Library is up to date.", String.Join(" ", seen))
+            Assert.Equal(copied, File.GetLastWriteTimeUtc(copy))
+        Finally
+            Settings.corpGalleryServerLocation = before
+            If Directory.Exists(Path.GetDirectoryName(copy)) Then Directory.Delete(Path.GetDirectoryName(copy), True)
+        End Try
+    End Sub
+End Class
