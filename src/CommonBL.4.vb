@@ -213,13 +213,11 @@ Partial Public Class CommonBL
                 End If
 
                 ' The write lock serialises appends from several threads. Any buffered text is
-                ' written once, ahead of the new line. The path is read before the lock: its first
-                ' read sets up the data folder, which may log.
-                Dim logPath As String = LogFileFullPath
+                ' written once, ahead of the new line.
                 logLock.EnterWriteLock()
                 Try
                     ' Use StreamWriter to write text to the file with proper file sharing
-                    Using sw As New StreamWriter(logPath, True)
+                    Using sw As New StreamWriter(LogFileFullPath, True)
                         If logBuffer <> "" Then
                             sw.WriteLine(logBuffer)
                         End If
@@ -237,13 +235,12 @@ Partial Public Class CommonBL
         Catch ex As Exception
             ' This fallback entry ignores CreateLogs and the category filters. It is always a
             ' single line.
-            Dim logPath As String = LogFileFullPath
             logLock.EnterWriteLock()
             Try
                 ' Incase this is caused by permission issues.
                 logString = My.Settings.Username & "#" & getMacAddressv2() & "," & Now.ToString("u") & "," & "ERROR" & "," & Replace("Error in SaveLog while writing original exception: " & pFunction & ": " & pValue & ". New exception: " & ex.ToString, vbCrLf, "")
 
-                Using sw As New StreamWriter(logPath, True)
+                Using sw As New StreamWriter(LogFileFullPath, True)
                     sw.WriteLine(logString)
                 End Using
             Finally

@@ -68,11 +68,9 @@ Namespace NetOffice.PowerPointApi
         Public ReadOnly Paras As New List(Of ParaFormat) From {New ParaFormat}
         ''' <summary>The font of text typed where there is no character to take it from.</summary>
         Public EndFormat As New CharFormat
-        ''' <summary>The proofing language of the text.</summary>
-        Public LanguageID As MsoLanguageID = MsoLanguageID.msoLanguageIDEnglishUS
 
         Public Function Clone() As TextStore
-            Dim c As New TextStore With {.Text = Text, .EndFormat = EndFormat.Clone(), .LanguageID = LanguageID}
+            Dim c As New TextStore With {.Text = Text, .EndFormat = EndFormat.Clone()}
             c.Formats.AddRange(Formats.Select(Function(f) f.Clone()))
             c.Paras.Clear()
             c.Paras.AddRange(Paras.Select(Function(p) p.Clone()))
@@ -197,15 +195,6 @@ Namespace NetOffice.PowerPointApi
         Public Function Item(index As Integer) As TextRange
             Return Piece(If(Unit = TextUnit.Whole, TextUnit.Character, Unit), index, 1)
         End Function
-
-        Public Property LanguageID As MsoLanguageID
-            Get
-                Return Store.LanguageID
-            End Get
-            Set(value As MsoLanguageID)
-                Store.LanguageID = value
-            End Set
-        End Property
 
         Public Property Text As String
             Get

@@ -76,6 +76,8 @@ Public Module Host
     ''' </summary>
     Public Function Answering(buttonText As String, action As Action) As List(Of String)
         Dim seen As New List(Of String)
+        ' A window message an earlier dialog left behind would close the next modal window at once.
+        Application.DoEvents()
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
