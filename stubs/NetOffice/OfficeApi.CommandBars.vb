@@ -1,5 +1,6 @@
 ' Stand-in for NetOffice 1.7.3 OfficeApi._CommandBars: ExecuteMso records the built-in command asked for
 ' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record (Close Master View is enabled only in a master view).
+' CommandBar.FindControl gives the bar's control of that id, kept with the caption set on it.
 
 Namespace NetOffice.OfficeApi
 
@@ -31,16 +32,20 @@ Namespace NetOffice.OfficeApi
         End Sub
 
         Public Function GetEnabledMso(idMso As String) As Boolean
-            If String.Equals(idMso, "MasterViewClose", StringComparison.OrdinalIgnoreCase) AndAlso Not InMasterView() Then Return False
+            ' Closing the master view is offered only while a master view is shown.
+            If String.Equals(idMso, "MasterViewClose", StringComparison.OrdinalIgnoreCase) Then Return InMasterView()
             Return Not DisabledMso.Contains(idMso)
         End Function
 
-        ''' <summary>Whether the active window shows a master (where "Close Master View" is enabled).</summary>
         Private Function InMasterView() As Boolean
             Dim app = FindParent(Of NetOffice.PowerPointApi._Application)()
             If app Is Nothing OrElse app.Windows.Count = 0 Then Return False
-            Return {NetOffice.PowerPointApi.Enums.PpViewType.ppViewSlideMaster, NetOffice.PowerPointApi.Enums.PpViewType.ppViewTitleMaster,
-                    NetOffice.PowerPointApi.Enums.PpViewType.ppViewHandoutMaster, NetOffice.PowerPointApi.Enums.PpViewType.ppViewNotesMaster}.Contains(app.ActiveWindow.ViewType)
+            Select Case app.ActiveWindow.ViewType
+                Case PowerPointApi.Enums.PpViewType.ppViewSlideMaster, PowerPointApi.Enums.PpViewType.ppViewTitleMaster, PowerPointApi.Enums.PpViewType.ppViewHandoutMaster,
+                     PowerPointApi.Enums.PpViewType.ppViewNotesMaster, PowerPointApi.Enums.PpViewType.ppViewMasterThumbnails
+                    Return True
+            End Select
+            Return False
         End Function
 
         Public Function GetPressedMso(idMso As String) As Boolean
@@ -49,6 +54,21 @@ Namespace NetOffice.OfficeApi
 
         Public Function GetVisibleMso(idMso As String) As Boolean
             Return True
+        End Function
+    End Class
+
+    Partial Public Class CommandBar
+        Private ReadOnly _controls As New Dictionary(Of String, CommandBarControl)(StringComparer.OrdinalIgnoreCase)
+
+        ''' <summary>The bar's control with that id (made when first asked for, then kept).</summary>
+        Public Function FindControl(type As Object, id As Object) As NetOffice.OfficeApi.CommandBarControl
+            Dim key = CStr(id)
+            Dim ctl As CommandBarControl = Nothing
+            If Not _controls.TryGetValue(key, ctl) Then
+                ctl = NewChild(Of CommandBarControl)()
+                _controls(key) = ctl
+            End If
+            Return ctl
         End Function
     End Class
 
