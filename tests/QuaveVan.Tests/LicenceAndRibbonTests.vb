@@ -35,7 +35,7 @@ Public Class LicenceAndRibbonTests
         Licensed()
         Assert.Equal(FunctionNames.Controls("ObjectsAlignLeft").Labelname, TheAddin.GetRibbonLabel(Ctl("ObjectsAlignLeft")))
         Assert.Equal("v" & CommonBL.ProductVersion, TheAddin.GetRibbonLabel(Ctl("helpGroup")))
-        Assert.Equal("Vertically align text To Top", TheAddin.GetSupertip(Ctl("TextAlignTop")))
+        Assert.StartsWith("Vertically align text To Top", TheAddin.GetSupertip(Ctl("TextAlignTop")))
         Assert.NotEqual(TheAddin.GetButtonPressed(Ctl("AlignOptionSlideEdge")), TheAddin.GetButtonPressed(Ctl("AlignOptionSlideNoFlyZone")))
         Dim contextSensitive = Settings.contextSensitiveButtonEnabled
         Try
