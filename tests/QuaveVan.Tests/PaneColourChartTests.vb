@@ -8,6 +8,14 @@ Imports Shape = NetOffice.PowerPointApi.Shape
 ' J09, J17-J21, J26, J27: the task panes, the colour commands and picker, the charts and their pane,
 ' the proofing run and the slide-elements toolbox with its guides.
 Public Class PaneColourChartTests
+    Implements IDisposable
+
+    ' The chart pane's licence setting is stored: each test leaves it as it found it.
+    Private ReadOnly _licenceSetting As Integer = Global.QuaveVan.My.MySettings.Default.Licencetype
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Settings.Licencetype = _licenceSetting
+    End Sub
 
     Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
         Get
@@ -213,8 +221,8 @@ Public Class PaneColourChartTests
     Public Sub TheWaterfallButtonTurnsTheSelectedChartIntoAWaterfall()
         Dim pres = NewDeck()
         Dim shp = ChartShape(pres.Slides(1))
-        SelectShapes(shp)
         LicensedForCharts()
+        SelectShapes(shp)
         Click("waterfall_4")
         Assert.Equal("Waterfall", shp.Tags("CHARTTYPE"))
         Assert.Equal(XlChartType.xlColumnStacked, shp.Chart.ChartType)
@@ -233,8 +241,8 @@ Public Class PaneColourChartTests
     Public Sub TheMarimekkoButtonTurnsTheSelectedChartIntoAMarimekkoWithLabels()
         Dim pres = NewDeck()
         Dim shp = ChartShape(pres.Slides(1))
-        SelectShapes(shp)
         LicensedForCharts()
+        SelectShapes(shp)
         Click("marimekko_4")
         Assert.Equal("Marimekko", shp.Tags("CHARTTYPE"))
         Assert.Equal("='Sheet1'!$A$1:$C$5", shp.Tags("ORIGINALSOURCE"))
@@ -253,8 +261,8 @@ Public Class PaneColourChartTests
     Public Sub ResetChartPointsAConvertedChartBackAtItsOriginalData()
         Dim pres = NewDeck()
         Dim shp = ChartShape(pres.Slides(1))
-        SelectShapes(shp)
         LicensedForCharts()
+        SelectShapes(shp)
         Click("marimekko_4")
         Click("resetChart")
         Dim series = AllSeries(shp)
@@ -266,8 +274,8 @@ Public Class PaneColourChartTests
     Public Sub TheChartPaneControlsFormatTheSelectedChart()
         Dim pres = NewDeck()
         Dim shp = ChartShape(pres.Slides(1))
-        SelectShapes(shp)
         LicensedForCharts()
+        SelectShapes(shp)
         Click("waterfall_4")
         Dim cc = AddinCore.coreChartTools.GetActiveWindowTaskPaneControl()
         cc.GridlinesY.Checked = Not cc.GridlinesY.Checked
@@ -296,8 +304,8 @@ Public Class PaneColourChartTests
         Dim pres = NewDeck()
         ' Costs as negative steps that take the running total below zero.
         Dim shp = ChartShape(pres.Slides(1), {-15.0, -30.0, -20.0, -10.0})
-        SelectShapes(shp)
         LicensedForCharts()
+        SelectShapes(shp)
         Assert.Contains(Said("waterfall_4"), Function(s) s.Contains("sum goes below zero"))
         Assert.Contains(Said("marimekko_4"), Function(s) s.Contains("negative values"))
         Assert.Equal("", shp.Tags("CHARTTYPE"))
