@@ -12,7 +12,7 @@ Public Class SettingsAndShortcutTests
         InstalledSettingsWhereBlank()
         QuaveVan.My.Settings.firstTitleFontSize = 24
         Dim pages As New List(Of String), shown As New List(Of GroupBox)
-        Dim seen = Driving(Sub() Click("ShowConfigForm"),
+        Driving(Sub() Click("ShowConfigForm"),
                            Sub(f As Form)
                                Dim cf = DirectCast(f, Config)
                                For i = 0 To cf.ListOfSettings.Items.Count - 1
