@@ -208,8 +208,7 @@ Namespace Toolbox
                     lastPercentCircle = Nothing
                     Dim parts As List(Of Shape) = If(circle.Type = MsoShapeType.msoGroup, circle.GroupItems.Cast(Of Shape).ToList, New List(Of Shape) From {circle})
                     Dim textShape As Shape = parts.FirstOrDefault(Function(s) s.HasTextFrame = MsoTriState.msoTrue AndAlso s.TextFrame.HasText = MsoTriState.msoTrue)
-                    ' 142 pie, 20 block arc (not in the NetOffice stand-in's enum yet).
-                    Dim arc As Shape = parts.FirstOrDefault(Function(s) s.IsAutoShapeType({CType(142, MsoAutoShapeType), CType(20, MsoAutoShapeType), MsoAutoShapeType.msoShapeArc}))
+                    Dim arc As Shape = parts.FirstOrDefault(Function(s) s.IsAutoShapeType({MsoAutoShapeType.msoShapePie, MsoAutoShapeType.msoShapeBlockArc, MsoAutoShapeType.msoShapeArc}))
                     Dim pct As Single
                     If textShape IsNot Nothing AndAlso arc IsNot Nothing AndAlso arc.Adjustments.Count >= 2 AndAlso
                         Single.TryParse(textShape.TextFrame.TextRange.Text.Replace("%", "").Trim, pct) Then

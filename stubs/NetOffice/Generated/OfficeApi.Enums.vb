@@ -40,6 +40,7 @@ Namespace NetOffice.OfficeApi.Enums
 
     Public Enum MsoAutoShapeType
         msoShapeArc = 25
+        msoShapeBlockArc = 20
         msoShapeChevron = 52
         msoShapeCloudCallout = 108
         msoShapeDownArrow = 36
@@ -56,6 +57,7 @@ Namespace NetOffice.OfficeApi.Enums
         msoShapeOvalCallout = 107
         msoShapeParallelogram = 2
         msoShapePentagon = 51
+        msoShapePie = 142
         msoShapeRectangle = 1
         msoShapeRectangularCallout = 105
         msoShapeRightArrow = 33
