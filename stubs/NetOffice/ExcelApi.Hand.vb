@@ -1,6 +1,6 @@
 ' Stand-in for NetOffice 1.7.3 ExcelApi as a PowerPoint chart's data sheet (ChartData.Workbook): an in-memory
 ' workbook of worksheets holding cells (value or formula); a Range is a rectangle of one sheet. A formula is
-' stored as written and not evaluated (its cell has no value); a constant written as Formula is a value.
+' stored as written and worked out when its cell is read (ExcelApi.Calc.vb); a constant written as Formula is a value.
 
 Imports System.Runtime.InteropServices
 
@@ -214,11 +214,11 @@ Namespace NetOffice.ExcelApi
         ''' <summary>One cell: its value; several: a 1-based two-dimensional array, as Excel gives it.</summary>
         Public Property Value As Object
             Get
-                If R1 = R2 AndAlso C1 = C2 Then Return Cell(R1, C1)?.Value
+                If R1 = R2 AndAlso C1 = C2 Then Return Sheet.ValueAt(R1, C1)
                 Dim a = Array.CreateInstance(GetType(Object), {R2 - R1 + 1, C2 - C1 + 1}, {1, 1})
                 For r = R1 To R2
                     For c = C1 To C2
-                        a.SetValue(Cell(r, c)?.Value, r - R1 + 1, c - C1 + 1)
+                        a.SetValue(Sheet.ValueAt(r, c), r - R1 + 1, c - C1 + 1)
                     Next
                 Next
                 Return a
@@ -274,8 +274,8 @@ Namespace NetOffice.ExcelApi
 
         Public ReadOnly Property Text As Object
             Get
-                Dim v = Cell(R1, C1)?.Value
-                Return If(v Is Nothing, "", CStr(v))
+                Dim v = Sheet.Calculated(R1, C1)
+                Return If(v Is Nothing, "", If(TypeOf v Is CalcError, v.ToString(), CStr(v)))
             End Get
         End Property
 

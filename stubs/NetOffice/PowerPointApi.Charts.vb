@@ -60,8 +60,9 @@ Namespace NetOffice.PowerPointApi
         ''' <summary>
         ''' Makes the series from a range of the data sheet ("='Sheet1'!$A$1:$C$5"): one series per column
         ''' (xlColumns) or row (xlRows). A first row (column) of text gives the series names, a first column
-        ''' (row) of text the categories; formulas count as numbers. A blank top-left cell makes the first
-        ''' row and column the names and categories whatever they hold (as Excel reads such a block).
+        ''' (row) of text the categories; formulas count as numbers (the values read are worked out). A blank
+        ''' top-left cell makes the first row and column the names and categories whatever they hold (as Excel
+        ''' reads such a block).
         ''' </summary>
         Public Sub SetSourceData(source As String, plotBy As Object)
             Dim sheet = DirectCast(DirectCast(ChartData.Workbook, NetOffice.ExcelApi.Workbook).Worksheets(1), NetOffice.ExcelApi.Worksheet)
@@ -89,13 +90,13 @@ Namespace NetOffice.PowerPointApi
             sc.Items.Clear()
             Dim entries = DirectCast(Legend.LegendEntries(), LegendEntries)
             entries.Items.Clear()
-            Dim cats = Enumerable.Range(firstPoint, nPoints - firstPoint).Select(Function(p) If(hasCats, sheet.GetCell(at(0, p)(0), at(0, p)(1), False)?.Value, CObj(p - firstPoint + 1))).ToArray()
+            Dim cats = Enumerable.Range(firstPoint, nPoints - firstPoint).Select(Function(p) If(hasCats, sheet.ValueAt(at(0, p)(0), at(0, p)(1)), CObj(p - firstPoint + 1))).ToArray()
             For l = firstLine To nLines - 1
                 Dim ser = sc.NewSeries()
                 Dim a = at(l, 0)
-                ser.Name = If(hasNames, CStr(sheet.GetCell(a(0), a(1), False)?.Value), "Series" & (l - firstLine + 1))
+                ser.Name = If(hasNames, CStr(sheet.ValueAt(a(0), a(1))), "Series" & (l - firstLine + 1))
                 ser.XValues = cats
-                ser.Values = Enumerable.Range(firstPoint, nPoints - firstPoint).Select(Function(p) sheet.GetCell(at(l, p)(0), at(l, p)(1), False)?.Value).ToArray()
+                ser.Values = Enumerable.Range(firstPoint, nPoints - firstPoint).Select(Function(p) sheet.ValueAt(at(l, p)(0), at(l, p)(1))).ToArray()
                 Dim v1 = at(l, firstPoint), v2 = at(l, nPoints - 1)
                 Dim ref = Function(r1 As Integer, c1 As Integer, r2 As Integer, c2 As Integer) "'" & sheet.Name & "'!" & sheet.Rect(r1, c1, r2, c2).Address
                 ser.Formula = "=SERIES(" & If(hasNames, ref(a(0), a(1), a(0), a(1)), "") & "," &
