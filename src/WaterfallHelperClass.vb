@@ -328,13 +328,10 @@ Public Class WaterfallHelperClass
             'fill leader line columns top row
             While rowCnt <= (rowCount1 - 1)
                 If (i = 1) Then
-                    If iColumnCount <= 2 Then
-                        previousWFTotalSeriesCol = getExcelColumnName((noOfSeriesCols * 2) + 3 + baseSeriesCol) & rowCnt
-                        previousSeriesBaseSeriesCol = getExcelColumnName(negDataStartCol) & rowCnt
-                    Else
-                        previousWFTotalSeriesCol = getExcelColumnName((noOfSeriesCols * 4) + baseSeriesCol) & rowCnt
-                        previousSeriesBaseSeriesCol = getExcelColumnName(negDataStartCol) & rowCnt
-                    End If
+                    ' The running total of the rows above: the connector column that
+                    ' addLeaderLinesEntries adds for the previous row, past series1Column.
+                    previousWFTotalSeriesCol = getExcelColumnName(cColOffset + (iColumnCount * 2) + 1 + baseSeriesCol) & rowCnt
+                    previousSeriesBaseSeriesCol = previousWFTotalSeriesCol
 
                     CommonBL.SaveLog("DEBUG", LogType.ChartTools, "calculationAndFormatting PreviousLeaderLineValueCellRef=" & previousWFTotalSeriesCol, False)
                     CommonBL.SaveLog("DEBUG", LogType.ChartTools, "calculationAndFormatting  iColumnCount=" & iColumnCount, False)

@@ -476,5 +476,21 @@ Public Class PaneColourChartTests
         Assert.False(WaitFor(Function() s.Left <> 95, 1500))
         Settings.GuidesSnap = True
     End Sub
+
+    <Fact>
+    Public Sub TheWaterfallStandsEachStepOnTheRunningTotalAFallOnTheTotalAfterIt()
+        Dim pres = NewDeck()
+        ' Quarter sums 15, -10 (a fall), 18, 7: running totals 15, 5, 23, 30.
+        Dim shp = ChartShape(pres.Slides(1), {5.0, -30.0, 3.0, 2.0})
+        LicensedForCharts()
+        SelectShapes(shp)
+        Click("waterfall_4")
+        Dim series = AllSeries(shp)
+        Dim values = Function(i As Integer) CType(series(i).Values, Object()).Select(Function(v) CDbl(v))
+        ' The transparent base, the Sales steps and the quarter's size (the Total bar: the sum).
+        Assert.Equal({0.0, 5.0, 5.0, 23.0, 0.0}, values(0))
+        Assert.Equal({10.0, 20.0, 15.0, 5.0, 50.0}, values(1))
+        Assert.Equal({15.0, 10.0, 18.0, 7.0, 30.0}, values(5))
+    End Sub
 #End Region
 End Class
