@@ -367,6 +367,7 @@ Partial Public Class PTRibbon
                     End Try
                     shp.Width = r.Width
                     shp.Height = r.Height
+                    Painter.AdjustShapeCorner(shp, r.Adjustment1, Nothing)
                 End If
                 shp.Left = r.Left
                 shp.Top = r.Top
