@@ -187,6 +187,16 @@ Partial Public Class Painter
                 If destShp.HasTable = MsoTriState.msoTrue Then
                     If src.HasTable = MsoTriState.msoTrue Then
                         PaintTableFormat(destShp, n)
+                        If (a And PasteItem.TableColumnWidth) <> 0 Then
+                            For c As Integer = 1 To Math.Min(src.Table.Columns.Count, destShp.Table.Columns.Count)
+                                destShp.Table.Columns(c).Width = src.Table.Columns(c).Width
+                            Next
+                        End If
+                        If (a And PasteItem.TableRowHeight) <> 0 Then
+                            For r As Integer = 1 To Math.Min(src.Table.Rows.Count, destShp.Table.Rows.Count)
+                                destShp.Table.Rows(r).Height = src.Table.Rows(r).Height
+                            Next
+                        End If
                     Else
                         PaintShapeToTableFormat(src, destShp)
                     End If

@@ -777,14 +777,14 @@ Public Class TextAndFormatTests
         src.Table.Columns(2).Width = 50
         src.Select()
         Licensed()
-        Click("PaintTableFormat")
-        dst.Select()
-        Assert.Equal(RGB(255, 0, 0), dst.Table.Cell(1, 1).Shape.Fill.ForeColor.RGB)
-        src.Select()
         Click("RememberPosition")
         dst.Select()
         Click("SetPosition")
         Assert.Equal({150.0F, 50.0F}, {dst.Table.Columns(1).Width, dst.Table.Columns(2).Width})
+        src.Select()
+        Click("PaintTableFormat")
+        dst.Select()
+        Assert.Equal(RGB(255, 0, 0), dst.Table.Cell(1, 1).Shape.Fill.ForeColor.RGB)
     End Sub
 
     <Fact>
@@ -814,6 +814,36 @@ Public Class TextAndFormatTests
         Click("ArrowReapply")
         Assert.Equal(2, Tagged(pres.Slides(1), "PP_HARVEYBALL").Where(Function(s) s.Tags("PP_HARVEYBALLTYPE") = "HarveyBall25").Count())
         Assert.Equal(2, Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE").Where(Function(s) s.Tags("PP_SHAPEIMAGETYPE") = "Arrow2").Count())
+    End Sub
+
+    <Fact>
+    Public Sub SetPositionGivesTheRememberedCorner()
+        Dim pres = NewDeck()
+        Dim a = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 10, 20, 50, 40)
+        Dim b = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 200, 200, 80, 90)
+        a.Adjustments(1) = 0.4F
+        b.Adjustments(1) = 0.1F
+        a.Select()
+        Licensed()
+        Click("RememberPosition")
+        b.Select()
+        Click("SetPosition")
+        Assert.Equal(0.4F, b.Adjustments(1))
+    End Sub
+
+    <Fact>
+    Public Sub TheTablePainterCopiesColumnWidthsAndRowHeights()
+        Dim pres = NewDeck()
+        Dim src = pres.Slides(1).Shapes.AddTable(2, 2, 10, 10, 200, 80)
+        Dim dst = pres.Slides(1).Shapes.AddTable(2, 2, 10, 200, 300, 80)
+        src.Table.Columns(1).Width = 150
+        src.Table.Columns(2).Width = 50
+        src.Table.Rows(2).Height = 60
+        src.Select()
+        Licensed()
+        Click("PaintTableFormat")
+        dst.Select()
+        Assert.Equal({150.0F, 50.0F, 60.0F}, {dst.Table.Columns(1).Width, dst.Table.Columns(2).Width, dst.Table.Rows(2).Height})
     End Sub
 
 End Class
