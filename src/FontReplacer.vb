@@ -32,8 +32,19 @@ Public Class FontReplacer
             ' A DataContext that is not a FontReplacerVM leaves this Nothing, and the resulting
             ' exception is swallowed.
             fontReplacerVM.CheckActivePresentationChange()
+            For Each font In fontReplacerVM.SelectedOldFontNames
+                If Not OldFontsListBox.SelectedItems.Contains(font) Then OldFontsListBox.SelectedItems.Add(font)
+            Next
         Catch ex As Exception
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The ticked fonts are handed to the view model when the list loses focus (before a button
+    ''' click runs); the toolkit stand-in's CheckComboBox has no selected-items property to bind.
+    ''' </summary>
+    Private Sub OldFontsListBox_LostFocus(sender As Object, e As RoutedEventArgs)
+        CType(DataContext, FontReplacerVM).SelectedOldFontNames = New ObjectModel.ObservableCollection(Of String)(OldFontsListBox.SelectedItems.Cast(Of String)())
     End Sub
 
     Private Sub ComboBox_LostFocus(sender As Object, e As RoutedEventArgs)
