@@ -40,8 +40,9 @@ Partial Class Hotkeys
             End If
         Else
             ' Removal hands the full keyed shortcut to RemoveExactMatch whatever mapKey is. The
-            ' values passed here must therefore equal the ones the entry was built from.
-            RemoveExactMatch(sc)
+            ' values passed here must therefore equal the ones the entry was built from. The
+            ' default keys it had replaced come back.
+            If RemoveExactMatch(sc) Then RestoreDefaultKeys(sc)
         End If
     End Sub
 

@@ -248,7 +248,12 @@ Partial Public Class Hotkeys
             ' ColorFont is added three times under the same action name. The entries differ only
             ' in key and in the palette color passed through ChangeColorInfo. Here R maps to RGB
             ' 255,0,0, W to 255,255,255 and B to 0,0,0.
-            AddColorFontShortcuts(IsDefaultShortcuts)
+            ' A step of its own: where its WPF colours are missing, the codes below still load.
+            Try
+                AddColorFontShortcuts(IsDefaultShortcuts)
+            Catch ex As Exception
+                CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
+            End Try
 
             'Load all additional code which are defined in ColorShapeHotkeys.xaml
             LoadAdditonalCodes(True)

@@ -214,6 +214,35 @@ Partial Public Class Hotkeys
         Return True
     End Function
 
+    ''' <summary>The default keyed shortcuts (ResetShortcutCodes on empty maps) by key code, made once.</summary>
+    Private Shared defaultKeys As Dictionary(Of Integer, Shortcut)
+
+    ''' <summary>
+    ''' After a set's key was removed: the default keys it had replaced (the action's own, and the
+    ''' default action of the key) come back, where the key is free and the action has none.
+    ''' </summary>
+    Private Shared Sub RestoreDefaultKeys(removed As Shortcut)
+        If defaultKeys Is Nothing Then
+            Dim byKey = shortcutsByKeyCode, byAction = shortcutsByAction
+            shortcutsByKeyCode = New Dictionary(Of Integer, Shortcut)
+            shortcutsByAction = New Dictionary(Of String, Shortcut)
+            Try
+                ResetShortcutCodes(False)
+                defaultKeys = shortcutsByKeyCode
+                defaultKeys.Remove(0)
+            Finally
+                shortcutsByKeyCode = byKey
+                shortcutsByAction = byAction
+            End Try
+        End If
+        For Each d In defaultKeys.Values
+            If (d.Action = removed.Action OrElse d.KeyCode = removed.KeyCode) AndAlso Not shortcutsByKeyCode.ContainsKey(d.KeyCode) AndAlso
+                (Not shortcutsByAction.ContainsKey(d.Action) OrElse shortcutsByAction(d.Action).KeyCode = 0) Then
+                Add(New Shortcut(d.Ctrl, d.Alt, d.Shift, d.IndividualKey, d.Action, d.IsSystemShortCut))
+            End If
+        Next
+    End Sub
+
 #End Region
 
 #Region "Shortcut manager"

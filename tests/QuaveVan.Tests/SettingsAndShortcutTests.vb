@@ -129,7 +129,7 @@ Public Class SettingsAndShortcutTests
     End Sub
 
     <Fact>
-    Public Sub TheBainKeySetMapsItsKeysShowsOnTheRibbonAndTheManagersResetBringsTheDefaultsBack()
+    Public Sub TheBainKeySetMapsItsKeysShowsOnTheRibbonAndOffGivesBackTheKeysItReplaced()
         Dim pres = NewDeck()
         Dim r1 = Box(pres.Slides(1), 10, 10, 50, 40)
         Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
@@ -147,14 +147,7 @@ Public Class SettingsAndShortcutTests
         Assert.False(RibbonPressed("EnableBainShortcuts"))
         r2.Left = 100
         Assert.False(Hotkeys.KeyPressed(Keys.D1, alt:=False, ctrl:=True, shift:=True))
-        ' The set took align left's default keys; they stay free until the shortcuts are reset.
-        Assert.False(Hotkeys.KeyPressed(Keys.L, alt:=True, ctrl:=True, shift:=True))
-
-        Driving(Sub() Click("EditShortcuts"))
-        Dim sm = Application.OpenForms.OfType(Of ShortcutManager)().Single(Function(f) f.Visible)
-        Driving(Sub() sm.btnResetShortcuts.PerformClick(), Sub(f) Press(f, "Yes"))
-        sm.btnClose.PerformClick()
-        Assert.Equal(100.0F, r2.Left)
+        ' The set had taken align left's default keys; off gives them back.
         Assert.True(Hotkeys.KeyPressed(Keys.L, alt:=True, ctrl:=True, shift:=True))
         Assert.Equal(10.0F, r2.Left)
     End Sub
@@ -278,5 +271,23 @@ Public Class SettingsAndShortcutTests
     Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
+
+    <Fact>
+    Public Sub TheManagersResetPutsTheToolkitShapesInTheShortcutMap()
+        NewDeck()
+        Licensed(LicenceMgt.LicenceMode.Plus)
+        Dim shapes = QuaveVan.My.Settings.ToolkitShapes
+        QuaveVan.My.Settings.ToolkitShapes = "[{""Name"":""Logo box""}]"
+        Try
+            Driving(Sub() Click("EditShortcuts"))
+            Dim sm = Application.OpenForms.OfType(Of ShortcutManager)().Single(Function(f) f.Visible)
+            Driving(Sub() sm.btnResetShortcuts.PerformClick(), Sub(f) Press(f, "Yes"))
+            sm.btnClose.PerformClick()
+            ' In the shortcut map (the manager lists the saved shapes from the setting anyway).
+            Assert.True(Hotkeys.shortcutsByAction.ContainsKey("InsertShape#Logo box"))
+        Finally
+            QuaveVan.My.Settings.ToolkitShapes = shapes
+        End Try
+    End Sub
 
 End Class
