@@ -5,7 +5,8 @@
 '   <folder>/upgrade/<version>/...        the add-in files of each release ("<version>-beta" for beta)
 '   <folder>/libraries/<name>/<file>.zip  one downloadable library per subfolder
 '   <folder>/uploads/                     where the posted settings, shortcut and log files are kept
-' Activation, validation and registration are always refused.
+' Activation, validation and registration are always refused, in the JSON the add-in reads
+' ({"status": "refused", "message": ...}).
 ' Start: mono WebService.exe <folder> [port]   (port 8085 when none is given)
 Imports System.Collections.Specialized
 Imports System.Threading
@@ -91,8 +92,8 @@ Module WebService
     End Function
 
     Private Function Refuse(ctx As HttpListenerContext, what As String) As String
-        Reply(ctx, 403, "text/xml",
-              $"<quavevan><license><status>refused</status><message>{what} refused by the licence service</message></license></quavevan>")
+        Reply(ctx, 403, "application/json",
+              New JObject From {{"status", "refused"}, {"message", $"The licence service refused the request ({what})."}}.ToString(Formatting.None))
         Return "refused"
     End Function
 

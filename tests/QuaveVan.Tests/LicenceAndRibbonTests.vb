@@ -287,4 +287,16 @@ Public Class LicenceAndRibbonTests
             Return New StreamReader(s).ReadToEnd()
         End Using
     End Function
+
+    <Fact>
+    Public Sub ALicenceCheckTheServiceRefusesShowsTheServicesMessage()
+        NewDeck()
+        Licensed()
+        Using StartService(NewFolder("licence"))
+            Dim seen = Answering("OK", Sub() Click("CheckLicense"))
+            Assert.Contains(seen, Function(s) s.Contains("The licence service refused the request (validate)."))
+        End Using
+        Assert.Equal(0, LicenceMgt.licenceType)
+    End Sub
+
 End Class
