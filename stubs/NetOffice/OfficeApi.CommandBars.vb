@@ -1,5 +1,5 @@
 ' Stand-in for NetOffice 1.7.3 OfficeApi._CommandBars: ExecuteMso records the built-in command asked for
-' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record (Close Master View is enabled only in a master view).
+' (and does the few a job relies on, OfficeApi.CommandBars.BuiltIns.vb); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record (Close Master View is enabled only in a master view).
 ' CommandBar.FindControl gives the bar's control of that id, kept with the caption set on it.
 
 Namespace NetOffice.OfficeApi
@@ -28,6 +28,7 @@ Namespace NetOffice.OfficeApi
 
         Public Sub ExecuteMso(idMso As String)
             ExecutedMso.Add(idMso)
+            RunBuiltIn(idMso)
             If PressedMso.Contains(idMso) Then PressedMso.Remove(idMso) Else PressedMso.Add(idMso)
         End Sub
 

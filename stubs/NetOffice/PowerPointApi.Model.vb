@@ -838,8 +838,9 @@ Namespace NetOffice.PowerPointApi
         End Sub
     End Class
 
-    ''' <summary>The model's clipboard: copies of slides or shapes, or text.</summary>
+    ''' <summary>The model's clipboard: copies of slides or shapes, or text (and the deck they were copied from).</summary>
     Friend Class ModelClipboard
+        Public Source As _Presentation
         Public Slides As List(Of Slide)
         Public Shapes As List(Of Shape)
         Public Text As String
@@ -848,6 +849,7 @@ Namespace NetOffice.PowerPointApi
             Dim holder = New Presentation
             holder.InitDefaults()
             Slides = src.Select(Function(s) s.CopyInto(holder.Slides)).ToList()
+            Source = src.Select(Function(s) s.Pres).FirstOrDefault()
             Shapes = Nothing
             Text = Nothing
         End Sub
@@ -855,6 +857,7 @@ Namespace NetOffice.PowerPointApi
         Public Sub SetShapes(src As IEnumerable(Of Shape))
             Dim holder As New Slide
             Shapes = src.Select(Function(s) s.CopyTo(holder.Shapes)).ToList()
+            Source = src.Select(Function(s) s.FindParent(Of _Presentation)()).FirstOrDefault()
             Slides = Nothing
             Text = Nothing
         End Sub
