@@ -305,8 +305,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Chart
         Inherits NetOffice.COMObject
-        Public Sub ApplyChartTemplate(fileName As String)
-        End Sub
         Public Sub ApplyLayout(layout As Integer, chartType As Object)
         End Sub
         Private m_ChartData As NetOffice.PowerPointApi.ChartData
@@ -364,8 +362,6 @@ Namespace NetOffice.PowerPointApi
             End Set
         End Property
         Public Property Name As String
-        Public Sub SaveChartTemplate(fileName As String)
-        End Sub
         Private m_PlotArea As NetOffice.PowerPointApi.PlotArea
         Public Property PlotArea As NetOffice.PowerPointApi.PlotArea
             Get
@@ -1579,8 +1575,6 @@ Namespace NetOffice.PowerPointApi
                 m_Adjustments = value
             End Set
         End Property
-        Public Sub Apply()
-        End Sub
         Public Property AutoShapeType As NetOffice.OfficeApi.Enums.MsoAutoShapeType
         Public Property BlackWhiteMode As NetOffice.OfficeApi.Enums.MsoBlackWhiteMode
         Private m_Chart As NetOffice.PowerPointApi.Chart
@@ -1614,8 +1608,6 @@ Namespace NetOffice.PowerPointApi
                 m_CustomerData = value
             End Set
         End Property
-        Public Sub Export(pathName As String, filter As NetOffice.PowerPointApi.Enums.PpShapeFormat)
-        End Sub
         Private m_Fill As NetOffice.PowerPointApi.FillFormat
         Public Property Fill As NetOffice.PowerPointApi.FillFormat
             Get
@@ -1672,8 +1664,6 @@ Namespace NetOffice.PowerPointApi
                 ParentObject = value
             End Set
         End Property
-        Public Sub PickUp()
-        End Sub
         Private m_PictureFormat As NetOffice.PowerPointApi.PictureFormat
         Public Property PictureFormat As NetOffice.PowerPointApi.PictureFormat
             Get
