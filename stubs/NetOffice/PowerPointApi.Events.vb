@@ -1,5 +1,6 @@
 ' Stand-in for NetOffice 1.7.3 PowerPointApi.Application events (the Application_*EventHandler delegates and
-' the *Event events). The model raises them through the Raise* methods, as PowerPoint fires its events.
+' the *Event events). The model raises them through the Raise* methods, as PowerPoint fires its events; the host
+' starts and ends a slide show through HostSlideShowBegin/HostSlideShowEnd.
 
 Namespace NetOffice.PowerPointApi
 
@@ -131,6 +132,31 @@ Namespace NetOffice.PowerPointApi
             Fire(ProtectedViewWindowActivateEventEvent, ProtViewWindow)
         End Sub
 
+    End Class
+
+    Partial Public Class _Application
+        ''' <summary>For the host: a slide show of pres starts in a window of its own (SlideShowBegin).</summary>
+        Public Function HostSlideShowBegin(pres As Presentation) As SlideShowWindow
+            Dim wn = SlideShowWindows.NewChild(Of SlideShowWindow)()
+            wn.Pres = pres
+            SlideShowWindows.InnerList.Add(wn)
+            TryCast(Me, Application)?.RaiseSlideShowBeginEvent(wn)
+            Return wn
+        End Function
+
+        ''' <summary>For the host: the last slide show ends (SlideShowEnd) and its deck's window shows its selection again.</summary>
+        Public Sub HostSlideShowEnd()
+            If SlideShowWindows.Count = 0 Then Return
+            Dim wn = DirectCast(SlideShowWindows.InnerList.Last(), SlideShowWindow)
+            SlideShowWindows.InnerList.Remove(wn)
+            TryCast(Me, Application)?.RaiseSlideShowEndEvent(wn.Pres)
+            Dim w = wn.Pres.Windows.InnerList.Cast(Of DocumentWindow)().FirstOrDefault()
+            If w IsNot Nothing Then SelectionChanged(w, False)
+        End Sub
+    End Class
+
+    Partial Public Class SlideShowWindow
+        Friend Pres As Presentation
     End Class
 
 End Namespace

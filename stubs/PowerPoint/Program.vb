@@ -4,7 +4,9 @@
 ' GetCustomUI, the ribbon's onLoad), runs a WinForms message loop and takes typed commands from standard input,
 ' one a line, each run on the UI thread:
 '   ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump
-'   open <file> | save [<file>] | new | quit
+'   open <file> | save [<file>] | new | close | show | endshow | quit
+' close closes the active deck as a user does (PresentationClose, then PresentationCloseFinal); show and endshow
+' start and end a slide show of the active deck (SlideShowBegin, SlideShowEnd).
 ' Shape names holding spaces are written in double quotes.
 
 Imports System.IO
@@ -147,10 +149,21 @@ Public Module Program
                     Dim pres = App.ActivePresentation
                     If rest = "" Then pres.Save() Else pres.SaveAs(Path.GetFullPath(rest))
                     Console.WriteLine("saved " & DeckName(pres))
+                Case "close"
+                    Dim pres = App.ActivePresentation
+                    Dim name = pres.Name
+                    pres.Close()
+                    Console.WriteLine("closed " & name)
+                Case "show"
+                    App.HostSlideShowBegin(App.ActivePresentation)
+                    Console.WriteLine("slide show of " & App.ActivePresentation.Name)
+                Case "endshow"
+                    App.HostSlideShowEnd()
+                    Console.WriteLine("slide show ended")
                 Case "quit"
                     Quit()
                 Case Else
-                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | quit")
+                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | close | show | endshow | quit")
             End Select
         Catch ex As Exception
             Report(ex)
