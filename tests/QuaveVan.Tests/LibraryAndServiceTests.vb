@@ -391,6 +391,54 @@ Public Class LibraryAndServiceTests
             Settings.BetaProgram = before
         End Try
     End Sub
+
+    ' J22: "Use Source Formatting" pastes through PowerPoint's PasteSourceFormatting: the slide lands after
+    ' the current one, untagged, in the library's colours (its accent 1 here is green, the deck's blue).
+    <Fact>
+    Public Sub InsertingALibrarySlideWithSourceFormattingKeepsTheLibrarysColours()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover")
+        Dim library = App.Presentations.Open(CommonBL.shapesGalleryPathPPTFile, MsoTriState.msoFalse, MsoTriState.msoFalse, MsoTriState.msoFalse)
+        library.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent1).RGB = RGB(0, 128, 0)
+        library.Save()
+        library.Close()
+        Try
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            Dim pres = App.ActivePresentation
+            pres.Slides.Add(2, NetOffice.PowerPointApi.Enums.PpSlideLayout.ppLayoutBlank)
+            SelectItem(pane, "Cover")
+            pane.MenuPasteSourceFormat.PerformClick()
+            Assert.Equal(3, pres.Slides.Count)
+            Dim cover = pres.Slides(2).Shapes("Cover")
+            Assert.Equal(RGB(0, 128, 0), cover.Fill.ForeColor.RGB)
+            Assert.Equal("", pres.Slides(2).Tags("QUAVEVAN_GALLERY_TYPE"))
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    ' J23: the saved item's picture is PowerPoint's export of the shape with a margin of 5 points around it.
+    <Fact>
+    Public Sub SavingTheSelectedShapeStoresItsPictureWithTheItem()
+        Dim a = App
+        Delete(CommonBL.shapesGalleryPathPPTFile)
+        Try
+            Dim pane = PaneOnNewDeck()
+            SelectShapes(Box(App.ActivePresentation.Slides(1), 100, 100, 60, 45, "Logo"))
+            ' Under Xvfb a window message left by an earlier test's dialog can close the first dialog at once.
+            For attempt = 1 To 2
+                If Not File.Exists(CommonBL.shapesGalleryPathPPTFile) Then Replying(Sub() pane.BtnSaveShape.PerformClick(), Typing("Company logo"))
+            Next
+            Dim library = App.Presentations.Open(CommonBL.shapesGalleryPathPPTFile, MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoFalse)
+            Dim image = Convert.FromBase64String(library.Slides(1).Tags("QUAVEVAN_GALLERY_IMAGE"))
+            library.Close()
+            Using picture = Drawing.Image.FromStream(New MemoryStream(image))
+                Assert.Equal({93, 73}, {picture.Width, picture.Height})
+            End Using
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
 End Class
 
 ' The rules under the library jobs: a cancelled save, a library file gone from under the pane, a

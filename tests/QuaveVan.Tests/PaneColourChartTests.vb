@@ -91,9 +91,8 @@ Public Class PaneColourChartTests
     End Sub
 
     <Fact>
-    Public Sub ASlideShowHidesThePanesAndTheNextSelectionBringsThemBack()
+    Public Sub ASlideShowHidesThePanesAndTheEndOfTheShowBringsThemBack()
         Dim pres = NewDeck()
-        Dim r = Box(pres.Slides(1), 10, 10, 50, 40)
         LicensedForCharts()
         Dim shapesPane = Function() AddinCore.coreShapeTools.GetActiveWindowTaskPane()
         ' The pane was made before the licence was set: the first click may only line it up.
@@ -102,10 +101,10 @@ Public Class PaneColourChartTests
         Next
         Assert.True(shapesPane().Visible)
 
-        App.RaiseSlideShowBeginEvent(Nothing)
+        App.HostSlideShowBegin(pres)
         Assert.False(shapesPane().Visible)
 
-        SelectShapes(r)
+        App.HostSlideShowEnd()
         Assert.True(shapesPane().Visible)
     End Sub
 #End Region
@@ -477,4 +476,30 @@ Public Class PaneColourChartTests
         Settings.GuidesSnap = True
     End Sub
 #End Region
+
+    ' J42: the chart painter goes through a chart template of the source chart.
+    <Fact>
+    Public Sub PaintChartGivesTheNextSelectedChartTheSourceChartsFormatButNotItsData()
+        Dim pres = NewDeck()
+        Dim src = ChartShape(pres.Slides(1))
+        Dim dst = ChartShape(pres.Slides(1), {1.0, 2.0, 3.0, 4.0})
+        src.Chart.ChartType = XlChartType.xlLine
+        src.Chart.Legend.Position = XlLegendPosition.xlLegendPositionBottom
+        AllSeries(src)(1).Format.Fill.ForeColor.RGB = RGB(200, 10, 10)
+        LicensedForCharts()
+        ' The template goes to the user's Office templates folder: it is left as it was found.
+        Dim templates = CommonBL.defaultOfficeTemplatesPath
+        Dim existed = IO.Directory.Exists(templates)
+        Try
+            SelectShapes(src)
+            Click("PaintChart")
+            SelectShapes(dst)
+        Finally
+            If Not existed AndAlso IO.Directory.Exists(templates) Then IO.Directory.Delete(templates, True)
+        End Try
+        Assert.Equal(XlChartType.xlLine, dst.Chart.ChartType)
+        Assert.Equal(XlLegendPosition.xlLegendPositionBottom, dst.Chart.Legend.Position)
+        Assert.Equal(RGB(200, 10, 10), AllSeries(dst)(1).Format.Fill.ForeColor.RGB)
+        Assert.Equal(4.0, AllSeries(dst)(1).Values(3))
+    End Sub
 End Class

@@ -368,4 +368,20 @@ Public Class SlideAndDeckTests
         Assert.Equal(5, pres.Slides.Count)
     End Sub
 
+    ' J06: closing a deck as a user does runs the add-in's close handlers, which save the settings.
+    <Fact>
+    Public Sub ClosingADeckSavesTheSettings()
+        Dim pres = NewDeck()
+        Dim saved = False
+        Dim handler As System.Configuration.SettingsSavingEventHandler = Sub(s, e) saved = True
+        AddHandler Global.QuaveVan.My.MySettings.Default.SettingsSaving, handler
+        Try
+            pres.Close()
+        Finally
+            RemoveHandler Global.QuaveVan.My.MySettings.Default.SettingsSaving, handler
+        End Try
+        Assert.True(saved)
+        Assert.DoesNotContain(pres, App.Presentations.Cast(Of Presentation)())
+    End Sub
+
 End Class

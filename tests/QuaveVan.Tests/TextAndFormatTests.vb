@@ -97,16 +97,20 @@ Public Class TextAndFormatTests
 
     ' J41
     <Fact>
-    Public Sub RememberPositionThenSetPositionMovesAndSizesTheTarget()
+    Public Sub RememberPositionThenSetPositionMovesSizesAndFormatsTheTarget()
         Dim pres = NewDeck()
         Dim a = Box(pres.Slides(1), 10, 20, 50, 40)
         Dim b = Box(pres.Slides(1), 200, 200, 80, 90)
+        a.Fill.ForeColor.RGB = RGB(200, 10, 10)
+        a.Shadow.Visible = MsoTriState.msoTrue
         a.Select()
         Licensed()
         Click("RememberPosition")
         b.Select()
         Click("SetPosition")
         Assert.Equal({10.0F, 20.0F, 50.0F, 40.0F}, {b.Left, b.Top, b.Width, b.Height})
+        Assert.Equal(RGB(200, 10, 10), b.Fill.ForeColor.RGB)
+        Assert.Equal(MsoTriState.msoTrue, b.Shadow.Visible)
     End Sub
 
     ' J42
@@ -322,16 +326,19 @@ Public Class TextAndFormatTests
 
     ' J58
     <Fact>
-    Public Sub TextAlignBottomAnchorsTheTextAndAlignLeftRunsPowerPointsOwn()
+    Public Sub TextAlignBottomAnchorsTheTextOrTheTablesCellsAndAlignRightRunsPowerPointsOwn()
         Dim pres = NewDeck()
         Dim t = Text(pres.Slides(1), "Hello")
+        Dim tbl = pres.Slides(1).Shapes.AddTable(2, 2, 10, 200, 200, 80)
         t.Select()
         Licensed()
         Click("TextAlignBottom")
         Assert.Equal(MsoVerticalAnchor.msoAnchorBottom, t.TextFrame.VerticalAnchor)
-        App.CommandBars.ExecutedMso.Clear()
-        Click("AlignLeft")
-        Assert.Equal({"AlignLeft"}, App.CommandBars.ExecutedMso)
+        Click("AlignRight")
+        Assert.Equal(PpParagraphAlignment.ppAlignRight, t.TextFrame.TextRange.ParagraphFormat.Alignment)
+        tbl.Select()
+        Click("TextAlignBottom")
+        Assert.Equal(MsoVerticalAnchor.msoAnchorBottom, tbl.Table.Cell(2, 2).Shape.TextFrame.VerticalAnchor)
     End Sub
 
     ' J59
