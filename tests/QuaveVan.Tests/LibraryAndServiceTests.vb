@@ -425,10 +425,8 @@ Public Class LibraryAndServiceTests
         Try
             Dim pane = PaneOnNewDeck()
             SelectShapes(Box(App.ActivePresentation.Slides(1), 100, 100, 60, 45, "Logo"))
-            ' Under Xvfb a window message left by an earlier test's dialog can close the first dialog at once.
-            For attempt = 1 To 2
-                If Not File.Exists(CommonBL.shapesGalleryPathPPTFile) Then Replying(Sub() pane.BtnSaveShape.PerformClick(), Typing("Company logo"))
-            Next
+            SlideAndDeckTests.Drain()
+            Replying(Sub() pane.BtnSaveShape.PerformClick(), Typing("Company logo"))
             Dim library = App.Presentations.Open(CommonBL.shapesGalleryPathPPTFile, MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoFalse)
             Dim image = Convert.FromBase64String(library.Slides(1).Tags("QUAVEVAN_GALLERY_IMAGE"))
             library.Close()

@@ -23,7 +23,7 @@ Public Class SlideAndDeckTests
 
     ''' <summary>A modal loop that ends itself: takes up a quit message that a dialog which failed while the program
     ''' started may have left behind (it would end the next dialog at once).</summary>
-    Private Shared Sub Drain()
+    Friend Shared Sub Drain()
         Dim a = App
         Using f As New Form With {.ShowInTaskbar = False}
             Dim t As New Timer With {.Interval = 50}
