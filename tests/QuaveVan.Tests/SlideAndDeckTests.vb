@@ -23,7 +23,7 @@ Public Class SlideAndDeckTests
 
     ''' <summary>A modal loop that ends itself: takes up a quit message that a dialog which failed while the program
     ''' started may have left behind (it would end the next dialog at once).</summary>
-    Private Shared Sub Drain()
+    Friend Shared Sub Drain()
         Dim a = App
         Using f As New Form With {.ShowInTaskbar = False}
             Dim t As New Timer With {.Interval = 50}
@@ -366,6 +366,22 @@ Public Class SlideAndDeckTests
         Click("SendToAppendix")
         Assert.Equal(1, pres.Slides.Cast(Of Slide)().Count(Function(s) s.Tags("APPENDIX") = "TRUE"))
         Assert.Equal(5, pres.Slides.Count)
+    End Sub
+
+    ' J06: closing a deck as a user does runs the add-in's close handlers, which save the settings.
+    <Fact>
+    Public Sub ClosingADeckSavesTheSettings()
+        Dim pres = NewDeck()
+        Dim saved = False
+        Dim handler As System.Configuration.SettingsSavingEventHandler = Sub(s, e) saved = True
+        AddHandler Global.QuaveVan.My.MySettings.Default.SettingsSaving, handler
+        Try
+            pres.Close()
+        Finally
+            RemoveHandler Global.QuaveVan.My.MySettings.Default.SettingsSaving, handler
+        End Try
+        Assert.True(saved)
+        Assert.DoesNotContain(pres, App.Presentations.Cast(Of Presentation)())
     End Sub
 
 End Class
