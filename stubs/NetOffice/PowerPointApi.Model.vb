@@ -189,6 +189,7 @@ Namespace NetOffice.PowerPointApi
         Friend Sub InitDefaults()
             PageSetup.SlideWidth = 960
             PageSetup.SlideHeight = 540
+            DefaultLanguageID = MsoLanguageID.msoLanguageIDEnglishUS
             Dim d = Designs.NewDesign("Office Theme")
             For Each n In DefaultLayouts
                 d.SlideMaster.CustomLayouts.AddLayout(n)
@@ -214,11 +215,12 @@ Namespace NetOffice.PowerPointApi
             Application?.RaisePresentationBeforeSaveEvent(Me, cancel)
             If cancel Then Return
             Dim full = System.IO.Path.GetFullPath(If(System.IO.Path.HasExtension(fileName), fileName, fileName & ".pptx"))
-            PptxFile.Save(Me, full)
             FilePath = full
             PresName = System.IO.Path.GetFileName(full)
-            Saved = MsoTriState.msoTrue
+            ' Raised before the file is written, as PowerPoint does: what the handlers change is saved.
             Application?.RaisePresentationSaveEvent(Me)
+            PptxFile.Save(Me, full)
+            Saved = MsoTriState.msoTrue
         End Sub
 
         Public Sub Save()
@@ -691,10 +693,28 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
-        ''' <summary>Whether the slide has a notes page (the stand-in's notes page holds one once made).</summary>
+        Friend Notes As Slide
+
+        ''' <summary>The notes page, made when first asked for as PowerPoint does: the slide image and a body placeholder for the notes.</summary>
+        Public ReadOnly Property NotesPage As SlideRange
+            Get
+                If Notes Is Nothing Then
+                    Notes = New Slide With {.ParentObject = Me}
+                    Dim img = Notes.Shapes.AddPlaceholder(PpPlaceholderType.ppPlaceholderTitle, 72, 54, 396, 222.75F)
+                    img.Name = "Slide Image Placeholder 1"
+                    img.HasTextFrame = MsoTriState.msoFalse
+                    Dim body = Notes.Shapes.AddPlaceholder(PpPlaceholderType.ppPlaceholderBody, 54, 342, 432, 324)
+                    body.Name = "Notes Placeholder 2"
+                    body.TextStore.EndFormat.Size = 12
+                    body.TextStore.Paras(0).BulletVisible = False
+                End If
+                Return SlideRange.Create(Pres, {Notes})
+            End Get
+        End Property
+
         Public ReadOnly Property HasNotesPage As MsoTriState
             Get
-                Return If(NotesPage.Count > 0, MsoTriState.msoTrue, MsoTriState.msoFalse)
+                Return If(Notes Is Nothing, MsoTriState.msoFalse, MsoTriState.msoTrue)
             End Get
         End Property
 
@@ -737,6 +757,12 @@ Namespace NetOffice.PowerPointApi
             For i = 1 To Tags.Count
                 s.Tags.Add(Tags.Name(i), Tags.Value(i))
             Next
+            If Notes IsNot Nothing Then
+                s.Notes = New Slide With {.ParentObject = s}
+                For Each shp In Notes.Shapes.Items
+                    shp.CopyTo(s.Notes.Shapes)
+                Next
+            End If
             Return s
         End Function
 
@@ -814,11 +840,27 @@ Namespace NetOffice.PowerPointApi
             FindParent(Of _Application)().Clipboard.SetSlides(Items)
         End Sub
 
+        ''' <summary>Moves the slides, in the range's order, so that the first is at toPos (or as near the end as they fit).</summary>
         Public Sub MoveTo(toPos As Integer)
-            For i = Items.Count - 1 To 0 Step -1
-                Items(i).MoveTo(toPos)
+            Dim list = FindParent(Of _Presentation)().Slides.InnerList
+            For Each s In Items
+                list.Remove(s)
             Next
+            list.InsertRange(Math.Max(0, Math.Min(toPos - 1, list.Count)), Items)
         End Sub
+
+        ''' <summary>The notes pages of the range's slides.</summary>
+        Public ReadOnly Property NotesPage As SlideRange
+            Get
+                Return Create(FindParent(Of _Presentation)(), Items.Select(Function(s) s.NotesPage.Items(0)).ToList())
+            End Get
+        End Property
+
+        Public ReadOnly Property HasNotesPage As MsoTriState
+            Get
+                Return If(Items.All(Function(s) s.HasNotesPage = MsoTriState.msoTrue), MsoTriState.msoTrue, MsoTriState.msoFalse)
+            End Get
+        End Property
 
         Public Sub Delete()
             For Each s In Items

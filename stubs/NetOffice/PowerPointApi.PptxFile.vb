@@ -3,7 +3,7 @@
 ' Mapped: slide size, theme colours and fonts, layouts by name, slides, shapes (id, name, position and size,
 ' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
 ' italic, underline and colour, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
-' columns, cell text and fill) and tags (user-tag parts). Nothing else is kept.
+' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
 
 Imports System.IO
 Imports System.Xml.Linq
@@ -92,23 +92,40 @@ Namespace NetOffice.PowerPointApi
                 Dim master = Root(NsP + "sldMaster")
                 Dim cSld = SlideXml("sldMaster", pres.SlideMaster.Shapes, Nothing, masterPart, Nothing).Element(NsP + "cSld")
                 cSld.AddFirst(New XElement(NsP + "bg", New XElement(NsP + "bgRef", New XAttribute("idx", 1001), New XElement(NsA + "schemeClr", New XAttribute("val", "bg1")))))
-                master.Add(cSld, New XElement(NsP + "clrMap", {"bg1", "lt1", "tx1", "dk1", "bg2", "lt2", "tx2", "dk2", "accent1", "accent1", "accent2", "accent2",
+                Dim clrMap = New XElement(NsP + "clrMap", {"bg1", "lt1", "tx1", "dk1", "bg2", "lt2", "tx2", "dk2", "accent1", "accent1", "accent2", "accent2",
                     "accent3", "accent3", "accent4", "accent4", "accent5", "accent5", "accent6", "accent6", "hlink", "hlink", "folHlink", "folHlink"}.
-                    Select(Function(x, i) New With {x, i}).Where(Function(o) o.i Mod 2 = 0).Select(Function(o) New XAttribute(o.x, {"lt1", "dk1", "lt2", "dk2", "accent1", "accent2", "accent3", "accent4", "accent5", "accent6", "hlink", "folHlink"}(o.i \ 2)))),
-                    layoutIds)
+                    Select(Function(x, i) New With {x, i}).Where(Function(o) o.i Mod 2 = 0).Select(Function(o) New XAttribute(o.x, {"lt1", "dk1", "lt2", "dk2", "accent1", "accent2", "accent3", "accent4", "accent5", "accent6", "hlink", "folHlink"}(o.i \ 2))))
+                master.Add(cSld, clrMap, layoutIds)
                 WriteXml(masterPart, master)
 
                 Dim slideIds As New XElement(NsP + "sldIdLst")
+                Dim notesMaster As NotesMasterPart = Nothing
                 For Each s As Slide In pres.Slides.InnerList
                     Dim sp = pp.AddNewPart(Of SlidePart)()
                     Dim layout = If(s.CustomLayout IsNot Nothing AndAlso layoutParts.ContainsKey(s.CustomLayout), s.CustomLayout, pres.LayoutByName(If(s.CustomLayout?.Name, "Blank")))
                     If Not layoutParts.ContainsKey(layout) Then layout = layoutParts.Keys.First()
                     sp.AddPart(layoutParts(layout))
                     WriteXml(sp, SlideXml("sld", s.Shapes, s.Tags, sp, Nothing))
+                    If s.Notes IsNot Nothing Then
+                        If notesMaster Is Nothing Then
+                            notesMaster = pp.AddNewPart(Of NotesMasterPart)()
+                            WriteXml(notesMaster.AddNewPart(Of ThemePart)(), ThemeXml(pres))
+                            Dim nm = Root(NsP + "notesMaster")
+                            nm.Add(SlideXml("notes", New Shapes, Nothing, notesMaster, Nothing).Element(NsP + "cSld"), New XElement(clrMap))
+                            WriteXml(notesMaster, nm)
+                        End If
+                        Dim np = sp.AddNewPart(Of NotesSlidePart)()
+                        np.AddPart(sp)
+                        np.AddPart(notesMaster)
+                        Dim nx = SlideXml("notes", s.Notes.Shapes, Nothing, np, Nothing)
+                        nx.Descendants(NsP + "ph").Where(Function(ph) CStr(ph.Attribute("type")) = "title").ToList().ForEach(Sub(ph) ph.SetAttributeValue("type", "sldImg"))
+                        WriteXml(np, nx)
+                    End If
                     slideIds.Add(New XElement(NsP + "sldId", New XAttribute("id", s.SlideID), New XAttribute(NsR + "id", pp.GetIdOfPart(sp))))
                 Next
                 Dim presXml = Root(NsP + "presentation")
                 presXml.Add(New XElement(NsP + "sldMasterIdLst", New XElement(NsP + "sldMasterId", New XAttribute("id", 2147483648L), New XAttribute(NsR + "id", pp.GetIdOfPart(masterPart)))))
+                If notesMaster IsNot Nothing Then presXml.Add(New XElement(NsP + "notesMasterIdLst", New XElement(NsP + "notesMasterId", New XAttribute(NsR + "id", pp.GetIdOfPart(notesMaster)))))
                 If slideIds.HasElements Then presXml.Add(slideIds)
                 presXml.Add(New XElement(NsP + "sldSz", New XAttribute("cx", E(pres.PageSetup.SlideWidth)), New XAttribute("cy", E(pres.PageSetup.SlideHeight))),
                             New XElement(NsP + "notesSz", New XAttribute("cx", 6858000), New XAttribute("cy", 9144000)))
@@ -395,6 +412,8 @@ Namespace NetOffice.PowerPointApi
                     Dim x = ReadXml(sp)
                     ReadTree(x.Element(NsP + "cSld")?.Element(NsP + "spTree"), sp, s.Shapes, layout)
                     ReadTags(x.Element(NsP + "cSld")?.Element(NsP + "custDataLst"), sp, s.Tags)
+                    Dim notesBody = If(sp.NotesSlidePart Is Nothing, Nothing, ReadXml(sp.NotesSlidePart).Descendants(NsP + "ph").FirstOrDefault(Function(ph) CStr(ph.Attribute("type")) = "body"))
+                    If notesBody IsNot Nothing Then ReadText(notesBody.Parent.Parent.Parent.Element(NsP + "txBody"), s.NotesPage.Shapes.Placeholders(2))
                 Next
             End Using
         End Sub

@@ -355,10 +355,11 @@ Namespace NetOffice.PowerPointApi
                     For Each c As Column In TableValue.Columns.InnerList
                         c.Width *= f
                     Next
-                ElseIf Children.Count = 0 Then
-                    W = value
                 Else
-                    ScaleFrom(Left, Top, value / Math.Max(Width, 0.01F), 1)
+                    ' With the aspect ratio locked the height follows, as in PowerPoint (top left stays).
+                    Dim f = value / Math.Max(Width, 0.01F)
+                    ScaleFrom(Left, Top, f, If(LockAspectRatio = MsoTriState.msoTrue, f, 1))
+                    If Children.Count = 0 Then W = value
                 End If
             End Set
         End Property
@@ -375,10 +376,10 @@ Namespace NetOffice.PowerPointApi
                     For Each r As Row In TableValue.Rows.InnerList
                         r.Height *= f
                     Next
-                ElseIf Children.Count = 0 Then
-                    H = value
                 Else
-                    ScaleFrom(Left, Top, 1, value / Math.Max(Height, 0.01F))
+                    Dim f = value / Math.Max(Height, 0.01F)
+                    ScaleFrom(Left, Top, If(LockAspectRatio = MsoTriState.msoTrue, f, 1), f)
+                    If Children.Count = 0 Then H = value
                 End If
             End Set
         End Property

@@ -30,6 +30,8 @@ Namespace NetOffice.PowerPointApi
             s.Fill.Visible = MsoTriState.msoTrue
             s.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent1
             s.TextStore.EndFormat.Color.ThemeColor = MsoThemeColorIndex.msoThemeColorText1
+            s.TextFrame.MarginLeft = 7.2F : s.TextFrame.MarginRight = 7.2F
+            s.TextFrame.MarginTop = 3.6F : s.TextFrame.MarginBottom = 3.6F
             For Each b In {PpBorderType.ppBorderTop, PpBorderType.ppBorderLeft, PpBorderType.ppBorderBottom, PpBorderType.ppBorderRight}
                 c.Borders(b).Visible = MsoTriState.msoTrue
                 c.Borders(b).Weight = 1
@@ -148,6 +150,18 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class Row
+        Private _height As Single
+
+        ''' <summary>The height set, grown to what its cells' text needs as PowerPoint does (0 shrinks the row to its text).</summary>
+        Public Property Height As Single
+            Get
+                Return Math.Max(_height, Cells.InnerList.Cast(Of Cell)().Select(Function(c) c.TextHeight()).DefaultIfEmpty(0).Max())
+            End Get
+            Set(value As Single)
+                _height = value
+            End Set
+        End Property
+
         Public ReadOnly Property Cells As CellRange
             Get
                 Dim t = DirectCast(ParentObject.ParentObject, Table)
@@ -345,6 +359,34 @@ Namespace NetOffice.PowerPointApi
         End Sub
 
         ''' <summary>The cell's rectangle on the slide {left, top, right, bottom}; a merged block's cells all give the block's.</summary>
+        ''' <summary>The height the cell's text needs: its lines (wrapped at the cell's width, a character half the font size wide) times
+        ''' the font size and line spacing, plus the top and bottom margins.</summary>
+        Friend Function TextHeight() As Single
+            If MergedInto IsNot Nothing Then Return 0
+            Dim pos = Position()
+            Dim row = Table.Grid(pos(0))
+            Dim width = Enumerable.Range(0, row.Count).Where(Function(c) row(c) Is Me OrElse row(c).MergedInto Is Me).Sum(Function(c) DirectCast(Table.Columns.InnerList(c), Column).Width)
+            Dim tf = Shape.TextFrame, store = Shape.TextStore
+            Dim avail = Math.Max(1, width - tf.MarginLeft - tf.MarginRight)
+            Dim h = tf.MarginTop + tf.MarginBottom
+            For Each ln In store.Units(TextUnit.Line, 0, store.Text.Length).DefaultIfEmpty({0, 0})
+                Dim size = If(ln(1) = 0, store.FormatAt(ln(0)).Size, store.Formats.Skip(ln(0)).Take(ln(1)).Max(Function(f) f.Size))
+                Dim cw = size / 2, lines = 1, x = 0F
+                For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(store.Text.Substring(ln(0), ln(1)), "\S+\s*")
+                    Dim ww = m.Value.TrimEnd().Length * cw
+                    If x > 0 AndAlso x + ww > avail Then lines += 1 : x = 0
+                    Do While ww > avail
+                        lines += 1 : ww -= avail
+                    Loop
+                    x += ww + (m.Value.Length - m.Value.TrimEnd().Length) * cw
+                Next
+                Dim spacing As Object = Nothing
+                If Not store.Paras(store.ParaIndexAt(ln(0))).Extra.TryGetValue("SpaceWithin", spacing) Then spacing = 1.0F
+                h += lines * size * 1.2F * CSng(spacing)
+            Next
+            Return h
+        End Function
+
         Friend Function Bounds() As Single()
             Dim root = If(MergedInto, Me)
             Dim grid = Table.Grid

@@ -914,6 +914,54 @@ Namespace NetOffice.PowerPointApi
         End Sub
     End Class
 
+    ''' <summary>The ruler's five indent levels, as PowerPoint's.</summary>
+    Partial Public Class RulerLevels
+        Public Sub New()
+            For i = 1 To 5
+                Dim l = NewChild(Of RulerLevel)()
+                l.Level = i
+                InnerList.Add(l)
+            Next
+        End Sub
+    End Class
+
+    ''' <summary>One indent level of a text frame's ruler: its margins (points) are the indents of the frame's paragraphs at that level.</summary>
+    Partial Public Class RulerLevel
+        Friend Level As Integer
+        Private _first, _left As Single
+
+        Private Sub Apply()
+            Dim tf = FindParent(Of TextFrame)()
+            If tf Is Nothing Then Return
+            For Each p In tf.Store.Paras.Where(Function(x) x.IndentLevel = Level)
+                p.Extra("LeftIndent") = _left
+                p.Extra("FirstLineIndent") = _first - _left
+            Next
+        End Sub
+
+        ''' <summary>Where the paragraphs' first line begins.</summary>
+        Public Property FirstMargin As Single
+            Get
+                Return _first
+            End Get
+            Set(value As Single)
+                _first = value
+                Apply()
+            End Set
+        End Property
+
+        ''' <summary>Where the paragraphs' other lines begin.</summary>
+        Public Property LeftMargin As Single
+            Get
+                Return _left
+            End Get
+            Set(value As Single)
+                _left = value
+                Apply()
+            End Set
+        End Property
+    End Class
+
 End Namespace
 
 Namespace NetOffice.OfficeApi

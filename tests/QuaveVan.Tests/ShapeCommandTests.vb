@@ -510,4 +510,25 @@ Public Class ShapeCommandTests
         Assert.Equal(1, sld.Shapes.Count)
         Assert.Equal({10.0F, 10.0F, 100.0F, 60.0F}, Frame(r1))
     End Sub
+    ' J46: each picture goes to a slide of its own with the caption under it in the slide's notes.
+    <Fact>
+    Public Sub APicturesCaptionGoesToTheNotesOfItsSlide()
+        Dim pres = NewDeck()
+        Dim file = Path.Combine(Path.GetTempPath(), "QuaveVanCaption.png")
+        Using bmp As New Drawing.Bitmap(40, 30)
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        For Each x In {10, 300}
+            pres.Slides(1).Shapes.AddPicture(file, MsoTriState.msoFalse, MsoTriState.msoTrue, x, 10, 100, 80)
+            Box(pres.Slides(1), x, 100, 100, 30).TextFrame.TextRange.Text = "Caption" & x
+        Next
+        pres.Slides(1).Select()
+        Licensed()
+        Dim said = Answering("OK", Sub() Click("MoveShapesToMultipleSlides"))
+        Assert.DoesNotContain(said, Function(s) s.Contains("note wasn't added"))
+        Assert.Equal(3, pres.Slides.Count)
+        Assert.StartsWith("Caption10", pres.Slides(2).NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
+        Assert.StartsWith("Caption300", pres.Slides(3).NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
+    End Sub
+
 End Class

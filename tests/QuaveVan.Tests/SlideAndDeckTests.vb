@@ -368,4 +368,34 @@ Public Class SlideAndDeckTests
         Assert.Equal(5, pres.Slides.Count)
     End Sub
 
+    ' J78: saving under a new name writes that name into the saved file's footer.
+    <Fact>
+    Public Sub SavingUnderANewNameWritesThatNameInTheSavedFooter()
+        Dim pres = NewDeck(2)
+        FooterFileName.AutoUpdate = True
+        Licensed(LicenceMgt.LicenceMode.Power)
+        Try
+            pres.SaveAs(TempFile("footer-first.pptx"))
+            Dim file = TempFile("footer-second.pptx")
+            pres.SaveAs(file)
+            Dim opened = App.Presentations.Open(file)
+            Assert.Equal("footer-second.pptx", opened.SlideMaster.Shapes(QuaveVan.My.MySettings.Default.footerName).TextFrame.TextRange.Text)
+            opened.Close()
+        Finally
+            FooterFileName.AutoUpdate = False
+        End Try
+    End Sub
+
+    ' J80: slides 2 and 4 go behind the divider in their order.
+    <Fact>
+    Public Sub SentSlidesKeepTheirOrderBehindTheDivider()
+        Dim pres = NewDeck(5)
+        Dim before = Ids(pres).Split(","c)
+        pres.Slides.Range({2, 4}).Select()
+        Licensed()
+        Click("SendToAppendix")
+        Assert.Equal("TRUE", pres.Slides(4).Tags("APPENDIX"))
+        Assert.Equal(String.Join(",", before(0), before(2), before(4), pres.Slides(4).SlideID, before(1), before(3)), Ids(pres))
+    End Sub
+
 End Class

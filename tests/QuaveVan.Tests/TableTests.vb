@@ -43,6 +43,7 @@ Public Class TableTests
         pres.Slides(1).Select()
         Click("PasteDataAsATable")
         Assert.Equal("a,b/1,2", Texts(OnlyTable(pres.Slides(1)).Table))
+        Assert.Equal(2 * 28.8F, OnlyTable(pres.Slides(1)).Height, 2)
     End Sub
 
     ' J69: Excel's XML Spreadsheet data sets the column widths (ss:Width + 2, ss:Span repeats it).
@@ -162,6 +163,7 @@ Public Class TableTests
         Click("OptimiseTableLayout")
         Assert.Equal(200.0F, shp.Width, 1)
         Assert.True(shp.Table.Columns(2).Width > shp.Table.Columns(1).Width)
+        Assert.Equal(28.8F, shp.Table.Rows(1).Height, 2)
     End Sub
 
     ' J72

@@ -35,14 +35,15 @@ Public Class TextAndFormatTests
         Return s
     End Function
 
-    ''' <summary>Runs the action; a file dialog it opens is given the file, other modal windows are closed.</summary>
-    Private Shared Sub ChoosingFile(file As String, action As Action)
+    ''' <summary>Runs the action; a file dialog it opens is given the file, other modal windows are closed (their texts are returned).</summary>
+    Private Shared Function ChoosingFile(file As String, action As Action) As List(Of String)
+        Dim seen As New List(Of String)
         Dim t As New Windows.Forms.Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
                                    Dim all = Controls(f).ToList()
                                    Dim name = all.OfType(Of Windows.Forms.ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(Windows.Forms.ComboBox) AndAlso c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown)
-                                   If name Is Nothing Then f.Close() : Continue For
+                                   If name Is Nothing Then seen.Add(String.Join(" ", all.Select(Function(c) c.Text))) : f.Close() : Continue For
                                    name.Text = file
                                    all.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
                                Next
@@ -54,7 +55,8 @@ Public Class TextAndFormatTests
             t.Stop()
             t.Dispose()
         End Try
-    End Sub
+        Return seen
+    End Function
 
     Private Shared Function Controls(parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
         Return parent.Controls.Cast(Of Windows.Forms.Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
@@ -282,7 +284,9 @@ Public Class TextAndFormatTests
             bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
         End Using
         Licensed()
-        ChoosingFile(file, Sub() Click("ImportImagesToSlides"))
+        Dim said = ChoosingFile(file, Sub() Click("ImportImagesToSlides"))
+        Assert.Contains(said, Function(s) s.Contains("1 images imported"))
+        Assert.Equal("QuaveVanPicture", pres.Slides(2).NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text)
         Assert.Equal(2, pres.Slides.Count)
         Assert.Equal("QuaveVanPicture", pres.Slides(2).Shapes.Title.TextFrame.TextRange.Text)
         Assert.Single(pres.Slides(2).Shapes.Cast(Of Shape)().Where(Function(s) s.Type = MsoShapeType.msoPicture))
@@ -814,6 +818,46 @@ Public Class TextAndFormatTests
         Click("ArrowReapply")
         Assert.Equal(2, Tagged(pres.Slides(1), "PP_HARVEYBALL").Where(Function(s) s.Tags("PP_HARVEYBALLTYPE") = "HarveyBall25").Count())
         Assert.Equal(2, Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE").Where(Function(s) s.Tags("PP_SHAPEIMAGETYPE") = "Arrow2").Count())
+    End Sub
+
+    ' J56: in place of a selected 300 x 200 shape, the mini slide keeps the slide's proportions.
+    <Fact>
+    Public Sub AMiniSlideInPlaceOfAShapeKeepsTheSlidesProportions()
+        Dim pres = NewDeck(2)
+        pres.Slides(2).Copy()
+        pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, 100, 100, 300, 200).Select()
+        Licensed()
+        Answering("Yes", Sub() Click("CreateMiniSlide"))
+        Dim pic = pres.Slides(1).Shapes.Cast(Of Shape)().Single()
+        Assert.Equal({300.0F, 168.75F, 115.625F}, {pic.Width, pic.Height, pic.Top})
+    End Sub
+
+    ' J65: all the deck's text and notes take the deck's proofing language, English (US) for a new deck.
+    <Fact>
+    Public Sub SetLanguageAllGivesTextAndNotesTheDecksLanguage()
+        Dim pres = NewDeck(2)
+        Dim texts = {Text(pres.Slides(2), "Hallo").TextFrame.TextRange, pres.Slides(1).NotesPage.Shapes.Placeholders(2).TextFrame.TextRange}
+        texts(1).Text = "Notiz"
+        For Each t In texts
+            t.LanguageID = MsoLanguageID.msoLanguageIDGerman
+        Next
+        Licensed()
+        Click("SetLanguageAll")
+        Assert.All(texts, Sub(t) Assert.Equal(MsoLanguageID.msoLanguageIDEnglishUS, t.LanguageID))
+    End Sub
+
+    ' J60: a tick in a table cell gets the cell's 10 pt hanging indent.
+    <Fact>
+    Public Sub ATickInATableCellIndentsTheCell()
+        Dim pres = NewDeck()
+        Dim cell = pres.Slides(1).Shapes.AddTable(2, 2).Table.Cell(2, 1)
+        cell.Shape.TextFrame.TextRange.Text = "Done"
+        cell.Select()
+        Licensed()
+        Click("SetTick")
+        Assert.Equal(CInt(Settings.TickCharacter), cell.Shape.TextFrame.TextRange.ParagraphFormat.Bullet.Character)
+        Dim para = cell.Shape.TextFrame2.TextRange.ParagraphFormat
+        Assert.Equal({10.0F, -10.0F}, {para.LeftIndent, para.FirstLineIndent})
     End Sub
 
 End Class

@@ -1382,7 +1382,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Row
         Inherits NetOffice.COMObject
-        Public Property Height As Single
     End Class
 
     Partial Public Class Rows
@@ -1420,8 +1419,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class RulerLevel
         Inherits NetOffice.COMObject
-        Public Property FirstMargin As Single
-        Public Property LeftMargin As Single
     End Class
 
     Partial Public Class RulerLevels
@@ -1860,21 +1857,10 @@ Namespace NetOffice.PowerPointApi
         Private Function GetEnumeratorUntyped() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
             Return GetEnumerator()
         End Function
-        Public Property HasNotesPage As NetOffice.OfficeApi.Enums.MsoTriState
         Default Public ReadOnly Property Item(index As Object) As NetOffice.PowerPointApi.Slide
             Get
                 Return PickItem(Items, index)
             End Get
-        End Property
-        Private m_NotesPage As NetOffice.PowerPointApi.SlideRange
-        Public Property NotesPage As NetOffice.PowerPointApi.SlideRange
-            Get
-                If m_NotesPage Is Nothing Then m_NotesPage = NewChild(Of NetOffice.PowerPointApi.SlideRange)()
-                Return m_NotesPage
-            End Get
-            Set(value As NetOffice.PowerPointApi.SlideRange)
-                m_NotesPage = value
-            End Set
         End Property
     End Class
 
@@ -2515,16 +2501,6 @@ Namespace NetOffice.PowerPointApi
             End Get
             Set(value As NetOffice.PowerPointApi.CustomLayout)
                 m_CustomLayout = value
-            End Set
-        End Property
-        Private m_NotesPage As NetOffice.PowerPointApi.SlideRange
-        Public Property NotesPage As NetOffice.PowerPointApi.SlideRange
-            Get
-                If m_NotesPage Is Nothing Then m_NotesPage = NewChild(Of NetOffice.PowerPointApi.SlideRange)()
-                Return m_NotesPage
-            End Get
-            Set(value As NetOffice.PowerPointApi.SlideRange)
-                m_NotesPage = value
             End Set
         End Property
         Public Property Parent As Object
