@@ -3,9 +3,9 @@
 ' "QuaveVan.Addin" and connects it in PowerPoint's order (OnConnection, CTPFactoryAvailable, OnStartupComplete,
 ' GetCustomUI, the ribbon's onLoad), runs a WinForms message loop and takes typed commands from standard input,
 ' one a line, each run on the UI thread:
-'   ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump
+'   ribbon | click <id> [<item index>] | select <slide>[,<slide>...] [<shape name>...] | slide <n> | dump
 '   open <file> | save [<file>] | new | quit
-' Shape names holding spaces are written in double quotes.
+' Shape names holding spaces are written in double quotes; slides given as 2,4 are selected together (Ctrl+click).
 
 Imports System.IO
 Imports System.Reflection
@@ -134,7 +134,7 @@ Public Module Program
                 Case "click"
                     Ribbon.Click(words(1), If(words.Count > 2, CInt(words(2)), 0))
                 Case "select"
-                    SelectOnSlide(CInt(words(1)), words.Skip(2).ToArray())
+                    SelectOnSlide(words(1).Split(","c).Select(Function(x) CInt(x)).ToArray(), words.Skip(2).ToArray())
                 Case "slide"
                     GoToSlide(CInt(words(1)))
                 Case "dump"
@@ -150,7 +150,7 @@ Public Module Program
                 Case "quit"
                     Quit()
                 Case Else
-                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | quit")
+                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide>[,<slide>...] [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | quit")
             End Select
         Catch ex As Exception
             Report(ex)
@@ -199,10 +199,18 @@ Public Module Program
 
     ''' <summary>As a click in the thumbnail pane (no names) or on shapes of a slide (names); the model raises
     ''' PowerPoint's selection events.</summary>
-    Private Sub SelectOnSlide(index As Integer, names As String())
+    Private Sub SelectOnSlide(indexes As Integer(), names As String())
         Dim win = App.ActiveWindow
-        Dim sld = win.Presentation.Slides(index)
-        Guard("selection events", Sub() If names.Length = 0 Then sld.Select() Else sld.Shapes.Range(names).Select())
+        Dim sld = win.Presentation.Slides(indexes(0))
+        Guard("selection events", Sub()
+                                      If indexes.Length > 1 Then
+                                          win.Presentation.Slides.Range(indexes).Select()
+                                      ElseIf names.Length = 0 Then
+                                          sld.Select()
+                                      Else
+                                          sld.Shapes.Range(names).Select()
+                                      End If
+                                  End Sub)
         DeckDump.WriteSelection(win.Selection)
     End Sub
 
