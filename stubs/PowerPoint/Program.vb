@@ -3,7 +3,7 @@
 ' "QuaveVan.Addin" and connects it in PowerPoint's order (OnConnection, CTPFactoryAvailable, OnStartupComplete,
 ' GetCustomUI, the ribbon's onLoad), runs a WinForms message loop and takes typed commands from standard input,
 ' one a line, each run on the UI thread:
-'   ribbon | click <id> [<item index>] | select <slide>[,<slide>...] [<shape name>...] | slide <n> | dump
+'   ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump
 '   open <file> | save [<file>] | new | quit
 ' Shape names holding spaces are written in double quotes; slides given as 2,4 are selected together (Ctrl+click).
 
@@ -150,7 +150,7 @@ Public Module Program
                 Case "quit"
                     Quit()
                 Case Else
-                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide>[,<slide>...] [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | quit")
+                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | quit")
             End Select
         Catch ex As Exception
             Report(ex)
