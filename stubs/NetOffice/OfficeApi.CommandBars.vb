@@ -1,5 +1,5 @@
 ' Stand-in for NetOffice 1.7.3 OfficeApi._CommandBars: ExecuteMso records the built-in command asked for
-' (PowerPoint's own commands are not rebuilt); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record (Close Master View is enabled only in a master view).
+' (PowerPoint's own commands are not rebuilt, but for the font size steps); GetEnabledMso/GetPressedMso/GetVisibleMso answer from that record (Close Master View is enabled only in a master view).
 ' CommandBar.FindControl gives the bar's control of that id, kept with the caption set on it.
 
 Namespace NetOffice.OfficeApi
@@ -27,6 +27,7 @@ Namespace NetOffice.OfficeApi
         End Property
 
         Public Sub ExecuteMso(idMso As String)
+            If idMso = "FontSizeIncrease" OrElse idMso = "FontSizeDecrease" Then PowerPointApi.FontSizeSteps.StepSelection(FindParent(Of PowerPointApi._Application)(), idMso = "FontSizeIncrease")
             ExecutedMso.Add(idMso)
             If PressedMso.Contains(idMso) Then PressedMso.Remove(idMso) Else PressedMso.Add(idMso)
         End Sub

@@ -914,6 +914,32 @@ Namespace NetOffice.PowerPointApi
         End Sub
     End Class
 
+    ''' <summary>PowerPoint's FontSizeIncrease / FontSizeDecrease: the selected text (or all the text of the selected shapes and
+    ''' tables) a step along the font size list (a point at a time below 8).</summary>
+    Friend Module FontSizeSteps
+        Private ReadOnly Sizes As Single() = {8, 9, 10, 10.5F, 11, 12, 14, 16, 18, 20, 24, 28, 32, 36, 40, 44, 48, 54, 60, 66, 72, 80, 88, 96}
+
+        Friend Sub StepSelection(app As _Application, up As Boolean)
+            Dim sel = app.ActiveWindow.Selection
+            Dim ranges As New List(Of TextRange)
+            If sel.Type = PpSelectionType.ppSelectionText Then
+                ranges.Add(sel.TextRange)
+            ElseIf sel.Type = PpSelectionType.ppSelectionShapes Then
+                For Each shp As Shape In sel.ShapeRange
+                    If shp.TableValue IsNot Nothing Then
+                        ranges.AddRange(shp.TableValue.Grid.SelectMany(Function(row) row).Select(Function(c) c.Shape.TextFrame.TextRange))
+                    ElseIf shp.HasTextFrame = MsoTriState.msoTrue Then
+                        ranges.Add(shp.TextFrame.TextRange)
+                    End If
+                Next
+            End If
+            For Each f In ranges.SelectMany(Function(r) r.CharFormats()).Distinct()
+                f.Size = If(up, If(f.Size < 8, f.Size + 1, Sizes.Where(Function(x) x > f.Size).DefaultIfEmpty(f.Size + 12).First()),
+                                If(f.Size <= 8, Math.Max(1, f.Size - 1), Sizes.Where(Function(x) x < f.Size).Last()))
+            Next
+        End Sub
+    End Module
+
     ''' <summary>The ruler's five indent levels, as PowerPoint's.</summary>
     Partial Public Class RulerLevels
         Public Sub New()

@@ -322,4 +322,17 @@ Public Class TableTests
         Click("InsertRowAbove")
         Assert.Equal(4, shp.Table.Rows.Count)
     End Sub
+    ' J69: a pasted table taller than three quarters of the slide gets smaller text until it fits.
+    <Fact>
+    Public Sub ATallPastedTableGetsSmallerTextUntilItFits()
+        Dim pres = NewDeck()
+        LicensedAndIdle()
+        Clipboard.SetText(String.Join(vbCrLf, Enumerable.Range(1, 20).Select(Function(i) "Row" & i & "," & i)))
+        pres.Slides(1).Select()
+        Click("PasteDataAsATable")
+        Dim shp = OnlyTable(pres.Slides(1))
+        Assert.Equal(10.5F, shp.Table.Cell(20, 2).Shape.TextFrame.TextRange.Font.Size)
+        Assert.Equal(396.0F, shp.Height, 1)
+    End Sub
+
 End Class
