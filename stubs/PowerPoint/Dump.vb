@@ -1,5 +1,5 @@
 ' Stand-in for what a PowerPoint user sees of the deck: writes the active presentation as readable text (slides,
-' shapes with name, position, size, text, fill and line colours, tables, tags), the active window's selection and
+' shapes with name, position, size, text, fill and line colours, tables, tags; the notes), the active window's selection and
 ' the built-in commands run through CommandBars.ExecuteMso.
 
 Imports NetOffice.PowerPointApi
@@ -17,6 +17,8 @@ Public Module DeckDump
             For Each shp As Shape In sld.Shapes
                 WriteShape("    ", shp)
             Next
+            Dim notes = If(sld.HasNotesPage = MsoTriState.msoTrue, Value(Function() sld.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text), "")
+            If notes <> "" Then Console.WriteLine("    notes """ & Printable(notes) & """")
         Next
         WriteSelection(app.ActiveWindow.Selection)
         Dim ran = app.CommandBars.ExecutedMso
