@@ -1,6 +1,7 @@
 ' Stand-in for PowerPoint's shapes behind NetOffice 1.7.3 PowerPointApi.Shapes/Shape/ShapeRange/GroupShapes/
 ' Placeholders: shapes live in their slide's (or layout's, or master's) Shapes list in z-order; ids are unique
-' per slide; names default to the kind and number ("Rectangle 3"); groups hold their items.
+' per slide; names default to the kind and number ("Rectangle 3"); groups hold their items. With the aspect ratio
+' locked, setting the width or the height scales the other.
 
 Imports System.Runtime.InteropServices
 Imports NetOffice.OfficeApi.Enums

@@ -1,5 +1,7 @@
 ' Stand-in for PowerPoint's tables behind NetOffice 1.7.3 PowerPointApi.Table/Rows/Columns/Row/Column/Cell/
 ' CellRange: a grid of cells, each with a text shape and four borders; rows have heights, columns widths.
+' A row is at least as high as its cells' text needs (lines wrapped at the column width, a character half the
+' font size wide), as PowerPoint grows rows to fit.
 ' Merging keeps the cells and records which cell they are merged into (the text goes to the first one).
 ' A cell's shape has the cell's (or its merged block's) rectangle; Cell.Select puts the cursor in the cell.
 
@@ -358,7 +360,6 @@ Namespace NetOffice.PowerPointApi
             If w IsNot Nothing Then w.Selection.SetText(Shape.TextFrame.TextRange, shp)
         End Sub
 
-        ''' <summary>The cell's rectangle on the slide {left, top, right, bottom}; a merged block's cells all give the block's.</summary>
         ''' <summary>The height the cell's text needs: its lines (wrapped at the cell's width, a character half the font size wide) times
         ''' the font size and line spacing, plus the top and bottom margins.</summary>
         Friend Function TextHeight() As Single
@@ -387,6 +388,7 @@ Namespace NetOffice.PowerPointApi
             Return h
         End Function
 
+        ''' <summary>The cell's rectangle on the slide {left, top, right, bottom}; a merged block's cells all give the block's.</summary>
         Friend Function Bounds() As Single()
             Dim root = If(MergedInto, Me)
             Dim grid = Table.Grid

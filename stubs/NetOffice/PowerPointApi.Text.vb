@@ -2,7 +2,8 @@
 ' ParagraphFormat/BulletFormat: one text store per text frame (characters, each with its font, and one
 ' paragraph format per paragraph); a TextRange is a (start, length) view on it, cut into units
 ' (paragraphs, runs, characters, words, lines) when asked. Paragraphs end with vbCr, as in PowerPoint.
-' Lines are the paragraph's line breaks (vbVerticalTab); there is no layout engine.
+' Lines are the paragraph's line breaks (vbVerticalTab); there is no layout engine. A ruler's five levels set the
+' indents of their paragraphs; the built-in font size steps change the selected text's size.
 
 Imports NetOffice.OfficeApi.Enums
 Imports NetOffice.PowerPointApi.Enums
