@@ -3,7 +3,8 @@
 ' onto it, selected, their theme colours kept as they were in the deck they were copied from), PasteDestinationTheme
 ' (a plain paste), AlignLeft/AlignCenter/AlignRight (the selected text's paragraphs), ObjectsAlign<side>Smart (the
 ' selected shapes to each other, one shape to the slide), TableCellAlignTop/CenterVertically/Bottom (the selected
-' cells, or every cell of a selected table) and MasterViewClose (back to the normal view). Other ids are only recorded.
+' cells, or every cell of a selected table), FontSizeIncrease/FontSizeDecrease (a step along PowerPoint's size list) and
+' MasterViewClose (back to the normal view). Other ids are only recorded.
 
 Imports NetOffice.OfficeApi.Enums
 Imports NetOffice.PowerPointApi
@@ -28,6 +29,7 @@ Namespace NetOffice.OfficeApi
                 Case "tablecellaligntop" : AnchorCells(win, MsoVerticalAnchor.msoAnchorTop)
                 Case "tablecellaligncentervertically" : AnchorCells(win, MsoVerticalAnchor.msoAnchorMiddle)
                 Case "tablecellalignbottom" : AnchorCells(win, MsoVerticalAnchor.msoAnchorBottom)
+                Case "fontsizeincrease", "fontsizedecrease" : FontSizeSteps.StepSelection(app, idMso.EndsWith("Increase"))
                 Case "masterviewclose" : If InMasterView() Then win.ViewType = PpViewType.ppViewNormal
             End Select
         End Sub

@@ -2,7 +2,8 @@
 ' ParagraphFormat/BulletFormat: one text store per text frame (characters, each with its font, and one
 ' paragraph format per paragraph); a TextRange is a (start, length) view on it, cut into units
 ' (paragraphs, runs, characters, words, lines) when asked. Paragraphs end with vbCr, as in PowerPoint.
-' Lines are the paragraph's line breaks (vbVerticalTab); there is no layout engine.
+' Lines are the paragraph's line breaks (vbVerticalTab); there is no layout engine. A ruler's five levels set the
+' indents of their paragraphs; the built-in font size steps change the selected text's size.
 
 Imports NetOffice.OfficeApi.Enums
 Imports NetOffice.PowerPointApi.Enums
@@ -912,6 +913,80 @@ Namespace NetOffice.PowerPointApi
         Public Sub DeleteText()
             Store.Splice(0, Store.Text.Length, "")
         End Sub
+    End Class
+
+    ''' <summary>PowerPoint's FontSizeIncrease / FontSizeDecrease: the selected text (or all the text of the selected shapes and
+    ''' tables) a step along the font size list (a point at a time below 8).</summary>
+    Friend Module FontSizeSteps
+        Private ReadOnly Sizes As Single() = {8, 9, 10, 10.5F, 11, 12, 14, 16, 18, 20, 24, 28, 32, 36, 40, 44, 48, 54, 60, 66, 72, 80, 88, 96}
+
+        Friend Sub StepSelection(app As _Application, up As Boolean)
+            Dim sel = app.ActiveWindow.Selection
+            Dim ranges As New List(Of TextRange)
+            If sel.Type = PpSelectionType.ppSelectionText Then
+                ranges.Add(sel.TextRange)
+            ElseIf sel.Type = PpSelectionType.ppSelectionShapes Then
+                For Each shp As Shape In sel.ShapeRange
+                    If shp.TableValue IsNot Nothing Then
+                        ranges.AddRange(shp.TableValue.Grid.SelectMany(Function(row) row).Select(Function(c) c.Shape.TextFrame.TextRange))
+                    ElseIf shp.HasTextFrame = MsoTriState.msoTrue Then
+                        ranges.Add(shp.TextFrame.TextRange)
+                    End If
+                Next
+            End If
+            For Each f In ranges.SelectMany(Function(r) r.CharFormats()).Distinct()
+                f.Size = If(up, If(f.Size < 8, f.Size + 1, Sizes.Where(Function(x) x > f.Size).DefaultIfEmpty(f.Size + 12).First()),
+                                If(f.Size <= 8, Math.Max(1, f.Size - 1), Sizes.Where(Function(x) x < f.Size).Last()))
+            Next
+        End Sub
+    End Module
+
+    ''' <summary>The ruler's five indent levels, as PowerPoint's.</summary>
+    Partial Public Class RulerLevels
+        Public Sub New()
+            For i = 1 To 5
+                Dim l = NewChild(Of RulerLevel)()
+                l.Level = i
+                InnerList.Add(l)
+            Next
+        End Sub
+    End Class
+
+    ''' <summary>One indent level of a text frame's ruler: its margins (points) are the indents of the frame's paragraphs at that level.</summary>
+    Partial Public Class RulerLevel
+        Friend Level As Integer
+        Private _first, _left As Single
+
+        Private Sub Apply()
+            Dim tf = FindParent(Of TextFrame)()
+            If tf Is Nothing Then Return
+            For Each p In tf.Store.Paras.Where(Function(x) x.IndentLevel = Level)
+                p.Extra("LeftIndent") = _left
+                p.Extra("FirstLineIndent") = _first - _left
+            Next
+        End Sub
+
+        ''' <summary>Where the paragraphs' first line begins.</summary>
+        Public Property FirstMargin As Single
+            Get
+                Return _first
+            End Get
+            Set(value As Single)
+                _first = value
+                Apply()
+            End Set
+        End Property
+
+        ''' <summary>Where the paragraphs' other lines begin.</summary>
+        Public Property LeftMargin As Single
+            Get
+                Return _left
+            End Get
+            Set(value As Single)
+                _left = value
+                Apply()
+            End Set
+        End Property
     End Class
 
 End Namespace

@@ -7,7 +7,7 @@
 '   open <file> | save [<file>] | new | close | show | endshow | quit
 ' close closes the active deck as a user does (PresentationClose, then PresentationCloseFinal); show and endshow
 ' start and end a slide show of the active deck (SlideShowBegin, SlideShowEnd).
-' Shape names holding spaces are written in double quotes.
+' Shape names holding spaces are written in double quotes; slides given as 2,4 are selected together (Ctrl+click).
 
 Imports System.IO
 Imports System.Reflection
@@ -136,7 +136,7 @@ Public Module Program
                 Case "click"
                     Ribbon.Click(words(1), If(words.Count > 2, CInt(words(2)), 0))
                 Case "select"
-                    SelectOnSlide(CInt(words(1)), words.Skip(2).ToArray())
+                    SelectOnSlide(words(1).Split(","c).Select(Function(x) CInt(x)).ToArray(), words.Skip(2).ToArray())
                 Case "slide"
                     GoToSlide(CInt(words(1)))
                 Case "dump"
@@ -212,10 +212,18 @@ Public Module Program
 
     ''' <summary>As a click in the thumbnail pane (no names) or on shapes of a slide (names); the model raises
     ''' PowerPoint's selection events.</summary>
-    Private Sub SelectOnSlide(index As Integer, names As String())
+    Private Sub SelectOnSlide(indexes As Integer(), names As String())
         Dim win = App.ActiveWindow
-        Dim sld = win.Presentation.Slides(index)
-        Guard("selection events", Sub() If names.Length = 0 Then sld.Select() Else sld.Shapes.Range(names).Select())
+        Dim sld = win.Presentation.Slides(indexes(0))
+        Guard("selection events", Sub()
+                                      If indexes.Length > 1 Then
+                                          win.Presentation.Slides.Range(indexes).Select()
+                                      ElseIf names.Length = 0 Then
+                                          sld.Select()
+                                      Else
+                                          sld.Shapes.Range(names).Select()
+                                      End If
+                                  End Sub)
         DeckDump.WriteSelection(win.Selection)
     End Sub
 

@@ -43,6 +43,7 @@ Public Class TableTests
         pres.Slides(1).Select()
         Click("PasteDataAsATable")
         Assert.Equal("a,b/1,2", Texts(OnlyTable(pres.Slides(1)).Table))
+        Assert.Equal(2 * 28.8F, OnlyTable(pres.Slides(1)).Height, 2)
     End Sub
 
     ' J69: Excel's XML Spreadsheet data sets the column widths (ss:Width + 2, ss:Span repeats it).
@@ -162,6 +163,7 @@ Public Class TableTests
         Click("OptimiseTableLayout")
         Assert.Equal(200.0F, shp.Width, 1)
         Assert.True(shp.Table.Columns(2).Width > shp.Table.Columns(1).Width)
+        Assert.Equal(28.8F, shp.Table.Rows(1).Height, 2)
     End Sub
 
     ' J72
@@ -320,4 +322,17 @@ Public Class TableTests
         Click("InsertRowAbove")
         Assert.Equal(4, shp.Table.Rows.Count)
     End Sub
+    ' J69: a pasted table taller than three quarters of the slide gets smaller text until it fits.
+    <Fact>
+    Public Sub ATallPastedTableGetsSmallerTextUntilItFits()
+        Dim pres = NewDeck()
+        LicensedAndIdle()
+        Clipboard.SetText(String.Join(vbCrLf, Enumerable.Range(1, 20).Select(Function(i) "Row" & i & "," & i)))
+        pres.Slides(1).Select()
+        Click("PasteDataAsATable")
+        Dim shp = OnlyTable(pres.Slides(1))
+        Assert.Equal(10.5F, shp.Table.Cell(20, 2).Shape.TextFrame.TextRange.Font.Size)
+        Assert.Equal(396.0F, shp.Height, 1)
+    End Sub
+
 End Class
