@@ -133,9 +133,7 @@ Partial Public Class AddinCore
                         End If
                     End If
                 Case "ShowClipboardToggle", "SelectionPaneToggle"
-                    ' panevisible is never assigned on this path, so it stays msoFalse and these
-                    ' two controls always read as not pressed.
-                    Return panevisible
+                    Return GetButtonPressedMso(If(controlName = "ShowClipboardToggle", "ShowClipboard", "SelectionPane"))
                 Case "RowGaps", "ColGaps", "Stripes"
                     If Appl.Presentations.Count > 0 Then
                         ' With nothing selected, or only slides selected, there are no shape tags
