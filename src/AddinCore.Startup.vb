@@ -80,6 +80,7 @@ Partial Public Class AddinCore
             CommonBL.SaveLog("ERROR", LogType.Connect, "OnStartupComplete snap " & ex.ToString, False)
         End Try
         Hotkeys.Initiate(False)
+        CommonBL.SaveMySettingsFlag()
     End Sub
 
     ''' <summary>
@@ -131,12 +132,18 @@ Partial Public Class AddinCore
     End Function
 
     ''' <summary>
-    ''' The activation commands show only while no licence is active.
+    ''' The activation commands show only while no licence is active, the context-menu entries
+    ''' only while ShowValviLorContextMenus is on.
     ''' </summary>
     Public Function GetVisible(control As IRibbonControl) As Boolean
         Select Case GetSenderId(control.Id)
             Case "ActivateByUsername", "ActivateProduct", "StartFreeTrial"
                 Return LicenceMgt.licenceFeatures <= LicenceMods.None
+            Case "ContextMenuTableButtonPasteTableWithSourceFormatting", "ContextMenuTableWholeButtonPasteTableWithSourceFormatting",
+                 "ContextMenuTextEditButtonPasteTableWithSourceFormatting", "ContextMenuFrameButtonPasteTableWithSourceFormatting",
+                 "ContextMenuShapeButtonPasteTableWithSourceFormatting", "UnGroupTable2", "UnGroupTable3", "Charts4", "Charts5",
+                 "SlideNumberingMenuThumbnail", "SetLanguageSlide2", "SlideNumberingMenuSlideSorter"
+                Return My.Settings.ShowValviLorContextMenus
             Case Else
                 Return True
         End Select
