@@ -205,10 +205,12 @@ Partial Public Class AddinCore
         End Select
     End Function
     ''' <summary>
-    ''' Item ids take the form "&lt;control id&gt;_&lt;index&gt;", for example "Margins_2". For
-    ''' indexes 0 to 9, GetSenderId strips this back to the control id.
+    ''' Item ids take the form "&lt;control id&gt;_&lt;index&gt;", for example "Gallery_2". For
+    ''' indexes 0 to 9, GetSenderId strips this back to the control id. A margins item is named
+    ''' by its preset, for example "MarginsNarrow" for index 2.
     ''' </summary>
     Private Function CreateItemID(control As IRibbonControl, selectedIndex As Integer) As String
+        If control.Id = "Margins" Then Return Margins.BL.MarginsLogic.IdMarginsPrefix & CType(selectedIndex, Margins.BL.MarginTypes).ToString()
         Return $"{control.Id}_{selectedIndex}"
     End Function
 
@@ -264,7 +266,7 @@ Partial Public Class AddinCore
 
     Public Sub OnGalleryAction(control As IRibbonControl, selectedId As String, selectedIndex As Integer)
         If control.Id.StartsWith("Margins") Then
-            ' SetMargins receives the full item id, such as "Margins_2", not the bare control id.
+            ' SetMargins receives the item's preset id, such as "MarginsNarrow".
             Margins.BL.MarginsLogic.SetMargins(GetItemID(control, selectedIndex))
         ElseIf control.Id.StartsWith("Gallery") Then
             Dim galleryTag As String = GalleryControl.TagGenerate(selectedIndex, CommonBL.favoriteGalleryPathPPTFile, selectedIndex)
