@@ -211,27 +211,25 @@ Namespace Features
                 ' With no index given, a supplied row goes just before the trailing blank row and
                 ' a new blank row goes at the very end. For example, with rows [A, B, blank] a
                 ' supplied row gets index 2, giving A, B, new row, blank.
-                insertionIndex = If(lastLine.isLastLine = False, flowPanel.Controls.Count - 1, flowPanel.Controls.Count)
+                insertionIndex = If(lastLine.isLastLine = False AndAlso flowPanel.Controls.Count > 0 AndAlso CType(flowPanel.Controls(flowPanel.Controls.Count - 1), AgendaLine).isLastLine, flowPanel.Controls.Count - 1, flowPanel.Controls.Count)
             End If
             If flowPanel.Controls.Count > 0 Then
                 Dim tmpArr(flowPanel.Controls.Count - 1) As Control
 
-                ' Adding the existing rows again in sequence, with the new row between them,
-                ' rebuilds the panel order. Only the final original row is marked isLastLine
-                ' afterwards, and every row before the insertion point is cleared.
+                ' The new row is added and moved to the insertion point. Only the final original
+                ' row is marked isLastLine afterwards, and every row before the insertion point is cleared.
                 flowPanel.Controls.CopyTo(tmpArr, 0)
                 ' Clamps an index past the end so the new row is appended. Any index of Count or
                 ' more behaves like Count.
                 insertionIndex = Math.Min(tmpArr.Count, insertionIndex)
                 For i = 0 To insertionIndex - 1
                     CType(tmpArr(i), AgendaLine).isLastLine = False
-                    flowPanel.Controls.Add(tmpArr(i))
                 Next
                 flowPanel.Controls.Add(lastLine)
+                flowPanel.Controls.SetChildIndex(lastLine, insertionIndex)
 
                 For i = insertionIndex To tmpArr.Count - 1
                     If i = tmpArr.Count - 1 Then CType(tmpArr(i), AgendaLine).isLastLine = True
-                    flowPanel.Controls.Add(tmpArr(i))
                 Next
             Else
                 flowPanel.Controls.Add(lastLine)
