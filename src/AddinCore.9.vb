@@ -167,7 +167,6 @@ Partial Public Class AddinCore
                 CommonBL.SaveLog("DEBUG", LogType.Connect, "OnLoad - no upgrade", False)
             End If
             OneTimeUpdates()
-            Margins.BL.MarginsLogic.SetDefaultSettings(False)
             CommonBL.WriteDebugLogAll("ReadConfigAndLicenseDetails check version start")
             ' An empty versionUploadedOnInstall never counts as a version change, so that case
             ' exports settings instead.

@@ -81,6 +81,7 @@ Partial Public Class AddinCore
         End Try
         Hotkeys.Initiate(False)
         CommonBL.SaveMySettingsFlag()
+        Margins.BL.MarginsLogic.SetDefaultSettings(False)
     End Sub
 
     ''' <summary>
