@@ -287,4 +287,16 @@ Public Class LicenceAndRibbonTests
             Return New StreamReader(s).ReadToEnd()
         End Using
     End Function
+
+    ' J28: the Clipboard and Selection Pane toggles read whether PowerPoint shows the pane.
+    <Fact>
+    Public Sub TheClipboardAndSelectionPaneTogglesFollowTheirPanes()
+        NewDeck()
+        Licensed()
+        For Each id In {"ShowClipboardToggle", "SelectionPaneToggle"}
+            Dim shown = TheAddin.GetButtonPressed(Ctl(id))
+            Click(id)
+            Assert.NotEqual(shown, TheAddin.GetButtonPressed(Ctl(id)))
+        Next
+    End Sub
 End Class

@@ -279,4 +279,36 @@ Public Class SettingsAndShortcutTests
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
+
+    ' J28: the add-in's context-menu entries show only while the dialog's context-menu option is on.
+    <Fact>
+    Public Sub TheContextMenuEntriesFollowTheSettingsOption()
+        NewDeck()
+        Licensed()
+        Dim visible = Function(id As String) DirectCast(PowerPointHost.Program.Addin, QuaveVan.Addin).GetVisible(New PowerPointHost.HostRibbonControl(New XElement("button", New XAttribute("id", id))))
+        For Each shown In {False, True}
+            Driving(Sub() Click("ShowConfigForm"), Sub(f)
+                                                      DirectCast(f, Config).chkEnableContextMenus.Checked = shown
+                                                      DirectCast(f, Config).btnOK.PerformClick()
+                                                  End Sub)
+            Assert.Equal(shown, visible("SetLanguageSlide2"))
+            Assert.True(visible("ObjectsAlignLeft"))
+        Next
+    End Sub
+
+    ' A setting a command changes is written soon after, not only when a deck closes.
+    <Fact>
+    Public Sub ASettingACommandChangesIsSavedSoonAfter()
+        NewDeck()
+        Licensed()
+        Click("IndentOverride")
+        Try
+            Dim changed = QuaveVan.My.Settings.changeBulletLevelsWhenSettingIndents
+            Threading.Thread.Sleep(1500)
+            ' A new settings object reads what was saved.
+            Assert.Equal(changed, New QuaveVan.My.MySettings().changeBulletLevelsWhenSettingIndents)
+        Finally
+            Click("IndentOverride")
+        End Try
+    End Sub
 End Class

@@ -368,4 +368,41 @@ Public Class SlideAndDeckTests
         Assert.Equal(5, pres.Slides.Count)
     End Sub
 
+
+    ' J76: slide titles imported into the agenda keep their order, and so do the cover and its update.
+    <Fact>
+    Public Sub ImportedSlideTitlesKeepTheirOrderInTheAgenda()
+        Dim pres = NewDeck(0)
+        Dim titles = {"Intro", "Plan", "Budget", "Risks", "Next Steps"}
+        For Each title In titles
+            pres.Slides.Add(pres.Slides.Count + 1, NetOffice.PowerPointApi.Enums.PpSlideLayout.ppLayoutTitleOnly).Shapes.Title.TextFrame.TextRange.Text = title
+        Next
+        pres.Slides(1).Select()
+        Licensed()
+        Dim rows As String = Nothing
+        Dim handled As New HashSet(Of Form)
+        ' Each window once, after the timer's tick (a window opened inside the tick would not be ticked on).
+        Answer(Sub(f)
+                   If Not handled.Add(f) Then Return
+                   Dim press = Sub(name As String) CObj(AllControls(f).First(Function(c) c.Name = name)).PerformClick()
+                   f.BeginInvoke(Sub()
+                                     If TypeOf f Is AgendaImport Then
+                                         press("rbAllSlideTitles")
+                                         press("btnOK")
+                                     ElseIf TypeOf f Is FlexibleMessageBox Then
+                                         press("BtnYes")
+                                     Else
+                                         press("btnImportData")
+                                         rows = String.Join(",", AllControls(f).OfType(Of Features.AgendaLine)().Select(Function(l) l.AgendaItem))
+                                         press("BtnNext")
+                                         press("btnCreateAgenda")
+                                     End If
+                                 End Sub)
+               End Sub, Sub() Click("Agenda"))
+        Assert.Equal(String.Join(",", titles) & ",", rows)
+        Dim cover = pres.Slides.Cast(Of Slide)().Single(Function(s) s.Tags("PPAGENDACONTENT") <> "")
+        Assert.Equal(titles, cover.Shapes.Cast(Of Shape)().Where(Function(x) x.Tags("ASH") <> "").Select(Function(x) x.TextFrame.TextRange.Text))
+        Clicking({"Update", "Next >>"}, Sub() Click("Agenda"))
+        Assert.Equal(11, pres.Slides.Count)
+    End Sub
 End Class

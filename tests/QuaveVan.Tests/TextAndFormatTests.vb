@@ -816,4 +816,31 @@ Public Class TextAndFormatTests
         Assert.Equal(2, Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE").Where(Function(s) s.Tags("PP_SHAPEIMAGETYPE") = "Arrow2").Count())
     End Sub
 
+
+    ' J68 on fresh settings: the presets have their defaults once the add-in has started.
+    <Fact>
+    Public Sub AMarginsCommandWorksOnFreshSettings()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Hello")
+        t.Select()
+        Licensed()
+        QuaveVan.My.Settings.MarginsNew = Nothing
+        Dim custom As Array = New Object() {}
+        PowerPointHost.Program.Addin.HostAddInsUpdate(custom)
+        Click("MarginsWide")
+        Assert.Equal(0.38 * 28.346457, t.TextFrame.MarginLeft, 3)
+    End Sub
+
+    ' J68: each item of the margins gallery (Normal, None, Narrow, Wide, Custom) applies its preset.
+    <Fact>
+    Public Sub EachMarginsGalleryItemAppliesItsPreset()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "Hello")
+        t.Select()
+        Licensed()
+        Click("Margins", 2)
+        Assert.Equal(QuaveVan.My.Settings.MarginsNew.Narrow.Left * 28.346457, t.TextFrame.MarginLeft, 3)
+        Click("Margins", 3)
+        Assert.Equal(QuaveVan.My.Settings.MarginsNew.Wide.Left * 28.346457, t.TextFrame.MarginLeft, 3)
+    End Sub
 End Class
