@@ -299,4 +299,15 @@ Public Class LicenceAndRibbonTests
         Assert.Equal(0, LicenceMgt.licenceType)
     End Sub
 
+    ' J28: the Clipboard and Selection Pane toggles read whether PowerPoint shows the pane.
+    <Fact>
+    Public Sub TheClipboardAndSelectionPaneTogglesFollowTheirPanes()
+        NewDeck()
+        Licensed()
+        For Each id In {"ShowClipboardToggle", "SelectionPaneToggle"}
+            Dim shown = TheAddin.GetButtonPressed(Ctl(id))
+            Click(id)
+            Assert.NotEqual(shown, TheAddin.GetButtonPressed(Ctl(id)))
+        Next
+    End Sub
 End Class
