@@ -789,6 +789,18 @@ Public Class Addin
         End Try
     End Sub
 
+    Sub GalleryActions(ByVal control As NetOffice.OfficeApi.IRibbonControl)
+        Try
+            If CheckCoreAuthorised(control) = False Then
+                Unauthorized()
+            Else
+                AddinCore.PTR.GalleryActions(control)
+            End If
+        Catch ex As Exception
+            SaveLog("ERRORLOG", LogType.Ribbon, ex.ToString, False)
+        End Try
+    End Sub
+
     Sub ButtonActions(ByVal control As NetOffice.OfficeApi.IRibbonControl)
         Try
             If CheckCoreAuthorised(control) = False Then

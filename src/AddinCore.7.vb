@@ -227,6 +227,8 @@ Partial Public Class AddinCore
             Case "Margins"
                 Return Margins.BL.MarginsLogic.GetItemCount
             Case "Gallery"
+                ' The items come from the library files whether or not the pane has been shown.
+                coreGalleryTools.SetupShapeGallery(False, True, Nothing)
                 Return GalleryControl.PinCount
             Case Else
                 Return 0

@@ -239,6 +239,10 @@ Partial Public Class GalleryControl
         CommonBL.SaveMySettings(False)
     End Sub
 
+    Private Sub BtnDownloadValviLorGalleries_Click(sender As Object, e As EventArgs) Handles BtnDownloadValviLorGalleries.Click
+        DownloadValviLorGalleries(True, False)
+    End Sub
+
     Private Sub pbNotification_Click(sender As Object, e As EventArgs) Handles pbNotification.Click
         pbNotification.Visible = False
         DownloadValviLorGalleries(True, False)

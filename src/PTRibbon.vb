@@ -236,7 +236,7 @@ Partial Public Class PTRibbon
                 If app.ActiveWindow.Presentation.FullName = CommonBL.shapesGalleryPathPPTFile Then
                     CommonBL.MyMsgBox("The Shapes Library is already open", vbInformation, "", False, False)
                 Else
-                    AddinCore.coreGalleryTools.GetActiveWindowTaskPaneControl.OpenGallery(True, "missing", NetOffice.OfficeApi.Enums.MsoTriState.msoTrue)
+                    AddinCore.coreGalleryTools.GetActiveWindowTaskPaneControl.OpenGallery(False, CommonBL.shapesGalleryPathPPTFile, NetOffice.OfficeApi.Enums.MsoTriState.msoTrue)
                     CommonBL.MyMsgBox("The Shape Library source file has been opened. This will allow you to:" & vbCrLf &
                                             " - change the order of the Shapes Library: simply change the slide order" & vbCrLf &
                                             " - delete a shape from the Library: simply delete the corresponding slide" & vbCrLf &

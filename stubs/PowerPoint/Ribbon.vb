@@ -218,6 +218,9 @@ Public Class HostRibbon
     Private Function ItemId(e As XElement, ctl As HostRibbonControl, index As Integer) As String
         Dim items = e.Elements().Where(Function(i) i.Name.LocalName = "item").ToList()
         If index < items.Count Then Return items(index).Attribute("id")?.Value
+        ' PowerPoint shows a dynamic gallery's items, so that one can be clicked, after asking their count.
+        Dim getItemCount = Named(e, "getItemCount")
+        If getItemCount IsNot Nothing Then Console.WriteLine(ctl.Id & " has " & CStr(CallBack(getItemCount, ctl)) & " items")
         Dim getItemID = Named(e, "getItemID")
         If getItemID IsNot Nothing Then Return CStr(CallBack(getItemID, ctl, index))
         Return ""

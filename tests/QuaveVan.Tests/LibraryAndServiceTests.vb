@@ -69,7 +69,19 @@ Friend Module LibraryTestSteps
         AddinCore.coreGalleryTools.ClearGalleryCache()
         If AddinCore.coreGalleryTools.PaneVisible = MsoTriState.msoTrue Then Click("GalleryPaneToggle")
         Click("GalleryPaneToggle")
-        Return AddinCore.coreGalleryTools.GetActiveWindowTaskPaneControl()
+        Return EnabledPane()
+    End Function
+
+    ''' <summary>
+    ''' The active window's library pane. Mono's ShowDialog disables the open windows and enables
+    ''' them again only when the dialog closes, not when it ends hidden as Select Same Attributes
+    ''' does (Windows enables them either way), and a control of a disabled window ignores
+    ''' PerformClick and Select: the pane's window is enabled again.
+    ''' </summary>
+    Friend Function EnabledPane() As GalleryControl
+        Dim pane = AddinCore.coreGalleryTools.GetActiveWindowTaskPaneControl()
+        If pane.ParentForm IsNot Nothing Then pane.ParentForm.Enabled = True
+        Return pane
     End Function
 
     ''' <summary>The text typed into the box: the box raises TextUpdate.</summary>
@@ -203,7 +215,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    <Fact(Skip:="Under Xvfb its modal window closes on its own after some other tests dialogs (a Mono WinForms leftover); passes alone")>
+    <Fact>
     Public Sub SavingTheSelectedShapeAddsANamedItemToThePersonalLibrary()
         Dim a = App
         Delete(CommonBL.shapesGalleryPathPPTFile)
@@ -307,7 +319,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    <Fact(Skip:="Under Xvfb its modal window closes on its own after some other tests dialogs (a Mono WinForms leftover); passes alone")>
+    <Fact>
     Public Sub DownloadingAVendorLibraryPutsItInTheDataFolderAndThePane()
         Dim a = App
         Dim root = NewFolder("service")
@@ -391,13 +403,76 @@ Public Class LibraryAndServiceTests
             Settings.BetaProgram = before
         End Try
     End Sub
+
+    <Fact>
+    Public Sub TheRibbonGalleryListsThePinnedItemsWhileThePaneIsClosed()
+        Dim a = App
+        MakeLibrary(CommonBL.favoriteGalleryPathPPTFile, "Pinned cover")
+        Try
+            NewDeck()
+            Licensed()
+            If AddinCore.coreGalleryTools.PaneVisible = MsoTriState.msoTrue Then Click("GalleryPaneToggle")
+            AddinCore.coreGalleryTools.ClearGalleryCache()
+            ' What PowerPoint asks before it shows the gallery's items.
+            Dim gallery As New PowerPointHost.HostRibbonControl(<gallery id="Gallery" tag="048NYYYYN000999"/>)
+            Assert.Equal(1, CType(PowerPointHost.Program.Addin, Addin).GetItemCount(gallery))
+            Assert.Equal("Pinned cover", CommonBL.taskShapes(0).DescriptionPlain)
+            Assert.Equal(MsoTriState.msoFalse, AddinCore.coreGalleryTools.PaneVisible)
+        Finally
+            Delete(CommonBL.favoriteGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SearchOpensTheClosedPaneWithTheCursorInItsSearchBox()
+        Dim a = App
+        NewDeck()
+        Licensed()
+        ' The user closes the pane.
+        If AddinCore.coreGalleryTools.PaneVisible <> MsoTriState.msoTrue Then Click("GalleryPaneToggle")
+        Click("GalleryPaneToggle")
+        EnabledPane()
+        Click("GalleryPaneSearch")
+        Assert.Equal(MsoTriState.msoTrue, AddinCore.coreGalleryTools.PaneVisible)
+        Assert.Same(EnabledPane().tbSearch, EnabledPane().ActiveControl)
+    End Sub
+
+    <Fact>
+    Public Sub ThePanesDownloadButtonOffersTheVendorLibraries()
+        Dim a = App
+        Dim root = NewFolder("service")
+        Directory.CreateDirectory(Path.Combine(root, "libraries", "Maps"))
+        ZipFile.CreateFromDirectory(NewFolder("maps"), Path.Combine(root, "libraries", "Maps", "Maps.zip"))
+        Using StartService(root)
+            Dim pane = PaneOnNewDeck()
+            Dim seen = Replying(Sub() pane.BtnDownloadValviLorGalleries.PerformClick(), Sub(f) f.Close())
+            Assert.Equal({"Select Slide Libraries to Download"}, seen)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ManageOpensThePersonalLibraryForEditing()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover")
+        Try
+            NewDeck()
+            Licensed()
+            Dim seen = Pressing("OK", Sub() Click("galManage"))
+            Assert.Contains("The Shape Library source file has been opened", String.Join(" ", seen))
+            Assert.Equal(CommonBL.shapesGalleryPathPPTFile, App.ActivePresentation.FullName)
+            Assert.Equal(MsoTriState.msoFalse, App.ActivePresentation.ReadOnly)
+            App.ActivePresentation.Close()
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
 End Class
 
 ' The rules under the library jobs: a cancelled save, a library file gone from under the pane, a
 ' corporate library already up to date.
 Public Class LibraryRuleTests
 
-    <Fact(Skip:="Under Xvfb its modal window closes on its own after some other tests dialogs (a Mono WinForms leftover); passes alone")>
+    <Fact>
     Public Sub CancellingTheSaveDialogAddsNothing()
         Dim a = App
         Delete(CommonBL.shapesGalleryPathPPTFile)

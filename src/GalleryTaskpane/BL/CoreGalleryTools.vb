@@ -174,6 +174,7 @@ Namespace GalleryTaskpane.BL
         End Sub
 
         Protected Friend Sub SelectSearch()
+            My.Settings.galleryToolsPaneShow = True
             Show()
             Dim ctl As GalleryControl = GetActiveWindowTaskPaneControl()
             If ctl IsNot Nothing AndAlso ctl.tbSearch IsNot Nothing Then ctl.tbSearch.Select()
