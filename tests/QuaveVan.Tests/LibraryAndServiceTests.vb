@@ -431,10 +431,10 @@ Public Class LibraryAndServiceTests
         ' The user closes the pane.
         If AddinCore.coreGalleryTools.PaneVisible <> MsoTriState.msoTrue Then Click("GalleryPaneToggle")
         Click("GalleryPaneToggle")
-        EnabledPane()
+        Dim pane = EnabledPane()
         Click("GalleryPaneSearch")
         Assert.Equal(MsoTriState.msoTrue, AddinCore.coreGalleryTools.PaneVisible)
-        Assert.Same(EnabledPane().tbSearch, EnabledPane().ActiveControl)
+        Assert.Same(pane.tbSearch, pane.ActiveControl)
     End Sub
 
     <Fact>
