@@ -4,7 +4,7 @@ Imports System.Windows.Forms
 
 ' The add-in reads QUAVEVAN_SERVICE_URL once, when CommonBL first loads: this framework sets it, to a
 ' free port of this machine, before any test starts the program. The tests that need the service
-' start the web-service stand-in on that port.
+' start the web-service stand-in on that port. Its executor runs every test on one thread (see Host.vb).
 <Assembly: Xunit.TestFramework("QuaveVan.Tests.LocalServiceFramework", "QuaveVan.Tests")>
 
 Public Class LocalServiceFramework
@@ -19,6 +19,10 @@ Public Class LocalServiceFramework
         free.Stop()
         Environment.SetEnvironmentVariable("QUAVEVAN_SERVICE_URL", "http://127.0.0.1:" & port)
     End Sub
+
+    Protected Overrides Function CreateExecutor(assemblyName As Reflection.AssemblyName) As Xunit.Abstractions.ITestFrameworkExecutor
+        Return New OneThreadExecutor(assemblyName, SourceInformationProvider, DiagnosticMessageSink)
+    End Function
 End Class
 
 ''' <summary>Shared steps of the library and web-service tests.</summary>
