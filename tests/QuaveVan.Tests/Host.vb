@@ -106,7 +106,8 @@ Public Module Host
 End Module
 
 ''' <summary>
-''' Runs every test on one thread. Mono's WinForms delivers a window's events to the thread that made it: a pane
+''' Runs every test on one thread, the way PowerPoint runs an add-in on its UI thread: the runner's steps are posted
+''' to that thread's message loop. Mono's WinForms delivers a window's events to the thread that made it: a pane
 ''' window made by one test and shown or hidden by a later test on another thread waits for them for ever.
 ''' </summary>
 Public Class OneThreadExecutor
@@ -118,10 +119,9 @@ Public Class OneThreadExecutor
 
     Protected Overrides Sub RunTestCases(testCases As IEnumerable(Of Xunit.Sdk.IXunitTestCase), sink As Xunit.Abstractions.IMessageSink, options As Xunit.Abstractions.ITestFrameworkExecutionOptions)
         Dim ui As New Threading.Thread(Sub()
-                                           Dim context As New OneThreadContext
-                                           Threading.SynchronizationContext.SetSynchronizationContext(context)
+                                           Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
                                            RunOnThisThread(testCases, sink, options)
-                                           context.Run()
+                                           Application.Run()
                                        End Sub) With {.IsBackground = True}
         ui.SetApartmentState(Threading.ApartmentState.STA)
         ui.Start()
@@ -130,40 +130,4 @@ Public Class OneThreadExecutor
     Private Sub RunOnThisThread(testCases As IEnumerable(Of Xunit.Sdk.IXunitTestCase), sink As Xunit.Abstractions.IMessageSink, options As Xunit.Abstractions.ITestFrameworkExecutionOptions)
         MyBase.RunTestCases(testCases, sink, options)
     End Sub
-
-    ''' <summary>Each continuation the runner posts runs on the thread that called Run.</summary>
-    Private Class OneThreadContext
-        Inherits Threading.SynchronizationContext
-
-        Private ReadOnly work As New Concurrent.BlockingCollection(Of Action)
-        Private ReadOnly thread As Threading.Thread = Threading.Thread.CurrentThread
-
-        Public Overrides Sub Post(d As Threading.SendOrPostCallback, state As Object)
-            work.Add(Sub() d(state))
-        End Sub
-
-        Public Overrides Sub Send(d As Threading.SendOrPostCallback, state As Object)
-            If Threading.Thread.CurrentThread Is thread Then d(state) : Return
-            Using done As New Threading.ManualResetEventSlim
-                work.Add(Sub()
-                             Try
-                                 d(state)
-                             Finally
-                                 done.Set()
-                             End Try
-                         End Sub)
-                done.Wait()
-            End Using
-        End Sub
-
-        Public Overrides Function CreateCopy() As Threading.SynchronizationContext
-            Return Me
-        End Function
-
-        Public Sub Run()
-            For Each a In work.GetConsumingEnumerable()
-                a()
-            Next
-        End Sub
-    End Class
 End Class
