@@ -78,14 +78,20 @@ Public Module Host
         Dim seen As New List(Of String)
         ' A window message an earlier dialog left behind would close the next modal window at once.
         Application.DoEvents()
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
-                                   seen.Add(f.Text & ": " & String.Join(" ", AllTexts(f)))
-                                   Dim b = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(x) x.Text.Replace("&", "") = buttonText)
-                                   If b IsNot Nothing Then b.PerformClick() Else f.Close()
-                               Next
-                           End Sub
+        Ticking(200, Sub()
+                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                            seen.Add(f.Text & ": " & String.Join(" ", AllTexts(f)))
+                            Dim b = AllControls(f).OfType(Of Button)().FirstOrDefault(Function(x) x.Text.Replace("&", "") = buttonText)
+                            If b IsNot Nothing Then b.PerformClick() Else f.Close()
+                        Next
+                    End Sub, action)
+        Return seen
+    End Function
+
+    ''' <summary>Runs the action while a timer hands each tick to onTick, which answers the windows the action opens.</summary>
+    Public Sub Ticking(interval As Integer, onTick As Action, action As Action)
+        Dim t As New Timer With {.Interval = interval}
+        AddHandler t.Tick, Sub() onTick()
         t.Start()
         Try
             action()
@@ -93,14 +99,13 @@ Public Module Host
             t.Stop()
             t.Dispose()
         End Try
-        Return seen
-    End Function
+    End Sub
 
-    Private Function AllControls(parent As Control) As IEnumerable(Of Control)
+    Public Function AllControls(parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
-    Private Function AllTexts(parent As Control) As IEnumerable(Of String)
+    Public Function AllTexts(parent As Control) As IEnumerable(Of String)
         Return AllControls(parent).Where(Function(c) Not String.IsNullOrWhiteSpace(c.Text)).Select(Function(c) c.Text)
     End Function
 End Module

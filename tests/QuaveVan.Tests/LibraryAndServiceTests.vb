@@ -124,20 +124,12 @@ Friend Module LibraryTestSteps
         ' first dialog at once.
         Application.DoEvents()
         Dim seen As New List(Of String)
-        Dim t As New Timer With {.Interval = 150}
-        AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal)
-                               If f Is Nothing Then Return
-                               If Not seen.Contains(f.Text) Then seen.Add(f.Text)
-                               f.BeginInvoke(Sub() reply(f))
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
+        Ticking(150, Sub()
+                        Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal)
+                        If f Is Nothing Then Return
+                        If Not seen.Contains(f.Text) Then seen.Add(f.Text)
+                        f.BeginInvoke(Sub() reply(f))
+                    End Sub, action)
         Return seen
     End Function
 
@@ -150,10 +142,6 @@ Friend Module LibraryTestSteps
                    box.Text = text
                    ok.PerformClick()
                End Sub
-    End Function
-
-    Friend Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
     Friend Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 20)

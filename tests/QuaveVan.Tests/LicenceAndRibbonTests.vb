@@ -224,25 +224,13 @@ Public Class LicenceAndRibbonTests
     Private Shared Function Dialogs(answer As Action(Of Form), action As Action) As List(Of String)
         Dim seen As New List(Of String)
         Dim handled As New HashSet(Of Form)
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal AndAlso handled.Add(x)).ToList()
-                                   seen.Add(f.Text & ": " & String.Join(" ", Texts(f)))
-                                   f.BeginInvoke(Sub() answer(f))
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
+        Ticking(200, Sub()
+                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal AndAlso handled.Add(x)).ToList()
+                            seen.Add(f.Text & ": " & String.Join(" ", AllTexts(f)))
+                            f.BeginInvoke(Sub() answer(f))
+                        Next
+                    End Sub, action)
         Return seen
-    End Function
-
-    Private Shared Function Texts(parent As Control) As IEnumerable(Of String)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) If(String.IsNullOrWhiteSpace(c.Text), {}, {c.Text}).Concat(Texts(c)))
     End Function
 
     Private ReadOnly Property TheAddin As QuaveVan.Addin

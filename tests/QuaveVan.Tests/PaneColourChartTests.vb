@@ -57,9 +57,6 @@ Public Class PaneColourChartTests
         Return Enumerable.Range(1, dl.Count).Select(Function(i) dl(i).Text).ToList()
     End Function
 
-    Private Shared Function ControlsOf(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(ControlsOf(c)))
-    End Function
 
     ''' <summary>Pumps the program's own timers until the condition holds (or the time is up).</summary>
     Private Shared Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 3000) As Boolean
@@ -181,33 +178,25 @@ Public Class PaneColourChartTests
         Licensed()
         Dim changed As New List(Of String)
         Dim picked As Boolean
-        Dim t As New Timer With {.Interval = 150}
-        AddHandler t.Tick, Sub()
-                               Dim dlg = Application.OpenForms.OfType(Of TableFormatOptions)().FirstOrDefault(Function(f) f.Visible)
-                               If dlg Is Nothing Then Return
-                               Dim btn = ControlsOf(dlg).OfType(Of ColorPickerButton)().Single(Function(b) b.Name = "ColorHeaderUnderline")
-                               Dim dd = Application.OpenForms.OfType(Of ColorPickerDropDown)().FirstOrDefault(Function(f) f.Visible)
-                               If picked Then
-                                   dlg.AcceptButton.PerformClick()
-                               ElseIf dd Is Nothing Then
-                                   AddHandler btn.ColorChanged, Sub() changed.Add(btn.ColorDef.ToText(False, False, True))
-                                   btn.PerformClick()
-                               Else
-                                   ' A click on the Accent 2 swatch, as the user makes it.
-                                   Dim swatch = ControlsOf(dd).OfType(Of ColorPickerColorIcon)().First(Function(i) i.Value = "Accent2,0")
-                                   GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(swatch, {EventArgs.Empty})
-                                   picked = True
-                               End If
-                           End Sub
         ' The start leaves a quit message behind that would close the next modal window at once.
         Application.DoEvents()
-        t.Start()
-        Try
-            Click("ExpressFormat")
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
+        Ticking(150, Sub()
+                        Dim dlg = Application.OpenForms.OfType(Of TableFormatOptions)().FirstOrDefault(Function(f) f.Visible)
+                        If dlg Is Nothing Then Return
+                        Dim btn = AllControls(dlg).OfType(Of ColorPickerButton)().Single(Function(b) b.Name = "ColorHeaderUnderline")
+                        Dim dd = Application.OpenForms.OfType(Of ColorPickerDropDown)().FirstOrDefault(Function(f) f.Visible)
+                        If picked Then
+                            dlg.AcceptButton.PerformClick()
+                        ElseIf dd Is Nothing Then
+                            AddHandler btn.ColorChanged, Sub() changed.Add(btn.ColorDef.ToText(False, False, True))
+                            btn.PerformClick()
+                        Else
+                            ' A click on the Accent 2 swatch, as the user makes it.
+                            Dim swatch = AllControls(dd).OfType(Of ColorPickerColorIcon)().First(Function(i) i.Value = "Accent2,0")
+                            GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(swatch, {EventArgs.Empty})
+                            picked = True
+                        End If
+                    End Sub, Sub() Click("ExpressFormat"))
         Assert.Equal({"Accent2"}, changed)
         Assert.False(Application.OpenForms.OfType(Of ColorPickerDropDown)().Any(Function(f) f.Visible))
         Dim accent2 = pres.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent2).RGB

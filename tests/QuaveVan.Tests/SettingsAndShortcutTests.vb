@@ -244,32 +244,20 @@ Public Class SettingsAndShortcutTests
     Private Function Driving(action As Action, ParamArray steps As Action(Of Form)()) As List(Of String)
         Dim seen As New List(Of String)
         Dim nextStep = 0
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal AndAlso x.DialogResult = DialogResult.None)
-                               If top Is Nothing Then Return
-                               seen.Add(top.Text & ": " & String.Join(" ", AllControls(top).Where(Function(c) TypeOf c Is Label OrElse TypeOf c Is TextBoxBase).Select(Function(l) l.Text)).Replace(vbLf, " "))
-                               If nextStep < steps.Length Then
-                                   ' Run after this tick, so windows the step opens are ticked on too.
-                                   Dim [step] = steps(nextStep)
-                                   nextStep += 1
-                                   top.BeginInvoke(New MethodInvoker(Sub() [step](top)))
-                               Else
-                                   top.Close()
-                               End If
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
+        Ticking(200, Sub()
+                        Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Modal AndAlso x.DialogResult = DialogResult.None)
+                        If top Is Nothing Then Return
+                        seen.Add(top.Text & ": " & String.Join(" ", AllControls(top).Where(Function(c) TypeOf c Is Label OrElse TypeOf c Is TextBoxBase).Select(Function(l) l.Text)).Replace(vbLf, " "))
+                        If nextStep < steps.Length Then
+                            ' Run after this tick, so windows the step opens are ticked on too.
+                            Dim [step] = steps(nextStep)
+                            nextStep += 1
+                            top.BeginInvoke(New MethodInvoker(Sub() [step](top)))
+                        Else
+                            top.Close()
+                        End If
+                    End Sub, action)
         Return seen
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
     <Fact>

@@ -64,21 +64,13 @@ Public Class ShapeCommandTests
     ''' </summary>
     Private Shared Function Filling(fill As Action(Of Form), button As String, action As Action) As List(Of String)
         Dim seen As New List(Of String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
-                                   seen.Add(String.Join(" ", AllControls(f).Select(Function(c) c.Text)))
-                                   fill(f)
-                                   AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
+        Ticking(100, Sub()
+                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                            seen.Add(String.Join(" ", AllControls(f).Select(Function(c) c.Text)))
+                            fill(f)
+                            AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
+                        Next
+                    End Sub, action)
         Return seen
     End Function
 
@@ -89,10 +81,6 @@ Public Class ShapeCommandTests
                                tb.Text = text
                            Next
                        End Sub, "OK", action)
-    End Function
-
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
     ' J28

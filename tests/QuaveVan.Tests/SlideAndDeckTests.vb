@@ -17,10 +17,6 @@ Public Class SlideAndDeckTests
         Return String.Join(",", pres.Slides.Cast(Of Slide)().Select(Function(s) s.SlideID))
     End Function
 
-    Private Shared Function AllControls(parent As Control) As IEnumerable(Of Control)
-        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
-    End Function
-
     ''' <summary>A modal loop that ends itself: takes up a quit message that a dialog which failed while the program
     ''' started may have left behind (it would end the next dialog at once).</summary>
     Friend Shared Sub Drain()
@@ -40,19 +36,12 @@ Public Class SlideAndDeckTests
         Drain()
         Dim seen As New List(Of String)
         Dim sw = Stopwatch.StartNew()
-        Dim t As New Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
-                                   seen.Add(f.Text & ": " & String.Join(" ", AllControls(f).Select(Function(c) c.Text)))
-                                   If sw.ElapsedMilliseconds < 10000 Then user(f) Else f.Close()
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Dispose()
-        End Try
+        Ticking(200, Sub()
+                        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                            seen.Add(f.Text & ": " & String.Join(" ", AllControls(f).Select(Function(c) c.Text)))
+                            If sw.ElapsedMilliseconds < 10000 Then user(f) Else f.Close()
+                        Next
+                    End Sub, action)
         Return seen
     End Function
 

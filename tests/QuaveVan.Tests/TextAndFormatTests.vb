@@ -38,29 +38,18 @@ Public Class TextAndFormatTests
     ''' <summary>Runs the action; a file dialog it opens is given the file, other modal windows are closed (their texts are returned).</summary>
     Private Shared Function ChoosingFile(file As String, action As Action) As List(Of String)
         Dim seen As New List(Of String)
-        Dim t As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler t.Tick, Sub()
-                               For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
-                                   Dim all = Controls(f).ToList()
-                                   Dim name = all.OfType(Of Windows.Forms.ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(Windows.Forms.ComboBox) AndAlso c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown)
-                                   If name Is Nothing Then seen.Add(String.Join(" ", all.Select(Function(c) c.Text))) : f.Close() : Continue For
-                                   name.Text = file
-                                   all.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
-                               Next
-                           End Sub
-        t.Start()
-        Try
-            action()
-        Finally
-            t.Stop()
-            t.Dispose()
-        End Try
+        Ticking(200, Sub()
+                        For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().Where(Function(x) x.Visible AndAlso x.Modal).ToList()
+                            Dim all = AllControls(f).ToList()
+                            Dim name = all.OfType(Of Windows.Forms.ComboBox)().FirstOrDefault(Function(c) c.GetType() Is GetType(Windows.Forms.ComboBox) AndAlso c.DropDownStyle = Windows.Forms.ComboBoxStyle.DropDown)
+                            If name Is Nothing Then seen.Add(String.Join(" ", all.Select(Function(c) c.Text))) : f.Close() : Continue For
+                            name.Text = file
+                            all.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                        Next
+                    End Sub, action)
         Return seen
     End Function
 
-    Private Shared Function Controls(parent As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
-        Return parent.Controls.Cast(Of Windows.Forms.Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
-    End Function
 
     ''' <summary>The stamps load in the background at the start; waits until they are there.</summary>
     Private Shared Sub StampsLoaded()
