@@ -83,17 +83,7 @@ Namespace NetOffice.PowerPointApi
         ''' their theme colours fixed to the colours they had in the deck they were copied from.</summary>
         Friend Sub PasteKeepingSource()
             Dim clip = FindParent(Of _Application)().Clipboard
-            Dim pasted As IEnumerable(Of Shape)
-            If clip.Slides IsNot Nothing Then
-                Dim cur = TryCast(Slide, Slide)
-                Dim r = Window.Pres.Slides.Paste(If(cur Is Nothing, -1, cur.SlideIndex + 1))
-                r.Select()
-                pasted = r.Items.SelectMany(Function(s) s.Shapes.Items)
-            Else
-                Dim r = DirectCast(Slide, Slide).Shapes.Paste()
-                r.Select()
-                pasted = r.Items
-            End If
+            Dim pasted = PasteSelected().ToList()
             If clip.Source Is Nothing Then Return
             For Each s In pasted
                 s.KeepThemeColors(clip.Source)

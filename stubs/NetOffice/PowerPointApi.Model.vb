@@ -417,14 +417,25 @@ Namespace NetOffice.PowerPointApi
 
         ''' <summary>Pastes the clipboard: shapes onto the current slide, slides after it.</summary>
         Public Sub Paste()
+            PasteSelected()
+        End Sub
+
+        ''' <summary>Pastes the clipboard's slides after the current slide, or its shapes onto it, selects them and
+        ''' returns the shapes pasted (those of the pasted slides).</summary>
+        Friend Function PasteSelected() As IEnumerable(Of Shape)
             Dim app = FindParent(Of _Application)()
             If app.Clipboard.Slides IsNot Nothing Then
                 Dim cur = TryCast(Slide, Slide)
-                Window.Pres.Slides.Paste(If(cur Is Nothing, -1, cur.SlideIndex + 1))
+                Dim r = Window.Pres.Slides.Paste(If(cur Is Nothing, -1, cur.SlideIndex + 1))
+                r.Select()
+                Return r.Items.SelectMany(Function(s) s.Shapes.Items)
             ElseIf Slide IsNot Nothing Then
-                DirectCast(Slide, Slide).Shapes.Paste().Select()
+                Dim r = DirectCast(Slide, Slide).Shapes.Paste()
+                r.Select()
+                Return r.Items
             End If
-        End Sub
+            Return {}
+        End Function
     End Class
 
     ''' <summary>What is selected in a document window: nothing, slides, shapes or text in a shape.</summary>
