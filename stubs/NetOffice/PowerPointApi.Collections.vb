@@ -1,5 +1,8 @@
 ' Stand-in for NetOffice 1.7.3 PowerPointApi.Collection (base of PowerPoint's collections) and the hand-written
 ' parts of Tags and Adjustments. Items are held in lists in memory; indexes are 1-based as in PowerPoint.
+' An autoshape's adjustments are its type's PowerPoint defaults until they are set.
+
+Imports NetOffice.OfficeApi.Enums
 
 Namespace NetOffice.PowerPointApi
 
@@ -74,22 +77,52 @@ Namespace NetOffice.PowerPointApi
         End Function
     End Class
 
-    ''' <summary>The adjustment values of an autoshape (1-based).</summary>
+    ''' <summary>The adjustment values of an autoshape (1-based): its type's defaults until one is set, and again once the type changes.</summary>
     Partial Public Class Adjustments
         Friend ReadOnly Values As New List(Of Single)
+        Private _type As MsoAutoShapeType
+
+        ' PowerPoint's defaults (the preset geometries' own) for the shapes whose corners and points the add-in sets.
+        Private Shared ReadOnly Defaults As New Dictionary(Of Integer, Single()) From {
+            {5, {0.16667F}}, {151, {0.16667F}}, {152, {0.16667F, 0}}, {153, {0.16667F, 0}}, {154, {0.16667F, 0.16667F}},
+            {155, {0.16667F}}, {156, {0.16667F, 0}}, {157, {0, 0.16667F}}, {51, {0.5F}}, {52, {0.5F}},
+            {33, {0.5F, 0.5F}}, {34, {0.5F, 0.5F}}, {35, {0.5F, 0.5F}}, {36, {0.5F, 0.5F}}, {37, {0.5F, 0.5F}},
+            {38, {0.5F, 0.5F}}, {49, {0.5F, 0.5F}}, {50, {0.5F, 0.5F}}}
+
+        Private Shared Function DefaultsOf(t As MsoAutoShapeType) As Single()
+            Dim d As Single() = Nothing
+            Return If(Defaults.TryGetValue(CInt(t), d), d, New Single() {})
+        End Function
+
+        Private Function Current() As List(Of Single)
+            Dim t = DirectCast(ParentObject, Shape).AutoShapeType
+            If t <> _type Then
+                _type = t
+                Values.Clear()
+                Values.AddRange(DefaultsOf(t))
+            End If
+            Return Values
+        End Function
+
+        ''' <summary>Whether the values differ from the type's defaults (PowerPoint writes them to the file only then).</summary>
+        Friend ReadOnly Property Changed As Boolean
+            Get
+                Return Not Current().SequenceEqual(DefaultsOf(_type))
+            End Get
+        End Property
 
         Public ReadOnly Property Count As Integer
             Get
-                Return Values.Count
+                Return Current().Count
             End Get
         End Property
 
         Default Public Property Item(index As Integer) As Single
             Get
-                Return Values(index - 1)
+                Return Current()(index - 1)
             End Get
             Set(value As Single)
-                While Values.Count < index
+                While Current().Count < index
                     Values.Add(0)
                 End While
                 Values(index - 1) = value

@@ -281,7 +281,7 @@ Namespace NetOffice.PowerPointApi
             End Select
             Dim prst = If(Presets.ContainsKey(CInt(s.AutoShapeType)), Presets(CInt(s.AutoShapeType)), If(s.PresetName, "rect"))
             Dim av = New XElement(NsA + "avLst")
-            For i = 1 To s.Adjustments.Count
+            For i = 1 To If(s.Adjustments.Changed, s.Adjustments.Count, 0)
                 av.Add(New XElement(NsA + "gd", New XAttribute("name", If(s.Adjustments.Count = 1, "adj", "adj" & i)), New XAttribute("fmla", "val " & CLng(s.Adjustments(i) * 100000))))
             Next
             Dim spPr = New XElement(NsP + "spPr")

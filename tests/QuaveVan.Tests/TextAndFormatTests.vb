@@ -86,6 +86,18 @@ Public Class TextAndFormatTests
         Assert.Equal(0.3F, b.Adjustments(1), 3)
     End Sub
 
+    ' J40: freshly drawn shapes have their default adjustments; the chevron's point (25 pt) goes to the rounded rectangle.
+    <Fact>
+    Public Sub SetAnglesCornersWorksOnFreshlyDrawnShapes()
+        Dim pres = NewDeck()
+        Dim chevron = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeChevron, 10, 10, 100, 50)
+        Dim rounded = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 200, 10, 80, 50)
+        SelectShapes(chevron, rounded)
+        Licensed()
+        Answering("OK", Sub() Click("SetAnglesCorners"))
+        Assert.Equal(0.5F, rounded.Adjustments(1), 3)
+    End Sub
+
     ' J41
     <Fact>
     Public Sub RememberPositionThenSetPositionMovesSizesAndFormatsTheTarget()
@@ -102,6 +114,20 @@ Public Class TextAndFormatTests
         Assert.Equal({10.0F, 20.0F, 50.0F, 40.0F}, {b.Left, b.Top, b.Width, b.Height})
         Assert.Equal(RGB(200, 10, 10), b.Fill.ForeColor.RGB)
         Assert.Equal(MsoTriState.msoTrue, b.Shadow.Visible)
+    End Sub
+
+    ' J41: a fresh chevron's default point goes to a fresh rounded rectangle as its corner.
+    <Fact>
+    Public Sub SetPositionGivesAFreshShapeTheRememberedDefaultCorner()
+        Dim pres = NewDeck()
+        Dim chevron = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeChevron, 10, 20, 50, 40)
+        Dim rounded = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 200, 200, 80, 90)
+        chevron.Select()
+        Licensed()
+        Click("RememberPosition")
+        rounded.Select()
+        Click("SetPosition")
+        Assert.Equal(0.5F, rounded.Adjustments(1))
     End Sub
 
     ' J42
