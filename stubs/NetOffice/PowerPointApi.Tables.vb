@@ -4,6 +4,7 @@
 ' font size wide), as PowerPoint grows rows to fit.
 ' Merging keeps the cells and records which cell they are merged into (the text goes to the first one).
 ' A cell's shape has the cell's (or its merged block's) rectangle; Cell.Select puts the cursor in the cell.
+' With the table selected as a shape, every cell is selected.
 
 Imports System.Runtime.InteropServices
 Imports NetOffice.OfficeApi.Enums
@@ -343,11 +344,12 @@ Namespace NetOffice.PowerPointApi
             Next
         End Sub
 
-        ''' <summary>True while the cursor is in this cell (the window's selection is this cell's text).</summary>
+        ''' <summary>True while the cursor is in this cell (the window's selection is this cell's text) or the table is selected as a shape.</summary>
         Public ReadOnly Property Selected As Boolean
             Get
                 Dim shp = FindParent(Of Shape)()
                 Dim w = If(shp Is Nothing, Nothing, shp.Window())
+                If w IsNot Nothing AndAlso w.Selection.Type = PpSelectionType.ppSelectionShapes Then Return w.Selection.ShapeRange.Contains(shp)
                 If w Is Nothing OrElse w.Selection.Type <> PpSelectionType.ppSelectionText Then Return False
                 Return w.Selection.TextRange.FindParent(Of Cell)() Is Me
             End Get

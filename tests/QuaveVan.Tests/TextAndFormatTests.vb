@@ -395,6 +395,17 @@ Public Class TextAndFormatTests
         Assert.Equal(CInt(Settings.CrossCharacter), t.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.Character)
     End Sub
 
+    ' J60: with the whole table selected, every cell gets the tick.
+    <Fact>
+    Public Sub SetTickOnAWholeTableTicksEveryCell()
+        Dim pres = NewDeck()
+        Dim table = pres.Slides(1).Shapes.AddTable(2, 2)
+        table.Select()
+        Licensed()
+        Click("SetTick")
+        Assert.All({table.Table.Cell(1, 1), table.Table.Cell(2, 2)}, Sub(c) Assert.Equal(CInt(Settings.TickCharacter), c.Shape.TextFrame.TextRange.ParagraphFormat.Bullet.Character))
+    End Sub
+
     ' J61
     <Fact>
     Public Sub ChangeCaseChangesTheText()
@@ -535,6 +546,17 @@ Public Class TextAndFormatTests
         Licensed()
         Click("MarginsNone")
         Assert.Equal({0.0F, 0.0F, 0.0F, 0.0F}, {t.TextFrame.MarginLeft, t.TextFrame.MarginRight, t.TextFrame.MarginTop, t.TextFrame.MarginBottom})
+    End Sub
+
+    ' J68: with the whole table selected, every cell's margins are set.
+    <Fact>
+    Public Sub MarginsNoneOnAWholeTableClearsEveryCellsMargins()
+        Dim pres = NewDeck()
+        Dim table = pres.Slides(1).Shapes.AddTable(2, 2)
+        table.Select()
+        Licensed()
+        Click("MarginsNone")
+        Assert.All({table.Table.Cell(1, 1), table.Table.Cell(2, 2)}, Sub(c) Assert.Equal(0.0F, c.Shape.TextFrame.MarginLeft))
     End Sub
     ' ---- The rules these commands rest on ----
 
