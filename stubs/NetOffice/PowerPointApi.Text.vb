@@ -2,7 +2,7 @@
 ' ParagraphFormat/BulletFormat: one text store per text frame (characters, each with its font, and one
 ' paragraph format per paragraph); a TextRange is a (start, length) view on it, cut into units
 ' (paragraphs, runs, characters, words, lines) when asked. Paragraphs end with vbCr, as in PowerPoint.
-' Lines are the paragraph's line breaks (vbVerticalTab); there is no layout engine. A ruler's five levels set the
+' Lines are the paragraph's line breaks (vbVerticalTab); there is no layout engine. A ruler's five levels set and read the
 ' indents of their paragraphs; the built-in font size steps change the selected text's size.
 
 Imports NetOffice.OfficeApi.Enums
@@ -966,10 +966,18 @@ Namespace NetOffice.PowerPointApi
             Next
         End Sub
 
+        ' An indent of the frame's first paragraph at this level; with none there, what the ruler was given.
+        Private Function Indent(name As String, given As Single) As Single
+            Dim tf = FindParent(Of TextFrame)()
+            Dim p = If(tf Is Nothing, Nothing, tf.Store.Paras.FirstOrDefault(Function(x) x.IndentLevel = Level))
+            Dim v As Object = Nothing
+            Return If(p Is Nothing, given, If(p.Extra.TryGetValue(name, v), CSng(v), 0F))
+        End Function
+
         ''' <summary>Where the paragraphs' first line begins.</summary>
         Public Property FirstMargin As Single
             Get
-                Return _first
+                Return Indent("LeftIndent", _left) + Indent("FirstLineIndent", _first - _left)
             End Get
             Set(value As Single)
                 _first = value
@@ -980,7 +988,7 @@ Namespace NetOffice.PowerPointApi
         ''' <summary>Where the paragraphs' other lines begin.</summary>
         Public Property LeftMargin As Single
             Get
-                Return _left
+                Return Indent("LeftIndent", _left)
             End Get
             Set(value As Single)
                 _left = value

@@ -146,6 +146,28 @@ Public Class TextAndFormatTests
         Assert.Equal(4.0F, dst.Line.Weight)
     End Sub
 
+    ' J42 (PowerPoint 2007's ruler painter): the levels read the source's paragraph indents.
+    <Fact>
+    Public Sub TheRulerPainterCopiesTheParagraphIndents()
+        Dim pres = NewDeck()
+        Dim src = Text(pres.Slides(1), "Source")
+        Dim dst = Text(pres.Slides(1), "Target", 50, 150)
+        src.TextFrame2.TextRange.ParagraphFormat.LeftIndent = 18
+        src.TextFrame2.TextRange.ParagraphFormat.FirstLineIndent = -18
+        Dim version = GetType(CommonBL).GetProperty("_version", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim was = version.GetValue(Nothing)
+        version.SetValue(Nothing, 12D)
+        Try
+            src.Select()
+            Licensed()
+            Click("PaintTextFormat")
+            dst.Select()
+        Finally
+            version.SetValue(Nothing, was)
+        End Try
+        Assert.Equal({18.0F, -18.0F}, {dst.TextFrame2.TextRange.ParagraphFormat.LeftIndent, dst.TextFrame2.TextRange.ParagraphFormat.FirstLineIndent})
+    End Sub
+
     ' J43
     <Fact>
     Public Sub ResizeShapeLargerScalesBy110Percent()
