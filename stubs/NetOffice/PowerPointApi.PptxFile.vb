@@ -2,7 +2,7 @@
 ' Slides.InsertFromFile): the package through DocumentFormat.OpenXml, the part XML through System.Xml.Linq.
 ' Mapped: slide size, theme colours and fonts, layouts by name, slides, shapes (id, name, position and size,
 ' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
-' italic, underline and colour, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
+' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
 ' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
 
 Imports System.IO
@@ -333,7 +333,8 @@ Namespace NetOffice.PowerPointApi
         End Function
 
         Private Function RunPr(f As CharFormat, name As String) As XElement
-            Dim r = New XElement(NsA + name, New XAttribute("lang", "en-US"), New XAttribute("sz", CInt(f.Size * 100)))
+            Dim lang = If(f.Extra.ContainsKey("LanguageID"), CInt(f.Extra("LanguageID")), CInt(MsoLanguageID.msoLanguageIDEnglishUS))
+            Dim r = New XElement(NsA + name, New XAttribute("lang", Globalization.CultureInfo.GetCultureInfo(lang).Name), New XAttribute("sz", CInt(f.Size * 100)))
             If f.Bold Then r.SetAttributeValue("b", 1)
             If f.Italic Then r.SetAttributeValue("i", 1)
             If f.Underline Then r.SetAttributeValue("u", "sng")
@@ -679,6 +680,7 @@ Namespace NetOffice.PowerPointApi
         Private Function ReadRunPr(rPr As XElement, dflt As CharFormat, pres As _Presentation) As CharFormat
             Dim f = dflt.Clone()
             If rPr Is Nothing Then Return f
+            If rPr.Attribute("lang") IsNot Nothing Then f.Extra("LanguageID") = Globalization.CultureInfo.GetCultureInfo(CStr(rPr.Attribute("lang"))).LCID
             If rPr.Attribute("sz") IsNot Nothing Then f.Size = CSng(CInt(rPr.Attribute("sz")) / 100)
             If rPr.Attribute("b") IsNot Nothing Then f.Bold = CStr(rPr.Attribute("b")) = "1"
             If rPr.Attribute("i") IsNot Nothing Then f.Italic = CStr(rPr.Attribute("i")) = "1"

@@ -544,6 +544,20 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoLanguageID.msoLanguageIDEnglishUK, t.TextFrame.TextRange.LanguageID)
     End Sub
 
+    ' J65: the language the text is set to is saved in the file and read back from it.
+    <Fact>
+    Public Sub TheTextsLanguageIsSavedAndOpened()
+        Dim pres = NewDeck()
+        Text(pres.Slides(1), "Bonjour")
+        pres.DefaultLanguageID = MsoLanguageID.msoLanguageIDFrench
+        Licensed()
+        Click("SetLanguageAll")
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pptx")
+        pres.SaveAs(file)
+        Dim opened = App.Presentations.Open(file)
+        Assert.Equal(MsoLanguageID.msoLanguageIDFrench, opened.Slides(1).Shapes(1).TextFrame.TextRange.LanguageID)
+    End Sub
+
     ' J66: the Replace Fonts window is WPF; its find/replace engine (ReplaceFont.FindReplace) is reached
     ' only from that window's view model, so the job is followed through the code.
 
