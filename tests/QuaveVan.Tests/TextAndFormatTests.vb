@@ -86,6 +86,18 @@ Public Class TextAndFormatTests
         Assert.Equal(0.3F, b.Adjustments(1), 3)
     End Sub
 
+    ' J40: freshly drawn shapes have their default adjustments; the chevron's point (25 pt) goes to the rounded rectangle.
+    <Fact>
+    Public Sub SetAnglesCornersWorksOnFreshlyDrawnShapes()
+        Dim pres = NewDeck()
+        Dim chevron = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeChevron, 10, 10, 100, 50)
+        Dim rounded = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 200, 10, 80, 50)
+        SelectShapes(chevron, rounded)
+        Licensed()
+        Answering("OK", Sub() Click("SetAnglesCorners"))
+        Assert.Equal(0.5F, rounded.Adjustments(1), 3)
+    End Sub
+
     ' J41
     <Fact>
     Public Sub RememberPositionThenSetPositionMovesSizesAndFormatsTheTarget()
@@ -104,6 +116,20 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoTriState.msoTrue, b.Shadow.Visible)
     End Sub
 
+    ' J41: a fresh chevron's default point goes to a fresh rounded rectangle as its corner.
+    <Fact>
+    Public Sub SetPositionGivesAFreshShapeTheRememberedDefaultCorner()
+        Dim pres = NewDeck()
+        Dim chevron = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeChevron, 10, 20, 50, 40)
+        Dim rounded = pres.Slides(1).Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 200, 200, 80, 90)
+        chevron.Select()
+        Licensed()
+        Click("RememberPosition")
+        rounded.Select()
+        Click("SetPosition")
+        Assert.Equal(0.5F, rounded.Adjustments(1))
+    End Sub
+
     ' J42
     <Fact>
     Public Sub PaintStylePaintsTheNextSelectedShape()
@@ -118,6 +144,28 @@ Public Class TextAndFormatTests
         dst.Select()
         Assert.Equal(RGB(200, 10, 10), dst.Fill.ForeColor.RGB)
         Assert.Equal(4.0F, dst.Line.Weight)
+    End Sub
+
+    ' J42 (PowerPoint 2007's ruler painter): the levels read the source's paragraph indents.
+    <Fact>
+    Public Sub TheRulerPainterCopiesTheParagraphIndents()
+        Dim pres = NewDeck()
+        Dim src = Text(pres.Slides(1), "Source")
+        Dim dst = Text(pres.Slides(1), "Target", 50, 150)
+        src.TextFrame2.TextRange.ParagraphFormat.LeftIndent = 18
+        src.TextFrame2.TextRange.ParagraphFormat.FirstLineIndent = -18
+        Dim version = GetType(CommonBL).GetProperty("_version", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim was = version.GetValue(Nothing)
+        version.SetValue(Nothing, 12D)
+        Try
+            src.Select()
+            Licensed()
+            Click("PaintTextFormat")
+            dst.Select()
+        Finally
+            version.SetValue(Nothing, was)
+        End Try
+        Assert.Equal({18.0F, -18.0F}, {dst.TextFrame2.TextRange.ParagraphFormat.LeftIndent, dst.TextFrame2.TextRange.ParagraphFormat.FirstLineIndent})
     End Sub
 
     ' J43
@@ -369,6 +417,17 @@ Public Class TextAndFormatTests
         Assert.Equal(CInt(Settings.CrossCharacter), t.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.Character)
     End Sub
 
+    ' J60: with the whole table selected, every cell gets the tick.
+    <Fact>
+    Public Sub SetTickOnAWholeTableTicksEveryCell()
+        Dim pres = NewDeck()
+        Dim table = pres.Slides(1).Shapes.AddTable(2, 2)
+        table.Select()
+        Licensed()
+        Click("SetTick")
+        Assert.All({table.Table.Cell(1, 1), table.Table.Cell(2, 2)}, Sub(c) Assert.Equal(CInt(Settings.TickCharacter), c.Shape.TextFrame.TextRange.ParagraphFormat.Bullet.Character))
+    End Sub
+
     ' J61
     <Fact>
     Public Sub ChangeCaseChangesTheText()
@@ -485,6 +544,20 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoLanguageID.msoLanguageIDEnglishUK, t.TextFrame.TextRange.LanguageID)
     End Sub
 
+    ' J65: the language the text is set to is saved in the file and read back from it.
+    <Fact>
+    Public Sub TheTextsLanguageIsSavedAndOpened()
+        Dim pres = NewDeck()
+        Text(pres.Slides(1), "Bonjour")
+        pres.DefaultLanguageID = MsoLanguageID.msoLanguageIDFrench
+        Licensed()
+        Click("SetLanguageAll")
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pptx")
+        pres.SaveAs(file)
+        Dim opened = App.Presentations.Open(file)
+        Assert.Equal(MsoLanguageID.msoLanguageIDFrench, opened.Slides(1).Shapes(1).TextFrame.TextRange.LanguageID)
+    End Sub
+
     ' J66: the Replace Fonts window is WPF; its find/replace engine (ReplaceFont.FindReplace) is reached
     ' only from that window's view model, so the job is followed through the code.
 
@@ -509,6 +582,17 @@ Public Class TextAndFormatTests
         Licensed()
         Click("MarginsNone")
         Assert.Equal({0.0F, 0.0F, 0.0F, 0.0F}, {t.TextFrame.MarginLeft, t.TextFrame.MarginRight, t.TextFrame.MarginTop, t.TextFrame.MarginBottom})
+    End Sub
+
+    ' J68: with the whole table selected, every cell's margins are set.
+    <Fact>
+    Public Sub MarginsNoneOnAWholeTableClearsEveryCellsMargins()
+        Dim pres = NewDeck()
+        Dim table = pres.Slides(1).Shapes.AddTable(2, 2)
+        table.Select()
+        Licensed()
+        Click("MarginsNone")
+        Assert.All({table.Table.Cell(1, 1), table.Table.Cell(2, 2)}, Sub(c) Assert.Equal(0.0F, c.Shape.TextFrame.MarginLeft))
     End Sub
     ' ---- The rules these commands rest on ----
 
