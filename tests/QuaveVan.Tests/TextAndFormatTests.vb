@@ -120,6 +120,29 @@ Public Class TextAndFormatTests
         Assert.Equal(4.0F, dst.Line.Weight)
     End Sub
 
+    ' J42: an animation added in PowerPoint is painted onto the next selected shape, in place of that shape's own effect.
+    <Fact>
+    Public Sub PaintAnimationsCopiesTheSourceShapesEffectOntoTheNextSelectedShape()
+        Dim pres = NewDeck()
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50)
+        Dim dst = Box(pres.Slides(1), 100, 10, 50, 50)
+        Dim effects = pres.Slides(1).TimeLine.MainSequence
+        Dim fly = effects.AddEffect(src, MsoAnimEffect.msoAnimEffectFly, MsoAnimateByLevel.msoAnimateLevelNone, MsoAnimTriggerType.msoAnimTriggerAfterPrevious, -1)
+        fly.Exit = MsoTriState.msoTrue
+        fly.Timing.Duration = 2
+        fly.Behaviors(2).Timing.Duration = 2
+        effects.AddEffect(dst, MsoAnimEffect.msoAnimEffectFade, MsoAnimateByLevel.msoAnimateLevelNone, MsoAnimTriggerType.msoAnimTriggerOnPageClick, -1)
+        src.Select()
+        Licensed()
+        Click("PaintAnimations")
+        dst.Select()
+        Assert.Equal(2, effects.Count)
+        Dim copy = effects(2)
+        Assert.Equal(dst.Id, copy.Shape.Id)
+        Assert.Equal({MsoAnimEffect.msoAnimEffectFly, MsoAnimTriggerType.msoAnimTriggerAfterPrevious, MsoTriState.msoTrue}, {copy.EffectType, copy.Timing.TriggerType, copy.Exit})
+        Assert.Equal({2.0F, 2.0F}, {copy.Timing.Duration, copy.Behaviors(2).Timing.Duration})
+    End Sub
+
     ' J43
     <Fact>
     Public Sub ResizeShapeLargerScalesBy110Percent()

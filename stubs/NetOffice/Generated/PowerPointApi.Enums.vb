@@ -62,6 +62,8 @@ Namespace NetOffice.PowerPointApi.Enums
     End Enum
 
     Public Enum MsoAnimTriggerType
+        msoAnimTriggerOnPageClick = 1
+        msoAnimTriggerAfterPrevious = 3
         msoAnimTriggerOnMediaBookmark = 5
     End Enum
 

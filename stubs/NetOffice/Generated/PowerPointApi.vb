@@ -728,8 +728,6 @@ Namespace NetOffice.PowerPointApi
                 m_Behaviors = value
             End Set
         End Property
-        Public Sub Delete()
-        End Sub
         Private m_EffectInformation As NetOffice.PowerPointApi.EffectInformation
         Public Property EffectInformation As NetOffice.PowerPointApi.EffectInformation
             Get
@@ -752,7 +750,6 @@ Namespace NetOffice.PowerPointApi
         End Property
         Public Property EffectType As NetOffice.PowerPointApi.Enums.MsoAnimEffect
         Public Property [Exit] As NetOffice.OfficeApi.Enums.MsoTriState
-        Public Property Index As Integer
         Public Property Paragraph As Integer
         Private m_Shape As NetOffice.PowerPointApi.Shape
         Public Property Shape As NetOffice.PowerPointApi.Shape
@@ -1459,9 +1456,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class Sequence
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function AddEffect(shape As NetOffice.PowerPointApi.Shape, effectId As NetOffice.PowerPointApi.Enums.MsoAnimEffect, level As Object, trigger As Object, index As Object) As NetOffice.PowerPointApi.Effect
-            Return Nothing
-        End Function
         Default Public ReadOnly Property Item(index As Integer) As NetOffice.PowerPointApi.Effect
             Get
                 Return PickItem(InnerList, index)
