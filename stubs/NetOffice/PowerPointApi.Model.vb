@@ -741,12 +741,23 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
-        ''' <summary>Setting it moves the slide to the design's layout of the same name (or its first).</summary>
+        ''' <summary>Setting it moves the slide to the design's layout of the same name (or its first). The stand-in holds one
+        ''' design a presentation: a design of another presentation brings its theme (colours and fonts) to this one's.</summary>
         Public Property Design As Design
             Get
                 Return If(CustomLayout?.Design, Pres.Designs.Item(1))
             End Get
             Set(value As Design)
+                Dim from = value.FindParent(Of _Presentation)()
+                If from IsNot Nothing AndAlso from IsNot Pres Then
+                    Dim theme = Pres.SlideMaster.Theme, source = value.SlideMaster.Theme
+                    For i = 1 To 12
+                        theme.ThemeColorScheme.Colors(CType(i, MsoThemeColorSchemeIndex)).RGB = source.ThemeColorScheme.Colors(CType(i, MsoThemeColorSchemeIndex)).RGB
+                    Next
+                    theme.ThemeFontScheme.MajorFont(MsoFontLanguageIndex.msoThemeLatin).Name = source.ThemeFontScheme.MajorFont(MsoFontLanguageIndex.msoThemeLatin).Name
+                    theme.ThemeFontScheme.MinorFont(MsoFontLanguageIndex.msoThemeLatin).Name = source.ThemeFontScheme.MinorFont(MsoFontLanguageIndex.msoThemeLatin).Name
+                    value = Pres.Designs.Item(1)
+                End If
                 Dim name = CustomLayout?.Name
                 Dim layouts = value.SlideMaster.CustomLayouts
                 Dim match As CustomLayout = Nothing

@@ -385,7 +385,10 @@ Namespace NetOffice.PowerPointApi
                     pres.PageSetup.SlideHeight = Pt(sz.Attribute("cy"))
                 End If
                 ReadTags(presXml.Element(NsP + "custDataLst"), pp, pres.Tags)
-                Dim masterPart = pp.SlideMasterParts.FirstOrDefault()
+                ' One design a presentation here: the master (with its theme and layouts) that the first slide uses, else the first.
+                Dim first = presXml.Element(NsP + "sldIdLst")?.Element(NsP + "sldId")
+                Dim masterPart = If(If(first Is Nothing, Nothing, DirectCast(pp.GetPartById(CStr(first.Attribute(NsR + "id"))), SlidePart).SlideLayoutPart?.SlideMasterPart),
+                                    pp.SlideMasterParts.FirstOrDefault())
                 If masterPart IsNot Nothing Then
                     If masterPart.ThemePart IsNot Nothing Then ReadTheme(ReadXml(masterPart.ThemePart), pres)
                     Dim m = pres.SlideMaster

@@ -1,7 +1,7 @@
 ' Stand-in for OpenXmlPowerTools.PresentationBuilder: writes a new presentation made of the chosen slide
 ' ranges of the sources, in list order, with their layouts, masters and notes. The first source's file is the
 ' base (its masters, theme and settings stay); slides of the other sources are copied in with the parts they
-' refer to, their master coming along unless the built file already holds the very same master and layout.
+' refer to, their master coming along unless the built file already holds the very same master, theme and layout.
 Imports DocumentFormat.OpenXml.Packaging
 Imports P = DocumentFormat.OpenXml.Presentation
 Imports P14 = DocumentFormat.OpenXml.Office2010.PowerPoint
@@ -123,7 +123,7 @@ Namespace OpenXmlPowerTools
         End Sub
 
         ' The layout the copied slide uses in the built file: with keepMaster, the same layout of the same master
-        ' if the file already holds them (as when slides of one file are joined again), else a copy of the source
+        ' and theme if the file already holds them (as when slides of one file are joined again), else a copy of the source
         ' master with its theme and layouts; without keepMaster, the built file's layout of the same name if
         ' there is one, else that copy too.
         Private Shared Function TargetLayout(pres As PresentationPart, srcLayout As SlideLayoutPart, keepMaster As Boolean) As SlideLayoutPart
@@ -135,7 +135,7 @@ Namespace OpenXmlPowerTools
                     If layout Is Nothing Then Continue For
                     If keepMaster Then
                         If pair.RelationshipId = layoutId AndAlso layout.SlideLayout.OuterXml = srcLayout.SlideLayout.OuterXml AndAlso
-                           MasterXml(master) = MasterXml(srcMaster) Then Return layout
+                           MasterXml(master) = MasterXml(srcMaster) AndAlso master.ThemePart?.Theme?.OuterXml = srcMaster.ThemePart?.Theme?.OuterXml Then Return layout
                     ElseIf layout.SlideLayout.CommonSlideData?.Name?.Value = srcLayout.SlideLayout.CommonSlideData?.Name?.Value Then
                         Return layout
                     End If

@@ -421,6 +421,52 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
+    ' J22: the ribbon's gallery inserts a pinned item with source formatting in its own library's colours, whichever
+    ' library was pinned first (a vendor library's accent 1 is purple here, the personal library's blue).
+    <Fact>
+    Public Sub APinnedItemInsertedFromTheRibbonKeepsItsOwnLibrarysColours()
+        Dim a = App
+        Dim vendor = Path.Combine(CommonBL.CommonDataFolder, "Vendor", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(vendor, "Purple cover")
+        Dim library = App.Presentations.Open(vendor, MsoTriState.msoFalse, MsoTriState.msoFalse, MsoTriState.msoFalse)
+        library.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent1).RGB = RGB(112, 48, 160)
+        library.Save()
+        library.Close()
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Blue cover")
+        Try
+            Dim pane = PaneOnNewDeck(vendor, CommonBL.shapesGalleryPathPPTFile)
+            SelectItem(pane, "Purple cover")
+            pane.MenuPin.PerformClick()
+            SelectItem(pane, "Blue cover")
+            pane.MenuPin.PerformClick()
+            Click("Gallery", 1)
+            Assert.Equal(RGB(68, 114, 196), App.ActivePresentation.Slides(2).Shapes("Blue cover").Fill.ForeColor.RGB)
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile, CommonBL.favoriteGalleryPathPPTFile)
+            Directory.Delete(Path.GetDirectoryName(vendor), True)
+        End Try
+    End Sub
+
+    ' J23: a shape saved from a deck with a green theme keeps it in the (blue) library: inserted with source
+    ' formatting into another deck, it is green.
+    <Fact>
+    Public Sub AShapeSavedToTheLibraryKeepsTheThemeOfItsDeck()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover")
+        Try
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            App.ActivePresentation.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent1).RGB = RGB(112, 173, 71)
+            SelectShapes(Box(App.ActivePresentation.Slides(1), 100, 100, 60, 40, "Logo"))
+            Replying(Sub() pane.BtnSaveShape.PerformClick(), Typing("Green logo"))
+            pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            SelectItem(pane, "Green logo")
+            pane.MenuPasteSourceFormat.PerformClick()
+            Assert.Equal(RGB(112, 173, 71), App.ActivePresentation.Slides(1).Shapes("Logo").Fill.ForeColor.RGB)
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
     ' J23: the saved item's picture is PowerPoint's export of the shape with a margin of 5 points around it.
     <Fact>
     Public Sub SavingTheSelectedShapeStoresItsPictureWithTheItem()
