@@ -23,6 +23,13 @@ Namespace My
 #End If
 #End Region
         
+        'Mono's settings provider writes a setting that was not changed as an empty value: each is written as itself.
+        Private Sub WriteEachAsItself(sender As Object, e As Global.System.ComponentModel.CancelEventArgs) Handles Me.SettingsSaving
+            For Each p As Global.System.Configuration.SettingsProperty In Me.Properties
+                Me(p.Name) = Me(p.Name)
+            Next
+        End Sub
+        
         Public Shared ReadOnly Property [Default]() As MySettings
             Get
                 
@@ -1326,7 +1333,8 @@ Namespace My
         End Property
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
-         Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("msoLineSolid")>  _
         Public Property lastDashStyle() As Global.NetOffice.OfficeApi.Enums.MsoLineDashStyle
             Get
                 Return CType(Me("lastDashStyle"),Global.NetOffice.OfficeApi.Enums.MsoLineDashStyle)

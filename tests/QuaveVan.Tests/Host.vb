@@ -15,10 +15,6 @@ Public Module Host
         Get
             If Not _started Then
                 _started = True
-                ' Mono saves a setting that was never read as empty: read them all once first.
-                For Each p As System.Configuration.SettingsProperty In QuaveVan.My.MySettings.Default.Properties
-                    Dim v = QuaveVan.My.MySettings.Default(p.Name)
-                Next
                 Program.Start({})
                 ' The start leaves a window message behind that would close the first modal window.
                 Application.DoEvents()
@@ -123,6 +119,8 @@ Public Class OneThreadExecutor
     End Sub
 
     Protected Overrides Sub RunTestCases(testCases As IEnumerable(Of Xunit.Sdk.IXunitTestCase), sink As Xunit.Abstractions.IMessageSink, options As Xunit.Abstractions.ITestFrameworkExecutionOptions)
+        ' The run's settings folder is its own and new, as a first start after installing finds it.
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "qv-settings-" & Guid.NewGuid().ToString("N")))
         Dim ui As New Threading.Thread(Sub()
                                            Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
                                            RunOnThisThread(testCases, sink, options)

@@ -125,6 +125,24 @@ Public Class LicenceAndRibbonTests
         Assert.True(Allowed(Ctl("ActivateProduct")))
     End Sub
 
+    ' J01, J10, J12, J14: a second start on the settings folder reads the defaults of settings never changed
+    ' (the start's own steps and the Settings dialog read them), and Forget Me clears the licence.
+    <Fact>
+    Public Sub ASecondStartReadsTheUnchangedDefaultsAndForgetMeClearsTheLicence()
+        NewDeck()
+        Licensed()
+        CommonBL.SaveMySettings(True)
+        Settings.Reload()
+        Assert.Equal("Agenda", Settings.AgendaTitle)
+        Assert.Equal("# of ##", Settings.slideNumberFormatDefault)
+        Assert.Equal("False", Settings.ShapeFormatUpgradePopupNeedsToDisplay)
+        Assert.NotEmpty(Answering("OK", Sub() Click("ShowConfigForm")))
+        Settings.Username = "someone@company.example"
+        Assert.Contains(Answering("OK", Sub() Click("ForgetMe")), Function(s) s.Contains("Remove current user details?"))
+        Assert.Equal(0, LicenceMgt.licenceType)
+        Assert.Equal("", Settings.Username)
+    End Sub
+
     <Fact>
     Public Sub EachHelpLinkOpensItsPage()
         NewDeck()

@@ -9,7 +9,6 @@ Public Class SettingsAndShortcutTests
     Public Sub TheSettingsDialogOpensOnEveryPageAndOKSavesAChangedSetting()
         NewDeck()
         Licensed()
-        InstalledSettingsWhereBlank()
         QuaveVan.My.Settings.firstTitleFontSize = 24
         Dim pages As New List(Of String), shown As New List(Of GroupBox)
         Driving(Sub() Click("ShowConfigForm"),
@@ -34,7 +33,6 @@ Public Class SettingsAndShortcutTests
     Public Sub SettingsResetPutsBackTheChosenSectionsOnly()
         NewDeck()
         Licensed()
-        InstalledSettingsWhereBlank()
         QuaveVan.My.Settings.firstTitleFontSize = 33
         QuaveVan.My.Settings.FooterSize = 9
         Dim seen = Driving(Sub() Click("ShowConfigForm"),
@@ -62,7 +60,6 @@ Public Class SettingsAndShortcutTests
         source.Close()
         NewDeck()
         Licensed()
-        InstalledSettingsWhereBlank()
         Driving(Sub() Click("ShowConfigForm"),
                 Sub(f)
                     DirectCast(f, Config).SelectIndex(Config.Tabs.TemplateLocations)
@@ -159,7 +156,6 @@ Public Class SettingsAndShortcutTests
         Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
         SelectShapes(r1, r2)
         Licensed()
-        InstalledSettingsWhereBlank()
         Assert.False(Hotkeys.KeyPressed(Keys.ShiftKey, alt:=False, ctrl:=True, shift:=True))
         Assert.False(Hotkeys.KeyPressed(Keys.F11, alt:=True, ctrl:=True, shift:=True))
         Dim switchKeys = Sub(enabled As Boolean)
@@ -210,17 +206,6 @@ Public Class SettingsAndShortcutTests
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
-    End Sub
-
-    ''' <summary>
-    ''' Mono's settings store saves a setting still at its default as empty and reads it back so;
-    ''' put such settings back to their installed defaults before the settings dialog reads them.
-    ''' </summary>
-    Private Shared Sub InstalledSettingsWhereBlank()
-        Dim s = QuaveVan.My.Settings
-        For Each p As Configuration.SettingsProperty In s.Properties
-            If p.PropertyType Is GetType(String) AndAlso CStr(s(p.Name)) = "" AndAlso CStr(p.DefaultValue) <> "" Then s(p.Name) = p.DefaultValue
-        Next
     End Sub
 
     Private Shared Sub Press(f As Form, text As String)
