@@ -366,7 +366,10 @@ Partial Public Class GalleryControl
                     If keepSourceFormatting AndAlso RngcopyDestinationSlIdxArr.Count() > 1 Then
                         Const boxMessage = "Due to a PowerPoint bug you can only paste shapes onto multiple " & vbNewLine & "slides in Destination Format rather than Source Format. " & vbNewLine & vbNewLine & "Do you wish to continue and paste in Destination format?"
                         Const boxTitle = ""
-                        If CommonBL.MyMsgBox(boxMessage, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information, boxTitle, False, False) <> vbYes Then Exit Sub
+                        If CommonBL.MyMsgBox(boxMessage, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information, boxTitle, False, False) <> vbYes Then
+                            If newShape IsNot Nothing Then newShape.Delete()
+                            Exit Sub
+                        End If
                     End If
 
 

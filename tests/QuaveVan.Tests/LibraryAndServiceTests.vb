@@ -421,6 +421,27 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
+    ' J22: a shape pasted with source formatting onto several slides asks first; No leaves the slides as they were.
+    <Fact>
+    Public Sub ANoToASourceFormatPasteOntoSeveralSlidesLeavesThemAsTheyWere()
+        Dim a = App
+        Delete(CommonBL.shapesGalleryPathPPTFile)
+        Try
+            Dim pane = PaneOnNewDeck()
+            Dim pres = App.ActivePresentation
+            SelectShapes(Box(pres.Slides(1), 100, 100, 60, 40, "Logo"))
+            Replying(Sub() pane.BtnSaveShape.PerformClick(), Typing("Company logo"))
+            pres.Slides.Add(2, NetOffice.PowerPointApi.Enums.PpSlideLayout.ppLayoutBlank)
+            pres.Slides.Range({1, 2}).Select()
+            SelectItem(pane, "Company logo")
+            Assert.Contains("Do you wish to continue", String.Join(" ", Pressing("No", Sub() pane.MenuPasteSourceFormat.PerformClick())))
+            Assert.Equal({"Logo"}, pres.Slides(1).Shapes.Cast(Of Shape)().Select(Function(s) s.Name))
+            Assert.Equal(0, pres.Slides(2).Shapes.Count)
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
     ' J23: the saved item's picture is PowerPoint's export of the shape with a margin of 5 points around it.
     <Fact>
     Public Sub SavingTheSelectedShapeStoresItsPictureWithTheItem()
