@@ -269,7 +269,8 @@ Public Class Agenda
             If line.GUID = "" Then line.GUID = System.Guid.NewGuid.ToString("N")
         Next
 
-        ' Cover slide: kept where it is, else placed after the current slide.
+        ' Cover slide: kept where it is, else placed after the current slide (in front of the first divider when one
+        ' comes before it, below).
         Dim cover As Slide = Nothing
         Dim coverIdx As Integer = FindFirstAgendaWizardSlideIndex(1, True)
         If coverIdx > 0 Then cover = Pres.Slides(coverIdx)
@@ -297,6 +298,7 @@ Public Class Agenda
         Dim nextIndex As Integer = If(cover IsNot Nothing, cover.SlideIndex + 1, InsertionIndex())
         For Each line In wanted.Values
             Dim sl As Slide = FindDivider(line.GUID)
+            Dim hasSlides As Boolean = sl IsNot Nothing
             If sl Is Nothing Then
                 Dim idx As Integer = nextIndex
                 If line.SlideIdItemImportSource > 0 Then
@@ -310,7 +312,15 @@ Public Class Agenda
             sl.Tags.Add(AgendaTag.AgendaItemContent, "{" & line.JsonFormat & "}")
             dividers(line.GUID) = sl
             nextIndex = sl.SlideIndex + 1
+            ' A new divider after one already there goes after its slides: before the next agenda slide, or at the end.
+            Do While hasSlides AndAlso nextIndex <= Pres.Slides.Count AndAlso Pres.Slides(nextIndex).Tags(AgendaTag.AgendaContent) = "" AndAlso Pres.Slides(nextIndex).Tags(AgendaTag.AgendaItemContent) = ""
+                nextIndex += 1
+            Loop
         Next
+        If cover IsNot Nothing AndAlso coverIdx < 1 AndAlso dividers.Count > 0 Then
+            Dim first As Integer = dividers.Values.Min(Function(d) d.SlideIndex)
+            If first < cover.SlideIndex Then cover.MoveTo(first)
+        End If
 
         ' Slide numbers and ids are read after every slide is in place.
         For i As Integer = 0 To AgendaLines.Length - 1

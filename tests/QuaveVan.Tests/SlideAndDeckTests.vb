@@ -404,7 +404,8 @@ Public Class SlideAndDeckTests
     End Sub
 
 
-    ' J76: slide titles imported into the agenda keep their order, and so do the cover and its update.
+    ' J76: slide titles imported into the agenda keep their order, and so do the cover and its update; the cover comes
+    ' in front of the first divider, and the divider of an item added last goes after the slide of the item before it.
     <Fact>
     Public Sub ImportedSlideTitlesKeepTheirOrderInTheAgenda()
         Dim pres = NewDeck(0)
@@ -417,27 +418,34 @@ Public Class SlideAndDeckTests
         Dim rows As String = Nothing
         Dim handled As New HashSet(Of Form)
         ' Each window once, after the timer's tick (a window opened inside the tick would not be ticked on).
-        Answer(Sub(f)
-                   If Not handled.Add(f) Then Return
-                   Dim press = Sub(name As String) CObj(AllControls(f).First(Function(c) c.Name = name)).PerformClick()
-                   f.BeginInvoke(Sub()
-                                     If TypeOf f Is AgendaImport Then
-                                         press("rbAllSlideTitles")
-                                         press("btnOK")
-                                     ElseIf TypeOf f Is FlexibleMessageBox Then
-                                         press("BtnYes")
-                                     Else
-                                         press("btnImportData")
-                                         rows = String.Join(",", AllControls(f).OfType(Of Features.AgendaLine)().Select(Function(l) l.AgendaItem))
-                                         press("BtnNext")
-                                         press("btnCreateAgenda")
-                                     End If
-                                 End Sub)
-               End Sub, Sub() Click("Agenda"))
+        Dim user = Sub(f As Form)
+                       If Not handled.Add(f) Then Return
+                       Dim press = Sub(name As String) CObj(AllControls(f).First(Function(c) c.Name = name)).PerformClick()
+                       f.BeginInvoke(Sub()
+                                         If TypeOf f Is AgendaImport Then
+                                             press("rbAllSlideTitles")
+                                             press("btnOK")
+                                         ElseIf TypeOf f Is FlexibleMessageBox Then
+                                             press("BtnYes")
+                                         ElseIf rows Is Nothing Then
+                                             press("btnImportData")
+                                             rows = String.Join(",", AllControls(f).OfType(Of Features.AgendaLine)().Select(Function(l) l.AgendaItem))
+                                             press("BtnNext")
+                                             press("btnCreateAgenda")
+                                         Else
+                                             AllControls(f).OfType(Of Features.AgendaLine)().Last().AgendaItem = "Q and A"
+                                             press("BtnNext")
+                                             press("btnUpdateAgenda")
+                                         End If
+                                     End Sub)
+                   End Sub
+        Answer(user, Sub() Click("Agenda"))
         Assert.Equal(String.Join(",", titles) & ",", rows)
         Dim cover = pres.Slides.Cast(Of Slide)().Single(Function(s) s.Tags("PPAGENDACONTENT") <> "")
         Assert.Equal(titles, cover.Shapes.Cast(Of Shape)().Where(Function(x) x.Tags("ASH") <> "").Select(Function(x) x.TextFrame.TextRange.Text))
-        Clicking({"Update", "Next >>"}, Sub() Click("Agenda"))
-        Assert.Equal(11, pres.Slides.Count)
+        Dim order = Function() String.Join(",", pres.Slides.Cast(Of Slide)().Select(Function(s) If(s.Tags("PPAGENDACONTENT") <> "", "Cover", If(s.Tags("PPAGENDAITEMCONTENT") <> "", "D", s.Shapes.Title.TextFrame.TextRange.Text))))
+        Assert.Equal("Cover,D,Intro,D,Plan,D,Budget,D,Risks,D,Next Steps", order())
+        Answer(user, Sub() Click("Agenda"))
+        Assert.Equal("Cover,D,Intro,D,Plan,D,Budget,D,Risks,D,Next Steps,D", order())
     End Sub
 End Class
