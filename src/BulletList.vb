@@ -216,6 +216,7 @@ Public Class BulletList
         If Not SelectionExtensions.IsShapeOrText(sel) Then Return result
         For i As Integer = 1 To sel.ShapeRange.Count
             Dim shp As Shape = sel.ShapeRange(i)
+            If shp.HasTable = MsoTriState.msoTrue AndAlso sel.Type = PpSelectionType.ppSelectionText Then shp = AddinCore.PTR.GetSelectedCell(shp.Table).Shape
             If shp.HasTextFrame <> MsoTriState.msoTrue OrElse shp.HasTable = MsoTriState.msoTrue Then Continue For
             Dim all = shp.TextFrame.TextRange
             Dim selStart = 0, selEnd = Integer.MaxValue

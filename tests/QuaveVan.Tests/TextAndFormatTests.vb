@@ -5,7 +5,7 @@ Public Class TextAndFormatTests
     Implements IDisposable
 
     ''' <summary>The text settings these commands read; they are put back after each test, which starts from
-    ''' the declared defaults of the text ones (on Mono a settings save blanks the string settings not read before it).</summary>
+    ''' the declared defaults of the text ones.</summary>
     Private Shared ReadOnly Touched As String() = {"firstTitleFontSize", "restTitleFontSize", "TickCharacter", "TickFont", "TickSize",
         "TickColor", "CrossCharacter", "CrossFont", "CrossSize", "ReplaceTextMode", "ReplaceTextRedactChar"}
     Private ReadOnly _saved As New Dictionary(Of String, Object)
@@ -884,6 +884,29 @@ Public Class TextAndFormatTests
         Assert.Equal(CInt(Settings.TickCharacter), cell.Shape.TextFrame.TextRange.ParagraphFormat.Bullet.Character)
         Dim para = cell.Shape.TextFrame2.TextRange.ParagraphFormat
         Assert.Equal({10.0F, -10.0F}, {para.LeftIndent, para.FirstLineIndent})
+    End Sub
+
+    ' J59/J60: with the cursor in a table cell, a saved paragraph style and Increase Indent work on that cell's paragraphs.
+    <Fact>
+    Public Sub SavedBulletsAndIncreaseIndentWorkInTheCellWithTheCursor()
+        Dim pres = NewDeck()
+        Dim table = pres.Slides(1).Shapes.AddTable(2, 2).Table
+        Dim text = table.Cell(1, 1).Shape.TextFrame.TextRange
+        text.Text = "Point"
+        Dim keptOverride = Settings.changeBulletLevelsWhenSettingIndents
+        Licensed()
+        Try
+            table.Cell(1, 1).Select()
+            Assert.Empty(Answering("OK", Sub() Click("SetBullets1")))
+            Assert.Equal(AddinCore.PTR.savedBullets(0).Character, text.ParagraphFormat.Bullet.Character)
+            Settings.changeBulletLevelsWhenSettingIndents = True
+            Assert.Empty(Answering("OK", Sub() Click("IndentIncrease")))
+            Assert.Equal(2, text.IndentLevel)
+            Assert.Equal(AddinCore.PTR.savedBullets(1).Character, text.ParagraphFormat.Bullet.Character)
+            Assert.Equal(MsoTriState.msoFalse, table.Cell(2, 2).Shape.TextFrame.TextRange.ParagraphFormat.Bullet.Visible)
+        Finally
+            Settings.changeBulletLevelsWhenSettingIndents = keptOverride
+        End Try
     End Sub
 
 
