@@ -343,8 +343,8 @@ Partial Public Class Hotkeys
                             labelSuffix &= If(mckinseyStyle, " #", "")
 
                             If mckinseyStyle Then
-                                Call FormatCell(.Cell(rowSpace + slideOffsetStart, 1 + subColOffset), lightShading:=True)
-                                Call FormatCell(.Cell(rowSpace + slideOffsetStart, 2 + subColOffset), lightShading:=True)
+                                Call FormatCell(table.Table.Cell(rowSpace + slideOffsetStart, 1 + subColOffset), lightShading:=True)
+                                Call FormatCell(table.Table.Cell(rowSpace + slideOffsetStart, 2 + subColOffset), lightShading:=True)
 
                             End If
 
@@ -357,7 +357,7 @@ Partial Public Class Hotkeys
 
                             ' The long Ctrl+click text is shortened to " ^", matching the key's
                             ' legend.
-                            FormatCell(.Cell(rowSpace + slideOffsetStart, 3 + subColOffset),
+                            FormatCell(table.Table.Cell(rowSpace + slideOffsetStart, 3 + subColOffset),
                                         AddinCore.GetRibbonLabelText(iconCmd, False, kvp.Value.ColorTag).Replace(", use Ctrl+click to align to first shape selected", " ^") & labelSuffix,
                                         bold:=True, lightShading:=mckinseyStyle)
 
@@ -366,16 +366,16 @@ Partial Public Class Hotkeys
                             If kvp.Value.KeyComboDescription <> "" Then
                                 ' System shortcuts are underlined, matching the underlined "System
                                 ' defined shortcut" line of the key.
-                                FormatCell(.Cell(rowSpace + slideOffsetStart, 4 + subColOffset), kvp.Value.KeyComboDescription, underline:=kvp.Value.IsSystemShortCut, lightShading:=mckinseyStyle)
+                                FormatCell(table.Table.Cell(rowSpace + slideOffsetStart, 4 + subColOffset), kvp.Value.KeyComboDescription, underline:=kvp.Value.IsSystemShortCut, lightShading:=mckinseyStyle)
                                 shortcutCountToSet += 1
                             ElseIf kvp.Value.IsRibbonShortCut Then
-                                FormatCell(.Cell(rowSpace + slideOffsetStart, 4 + subColOffset), kvp.Value.KeyComboDescription, underline:=kvp.Value.IsSystemShortCut, italic:=True, lightShading:=mckinseyStyle)
+                                FormatCell(table.Table.Cell(rowSpace + slideOffsetStart, 4 + subColOffset), kvp.Value.KeyComboDescription, underline:=kvp.Value.IsSystemShortCut, italic:=True, lightShading:=mckinseyStyle)
                                 shortcutCountToSet += 1
                             End If
 
                             'Next, add the icon
                             If My.Computer.FileSystem.FileExists(GetLocation(kvp.Value.Action)) Then
-                                .Cell(rowSpace + slideOffsetStart, 2 + subColOffset).Shape.Fill.UserPicture(GetLocation(kvp.Value.Action))
+                                table.Table.Cell(rowSpace + slideOffsetStart, 2 + subColOffset).Shape.Fill.UserPicture(GetLocation(kvp.Value.Action))
                             End If
 
                         End With

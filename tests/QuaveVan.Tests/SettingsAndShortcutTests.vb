@@ -199,6 +199,27 @@ Public Class SettingsAndShortcutTests
         Assert.Contains("Ctrl+Alt+Shift+L", texts)
     End Sub
 
+    ' J87: without two of the default keys the Notes group heading ends page 1; its first entry opens page 2 and the
+    ' first heading of page 1 stays.
+    <Fact>
+    Public Sub AnEntryAfterAHeadingAtThePageBreakOpensTheNextPage()
+        NewDeck()
+        Licensed(LicenceMgt.LicenceMode.Plus)
+        Hotkeys.Reset(False)
+        Try
+            For Each action In {"SameHeight", "SameHeightWidth"}
+                Hotkeys.RemoveShortcut(Hotkeys.shortcutsByAction(action).KeyCode)
+            Next
+            Driving(Sub() Click("ShowShortcutOutput"))
+            Dim sheet = App.Presentations(App.Presentations.Count)
+            Dim entry = Function(page As Integer) sheet.Slides(page).Shapes("MainTable").Table.Cell(1, 3).Shape.TextFrame.TextRange.Text
+            Assert.Equal("", entry(1))
+            Assert.NotEqual("", entry(2))
+        Finally
+            Hotkeys.Reset(False)
+        End Try
+    End Sub
+
     ''' <summary>Lets the message loop run until the condition holds (or five seconds pass).</summary>
     Private Shared Sub WaitFor(condition As Func(Of Boolean))
         Dim sw = Diagnostics.Stopwatch.StartNew()
