@@ -9,7 +9,6 @@ Public Class SettingsAndShortcutTests
     Public Sub TheSettingsDialogOpensOnEveryPageAndOKSavesAChangedSetting()
         NewDeck()
         Licensed()
-        InstalledSettingsWhereBlank()
         QuaveVan.My.Settings.firstTitleFontSize = 24
         Dim pages As New List(Of String), shown As New List(Of GroupBox)
         Driving(Sub() Click("ShowConfigForm"),
@@ -34,7 +33,6 @@ Public Class SettingsAndShortcutTests
     Public Sub SettingsResetPutsBackTheChosenSectionsOnly()
         NewDeck()
         Licensed()
-        InstalledSettingsWhereBlank()
         QuaveVan.My.Settings.firstTitleFontSize = 33
         QuaveVan.My.Settings.FooterSize = 9
         Dim seen = Driving(Sub() Click("ShowConfigForm"),
@@ -62,7 +60,6 @@ Public Class SettingsAndShortcutTests
         source.Close()
         NewDeck()
         Licensed()
-        InstalledSettingsWhereBlank()
         Driving(Sub() Click("ShowConfigForm"),
                 Sub(f)
                     DirectCast(f, Config).SelectIndex(Config.Tabs.TemplateLocations)
@@ -159,7 +156,6 @@ Public Class SettingsAndShortcutTests
         Dim r2 = Box(pres.Slides(1), 100, 100, 30, 60)
         SelectShapes(r1, r2)
         Licensed()
-        InstalledSettingsWhereBlank()
         Assert.False(Hotkeys.KeyPressed(Keys.ShiftKey, alt:=False, ctrl:=True, shift:=True))
         Assert.False(Hotkeys.KeyPressed(Keys.F11, alt:=True, ctrl:=True, shift:=True))
         Dim switchKeys = Sub(enabled As Boolean)
@@ -203,6 +199,27 @@ Public Class SettingsAndShortcutTests
         Assert.Contains("Ctrl+Alt+Shift+L", texts)
     End Sub
 
+    ' J87: without two of the default keys the Notes group heading ends page 1; its first entry opens page 2 and the
+    ' first heading of page 1 stays.
+    <Fact>
+    Public Sub AnEntryAfterAHeadingAtThePageBreakOpensTheNextPage()
+        NewDeck()
+        Licensed(LicenceMgt.LicenceMode.Plus)
+        Hotkeys.Reset(False)
+        Try
+            For Each action In {"SameHeight", "SameHeightWidth"}
+                Hotkeys.RemoveShortcut(Hotkeys.shortcutsByAction(action).KeyCode)
+            Next
+            Driving(Sub() Click("ShowShortcutOutput"))
+            Dim sheet = App.Presentations(App.Presentations.Count)
+            Dim entry = Function(page As Integer) sheet.Slides(page).Shapes("MainTable").Table.Cell(1, 3).Shape.TextFrame.TextRange.Text
+            Assert.Equal("", entry(1))
+            Assert.NotEqual("", entry(2))
+        Finally
+            Hotkeys.Reset(False)
+        End Try
+    End Sub
+
     ''' <summary>Lets the message loop run until the condition holds (or five seconds pass).</summary>
     Private Shared Sub WaitFor(condition As Func(Of Boolean))
         Dim sw = Diagnostics.Stopwatch.StartNew()
@@ -210,17 +227,6 @@ Public Class SettingsAndShortcutTests
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
-    End Sub
-
-    ''' <summary>
-    ''' Mono's settings store saves a setting still at its default as empty and reads it back so;
-    ''' put such settings back to their installed defaults before the settings dialog reads them.
-    ''' </summary>
-    Private Shared Sub InstalledSettingsWhereBlank()
-        Dim s = QuaveVan.My.Settings
-        For Each p As Configuration.SettingsProperty In s.Properties
-            If p.PropertyType Is GetType(String) AndAlso CStr(s(p.Name)) = "" AndAlso CStr(p.DefaultValue) <> "" Then s(p.Name) = p.DefaultValue
-        Next
     End Sub
 
     Private Shared Sub Press(f As Form, text As String)
