@@ -16,6 +16,7 @@ Partial Public Class GalleryControl
         LoadSearchHistory()
         SetFilterLabelText()
         LoadGallery()
+        cg.RunCorporateGalleryCheck(My.Settings.showCorpGalleryMsg, False)
         If My.Settings.galleryPPPAlert AndAlso Not BackgroundWorkerCheckGalleryUpdates.IsBusy AndAlso
             My.Settings.galleryPPPAlertLastCheckedUTC.AddHours(My.Settings.galleryPPPAlertMinCheckPeriod) < Date.UtcNow Then
             BackgroundWorkerCheckGalleryUpdates.RunWorkerAsync()
@@ -178,6 +179,16 @@ Partial Public Class GalleryControl
         End If
         LoadGallery()
         If AddinCore.myRibbon IsNot Nothing Then AddinCore.myRibbon.InvalidateControl("Gallery")
+    End Sub
+
+    ''' <summary>Copies the item into the corporate library chosen in ddCorpShapes (its file in the corporate folder); Move also takes it out of its own library.</summary>
+    Private Sub CopyToCorporate_Click(sender As Object, e As EventArgs) Handles copyToCorporate.Click, moveToCorporate.Click
+        Dim tag As String = ""
+        Dim item As GalleryShape = SelectedGalleryShape(tag)
+        If item Is Nothing Then Exit Sub
+        FastCopySlide(item.Filename, IO.Path.Combine(My.Settings.corpGalleryServerLocation, ddCorpShapes.Text, CommonBL.corporateGalleryPPTFile), item.SlideNumber - 1, True)
+        If sender Is moveToCorporate Then FastDelete(item.Filename, item.SlideNumber)
+        LoadGallery()
     End Sub
 
     Private Sub MenuRename_Click(sender As Object, e As EventArgs) Handles MenuRename.Click

@@ -70,6 +70,8 @@ Friend Module LibraryTestSteps
         End While
         NewDeck()
         Licensed()
+        ' No filter left by a test that copied or downloaded a library: every library is listed.
+        Settings.galleryFilterListJson = ""
         AddinCore.coreGalleryTools.ClearGalleryCache()
         If AddinCore.coreGalleryTools.PaneVisible = MsoTriState.msoTrue Then Click("GalleryPaneToggle")
         Click("GalleryPaneToggle")
@@ -307,6 +309,65 @@ Public Class LibraryAndServiceTests
             Assert.Equal({"_whole Org chart"}, LibraryItems(copy))
         Finally
             Settings.corpGalleryServerLocation = before
+            If Directory.Exists(Path.GetDirectoryName(copy)) Then Directory.Delete(Path.GetDirectoryName(copy), True)
+        End Try
+    End Sub
+
+    ' J24: an administrator copies a personal item into the corporate library chosen in the pane, and moves another.
+    <Fact>
+    Public Sub CopyAndMoveToCorporatePutTheItemIntoTheChosenCorporateLibrary()
+        Dim a = App
+        Dim server = NewFolder("corporate")
+        Dim corporate = Path.Combine(server, "Org", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(corporate, "Org chart")
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover", "Agenda")
+        Dim before = Settings.corpGalleryServerLocation
+        Try
+            Settings.corpGalleryServerLocation = server
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            pane.ddCorpShapes.Text = "Org"
+            SelectItem(pane, "Cover")
+            pane.copyToCorporate.PerformClick()
+            SelectItem(pane, "Agenda")
+            pane.moveToCorporate.PerformClick()
+            Assert.Equal({"_whole Org chart", "_whole Cover", "_whole Agenda"}, LibraryItems(corporate))
+            Assert.Equal({"_whole Cover"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
+        Finally
+            Settings.corpGalleryServerLocation = before
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
+    ' J25: with automatic download on, opening the pane copies a changed corporate library once the period has
+    ' passed (not before), lists it and tells of it.
+    <Fact>
+    Public Sub OpeningThePaneCopiesTheCorporateLibraryOnceTheCheckPeriodHasPassed()
+        Dim a = App
+        Dim server = NewFolder("corporate")
+        Dim copy = Path.Combine(CommonBL.CommonDataFolder, "Brand", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(Path.Combine(server, "Brand", CommonBL.corporateGalleryPPTFile), "Brand cover")
+        Dim before = Settings.corpGalleryServerLocation
+        Try
+            Settings.corpGalleryServerLocation = server
+            Settings.checkCorpGalleryServer = True
+            Settings.showCorpGalleryMsg = True
+            ' The pane of a new session: the host's one window keeps its pane, so that pane goes first.
+            Dim opening = Function()
+                              For Each p In AddinCore.coreGalleryTools._customTaskPanes.Values
+                                  p.Delete()
+                              Next
+                              AddinCore.coreGalleryTools._customTaskPanes.Clear()
+                              Return Pressing("OK", Sub() PaneOnNewDeck())
+                          End Function
+            Settings.lastCorpGalleryServerCheck = Date.Now.AddHours(1 - Settings.checkCorpGalleryServerHours)
+            Assert.Empty(opening())
+            Assert.False(File.Exists(copy))
+            Settings.lastCorpGalleryServerCheck = Date.Now.AddHours(-1 - Settings.checkCorpGalleryServerHours)
+            Assert.Contains("1 Corporate Library file(s) updated.", String.Join(" ", opening()))
+            Assert.Contains("Brand cover", Listed(EnabledPane()))
+        Finally
+            Settings.corpGalleryServerLocation = before
+            Settings.checkCorpGalleryServer = False
             If Directory.Exists(Path.GetDirectoryName(copy)) Then Directory.Delete(Path.GetDirectoryName(copy), True)
         End Try
     End Sub

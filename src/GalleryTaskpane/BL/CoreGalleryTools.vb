@@ -155,7 +155,13 @@ Namespace GalleryTaskpane.BL
             ctl.SetContext(_application, _ribbon)
             If forceRefresh OrElse _refreshPending.Contains(_Hwnd) Then
                 _refreshPending.Remove(_Hwnd)
-                ctl.Refresh()
+                Using pb As New MyProgressBar
+                    If ShowProgressWindow Then
+                        pb.Label = "Loading the Library ..."
+                        pb.Show()
+                    End If
+                    ctl.Refresh()
+                End Using
             End If
             UpdateNotificationIcon()
         End Sub
