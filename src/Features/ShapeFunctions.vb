@@ -52,7 +52,7 @@ Namespace Features
         End Function
 
         ''' <summary>The slide, or its no-fly zone, as a rectangle.</summary>
-        Private Function SlideArea(useNoFlyZone As Boolean) As RectangleSingle
+        Friend Function SlideArea(useNoFlyZone As Boolean) As RectangleSingle
             If useNoFlyZone Then Return New RectangleSingle(NoFlyZone.AsRectangle)
             With AddinCore.Appl.ActivePresentation.PageSetup
                 Return New RectangleSingle(0, 0, .SlideWidth, .SlideHeight)

@@ -11,6 +11,11 @@ Namespace GUI
             Dim vm As New vmProofing With {.ShowFindingsBySlide = True}
             vm.LoadRules()
             AddHandler vm.ChangeWindowVisibility, Sub(visible) Visibility = If(visible, Windows.Visibility.Visible, Windows.Visibility.Collapsed)
+            AddHandler vm.ScrollToItemRequested, Sub(sender, e)
+                                                     For Each item In {e.ItemBottom, e.ItemTop}
+                                                         TryCast(ConfigList.ItemContainerGenerator.ContainerFromItem(item), Windows.FrameworkElement)?.BringIntoView()
+                                                     Next
+                                                 End Sub
             DataContext = vm
         End Sub
     End Class

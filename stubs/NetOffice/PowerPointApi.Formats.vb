@@ -201,9 +201,12 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class LineFormat
-        ''' <summary>A line is drawn solid until a dash is chosen.</summary>
+        ''' <summary>A line is drawn solid, without arrowheads (medium sized when one is chosen), until set otherwise.</summary>
         Public Sub New()
             DashStyle = MsoLineDashStyle.msoLineSolid
+            BeginArrowheadStyle = MsoArrowheadStyle.msoArrowheadNone : EndArrowheadStyle = MsoArrowheadStyle.msoArrowheadNone
+            BeginArrowheadLength = MsoArrowheadLength.msoArrowheadLengthMedium : EndArrowheadLength = MsoArrowheadLength.msoArrowheadLengthMedium
+            BeginArrowheadWidth = MsoArrowheadWidth.msoArrowheadWidthMedium : EndArrowheadWidth = MsoArrowheadWidth.msoArrowheadWidthMedium
         End Sub
 
         Friend Sub CopyFrom(o As LineFormat)

@@ -858,6 +858,18 @@ Namespace NetOffice.PowerPointApi
     Partial Public Class TextFrame
         Private _store As TextStore
 
+        ''' <summary>PowerPoint's default insets: 0.1" left and right, 0.05" top and bottom.</summary>
+        Public Sub New()
+            MarginLeft = 7.2F : MarginRight = 7.2F : MarginTop = 3.6F : MarginBottom = 3.6F
+        End Sub
+
+        ''' <summary>The shape the frame belongs to.</summary>
+        Public ReadOnly Property Parent As Object
+            Get
+                Return ParentObject
+            End Get
+        End Property
+
         ''' <summary>The text of the frame: the shape's text when the frame belongs to a shape.</summary>
         Friend ReadOnly Property Store As TextStore
             Get

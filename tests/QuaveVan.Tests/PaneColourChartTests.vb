@@ -326,12 +326,29 @@ Public Class PaneColourChartTests
         Return pres
     End Function
 
-    ''' <summary>The view model as the proofing view makes it, run by the view's Run button.</summary>
-    Private Shared Function Run() As vmProofing
+    ''' <summary>
+    ''' The view model as the proofing view makes it, run by the view's Run button; options (key, value, ...)
+    ''' are set in the Options tab for this run only (the saved settings get their values back).
+    ''' </summary>
+    Private Shared Function Run(ParamArray options As String()) As vmProofing
         Dim vm As New vmProofing With {.ShowFindingsBySlide = True}
         vm.AllSlidesOption = True
+        vm.LoadRules()
+        Dim rows = Enumerable.Range(0, options.Length \ 2).Select(Function(i) vm.Configurations.Single(Function(c) c.Key = options(2 * i))).ToList()
+        Dim saved = rows.Select(Function(c) c.Value).ToList()
+        For i = 0 To rows.Count - 1
+            rows(i).Value = options(2 * i + 1)
+        Next
         vm.RunProofFindings.Execute(Nothing)
+        For i = 0 To rows.Count - 1
+            rows(i).Value = saved(i)
+        Next
+        vm.SaveRuleSelection()
         Return vm
+    End Function
+
+    Private Shared Function Found(vm As vmProofing, ruleId As String) As List(Of FindingItem)
+        Return vm.Rules.SelectMany(Function(c) c.Items).Single(Function(r) r.Id = ruleId).FindingsItems
     End Function
 
     Private Shared Function Groups(cat As FindingCategory) As IEnumerable(Of FindingGroupItem)
@@ -376,6 +393,129 @@ Public Class PaneColourChartTests
         finding.FixCommand.Execute(finding)
         Assert.False(finding.Fixed)
         Assert.Equal(6.0F, small.TextFrame.TextRange.Font.Size)
+    End Sub
+
+    ''' <summary>A fault for each rule the Inspect categories added hold, on three slides.</summary>
+    Private Shared Sub DeckForEveryRule()
+        If Settings.LastSessionMeasurementMetricSet = "" Then Settings.LastSessionMeasurementMetricSet = "False"
+        Dim pres = NewDeck(0)
+        For i = 1 To 3
+            pres.Slides.Add(i, PpSlideLayout.ppLayoutText)
+        Next
+        Dim s1 = pres.Slides(1), s2 = pres.Slides(2), s3 = pres.Slides(3)
+        s1.Shapes.AddLine(10, 300, 200, 300).Line.Weight = 0.1F
+        s1.Shapes.AddLine(10, 320, 200, 320).Line.EndArrowheadStyle = MsoArrowheadStyle.msoArrowheadOval
+        Box(s1, 300, 300, 100, 60, "Rounded").AutoShapeType = MsoAutoShapeType.msoShapeRoundedRectangle
+        Box(s1, 450, 300, 100, 60, "Bordered").Line.Weight = 4
+        s1.Shapes.AddTable(2, 2, 600, 300, 200, 80).Table.Cell(1, 1).Borders(PpBorderType.ppBorderTop).Weight = 4
+        Box(s1, 900, 10, 100, 60, "Past the edge")
+        Box(s1, 305, 380, 100, 60, "Misaligned").TextFrame.TextRange.Text = "Salt and / or pepper"
+        Dim body = s2.Shapes(2)
+        body.TextFrame.TextRange.Text = "First point" & vbCr & "Second point"
+        body.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.RelativeSize = 0.5F
+        body.TextFrame2.TextRange.Paragraphs(1).ParagraphFormat.LeftIndent = 100
+        body.TextFrame.TextRange.Paragraphs(2).LanguageID = MsoLanguageID.msoLanguageIDGerman
+        CObj(s2).SlideShowTransition.EntryEffect = 1793 ' ppEffectFade
+        s3.Shapes(1).TextFrame.TextRange.Text = "Title in Arial"
+        s3.Shapes(1).TextFrame.TextRange.Font.Name = "Arial"
+        ' A picture of noise, which no compression makes small: over 1 MB in the file.
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "noise.png")
+        Dim rnd As New Random(1)
+        Using bmp As New Drawing.Bitmap(600, 600)
+            For x = 0 To 599
+                For y = 0 To 599
+                    bmp.SetPixel(x, y, Drawing.Color.FromArgb(rnd.Next(256), rnd.Next(256), rnd.Next(256)))
+                Next
+            Next
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        s3.Shapes.AddPicture(file, MsoTriState.msoFalse, MsoTriState.msoTrue, 10, 300, 100, 100)
+        Licensed()
+    End Sub
+
+    <Fact>
+    Public Sub EachAddedRuleFindsItsFaultAndEveryOptionBelongsToARule()
+        DeckForEveryRule()
+        Dim vm = Run(vmProofing.Id_FullStopBullet, "True")
+
+        Assert.Equal({"Colors", "Fonts & Titles", "Lines & Outlines", "Layout, Transitions & Animations", "Punctuation & Language",
+                      "Margins, Bullets & Indents", "File size", "Confidentiality"}, vm.Rules.Select(Function(c) c.Name))
+        Dim rules = vm.Rules.SelectMany(Function(c) c.Items).ToList()
+        Assert.All(vm.Configurations, Sub(c) Assert.Contains(c.RuleName, rules.Select(Function(r) r.Id)))
+        Assert.Subset(New HashSet(Of String)(rules.Where(Function(r) r.FindingsItems.Count > 0).Select(Function(r) r.Id)),
+                      New HashSet(Of String) From {"Lines", "LineArrows", "Borders", "TableBorders", "ShapesOutsideBoundary", "ShapeAlignment",
+                      "ShapeCorners", "SlideTransitions", "SlideProofingLanguage", "SlashSpacing", "FullStopBullet", "BulletSize", "Indents",
+                      "LargeImages", "LayoutStyles"})
+
+        ' Fixes that rewrite text find their paragraph again: the full stop goes after "First point", and back off.
+        Dim stop1 = Found(vm, "FullStopBullet").Single(Function(f) f.Name = """First point""")
+        stop1.FixCommand.Execute(stop1)
+        Assert.Equal("First point." & vbCr & "Second point", stop1.Shape.TextFrame.TextRange.Text)
+        stop1.FixCommand.Execute(stop1)
+        Assert.Equal("First point" & vbCr & "Second point", stop1.Shape.TextFrame.TextRange.Text)
+        Dim slash = Found(vm, "SlashSpacing").Single()
+        slash.FixCommand.Execute(slash)
+        Assert.Equal("Salt and/or pepper", slash.Shape.TextFrame.TextRange.Text)
+        Dim fade = Found(vm, "SlideTransitions").Single()
+        fade.FixCommand.Execute(fade)
+        Assert.Equal(0, CObj(fade.Slide).SlideShowTransition.EntryEffect)
+    End Sub
+
+    <Fact>
+    Public Sub TheMarginAndBoundaryOptionsChangeWhatIsFoundAndHowItIsFixed()
+        Dim nfz = {"AutoNoFlyZone", "noFlyZoneLeftOffset", "noFlyZoneRightOffset", "noFlyZoneTopOffset", "noFlyZoneBottomOffset"}
+        Dim saved = nfz.Select(Function(n) Settings(n)).ToList()
+        Try
+            Settings.AutoNoFlyZone = False
+            For Each n In nfz.Skip(1)
+                Settings(n) = 50.0F
+            Next
+            Dim sld = NewDeck().Slides(1)
+            Dim narrow = Box(sld, 100, 100, 200, 100, "Narrow")
+            Global.QuaveVan.Margins.BL.MarginsLogic.SetMargin(narrow, Settings.MarginsNew.Narrow)
+            Dim nearEdge = Box(sld, 20, 200, 100, 50, "Near the edge")
+            Dim wide = Box(sld, -10, 300, 1000, 50, "Too wide")
+            Licensed()
+
+            Dim vm = Run(vmProofing.Id_ShapeMargins, "Normal", vmProofing.Id_ShapeOutsideBoundary, "Slide", vmProofing.Id_ShapeOutsideBoundarySqueeze, "False")
+            Assert.Equal("Margins Narrow → Normal", Found(vm, "ShapeMargins").Single(Function(f) f.Shape Is narrow).GroupName)
+            Dim outside = Found(vm, "ShapesOutsideBoundary").Single()
+            Assert.Equal({"Shape outside Slide → move inside", "Too wide"}, {outside.GroupName, outside.Name})
+            outside.FixCommand.Execute(outside)
+            Assert.Equal({0.0F, 1000.0F}, {wide.Left, wide.Width})
+            outside.FixCommand.Execute(outside)
+            Assert.Equal(-10.0F, wide.Left)
+
+            vm = Run(vmProofing.Id_ShapeMargins, "Narrow", vmProofing.Id_ShapeOutsideBoundary, "No Fly Zone", vmProofing.Id_ShapeOutsideBoundarySqueeze, "True")
+            Assert.DoesNotContain(Found(vm, "ShapeMargins"), Function(f) f.Shape Is narrow)
+            Dim groups = Found(vm, "ShapesOutsideBoundary").ToDictionary(Function(f) f.Name, Function(f) f.GroupName)
+            Assert.Equal("Shape outside No Fly Zone → move inside", groups("Near the edge"))
+            Assert.Equal("Shape outside No Fly Zone → squeeze inside", groups("Too wide"))
+            Dim squeeze = Found(vm, "ShapesOutsideBoundary").Single(Function(f) f.Shape Is wide)
+            squeeze.FixCommand.Execute(squeeze)
+            Assert.Equal({50.0F, 860.0F}, {wide.Left, wide.Width})
+        Finally
+            For i = 0 To nfz.Length - 1
+                Settings(nfz(i)) = saved(i)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextInAnotherFontThanItsLayoutIsFoundAndGetsTheLayoutsFont()
+        Dim sld = NewDeck(0).Slides.Add(1, PpSlideLayout.ppLayoutText)
+        Dim title = sld.Shapes(1).TextFrame.TextRange, body = sld.Shapes(2).TextFrame.TextRange
+        title.Text = "Title in Arial"
+        title.Font.Name = "Arial"
+        body.Text = "2024"
+        body.Font.Size = 40
+        Licensed()
+
+        Dim styles = Found(Run(), "LayoutStyles").OrderBy(Function(f) f.GroupName).ToList()
+        Assert.Equal({"Numbers found", "Styles removed for linked master layout from Slide Title"}, styles.Select(Function(f) f.GroupName))
+        styles.ForEach(Sub(f) f.FixCommand.Execute(f))
+        Assert.Equal("Calibri Light", title.Font.Name)
+        Assert.Equal(28.0F, body.Font.Size)
     End Sub
 #End Region
 

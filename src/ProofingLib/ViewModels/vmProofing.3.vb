@@ -171,11 +171,13 @@ Namespace ProofingLib.ViewModels
                 ' ends the scan of the remaining slides.
                 rs.SlideCollection.Slides.All(Function(slideItem As SlideWithMetadata) As Boolean
                                                   For Each shp As Shape In slideItem.Slide.Shapes
+                                                      CheckShapeLine(rs, shp, slideItem.Slide, lineWeight, dash)
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
                                                               Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
+                                                                  CheckShapeLine(rs, sh, slideItem.Slide, lineWeight, dash)
                                                               Next
                                                           End If
                                                       End If
@@ -359,11 +361,13 @@ Namespace ProofingLib.ViewModels
 
                 rs.SlideCollection.Slides.All(Function(slideItem As SlideWithMetadata) As Boolean
                                                   For Each shp As Shape In slideItem.Slide.Shapes
+                                                      CheckShapeCorner(rs, shp, slideItem.Slide, corner, CommonBL.IsMetric)
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
                                                               Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
+                                                                  CheckShapeCorner(rs, sh, slideItem.Slide, corner, CommonBL.IsMetric)
                                                               Next
                                                           End If
                                                       End If
@@ -386,11 +390,13 @@ Namespace ProofingLib.ViewModels
                 Dim borderDash As Integer = ShapeDash.ToId(Me.FindConfigItemByKey(Id_BorderDash).Value)
                 rs.SlideCollection.Slides.All(Function(slideItem As SlideWithMetadata) As Boolean
                                                   For Each shp As Shape In slideItem.Slide.Shapes
+                                                      CheckShapeBorder(rs, shp, slideItem.Slide, borderWeight, borderDash)
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
                                                               Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
+                                                                  CheckShapeBorder(rs, sh, slideItem.Slide, borderWeight, borderDash)
                                                               Next
                                                           End If
                                                       End If
@@ -412,11 +418,13 @@ Namespace ProofingLib.ViewModels
                 Dim dash As Integer = ShapeDash.ToId(Me.FindConfigItemByKey(Id_TableBorderDash).Value)
                 rs.SlideCollection.Slides.All(Function(slideItem As SlideWithMetadata) As Boolean
                                                   For Each shp As Shape In slideItem.Slide.Shapes
+                                                      If shp.HasTable Then CheckTableBorder(rs, shp, slideItem.Slide, weight, dash)
                                                       'Try check shape in group
                                                       If ShapeAlternativeExtensions.Type(shp) = 6 Then
                                                           If Not ShapeExtensions.IsLine(shp) Then
                                                               Dim groupShapes As GroupShapes = ShapeExtensions.GroupItems(shp)
                                                               For Each sh As Shape In groupShapes
+                                                                  If sh.HasTable Then CheckTableBorder(rs, sh, slideItem.Slide, weight, dash)
                                                               Next
                                                           End If
                                                       End If
@@ -441,6 +449,7 @@ Namespace ProofingLib.ViewModels
                 Dim maxSize As Single = Me.FindConfigItemByKey(Id_MaxBulletSize).Value / 100
                 rs.SlideCollection.Slides.All(Function(slideItem As SlideWithMetadata) As Boolean
                                                   For Each shp As Shape In slideItem.Slide.Shapes
+                                                      If shp.HasTextFrame AndAlso shp.TextFrame.HasText Then CheckShapeBulletSize(rs, shp, slideItem.Slide, minSize, maxSize)
                                                   Next
                                                   Return rs.Continue
                                               End Function)

@@ -108,7 +108,8 @@ Namespace ProofingLib.ViewModels
                                                     ' LeftIndent and FirstLineIndent for the paragraph.
                                                     Dim para As TextRange2 = shape.TextFrame2.TextRange.Paragraphs(p)
 
-                                                    If .15 Then
+                                                    ' Only paragraphs more than .15pt from their target indents are recorded.
+                                                    If Math.Abs(para.ParagraphFormat.LeftIndent - indentBullets(para.IndentLevel)) > .15 OrElse Math.Abs(para.ParagraphFormat.FirstLineIndent + bulletGap(para.ParagraphFormat.Bullet.Type)) > .15 Then
                                                         Dim indentLevel As Integer = para.IndentLevel
                                                         ' When the NoBulletListIndent setting is true,
                                                         ' nothing is recorded, so this rule reports no
@@ -499,7 +500,22 @@ Namespace ProofingLib.ViewModels
                                          Not shape.PlaceholderFormat.ContainedType = PpPlaceholderType.ppPlaceholderFooter) Then
 
                                         Dim slide As Slide = shape.Parent
-
+                                        For p = 1 To shape.TextFrame.TextRange.Paragraphs.Count
+                                            Dim para = shape.TextFrame.TextRange.Paragraphs(p).TrimText()
+                                            If para.ParagraphFormat.Bullet.Visible = MsoTriState.msoTrue AndAlso para.Text <> "" AndAlso para.Text.EndsWith(".") <> includeFullStop Then
+                                                AddFinding(rs, New FindingItem With {
+                                                    .GroupName = If(includeFullStop, "Bullet point without full stop → add", "Bullet point with full stop → remove"),
+                                                    .Name = $"""{para.Text.Truncate(MaxTruncateText, True)}""",
+                                                    .SortName = $"{CStr(slide.SlideNumber).PadLeft(5, "0"c)} {shape.UniqueNameLocationId} ({p.ToString.PadLeft(4, "0"c)})",
+                                                    .Slide = slide,
+                                                    .Shape = shape,
+                                                    .TextRange = para,
+                                                    .Metadata = p,
+                                                    .FixCommand = New ActionCommand(AddressOf Fix_BulletFullStop),
+                                                    .ShowMenuOptions = FindingItem.MenuOptions.Fix,
+                                                    .CanUndo = True})
+                                            End If
+                                        Next
                                     End If
                                 End If
 
@@ -584,7 +600,20 @@ Namespace ProofingLib.ViewModels
 
                 rs.SlideCollection.Slides.All(
                     Function(slide)
-
+                        ' Read late-bound, as PowerPoint offers it; 0 is ppEffectNone.
+                        Dim effect As Integer = CObj(slide.Slide).SlideShowTransition.EntryEffect
+                        If effect <> 0 Then
+                            AddFinding(rs, New FindingItem With {
+                                .GroupName = "Slide transition → none",
+                                .Name = $"Slide {slide.Slide.SlideNumber} {slide.SlideTitle.TruncateMiddle(MaxTruncateMid)}",
+                                .SortName = CStr(slide.Slide.SlideNumber).PadLeft(5, "0"c),
+                                .Slide = slide.Slide,
+                                .Before = effect,
+                                .After = 0,
+                                .FixCommand = New ActionCommand(AddressOf Fix_SlideTransition),
+                                .ShowMenuOptions = FindingItem.MenuOptions.Fix,
+                                .CanUndo = True})
+                        End If
                         Return True
                     End Function)
 

@@ -274,11 +274,40 @@ Namespace ProofingLib.ViewModels
             End Try
         End Function
 
+        ''' <summary>
+        ''' Slide title text whose font is not the slide master's title font (FontManager's
+        ''' FontSlideTitle).
+        ''' </summary>
         Private Sub Find_PresentationFontFamilies(rs As RuleSlides)
+            Try
+                Dim rfs As RunsStatistics = FontManager(rs)
+                If rfs?.FontSlideTitle Is Nothing Then Exit Sub
+                For Each pItem As FontItem In rfs.RunsItems.Where(Function(i) i.IsTitleShape AndAlso i.Name <> rfs.FontSlideTitle)
+                    AddFinding(rs, New FindingItem With
+                                        {
+                                        .GroupName = $"Title font name: {pItem.Name} → {rfs.FontSlideTitle}",
+                                        .Name = $"""{StringExtensions.Truncate(pItem.Run.Text, MaxTruncateText, True)}""",
+                                        .Slide = pItem.Slide,
+                                        .Shape = pItem.Shape,
+                                        .SortName = $" {CStr(pItem.Slide.SlideNumber).PadLeft(5, "0"c)} {pItem.Shape.UniqueNameLocationId} ",
+                                        .TextRange = pItem.Run,
+                                        .ShowMenuOptions = FindingItem.MenuOptions.Fix,
+                                        .CanUndo = True,
+                                        .Before = pItem.Name,
+                                        .After = rfs.FontSlideTitle,
+                                        .FixCommand = New ActionCommand(AddressOf Fix_PresentationFontFamilies)
+                                        })
+                Next
+            Catch ex As System.Exception
+                Call CommonBL.SaveLog("ERROR", LogType.Proofing, "Find_PresentationFontFamilies " & ex.ToString, False)
+            End Try
         End Sub
 
         Private Sub Fix_PresentationFontFamilies(actionCmd As ActionCommand)
-
+            Dim fi = actionCmd.FindingItem
+            If Not CheckShapeSlideExists(fi) Then Exit Sub
+            fi.TextRange.Font.Name = If(fi.Fixed, fi.Before, fi.After)
+            fi.Fixed = Not fi.Fixed
         End Sub
 
         ''' <summary>

@@ -181,6 +181,11 @@ Namespace ProofingLib.ViewModels
                 Rules.Clear()
                 Rules.Add(Rules_Colors("Colors", "100"))
                 Rules.Add(Rules_FontsTitle("Fonts & Titles", "200"))
+                Rules.Add(Rules_LinesOutlines("Lines & Outlines", "300"))
+                Rules.Add(Rules_LayoutTransitions("Layout, Transitions & Animations", "400"))
+                Rules.Add(Rules_PunctuationLanguage("Punctuation & Language", "500"))
+                Rules.Add(Rules_MarginsBulletsIndents("Margins, Bullets & Indents", "600"))
+                Rules.Add(Rules_FileSize("File size", "700"))
                 Rules.Add(Rules_Confidentiality("Confidentiality", "900"))
                 ConfigRules = New RuleManagement
                 ConfigPriorityRules = New RuleManagement

@@ -202,6 +202,8 @@ Namespace ProofingLib.ViewModels
                                                     .RunRule = True,
                                                     .FindingCommand = New ActionCommand(AddressOf Find_SlideTitles),
                                                     .HasConfig = True, .Parent = category})
+            AddRule(category, Id_RuleSlideTitleFonts, "Slide title fonts", "300", "Finds slide titles whose font is not the slide master's title font", AddressOf Find_PresentationFontFamilies)
+            AddRule(category, Id_RuleLayoutStyles, "Layout styles", "400", "Finds text whose font is not the one of its placeholder on the slide layout", AddressOf Find_ColorPaletteConformity)
             Return category
         End Function
 
@@ -402,6 +404,8 @@ Namespace ProofingLib.ViewModels
                                                                If Not s.HasTextFrame Then CheckShapeColorFill(rs, s, slide)
                                                            Case Id_RuleShapesOutsideBoundary
                                                                CheckShapeOutsideBoundary(rs, s, slide)
+                                                           Case Id_RuleCellMargins
+                                                               If s.HasTable Then s.Table.Cells().ForEach(Sub(c) CheckMarginsShape(rs, c.Shape, slide, True))
                                                        End Select
                                                        Return True
                                                    End Function)
