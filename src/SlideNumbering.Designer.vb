@@ -20,15 +20,12 @@ Partial Class SlideNumbering
     Private Sub InitializeComponent()
         Me.lblFormat = New System.Windows.Forms.Label()
         Me.cbFormat = New System.Windows.Forms.ComboBox()
-        Me.lblStart = New System.Windows.Forms.Label()
-        Me.nudStart = New System.Windows.Forms.NumericUpDown()
-        Me.chkSkipFirst = New System.Windows.Forms.CheckBox()
-        Me.chkAutoUpdate = New System.Windows.Forms.CheckBox()
+        Me.chkShowOnTitle = New System.Windows.Forms.CheckBox()
+        Me.chkSkipHidden = New System.Windows.Forms.CheckBox()
         Me.btnApplyAll = New System.Windows.Forms.Button()
         Me.btnApplySelected = New System.Windows.Forms.Button()
         Me.btnRemove = New System.Windows.Forms.Button()
         Me.btnClose = New System.Windows.Forms.Button()
-        CType(Me.nudStart, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'lblFormat
@@ -40,45 +37,27 @@ Partial Class SlideNumbering
         '
         'cbFormat
         '
-        Me.cbFormat.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbFormat.Items.AddRange(New Object() {"1", "1 / 10", "1 of 10", "Page 1", "Page 1 of 10"})
+        Me.cbFormat.Items.AddRange(New Object() {"#", "# / ##", "# of ##", "Page #", "Page # of ##"})
         Me.cbFormat.Location = New System.Drawing.Point(110, 14)
         Me.cbFormat.Name = "cbFormat"
         Me.cbFormat.Size = New System.Drawing.Size(150, 21)
         Me.cbFormat.TabIndex = 0
         '
-        'lblStart
+        'chkShowOnTitle
         '
-        Me.lblStart.AutoSize = True
-        Me.lblStart.Location = New System.Drawing.Point(12, 47)
-        Me.lblStart.Name = "lblStart"
-        Me.lblStart.Text = "Start numbering at"
+        Me.chkShowOnTitle.AutoSize = True
+        Me.chkShowOnTitle.Location = New System.Drawing.Point(15, 76)
+        Me.chkShowOnTitle.Name = "chkShowOnTitle"
+        Me.chkShowOnTitle.TabIndex = 2
+        Me.chkShowOnTitle.Text = "Number title slides"
         '
-        'nudStart
+        'chkSkipHidden
         '
-        Me.nudStart.Location = New System.Drawing.Point(110, 44)
-        Me.nudStart.Maximum = New Decimal(New Integer() {9999, 0, 0, 0})
-        Me.nudStart.Name = "nudStart"
-        Me.nudStart.Size = New System.Drawing.Size(60, 22)
-        Me.nudStart.TabIndex = 1
-        Me.nudStart.Value = New Decimal(New Integer() {1, 0, 0, 0})
-        '
-        'chkSkipFirst
-        '
-        Me.chkSkipFirst.AutoSize = True
-        Me.chkSkipFirst.Location = New System.Drawing.Point(15, 76)
-        Me.chkSkipFirst.Name = "chkSkipFirst"
-        Me.chkSkipFirst.TabIndex = 2
-        Me.chkSkipFirst.Text = "Don't number the first slide"
-        '
-        'chkAutoUpdate
-        '
-        Me.chkAutoUpdate.AutoSize = True
-        Me.chkAutoUpdate.Checked = True
-        Me.chkAutoUpdate.Location = New System.Drawing.Point(15, 100)
-        Me.chkAutoUpdate.Name = "chkAutoUpdate"
-        Me.chkAutoUpdate.TabIndex = 3
-        Me.chkAutoUpdate.Text = "Update numbers when slides are added, moved or deleted"
+        Me.chkSkipHidden.AutoSize = True
+        Me.chkSkipHidden.Location = New System.Drawing.Point(15, 100)
+        Me.chkSkipHidden.Name = "chkSkipHidden"
+        Me.chkSkipHidden.TabIndex = 3
+        Me.chkSkipHidden.Text = "Skip hidden slides"
         '
         'btnApplyAll
         '
@@ -121,10 +100,8 @@ Partial Class SlideNumbering
         Me.ClientSize = New System.Drawing.Size(384, 172)
         Me.Controls.Add(Me.lblFormat)
         Me.Controls.Add(Me.cbFormat)
-        Me.Controls.Add(Me.lblStart)
-        Me.Controls.Add(Me.nudStart)
-        Me.Controls.Add(Me.chkSkipFirst)
-        Me.Controls.Add(Me.chkAutoUpdate)
+        Me.Controls.Add(Me.chkShowOnTitle)
+        Me.Controls.Add(Me.chkSkipHidden)
         Me.Controls.Add(Me.btnApplyAll)
         Me.Controls.Add(Me.btnApplySelected)
         Me.Controls.Add(Me.btnRemove)
@@ -136,17 +113,14 @@ Partial Class SlideNumbering
         Me.Name = "SlideNumbering"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Slide Numbering"
-        CType(Me.nudStart, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
     End Sub
 
     Friend WithEvents lblFormat As System.Windows.Forms.Label
     Friend WithEvents cbFormat As System.Windows.Forms.ComboBox
-    Friend WithEvents lblStart As System.Windows.Forms.Label
-    Friend WithEvents nudStart As System.Windows.Forms.NumericUpDown
-    Friend WithEvents chkSkipFirst As System.Windows.Forms.CheckBox
-    Friend WithEvents chkAutoUpdate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShowOnTitle As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSkipHidden As System.Windows.Forms.CheckBox
     Friend WithEvents btnApplyAll As System.Windows.Forms.Button
     Friend WithEvents btnApplySelected As System.Windows.Forms.Button
     Friend WithEvents btnRemove As System.Windows.Forms.Button

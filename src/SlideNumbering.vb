@@ -1,26 +1,23 @@
 Option Compare Text
 
-Imports Newtonsoft.Json.Linq
 Imports NetOffice.OfficeApi.Enums
 Imports NetOffice.PowerPointApi
 Imports NetOffice.PowerPointApi.Enums
 
 ''' <summary>
-''' The slide numbering dialog and its engine. A numbered presentation carries its settings in a
-''' presentation tag; each numbered slide carries a slide tag and a number text box, which are
+''' The slide numbering dialog and its engine. A numbered presentation carries its settings in
+''' presentation tags (format, hidden slides skipped, title slides unnumbered, applied to all); each
+''' numbered slide carries the slide numbering tag and a number text box tagged the same, which are
 ''' renumbered when slides are added, moved or deleted and before saving or printing.
 ''' </summary>
 Public Class SlideNumbering
     Inherits Common.DefaultDialog
 
-    Friend Const PresentationTag As String = "PPSLIDENUMBERING"
-    Friend Const SlideTag As String = "PPSLIDENUMBERED"
-    Friend Const ShapeTag As String = "PPSLIDENUMBER"
-    Private Shared ReadOnly Formats() As String = {"{0}", "{0} / {1}", "{0} of {1}", "Page {0}", "Page {0} of {1}"}
+    Private Shared ReadOnly PresentationTags() As String = {TagConstants.SlideNumbering_TagSlideNumberOn, TagConstants.SlideNumbering_TagSlideNumberApplyAll,
+        TagConstants.SlideNumbering_TagSlideNumberFormat, TagConstants.SlideNumbering_TagSkipHiddenSlide, TagConstants.SlideNumbering_TagSlideNumberHidden}
 
     Public Sub New()
         InitializeComponent()
-        cbFormat.SelectedIndex = 0
     End Sub
 
     ''' <summary>
@@ -48,33 +45,22 @@ Public Class SlideNumbering
         Get
             Try
                 Dim pres As Presentation = TargetPresentation
-                Return pres IsNot Nothing AndAlso pres.Tags(PresentationTag) <> ""
+                Return pres IsNot Nothing AndAlso pres.Tags(TagConstants.SlideNumbering_TagSlideNumberOn) = "Y"
             Catch ex As Exception
                 Return False
             End Try
         End Get
     End Property
 
-    Private Shared Function ReadSettings(pres As Presentation) As JObject
-        Dim json As String = pres.Tags(PresentationTag)
-        If json <> "" Then
-            Try
-                Return JObject.Parse(json)
-            Catch ex As Exception
-            End Try
-        End If
-        Return New JObject From {{"Format", 0}, {"Start", 1}, {"SkipFirst", False}, {"AutoUpdate", True}, {"Mode", "All"}}
-    End Function
-
     Private Sub SlideNumbering_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim pres As Presentation = TargetPresentation
         If pres Is Nothing Then Exit Sub
-        Dim settings As JObject = ReadSettings(pres)
-        cbFormat.SelectedIndex = Math.Max(0, Math.Min(Formats.Length - 1, CInt(settings("Format"))))
-        nudStart.Value = Math.Max(nudStart.Minimum, Math.Min(nudStart.Maximum, CInt(settings("Start"))))
-        chkSkipFirst.Checked = CBool(settings("SkipFirst"))
-        chkAutoUpdate.Checked = CBool(settings("AutoUpdate"))
-        btnRemove.Enabled = ActiveTaggedPres
+        ' A numbered presentation opens with its own settings, any other with the defaults in Settings.
+        Dim tagged As Boolean = ActiveTaggedPres
+        cbFormat.Text = If(tagged, pres.Tags(TagConstants.SlideNumbering_TagSlideNumberFormat), My.Settings.slideNumberFormatDefault)
+        chkShowOnTitle.Checked = If(tagged, pres.Tags(TagConstants.SlideNumbering_TagSlideNumberHidden) <> "Y", CBool(My.Settings.slideNumberShowOnTitleDefault))
+        chkSkipHidden.Checked = If(tagged, pres.Tags(TagConstants.SlideNumbering_TagSkipHiddenSlide) = "Y", My.Settings.slideNumberSkipHiddenSlidesDefault)
+        btnRemove.Enabled = tagged
     End Sub
 
     Private Sub btnApplyAll_Click(sender As Object, e As EventArgs) Handles btnApplyAll.Click
@@ -96,17 +82,19 @@ Public Class SlideNumbering
         Dim pres As Presentation = TargetPresentation
         If pres Is Nothing Then Exit Sub
         For i As Integer = 1 To pres.Slides.Count
-            pres.Slides(i).Tags.Delete(SlideTag)
+            pres.Slides(i).Tags.Delete(TagConstants.SlideNumbering_TagPrefix)
             RemoveNumberShape(pres.Slides(i))
         Next
-        pres.Tags.Delete(PresentationTag)
+        For Each name As String In PresentationTags
+            pres.Tags.Delete(name)
+        Next
         Close()
     End Sub
 
     ''' <summary>
     ''' ApplyAll numbers every slide and ApplySelected the slides in slides (a SlideRange), with
     ''' the dialog's settings; the other modes renumber the slides already numbered, the event
-    ''' modes only while automatic updates are on.
+    ''' modes only while automatic updates are on in Settings.
     ''' </summary>
     Public Sub Apply(source As UpdateMode, slides As Object)
         Dim pres As Presentation = TargetPresentation
@@ -120,19 +108,21 @@ Public Class SlideNumbering
                         selected.Add(range(i).SlideID)
                     Next
                 End If
-                Dim settings As New JObject From {{"Format", Math.Max(0, cbFormat.SelectedIndex)}, {"Start", CInt(nudStart.Value)}, {"SkipFirst", chkSkipFirst.Checked},
-                    {"AutoUpdate", chkAutoUpdate.Checked}, {"Mode", If(source = UpdateMode.ApplyAll, "All", "Selected")}}
-                pres.Tags.Add(PresentationTag, settings.ToString(Newtonsoft.Json.Formatting.None))
+                pres.Tags.Add(TagConstants.SlideNumbering_TagSlideNumberOn, "Y")
+                pres.Tags.Add(TagConstants.SlideNumbering_TagSlideNumberApplyAll, If(source = UpdateMode.ApplyAll, "Y", "N"))
+                pres.Tags.Add(TagConstants.SlideNumbering_TagSlideNumberFormat, cbFormat.Text)
+                pres.Tags.Add(TagConstants.SlideNumbering_TagSkipHiddenSlide, If(chkSkipHidden.Checked, "Y", "N"))
+                pres.Tags.Add(TagConstants.SlideNumbering_TagSlideNumberHidden, If(chkShowOnTitle.Checked, "N", "Y"))
                 For i As Integer = 1 To pres.Slides.Count
                     Dim sl As Slide = pres.Slides(i)
                     If source = UpdateMode.ApplyAll OrElse selected.Contains(sl.SlideID) Then
-                        sl.Tags.Add(SlideTag, "Y")
+                        sl.Tags.Add(TagConstants.SlideNumbering_TagPrefix, "Y")
                     ElseIf source = UpdateMode.ApplySelected AndAlso selected.Count > 0 Then
-                        sl.Tags.Delete(SlideTag)
+                        sl.Tags.Delete(TagConstants.SlideNumbering_TagPrefix)
                     End If
                 Next
             Case UpdateMode.OnChangeEvent, UpdateMode.OnOpenEvent
-                If Not UpdateDuringEvents OrElse Not CBool(ReadSettings(pres)("AutoUpdate")) Then Exit Sub
+                If Not UpdateDuringEvents OrElse Not My.Settings.slideNumberAutoUpdate Then Exit Sub
         End Select
         Renumber(pres)
     End Sub
@@ -142,29 +132,32 @@ Public Class SlideNumbering
     ''' </summary>
     Public Sub ApplySlideNumber(presentation As Presentation)
         Dim pres As Presentation = If(presentation, TargetPresentation)
-        If pres Is Nothing OrElse pres.Tags(PresentationTag) = "" Then Exit Sub
-        If CStr(ReadSettings(pres)("Mode")) = "All" Then
+        If pres Is Nothing OrElse pres.Tags(TagConstants.SlideNumbering_TagSlideNumberOn) <> "Y" Then Exit Sub
+        If pres.Tags(TagConstants.SlideNumbering_TagSlideNumberApplyAll) = "Y" Then
             For i As Integer = 1 To pres.Slides.Count
-                pres.Slides(i).Tags.Add(SlideTag, "Y")
+                pres.Slides(i).Tags.Add(TagConstants.SlideNumbering_TagPrefix, "Y")
             Next
         End If
         Renumber(pres)
     End Sub
 
     ''' <summary>
-    ''' Writes each numbered slide's number from its position: slide i shows i + start - 1, with
-    ''' the total counted the same way. With SkipFirst the first slide shows no number.
+    ''' Writes each numbered slide's number from its position in the format, # standing for the
+    ''' slide's number and ## for the total. Skipped hidden slides are left out of both and show
+    ''' no number; title slides show none unless the title-slide choice says so.
     ''' </summary>
     Private Shared Sub Renumber(pres As Presentation)
-        Dim settings As JObject = ReadSettings(pres)
-        Dim fmt As String = Formats(Math.Max(0, Math.Min(Formats.Length - 1, CInt(settings("Format")))))
-        Dim start As Integer = CInt(settings("Start"))
-        Dim skipFirst As Boolean = CBool(settings("SkipFirst"))
-        Dim total As Integer = pres.Slides.Count + start - 1
+        Dim fmt As String = pres.Tags(TagConstants.SlideNumbering_TagSlideNumberFormat)
+        Dim skipHidden As Boolean = pres.Tags(TagConstants.SlideNumbering_TagSkipHiddenSlide) = "Y"
+        Dim showOnTitle As Boolean = pres.Tags(TagConstants.SlideNumbering_TagSlideNumberHidden) <> "Y"
+        Dim counted As New List(Of Integer)
+        For i As Integer = 1 To pres.Slides.Count
+            If Not (skipHidden AndAlso pres.Slides(i).SlideShowTransition.Hidden = MsoTriState.msoTrue) Then counted.Add(i)
+        Next
         For i As Integer = 1 To pres.Slides.Count
             Dim sl As Slide = pres.Slides(i)
-            If sl.Tags(SlideTag) = "Y" AndAlso Not (skipFirst AndAlso i = 1) Then
-                Dim text As String = String.Format(fmt, i + start - 1, total)
+            If sl.Tags(TagConstants.SlideNumbering_TagPrefix) = "Y" AndAlso counted.Contains(i) AndAlso (showOnTitle OrElse sl.Layout <> PpSlideLayout.ppLayoutTitle) Then
+                Dim text As String = fmt.Replace("##", CStr(counted.Count)).Replace("#", CStr(counted.IndexOf(i) + 1))
                 Dim shp As Shape = FindNumberShape(sl)
                 If shp Is Nothing Then shp = AddNumberShape(pres, sl)
                 If shp.TextFrame.TextRange.Text <> text Then shp.TextFrame.TextRange.Text = text
@@ -176,14 +169,14 @@ Public Class SlideNumbering
 
     Private Shared Function FindNumberShape(sl As Slide) As Shape
         For i As Integer = 1 To sl.Shapes.Count
-            If sl.Shapes(i).Tags(ShapeTag) = "Y" Then Return sl.Shapes(i)
+            If sl.Shapes(i).Tags(TagConstants.SlideNumbering_TagPrefix) = "Y" Then Return sl.Shapes(i)
         Next
         Return Nothing
     End Function
 
     Private Shared Sub RemoveNumberShape(sl As Slide)
         For i As Integer = sl.Shapes.Count To 1 Step -1
-            If sl.Shapes(i).Tags(ShapeTag) = "Y" Then sl.Shapes(i).Delete()
+            If sl.Shapes(i).Tags(TagConstants.SlideNumbering_TagPrefix) = "Y" Then sl.Shapes(i).Delete()
         Next
     End Sub
 
@@ -192,7 +185,7 @@ Public Class SlideNumbering
         Dim h As Single = 24
         Dim shp As Shape = sl.Shapes.AddTextbox(MsoTextOrientation.msoTextOrientationHorizontal, pres.PageSetup.SlideWidth - w - 24, pres.PageSetup.SlideHeight - h - 12, w, h)
         shp.Name = "Slide Number"
-        shp.Tags.Add(ShapeTag, "Y")
+        shp.Tags.Add(TagConstants.SlideNumbering_TagPrefix, "Y")
         shp.TextFrame.WordWrap = MsoTriState.msoFalse
         shp.TextFrame.TextRange.ParagraphFormat.Alignment = PpParagraphAlignment.ppAlignRight
         shp.TextFrame.TextRange.Font.Size = 12

@@ -741,6 +741,20 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
+        ''' <summary>The layout's kind, from the name Slides.Add gives each kind; any other layout is a custom one.</summary>
+        Public ReadOnly Property Layout As PpSlideLayout
+            Get
+                Select Case CustomLayout?.Name
+                    Case "Title Slide" : Return PpSlideLayout.ppLayoutTitle
+                    Case "Title and Content" : Return PpSlideLayout.ppLayoutText
+                    Case "Title Only" : Return PpSlideLayout.ppLayoutTitleOnly
+                    Case "Blank" : Return PpSlideLayout.ppLayoutBlank
+                    Case "Two Content" : Return PpSlideLayout.ppLayoutTwoObjects
+                    Case Else : Return PpSlideLayout.ppLayoutCustom
+                End Select
+            End Get
+        End Property
+
         ''' <summary>Setting it moves the slide to the design's layout of the same name (or its first). The stand-in holds one
         ''' design a presentation: a design of another presentation brings its theme (colours and fonts) to this one's.</summary>
         Public Property Design As Design

@@ -1,6 +1,6 @@
 ' Stand-in for PowerPoint's .pptx reading and writing (Presentations.Open, Presentation.Save/SaveAs/SaveCopyAs,
 ' Slides.InsertFromFile): the package through DocumentFormat.OpenXml, the part XML through System.Xml.Linq.
-' Mapped: slide size, theme colours and fonts, layouts by name, slides, shapes (id, name, position and size,
+' Mapped: slide size, theme colours and fonts, layouts by name, slides (and whether hidden), shapes (id, name, position and size,
 ' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
 ' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
 ' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
@@ -105,7 +105,9 @@ Namespace NetOffice.PowerPointApi
                     Dim layout = If(s.CustomLayout IsNot Nothing AndAlso layoutParts.ContainsKey(s.CustomLayout), s.CustomLayout, pres.LayoutByName(If(s.CustomLayout?.Name, "Blank")))
                     If Not layoutParts.ContainsKey(layout) Then layout = layoutParts.Keys.First()
                     sp.AddPart(layoutParts(layout))
-                    WriteXml(sp, SlideXml("sld", s.Shapes, s.Tags, sp, Nothing))
+                    Dim sx = SlideXml("sld", s.Shapes, s.Tags, sp, Nothing)
+                    If s.SlideShowTransition.Hidden = MsoTriState.msoTrue Then sx.SetAttributeValue("show", 0)
+                    WriteXml(sp, sx)
                     If s.Notes IsNot Nothing Then
                         If notesMaster Is Nothing Then
                             notesMaster = pp.AddNewPart(Of NotesMasterPart)()
@@ -414,6 +416,7 @@ Namespace NetOffice.PowerPointApi
                     pres.NextSlideId = Math.Max(pres.NextSlideId, s.SlideIdValue + 1)
                     pres.Slides.InnerList.Add(s)
                     Dim x = ReadXml(sp)
+                    If {"0", "false"}.Contains(CStr(x.Attribute("show"))) Then s.SlideShowTransition.Hidden = MsoTriState.msoTrue
                     ReadTree(x.Element(NsP + "cSld")?.Element(NsP + "spTree"), sp, s.Shapes, layout)
                     ReadTags(x.Element(NsP + "cSld")?.Element(NsP + "custDataLst"), sp, s.Tags)
                     Dim notesBody = If(sp.NotesSlidePart Is Nothing, Nothing, ReadXml(sp.NotesSlidePart).Descendants(NsP + "ph").FirstOrDefault(Function(ph) CStr(ph.Attribute("type")) = "body"))

@@ -488,6 +488,23 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
+    ' J23, J77: a numbered slide is saved to the library without its number box.
+    <Fact>
+    Public Sub ANumberedSlideSavedToTheLibraryLeavesItsNumberBehind()
+        Dim a = App
+        Delete(CommonBL.shapesGalleryPathPPTFile)
+        Try
+            Dim pane = PaneOnNewDeck()
+            SlideAndDeckTests.NumberActiveDeck("#")
+            Replying(Sub() pane.BtnSaveShape.PerformClick(), Typing("Numbered"))
+            Dim library = App.Presentations.Open(CommonBL.shapesGalleryPathPPTFile, MsoTriState.msoTrue, MsoTriState.msoFalse, MsoTriState.msoFalse)
+            Assert.Equal(0, library.Slides(1).Shapes.Count)
+            library.Close()
+        Finally
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
     ' J23: the saved item's picture is PowerPoint's export of the shape with a margin of 5 points around it.
     <Fact>
     Public Sub SavingTheSelectedShapeStoresItsPictureWithTheItem()

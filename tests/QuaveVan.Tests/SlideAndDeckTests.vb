@@ -5,7 +5,7 @@ Imports PowerPointHost
 ' stamps, appendix, summary slide, save/print/e-mail/PDF of selected slides) and MyMsgBox's don't-show-again rule.
 Public Class SlideAndDeckTests
 
-    Private Const NumberTag As String = "PPSLIDENUMBER"
+    Private Const NumberTag As String = TagConstants.SlideNumbering_TagPrefix
 
     ''' <summary>The numbers written on the slides, in slide order.</summary>
     Private Shared Function Numbers(pres As Presentation) As String
@@ -77,13 +77,21 @@ Public Class SlideAndDeckTests
         Return If(file Is Nothing, "", IO.File.ReadAllText(file))
     End Function
 
-    ''' <summary>A deck numbered through the Slide Numbering dialog (Apply to All).</summary>
-    Private Shared Function NumberedDeck(slides As Integer) As Presentation
+    ''' <summary>A deck numbered through the Slide Numbering dialog (Apply to All), in the format given.</summary>
+    Private Shared Function NumberedDeck(slides As Integer, Optional format As String = "#", Optional hidden As Integer = 0) As Presentation
         Dim pres = NewDeck(slides)
-        Licensed()
-        Answer(Sub(f) AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Apply to All").PerformClick(), Sub() Click("SlideNumbering"))
+        If hidden > 0 Then pres.Slides(hidden).SlideShowTransition.Hidden = MsoTriState.msoTrue
+        NumberActiveDeck(format)
         Return pres
     End Function
+
+    Friend Shared Sub NumberActiveDeck(format As String)
+        Licensed()
+        Answer(Sub(f)
+                   AllControls(f).OfType(Of ComboBox)().First().Text = format
+                   AllControls(f).OfType(Of Button)().First(Function(b) b.Text = "Apply to All").PerformClick()
+               End Sub, Sub() Click("SlideNumbering"))
+    End Sub
 
     ' ---- J06-J08 ----
 
@@ -195,15 +203,21 @@ Public Class SlideAndDeckTests
         End Try
     End Sub
 
+    ' J77: with the settings' defaults hidden slides are skipped; a move is followed only while auto-update is on.
     <Fact>
-    Public Sub SlideNumberingNumbersEverySlideAndFollowsAMove()
-        Dim pres = NumberedDeck(4)
-        Assert.Equal("1,2,3,4", Numbers(pres))
-        Dim moved = pres.Slides(1).SlideID
-        pres.Slides(1).MoveTo(3)
+    Public Sub SlideNumberingSkipsAHiddenSlideAndFollowsAMoveWhileAutoUpdateIsOn()
+        Dim pres = NumberedDeck(5, "# of ##", hidden:=3)
+        Assert.Equal("1 of 4,2 of 4,,3 of 4,4 of 4", Numbers(pres))
+        pres.Slides(1).MoveTo(5)
+        QuaveVan.My.MySettings.Default.slideNumberAutoUpdate = False
+        Try
+            AddinCore.PTR.UpdatePageNumbering(UpdateMode.OnChangeEvent)
+            Assert.Equal("2 of 4,,3 of 4,4 of 4,1 of 4", Numbers(pres))
+        Finally
+            QuaveVan.My.MySettings.Default.slideNumberAutoUpdate = True
+        End Try
         AddinCore.PTR.UpdatePageNumbering(UpdateMode.OnChangeEvent)
-        Assert.Equal("1,2,3,4", Numbers(pres))
-        Assert.Equal(moved, pres.Slides(3).SlideID)
+        Assert.Equal("1 of 4,,2 of 4,3 of 4,4 of 4", Numbers(pres))
     End Sub
 
     <Fact>

@@ -214,6 +214,9 @@ Namespace NetOffice.PowerPointApi.Enums
         ppLayoutBlank = 12
         ppLayoutText = 2
         ppLayoutTitleOnly = 11
+        ppLayoutTitle = 1
+        ppLayoutTwoObjects = 29
+        ppLayoutCustom = 32
     End Enum
 
     Public Enum PpSlideSizeType

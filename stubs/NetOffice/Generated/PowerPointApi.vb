@@ -1848,6 +1848,11 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
+    Partial Public Class SlideShowTransition
+        Inherits NetOffice.COMObject
+        Public Property Hidden As NetOffice.OfficeApi.Enums.MsoTriState
+    End Class
+
     Partial Public Class SlideShowWindow
         Inherits NetOffice.COMObject
     End Class
@@ -2514,6 +2519,13 @@ Namespace NetOffice.PowerPointApi
             Set(value As NetOffice.PowerPointApi.Tags)
                 m_Tags = value
             End Set
+        End Property
+        Private m_SlideShowTransition As NetOffice.PowerPointApi.SlideShowTransition
+        Public ReadOnly Property SlideShowTransition As NetOffice.PowerPointApi.SlideShowTransition
+            Get
+                If m_SlideShowTransition Is Nothing Then m_SlideShowTransition = NewChild(Of NetOffice.PowerPointApi.SlideShowTransition)()
+                Return m_SlideShowTransition
+            End Get
         End Property
         Private m_TimeLine As NetOffice.PowerPointApi.TimeLine
         Public Property TimeLine As NetOffice.PowerPointApi.TimeLine
