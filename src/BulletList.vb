@@ -260,6 +260,18 @@ Public Class BulletList
     End Function
 
     ''' <summary>
+    ''' Moves each selected paragraph one level in (direction 1) or out (-1) from its own level and
+    ''' gives it the saved style of its new level. True when there were paragraphs to move.
+    ''' </summary>
+    Protected Friend Function Indent(direction As Integer) As Boolean
+        Dim paras = SelectedParagraphs()
+        For Each p In paras
+            Item(Math.Min(Math.Max(p.Item1.IndentLevel + direction, 1), SlotCount) - 1).ApplyTo(p.Item1, p.Item2)
+        Next
+        Return paras.Count > 0
+    End Function
+
+    ''' <summary>
     ''' Saves the style of the selected paragraphs: with n = 0 the first nine paragraphs of the
     ''' selection become styles 1 to 9 (the others stay); otherwise the first paragraph becomes
     ''' style n. Ctrl+Click restores the default styles instead.

@@ -7,8 +7,8 @@ Partial Public Class Hotkeys
 
     ''' <summary>
     ''' Increase (+1) or decrease (-1) indent. With the "Override Increase/Decrease Indent" setting
-    ''' (and Ctrl not held), the selected paragraphs move one level and get the paragraph style saved
-    ''' for that level, and True is returned so PowerPoint's own indent command does not run.
+    ''' (and Ctrl not held), each selected paragraph moves one level from its own and gets the
+    ''' paragraph style saved for its new level, and True is returned so PowerPoint's own indent command does not run.
     ''' Otherwise False lets it run, after a one-time hint that the override exists.
     ''' </summary>
     Public Shared Function HandleTextIndent(direction As Integer, ctrlDown As Boolean, fromMouseClick As Boolean) As Boolean
@@ -21,19 +21,7 @@ Partial Public Class Hotkeys
                 End If
                 Return False
             End If
-            Dim sel = AddinCore.Appl.ActiveWindow.Selection
-            Dim text As NetOffice.PowerPointApi.TextRange
-            If sel.Type = PpSelectionType.ppSelectionText Then
-                text = sel.TextRange.Paragraphs()
-            ElseIf sel.Type = PpSelectionType.ppSelectionShapes AndAlso sel.ShapeRange(1).HasTextFrame = MsoTriState.msoTrue Then
-                text = sel.ShapeRange(1).TextFrame.TextRange
-            Else
-                Return False
-            End If
-            Dim level = Math.Min(Math.Max(text.Paragraphs(1).IndentLevel + direction, 1), 9)
-            text.IndentLevel = level
-            AddinCore.PTR.savedBullets.Apply(level)
-            Return True
+            Return AddinCore.PTR.savedBullets.Indent(direction)
         Catch ex As Exception
             SaveLog("ERROR", LogType.LogError, ex.ToString, False)
             Return False

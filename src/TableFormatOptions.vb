@@ -4,8 +4,8 @@ Imports QuaveVan.Features.Colors.ColorExtensions
 ''' <summary>
 ''' Table format options for the selected table (Express/Custom Format). Each box is three-state:
 ''' ticked applies the option, cleared removes it, the grey middle state leaves it as it is. The
-''' gap and stripe boxes start from the table's "ColGaps", "RowGaps" and "Stripes" tags, and OK
-''' writes those tags back so the ribbon toggles follow.
+''' boxes and colours start from the table's format tags (TagConstants.TableFormat_...), and OK
+''' writes those tags back so the ribbon toggles and a later Stripes follow.
 ''' </summary>
 <System.Runtime.InteropServices.ComVisible(False)>
 Public Class TableFormatOptions
@@ -58,7 +58,7 @@ Public Class TableFormatOptions
         Return New CheckBox With {.Name = ctrlName, .Text = label, .ThreeState = True, .AutoSize = True, .CheckState = CheckState.Indeterminate}
     End Function
 
-    Private Shared Function TagState(tagName As String) As CheckState
+    Private Shared Function TagState(tagName As String, Optional ifNone As CheckState = CheckState.Indeterminate) As CheckState
         Try
             Select Case AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Tags(tagName)
                 Case "1"
@@ -68,18 +68,30 @@ Public Class TableFormatOptions
             End Select
         Catch ex As Exception
         End Try
-        Return CheckState.Indeterminate
+        Return ifNone
+    End Function
+
+    ''' <summary>
+    ''' The colour kept in a tag as an ARGB number, or the named colour when there is none.
+    ''' </summary>
+    Private Shared Function TagColour(tagName As String, ifNone As String) As ColorDef
+        Try
+            Dim argb = AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Tags(tagName)
+            If argb <> "" Then Return New ColorDef(Color.FromArgb(CInt(argb)))
+        Catch ex As Exception
+        End Try
+        Return New ColorDef(ifNone)
     End Function
 
     Private Sub TableFormatOptions_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        chkHeader.CheckState = CheckState.Checked
-        chkStripes.CheckState = TagState("Stripes")
-        chkRowGaps.CheckState = TagState("RowGaps")
-        chkColGaps.CheckState = TagState("ColGaps")
-        chkLeftColFill.CheckState = CheckState.Unchecked
-        chkCellBorder.CheckState = CheckState.Unchecked
+        chkHeader.CheckState = TagState(TableFormat_Header, CheckState.Checked)
+        chkStripes.CheckState = TagState(TableFormat_Stripes)
+        chkRowGaps.CheckState = TagState(TableFormat_RowGaps)
+        chkColGaps.CheckState = TagState(TableFormat_ColGaps)
+        chkLeftColFill.CheckState = TagState(TableFormat_HoriBoxes, CheckState.Unchecked)
+        chkCellBorder.CheckState = TagState(TableFormat_CellBorder, CheckState.Unchecked)
         ColorHeaderUnderline.ColorDef = New ColorDef("Dark1")
-        ColorColumnFill.ColorDef = New ColorDef("Light2")
+        ColorColumnFill.ColorDef = TagColour(TableFormat_ColFillColor, "Light2")
     End Sub
 
     Private Sub OK_Click(sender As Object, e As EventArgs) Handles OK.Click
@@ -87,7 +99,7 @@ Public Class TableFormatOptions
     End Sub
 
     ''' <summary>
-    ''' Formats the selected table with the chosen options and records the gap and stripe states.
+    ''' Formats the selected table with the chosen options and records them in its tags.
     ''' </summary>
     Protected Friend Sub ApplyFormat()
         CommonBL.SaveUndo()
@@ -95,9 +107,11 @@ Public Class TableFormatOptions
                                  chkLeftColFill.CheckState, ColorHeaderUnderline.ColorDef.Colour, ColorColumnFill.ColorDef.Colour, chkCellBorder.CheckState)
         Try
             Dim tags = AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Tags
-            For Each pair In {Tuple.Create("Stripes", chkStripes.CheckState), Tuple.Create("RowGaps", chkRowGaps.CheckState), Tuple.Create("ColGaps", chkColGaps.CheckState)}
+            For Each pair In {Tuple.Create(TableFormat_Header, chkHeader.CheckState), Tuple.Create(TableFormat_Stripes, chkStripes.CheckState), Tuple.Create(TableFormat_RowGaps, chkRowGaps.CheckState),
+                              Tuple.Create(TableFormat_ColGaps, chkColGaps.CheckState), Tuple.Create(TableFormat_HoriBoxes, chkLeftColFill.CheckState), Tuple.Create(TableFormat_CellBorder, chkCellBorder.CheckState)}
                 If pair.Item2 <> CheckState.Indeterminate Then tags.Add(pair.Item1, If(pair.Item2 = CheckState.Checked, "1", "0"))
             Next
+            tags.Add(TableFormat_ColFillColor, ColorColumnFill.ColorDef.Colour.ToArgb.ToString)
         Catch ex As Exception
             CommonBL.SaveLog("DEBUG", LogType.Connect, "Exception: " & ex.ToString)
         End Try

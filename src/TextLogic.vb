@@ -147,8 +147,9 @@ Public Class TextLogic
     End Sub
 
     ''' <summary>
-    ''' Appends the text of the other shapes, paragraph by paragraph with each run's font, to the
-    ''' first shape, and deletes the others.
+    ''' Appends the text of the other shapes, paragraph by paragraph with each paragraph's format
+    ''' (indent level, bullet, alignment) and each run's font, to the first shape, and deletes the
+    ''' others.
     ''' </summary>
     Private Shared Sub Merge(shapes As List(Of Shape))
         ' The first shape's whole text is read afresh for each insert, since a range keeps the
@@ -160,14 +161,16 @@ Public Class TextLogic
             If targetFrame.TextRange.Length > 0 Then targetFrame.TextRange.InsertAfter(vbCr)
             For Each run As TextRange In source.Runs
                 Dim added = targetFrame.TextRange.InsertAfter(run.Text)
+                added.IndentLevel = run.IndentLevel
+                Features.Painter.PaintParagraphFormat(run.ParagraphFormat, added.ParagraphFormat)
                 With added.Font
                     .Name = run.Font.Name
                     .Size = run.Font.Size
                     .Bold = run.Font.Bold
                     .Italic = run.Font.Italic
                     .Underline = run.Font.Underline
-                    .Color.RGB = run.Font.Color.RGB
                 End With
+                Features.Painter.PaintColorFormat(run.Font.Color, added.Font.Color, False)
             Next
         Next
         For i As Integer = shapes.Count - 1 To 1 Step -1

@@ -162,7 +162,7 @@ Partial Public Class Painter
     ''' first, so an equal value causes no write, and each property fails on its own without
     ''' stopping the others.
     ''' </summary>
-    Private Shared Sub PaintColorFormat(ByRef sourceColor As NetOffice.PowerPointApi.ColorFormat, ByRef destinationColor As NetOffice.PowerPointApi.ColorFormat, Optional checkColorScheme As Boolean = True)
+    Protected Friend Shared Sub PaintColorFormat(ByRef sourceColor As NetOffice.PowerPointApi.ColorFormat, ByRef destinationColor As NetOffice.PowerPointApi.ColorFormat, Optional checkColorScheme As Boolean = True)
         Dim sw = Stopwatch.StartNew()
         Try
             If sourceColor.ObjectThemeColor <> -2 Then

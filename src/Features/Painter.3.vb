@@ -60,7 +60,7 @@ Partial Public Class Painter
     ''' <summary>
     ''' Transfers the ParagraphFormat
     ''' </summary>
-    Private Shared Sub PaintParagraphFormat(ByVal sourceParagraphFormat As ParagraphFormat, ByVal destParagraphFormat As ParagraphFormat)
+    Protected Friend Shared Sub PaintParagraphFormat(ByVal sourceParagraphFormat As ParagraphFormat, ByVal destParagraphFormat As ParagraphFormat)
         Dim sw As Stopwatch = Stopwatch.StartNew
         Try
             ' This older ParagraphFormat carries the bullet. Indents and tab stops are copied only

@@ -122,6 +122,7 @@ Partial Public Class Painter
 
             AttributesToApply = If(items <> PasteItem.None, items, AttributesFor(command))
             AlignmentToApply = CType(My.Settings.ShapeFormatPainterDefaultsAlignment, Alignment)
+            AnimationReplaceToApply = My.Settings.ShapeFormatPainterDefaultsAnimationReplace
             MultiPainter = False
             If advanced AndAlso Not (keyboard AndAlso My.Settings.ShapeFormatPasteShortcut) Then
                 Using dlg As New PaintFormat
@@ -132,6 +133,7 @@ Partial Public Class Painter
                     If dlg.ShowDialog() <> DialogResult.OK Then Exit Sub
                     AttributesToApply = dlg.FinalAttributes
                     AlignmentToApply = dlg.FinalAlignment
+                    AnimationReplaceToApply = dlg.FinalAnimationReplace
                     MultiPainter = dlg.MultiPainter
                 End Using
             ElseIf advanced Then
@@ -227,7 +229,7 @@ Partial Public Class Painter
                 If (a And PasteItem.SizeWidth) <> 0 AndAlso destShp.Width <> src.Width Then destShp.Width = src.Width
                 If (a And PasteItem.SizeHeight) <> 0 AndAlso destShp.Height <> src.Height Then destShp.Height = src.Height
                 If (a And PasteItem.Position) <> 0 Then PaintPosition(src, destShp)
-                If (a And PasteItem.Animations) <> 0 Then PaintAnimations(src, destShp, My.Settings.ShapeFormatPainterDefaultsAnimationReplace)
+                If (a And PasteItem.Animations) <> 0 Then PaintAnimations(src, destShp, AnimationReplaceToApply)
             Catch ex As Exception
                 CaptureException(MethodBase.GetCurrentMethod.Name, ex)
             End Try

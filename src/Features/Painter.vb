@@ -32,6 +32,10 @@ Partial Public Class Painter
     ''' Flags choosing how PaintPosition aligns the destination to the source on each axis.
     ''' </summary>
     Protected Friend Shared AlignmentToApply As PaintFormat.Alignment
+    ''' <summary>
+    ''' Whether PaintAnimations replaces the destination's own effects (True) or adds to them.
+    ''' </summary>
+    Protected Friend Shared AnimationReplaceToApply As Boolean
 #End Region
 
 

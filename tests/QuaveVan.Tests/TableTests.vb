@@ -130,6 +130,28 @@ Public Class TableTests
         Assert.Equal("1", shp.Tags("Stripes"))
     End Sub
 
+    ' J71: Left Column Fill goes into the table's tags, so Stripes keeps the coloured first column and asks no header question.
+    <Fact>
+    Public Sub CustomFormatLeftColumnFillStaysThroughStripes()
+        Dim pres = NewDeck()
+        Dim shp = NewTable(pres.Slides(1), {"a", "b"}, {"1", "2"}, {"3", "4"})
+        shp.Select()
+        LicensedAndIdle()
+        Ticking(150, Sub()
+                         Dim dlg = Application.OpenForms.OfType(Of TableFormatOptions)().FirstOrDefault(Function(f) f.Visible)
+                         If dlg Is Nothing Then Return
+                         dlg.chkLeftColFill.Checked = True
+                         dlg.OK.PerformClick()
+                     End Sub, Sub() Click("CustomFormat"))
+        Dim fill = shp.Table.Cell(2, 1).Shape.Fill.ForeColor.RGB
+        Assert.Empty(Answering("Yes", Sub()
+                                          Click("Stripes")
+                                          Click("Stripes")
+                                      End Sub))
+        Assert.Equal(MsoTriState.msoTrue, shp.Table.Cell(2, 1).Shape.Fill.Visible)
+        Assert.Equal(fill, shp.Table.Cell(2, 1).Shape.Fill.ForeColor.RGB)
+    End Sub
+
     ' J72
     <Fact>
     Public Sub InsertColumnRightAddsAColumnAfterTheSelectedCell()

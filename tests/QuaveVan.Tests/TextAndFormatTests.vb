@@ -191,6 +191,28 @@ Public Class TextAndFormatTests
         Assert.Equal({2.0F, 2.0F}, {copy.Timing.Duration, copy.Behaviors(2).Timing.Duration})
     End Sub
 
+    ' J42: Paint Format Advanced with Append chosen in its dialog keeps the target's own effect and adds the source's.
+    <Fact>
+    Public Sub PaintFormatAdvancedWithAppendKeepsTheTargetsEffect()
+        Dim pres = NewDeck()
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50)
+        Dim dst = Box(pres.Slides(1), 100, 10, 50, 50)
+        Dim effects = pres.Slides(1).TimeLine.MainSequence
+        effects.AddEffect(src, MsoAnimEffect.msoAnimEffectFly, MsoAnimateByLevel.msoAnimateLevelNone, MsoAnimTriggerType.msoAnimTriggerOnPageClick, -1)
+        effects.AddEffect(dst, MsoAnimEffect.msoAnimEffectFade, MsoAnimateByLevel.msoAnimateLevelNone, MsoAnimTriggerType.msoAnimTriggerOnPageClick, -1)
+        src.Select()
+        Licensed()
+        Windows.Forms.Application.DoEvents()
+        Ticking(150, Sub()
+                         Dim dlg = Windows.Forms.Application.OpenForms.OfType(Of Features.PaintFormat)().FirstOrDefault(Function(f) f.Visible)
+                         If dlg Is Nothing Then Return
+                         dlg.RbAppend.Checked = True
+                         dlg.AcceptButton.PerformClick()
+                     End Sub, Sub() Click("PaintFormatAdvanced"))
+        dst.Select()
+        Assert.Equal({MsoAnimEffect.msoAnimEffectFade, MsoAnimEffect.msoAnimEffectFly}, effects.Cast(Of Effect)().Where(Function(e) e.Shape.Id = dst.Id).Select(Function(e) e.EffectType).ToArray())
+    End Sub
+
     ' J43
     <Fact>
     Public Sub ResizeShapeLargerScalesBy110Percent()
@@ -490,6 +512,24 @@ Public Class TextAndFormatTests
         Assert.Equal("A" & vbCr & "B", pres.Slides(1).Shapes(1).TextFrame.TextRange.Text)
     End Sub
 
+    ' J62: the merged paragraph keeps its level and bullet, and its run the theme colour.
+    <Fact>
+    Public Sub MergeTextKeepsTheParagraphFormatAndThemeColour()
+        Dim pres = NewDeck()
+        Dim a = Text(pres.Slides(1), "A")
+        Dim b = Text(pres.Slides(1), "B", 50, 150)
+        b.TextFrame.TextRange.IndentLevel = 2
+        b.TextFrame.TextRange.ParagraphFormat.Bullet.Visible = MsoTriState.msoTrue
+        b.TextFrame.TextRange.Font.Color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent2
+        SelectShapes(a, b)
+        Licensed()
+        Click("MergeText")
+        Dim para = a.TextFrame.TextRange.Paragraphs(2)
+        Assert.Equal({1, 2}, {a.TextFrame.TextRange.Paragraphs(1).IndentLevel, para.IndentLevel})
+        Assert.Equal(MsoTriState.msoTrue, para.ParagraphFormat.Bullet.Visible)
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent2, para.Font.Color.ObjectThemeColor)
+    End Sub
+
     ' J62
     <Fact>
     Public Sub SplitJoinSplitsParagraphsIntoShapes()
@@ -785,6 +825,26 @@ Public Class TextAndFormatTests
             AddinCore.PTR.savedBullets.AddRange(kept)
             AddinCore.PTR.savedBullets.SaveSettings()
         End Try
+    End Sub
+
+    ' With the override on, each paragraph of each selected shape moves one level from its own and takes that level's saved style.
+    <Fact>
+    Public Sub IndentIncreaseWithTheOverrideMovesEachParagraphFromItsOwnLevel()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "One" & vbCr & "Two")
+        t.TextFrame.TextRange.Paragraphs(2).IndentLevel = 2
+        Dim u = Text(pres.Slides(1), "Three", 50, 200)
+        Dim keptOverride = Settings.changeBulletLevelsWhenSettingIndents
+        Settings.changeBulletLevelsWhenSettingIndents = True
+        SelectShapes(t, u)
+        Licensed()
+        Try
+            Click("IndentIncrease")
+        Finally
+            Settings.changeBulletLevelsWhenSettingIndents = keptOverride
+        End Try
+        Assert.Equal({2, 3, 2}, {t.TextFrame.TextRange.Paragraphs(1).IndentLevel, t.TextFrame.TextRange.Paragraphs(2).IndentLevel, u.TextFrame.TextRange.IndentLevel})
+        Assert.Equal(AddinCore.PTR.savedBullets(2).LeftIndent, t.TextFrame2.TextRange.Paragraphs(2).ParagraphFormat.LeftIndent)
     End Sub
 
     <Fact>
