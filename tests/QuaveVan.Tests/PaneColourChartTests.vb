@@ -472,6 +472,8 @@ Public Class PaneColourChartTests
             Next
             Dim sld = NewDeck().Slides(1)
             Dim narrow = Box(sld, 100, 100, 200, 100, "Narrow")
+            ' The margin presets as the add-in's start sets them (a settings reset of another test may have cleared them).
+            Global.QuaveVan.Margins.BL.MarginsLogic.SetDefaultSettings()
             Global.QuaveVan.Margins.BL.MarginsLogic.SetMargin(narrow, Settings.MarginsNew.Narrow)
             Dim nearEdge = Box(sld, 20, 200, 100, 50, "Near the edge")
             Dim wide = Box(sld, -10, 300, 1000, 50, "Too wide")
