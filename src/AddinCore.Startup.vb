@@ -54,6 +54,11 @@ Partial Public Class AddinCore
         ToolboxGuides = New Toolbox.Guides()
         ReadConfigAndLicenseDetails()
         Try
+            My.Strings.Culture = New Globalization.CultureInfo(My.Settings.LanguageNotifications)
+        Catch ex As Exception
+            CommonBL.SaveLog("ERROR", LogType.Connect, "OnConnection notification language " & ex.ToString, False)
+        End Try
+        Try
             UIThemeChangeMonitor = New ThemeChangeCatcher()
             UIThemeChangeMonitor.CreateControl()
             Dim handle As IntPtr = UIThemeChangeMonitor.Handle
@@ -134,7 +139,7 @@ Partial Public Class AddinCore
 
     ''' <summary>
     ''' The activation commands show only while no licence is active, the context-menu entries
-    ''' only while ShowValviLorContextMenus is on.
+    ''' only while ShowValviLorContextMenus is on, RelaunchRequired only while an upgrade is pending.
     ''' </summary>
     Public Function GetVisible(control As IRibbonControl) As Boolean
         Select Case GetSenderId(control.Id)
@@ -145,6 +150,8 @@ Partial Public Class AddinCore
                  "ContextMenuShapeButtonPasteTableWithSourceFormatting", "UnGroupTable2", "UnGroupTable3", "Charts4", "Charts5",
                  "SlideNumberingMenuThumbnail", "SetLanguageSlide2", "SlideNumberingMenuSlideSorter"
                 Return My.Settings.ShowValviLorContextMenus
+            Case "RelaunchRequired"
+                Return My.Settings.upgradePending
             Case Else
                 Return True
         End Select

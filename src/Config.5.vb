@@ -642,6 +642,7 @@ Partial Class Config
 						tmpLanguage = "en-US"
 				End Select
 				My.Settings.LanguageNotifications = tmpLanguage
+				My.Strings.Culture = New Globalization.CultureInfo(tmpLanguage)
 
 			Catch
 			End Try

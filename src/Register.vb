@@ -51,7 +51,7 @@ Public Class Register
             If LicenceMgt.RegisterUser(EmailAddress, Trim(tbFirst.Text), Trim(tbLast.Text), Trim(tbCompany.Text)) Then
                 My.Settings.Username = EmailAddress
                 CommonBL.SaveMySettings(False)
-                If LicenceMgt.CheckForLicenceValidity(True, True, "", "New user registration", False, True) Then
+                If LicenceMgt.CheckForLicenceValidity(True, True, "", "New user registration", True, True) Then
                     Me.DialogResult = DialogResult.OK
                     Me.Close()
                     Exit Sub

@@ -305,6 +305,43 @@ Public Class LicenceAndRibbonTests
         Assert.Equal(0, LicenceMgt.licenceType)
     End Sub
 
+    ' A new user's registration, once the licence service accepts it, activates the add-in by the e-mail
+    ' address. This test's own service accepts the registration and refuses the activation.
+    <Fact>
+    Public Sub AnAcceptedRegistrationActivatesByTheEmailAddress()
+        NewDeck()
+        Unlicensed()
+        Dim user = Settings.Username
+        Dim asked As New List(Of String)
+        Dim service As New Net.HttpListener
+        service.Prefixes.Add(Environment.GetEnvironmentVariable("QUAVEVAN_SERVICE_URL") & "/")
+        service.Start()
+        ' The registration and the activation, answered on a thread of their own.
+        Dim serving = Threading.Tasks.Task.Run(Sub()
+                                                   For Each answer In {"registered", "refused"}
+                                                       Dim ctx = service.GetContext()
+                                                       asked.Add(ctx.Request.Url.AbsolutePath & "?" & New StreamReader(ctx.Request.InputStream).ReadToEnd())
+                                                       Dim reply = Text.Encoding.UTF8.GetBytes("{""status"":""" & answer & """}")
+                                                       ctx.Response.OutputStream.Write(reply, 0, reply.Length)
+                                                       ctx.Response.Close()
+                                                   Next
+                                               End Sub)
+        Try
+            Using reg As New Register With {.EmailAddress = "new.user@company.example"}
+                reg.tbFirst.Text = "Ann"
+                reg.tbLast.Text = "Lee"
+                reg.Show()
+                Answering("OK", Sub() reg.btnRegister.PerformClick())
+            End Using
+        Finally
+            serving.Wait(5000)
+            service.Close()
+            Settings.Username = user
+        End Try
+        Assert.Contains(asked, Function(a) a.StartsWith("/v3/activate?key=&email=new.user%40company.example"))
+        Assert.Equal(0, LicenceMgt.licenceType)
+    End Sub
+
     ' J28: the Clipboard and Selection Pane toggles read whether PowerPoint shows the pane.
     <Fact>
     Public Sub TheClipboardAndSelectionPaneTogglesFollowTheirPanes()

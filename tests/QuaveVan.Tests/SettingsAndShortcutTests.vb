@@ -301,6 +301,30 @@ Public Class SettingsAndShortcutTests
         Next
     End Sub
 
+    ' A notification's key is shown as its text, looked up in the language chosen on the Settings page
+    ' (English when there is none for it) and filled with the values handed to it.
+    <Fact>
+    Public Sub ANotificationShowsTheTextOfItsKeyInTheChosenLanguage()
+        NewDeck()
+        Licensed()
+        Dim overview = ""
+        Driving(Sub() Click("ShowConfigForm"), Sub(f)
+                                                  Dim cf = DirectCast(f, Config)
+                                                  overview = cf.NotificationsOverview.Text
+                                                  cf.CbNotificationLanguage.Text = "French"
+                                                  cf.btnOK.PerformClick()
+                                              End Sub)
+        Try
+            Assert.StartsWith("Popup notifications", overview)
+            Assert.Equal("fr-FR", QuaveVan.My.Strings.Culture.Name)
+            Assert.Equal("'Logo' has been updated from the selected shape.",
+                         String.Format(QuaveVan.My.Strings.ResourceManager.GetString("SlideElementUpdated", QuaveVan.My.Strings.Culture), "Logo"))
+        Finally
+            QuaveVan.My.Settings.LanguageNotifications = ""
+            QuaveVan.My.Strings.Culture = Nothing
+        End Try
+    End Sub
+
     ' A setting a command changes is written soon after, not only when a deck closes.
     <Fact>
     Public Sub ASettingACommandChangesIsSavedSoonAfter()
