@@ -3,6 +3,7 @@ Option Compare Text
 Imports NetOffice.OfficeApi.Enums
 Imports NetOffice.PowerPointApi
 Imports NetOffice.PowerPointApi.Enums
+Imports QuaveVan.Features.Colors.ColorExtensions
 
 ''' <summary>
 ''' Harvey balls and status indicators (arrows, tick, cross, plus, minus, traffic-light and
@@ -127,29 +128,30 @@ Public Class CustomShapes
         Dim share, startAngle As Single
         Dim clockwise As Boolean
         HarveyBallShape(id, share, startAngle, clockwise)
-        Dim colour = HarveyBallThemeColor()
+        Dim colour = HarveyBallColor()
 
         Dim circle = sld.Shapes.AddShape(MsoAutoShapeType.msoShapeOval, left, top, size, size)
         circle.Line.Visible = MsoTriState.msoTrue
-        circle.Line.ForeColor.ObjectThemeColor = colour
+        circle.Line.ForeColor.SetColor(colour)
         circle.Line.Weight = 0.75
         circle.Fill.Visible = MsoTriState.msoTrue
-        circle.Fill.ForeColor.RGB = RGB(255, 255, 255)
+        ' The empty part shows the background colour, which recolouring leaves as it is.
+        circle.Fill.ForeColor.SchemeColor = PpColorSchemeIndex.ppBackground
         circle.Fill.Solid()
 
         Dim result As Shape = circle
         If share >= 1 Then
-            circle.Fill.ForeColor.ObjectThemeColor = colour
+            circle.Fill.ForeColor.SetColor(colour)
         ElseIf share > 0 Then
             Dim pie = sld.Shapes.AddShape(MsoAutoShapeType.msoShapeArc, left, top, size, size)
             Dim sweep = 360 * share
             pie.Adjustments(1) = If(clockwise, startAngle, startAngle - sweep)
             pie.Adjustments(2) = If(clockwise, startAngle + sweep, startAngle)
             pie.Fill.Visible = MsoTriState.msoTrue
-            pie.Fill.ForeColor.ObjectThemeColor = colour
+            pie.Fill.ForeColor.SetColor(colour)
             pie.Fill.Solid()
             pie.Line.Visible = MsoTriState.msoTrue
-            pie.Line.ForeColor.ObjectThemeColor = colour
+            pie.Line.ForeColor.SetColor(colour)
             pie.Line.Weight = 0.75
             result = sld.Shapes.Range({circle.Name, pie.Name}).Group()
         End If
@@ -161,12 +163,12 @@ Public Class CustomShapes
     End Function
 
     ''' <summary>
-    ''' The Harvey ball colour setting names a theme colour (Accent1 by default).
+    ''' The Harvey ball colour setting, as the Settings colour picker stores it ("Accent1" by default,
+    ''' "R,G,B", "A,R,G,B", or a theme colour and tint such as "Accent3,2"); Accent1 when unreadable.
     ''' </summary>
-    Private Shared Function HarveyBallThemeColor() As MsoThemeColorIndex
-        Dim idx As MsoThemeColorIndex
-        If [Enum].TryParse("msoThemeColor" & My.Settings.HarveyBallFillColour, True, idx) Then Return idx
-        Return MsoThemeColorIndex.msoThemeColorAccent1
+    Private Shared Function HarveyBallColor() As ColorDef
+        Dim colour As New ColorDef(My.Settings.HarveyBallFillColour)
+        Return If(colour.IsSet, colour, New ColorDef("Accent1"))
     End Function
 
 #End Region
@@ -216,7 +218,7 @@ Public Class CustomShapes
                 Dim s = If(n Mod 2 = 0, size * ArrowRotatedRelativeSize, size)
                 shp = sld.Shapes.AddShape(MsoAutoShapeType.msoShapeRightArrow, left + (size - s) / 2, top + (size - s) / 2, s, s)
                 shp.Rotation = (n - 3) * 45
-                shp.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent1
+                shp.Fill.ForeColor.RGB = StatusColor(id)
                 shp.Line.Visible = MsoTriState.msoFalse
             Case "Tick", "Cross", "Plus", "Minus"
                 shp = sld.Shapes.AddTextbox(MsoTextOrientation.msoTextOrientationHorizontal, left, top, size, size)
@@ -233,16 +235,18 @@ Public Class CustomShapes
                         Case "Plus"
                             .Text = "+"
                             .Font.Bold = MsoTriState.msoTrue
+                            .Font.Color.RGB = StatusColor(id)
                         Case "Minus"
                             .Text = ChrW(8211)
                             .Font.Bold = MsoTriState.msoTrue
+                            .Font.Color.RGB = StatusColor(id)
                     End Select
                     .Font.Size = size
                     .ParagraphFormat.Alignment = PpParagraphAlignment.ppAlignCenter
                 End With
             Case "CircleGreen", "CircleAmber", "CircleRed"
                 shp = sld.Shapes.AddShape(MsoAutoShapeType.msoShapeOval, left, top, size, size)
-                shp.Fill.ForeColor.RGB = If(id = "CircleGreen", RGB(0, 176, 80), If(id = "CircleAmber", RGB(255, 192, 0), RGB(255, 0, 0)))
+                shp.Fill.ForeColor.RGB = StatusColor(id)
                 shp.Fill.Solid()
                 shp.Line.Visible = MsoTriState.msoFalse
             Case Else
@@ -286,6 +290,13 @@ Public Class CustomShapes
 
     Private Shared Function ToRgb(c As System.Drawing.Color) As Integer
         Return RGB(c.R, c.G, c.B)
+    End Function
+
+    ''' <summary>
+    ''' The status colour (green, amber or red setting) that the indicator's ribbon icon takes too.
+    ''' </summary>
+    Private Shared Function StatusColor(id As String) As Integer
+        Return ToRgb(ColorMapper.Map(id).ToColor)
     End Function
 
 #End Region
@@ -355,11 +366,13 @@ Public Class CustomShapes
     End Function
 
     ''' <summary>
-    ''' Puts a new shape in the place (centre and height) of old, on old's slide, and deletes old.
+    ''' Puts a new shape in the place (centre and size) of old, on old's slide, and deletes old. A
+    ''' diagonal arrow is ArrowRotatedRelativeSize of its indicator's size.
     ''' </summary>
     Private Shared Function ReplaceWith(old As Shape, create As Func(Of Slide, Single, Single, Single, Shape)) As Shape
         Dim sld As Slide = CurrentSlide()
-        Dim size = old.Height
+        Dim diagonal = old.Tags(TagShapeImageType) = "Arrow2" OrElse old.Tags(TagShapeImageType) = "Arrow4"
+        Dim size = If(diagonal, old.Height / ArrowRotatedRelativeSize, old.Height)
         Dim cx = old.Left + old.Width / 2
         Dim cy = old.Top + old.Height / 2
         Dim shp = create(sld, cx - size / 2, cy - size / 2, size)

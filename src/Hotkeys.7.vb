@@ -256,6 +256,9 @@ Partial Public Class Hotkeys
                     keyState = ((CommonBL.NativeMethods.GetKeyState(Keys.LControlKey) Or CommonBL.NativeMethods.GetKeyState(Keys.RControlKey)) And KEY_MASK)
             End Select
 
+        Catch ex As TypeLoadException
+            ' No user32 GetKeyState (the stand-in host on Mono): the Ctrl key state WinForms keeps.
+            keyState = Control.ModifierKeys And Keys.Control
         Catch ex As Exception
             ' The Finally block always sets the result from keyState. If GetKeyState throws,
             ' keyState keeps the value it had, which is 0 unless a Case assignment completed, so

@@ -187,25 +187,29 @@ Namespace Features
             SelectMatching(Function(ref, shp) New RectangleSingle(ref).SameSize(shp))
         End Sub
 
-        ''' <summary>Opens the attribute dialog for the selected shape (the last of several).</summary>
+        ''' <summary>
+        ''' Opens the attribute dialog for the selected shape (the last of several); with Ctrl held,
+        ''' the current selection is kept and the matches added.
+        ''' </summary>
         Public Sub SelectSameAttributesPopup()
             Dim shapes = SelectedShapes(1, "Please select a shape to match")
             If shapes Is Nothing Then Exit Sub
-            Using frm As New ShapeAttributesSelector With {.Tag = shapes.Last}
+            Using frm As New ShapeAttributesSelector With {.Tag = If(Hotkeys.IsControlKeyDown(), shapes, New List(Of Shape) From {shapes.Last})}
                 frm.ShowDialog()
             End Using
         End Sub
 
         ''' <summary>
-        ''' Selects the shape the dialog was opened for and every shape on its slide that matches it
-        ''' in all the given attributes.
+        ''' Selects the shapes the dialog was opened with and every shape on their slide that matches
+        ''' the last of them in all the given attributes.
         ''' </summary>
         Public Sub selectSameAttributes(form As Form, attributes As List(Of ShapeAttributeTypes))
-            Dim ref = TryCast(form.Tag, Shape)
-            If ref Is Nothing Then Exit Sub
-            Dim result As New List(Of Shape) From {ref}
+            Dim start = TryCast(form.Tag, List(Of Shape))
+            If start Is Nothing Then Exit Sub
+            Dim ref = start.Last
+            Dim result As New List(Of Shape)(start)
             For Each shp As Shape In CurrentSlide().Shapes
-                If shp.Id <> ref.Id AndAlso attributes.Count > 0 AndAlso
+                If Not result.Any(Function(s) s.Id = shp.Id) AndAlso attributes.Count > 0 AndAlso
                     attributes.All(Function(a) Equals(AttributeValue(ref, a), AttributeValue(shp, a))) Then result.Add(shp)
             Next
             result.SelectAll(True)

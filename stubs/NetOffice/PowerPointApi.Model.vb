@@ -268,6 +268,12 @@ Namespace NetOffice.PowerPointApi
                 Return If(p Is Nothing, 960, p.PageSetup.SlideWidth)
             End Get
         End Property
+
+        Public ReadOnly Property Design As Design
+            Get
+                Return FindParent(Of Design)()
+            End Get
+        End Property
     End Class
 
     Partial Public Class CustomLayouts
@@ -293,6 +299,13 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class CustomLayout
+        ''' <summary>Its place among its master's layouts.</summary>
+        Public ReadOnly Property Index As Integer
+            Get
+                Return DirectCast(ParentObject, CustomLayouts).InnerList.IndexOf(Me) + 1
+            End Get
+        End Property
+
         Public Sub Delete()
             Dim c = TryCast(ParentObject, CustomLayouts)
             If c IsNot Nothing Then c.InnerList.Remove(Me)
@@ -380,6 +393,7 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class View
         Private _slide As Slide
+        Private _master As Object
 
         Private ReadOnly Property Window As DocumentWindow
             Get
@@ -387,9 +401,11 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
-        ''' <summary>The slide shown: the one last gone to, else the first.</summary>
+        ''' <summary>The slide shown: the one last gone to, else the first. In Slide Master view the layout or master
+        ''' being edited (set as the slide is), else the master.</summary>
         Public Property Slide As Object
             Get
+                If Window.ViewType = PpViewType.ppViewSlideMaster Then Return If(_master, Window.Pres.SlideMaster)
                 Dim slides = Window.Pres.Slides
                 If _slide Is Nothing OrElse Not slides.InnerList.Contains(_slide) Then
                     _slide = If(slides.Count = 0, Nothing, DirectCast(slides.InnerList(0), Slide))
@@ -397,7 +413,7 @@ Namespace NetOffice.PowerPointApi
                 Return _slide
             End Get
             Set(value As Object)
-                _slide = DirectCast(value, Slide)
+                If TypeOf value Is Slide Then _slide = DirectCast(value, Slide) Else _master = value
             End Set
         End Property
 
@@ -490,7 +506,7 @@ Namespace NetOffice.PowerPointApi
             Next
             _text = Nothing
             _type = PpSelectionType.ppSelectionShapes
-            Dim slideChanged = _slides.Count <> 1 OrElse _slides(0) IsNot sld
+            Dim slideChanged = sld IsNot Nothing AndAlso (_slides.Count <> 1 OrElse _slides(0) IsNot sld)
             If sld IsNot Nothing Then
                 _slides = New List(Of Slide) From {sld}
                 Window.View.Slide = sld

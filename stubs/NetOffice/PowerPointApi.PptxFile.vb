@@ -1,6 +1,6 @@
 ' Stand-in for PowerPoint's .pptx reading and writing (Presentations.Open, Presentation.Save/SaveAs/SaveCopyAs,
 ' Slides.InsertFromFile): the package through DocumentFormat.OpenXml, the part XML through System.Xml.Linq.
-' Mapped: slide size, theme colours and fonts, layouts by name, slides, shapes (id, name, position and size,
+' Mapped: slide size, theme colours and fonts, layouts by name (with their shapes), slides, shapes (id, name, locks, position and size,
 ' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
 ' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
 ' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
@@ -166,7 +166,7 @@ Namespace NetOffice.PowerPointApi
                     New XElement(NsA + "ext", New XAttribute("cx", 0), New XAttribute("cy", 0)), New XElement(NsA + "chOff", New XAttribute("x", 0), New XAttribute("y", 0)),
                     New XElement(NsA + "chExt", New XAttribute("cx", 0), New XAttribute("cy", 0)))))
             For Each s In shapes.Items
-                tree.Add(ShapeXml(s, part))
+                tree.Add(WithLocks(ShapeXml(s, part), s))
             Next
             Dim cSld = New XElement(NsP + "cSld", tree)
             If layoutName IsNot Nothing Then cSld.SetAttributeValue("name", layoutName)
@@ -294,6 +294,15 @@ Namespace NetOffice.PowerPointApi
             Return sp
         End Function
 
+        ''' <summary>The shape's element with the locks the file it was read from gave it (PowerPoint keeps them).</summary>
+        Private Function WithLocks(x As XElement, s As Shape) As XElement
+            If s.Locks Is Nothing Then Return x
+            Dim properties = x.Elements().First().Elements().ElementAt(1)
+            properties.Elements().Where(Function(e) e.Name.LocalName.EndsWith("Locks")).Remove()
+            properties.AddFirst(New XElement(s.Locks))
+            Return x
+        End Function
+
         Private Function TextXml(s As Shape, ns As XNamespace) As XElement
             Dim tf = s.TextFrame
             Dim body = New XElement(NsA + "bodyPr", New XAttribute("wrap", If(tf.WordWrap = MsoTriState.msoFalse, "none", "square")), New XAttribute("rtlCol", 0))
@@ -400,7 +409,10 @@ Namespace NetOffice.PowerPointApi
                         If name Is Nothing Then Continue For
                         Dim exists = m.CustomLayouts.InnerList.Cast(Of CustomLayout)().Any(Function(l) l.Name = name)
                         Dim l2 = pres.LayoutByName(name)
-                        If Not exists Then ReadTree(lx.Element(NsP + "cSld")?.Element(NsP + "spTree"), lp, l2.Shapes, Nothing)
+                        Dim own = l2.Shapes.Items.ToList()
+                        ReadTree(lx.Element(NsP + "cSld")?.Element(NsP + "spTree"), lp, l2.Shapes, Nothing)
+                        ' A layout the presentation has keeps its own placeholders (the file gives them no frame) and takes the file's other shapes.
+                        If exists Then l2.Shapes.Items.RemoveAll(Function(s) Not own.Contains(s) AndAlso s.Type = MsoShapeType.msoPlaceholder)
                     Next
                 End If
                 Dim ids = presXml.Element(NsP + "sldIdLst")
@@ -492,6 +504,7 @@ Namespace NetOffice.PowerPointApi
             Dim s = shapes.NewShape(MsoShapeType.msoAutoShape, MsoAutoShapeType.msoShapeRectangle, "", 0, 0, 0, 0)
             s.IdValue = CInt(cNvPr.Attribute("id"))
             s.Name = CStr(cNvPr.Attribute("name"))
+            s.Locks = nv.Elements().ElementAtOrDefault(1)?.Elements().FirstOrDefault(Function(x) x.Name.LocalName.EndsWith("Locks"))
             Dim ph = nvPr?.Element(NsP + "ph")
             If ph IsNot Nothing Then
                 s.Type = MsoShapeType.msoPlaceholder

@@ -272,6 +272,7 @@ Namespace NetOffice.PowerPointApi
         Friend PictureFile As String
         Friend ParentGroupShape As Shape
         Friend TableValue As Table
+        Friend Locks As System.Xml.Linq.XElement
         Friend ReadOnly Children As New List(Of Shape)
         Private _store As TextStore
 

@@ -4,10 +4,12 @@
 ' GetCustomUI, the ribbon's onLoad), runs a WinForms message loop and takes typed commands from standard input,
 ' one a line, each run on the UI thread:
 '   ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump
-'   open <file> | save [<file>] | new | close | show | endshow | quit
+'   open <file> | save [<file>] | new | close | show | endshow | master <layout> [<shape name>...] | ctrl down|up | quit
 ' close closes the active deck as a user does (PresentationClose, then PresentationCloseFinal); show and endshow
 ' start and end a slide show of the active deck (SlideShowBegin, SlideShowEnd).
 ' Shape names holding spaces are written in double quotes; slides given as 2,4 are selected together (Ctrl+click).
+' master switches to Slide Master view at a layout of the first master (0: the master itself) and selects the named
+' shapes there (View's MasterViewClose goes back); ctrl holds the Ctrl key down or lets it go.
 
 Imports System.IO
 Imports System.Reflection
@@ -139,6 +141,11 @@ Public Module Program
                     SelectOnSlide(words(1).Split(","c).Select(Function(x) CInt(x)).ToArray(), words.Skip(2).ToArray())
                 Case "slide"
                     GoToSlide(CInt(words(1)))
+                Case "master"
+                    SlideMasterView(CInt(words(1)), words.Skip(2).ToArray())
+                Case "ctrl"
+                    HoldCtrl(words(1).ToLowerInvariant() = "down")
+                    Console.WriteLine("Ctrl " & If(Control.ModifierKeys.HasFlag(Keys.Control), "down", "up"))
                 Case "dump"
                     DeckDump.Write(App)
                 Case "open"
@@ -163,7 +170,7 @@ Public Module Program
                 Case "quit"
                     Quit()
                 Case Else
-                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | close | show | endshow | quit")
+                    Console.WriteLine("commands: ribbon | click <id> [<item index>] | select <slide> [<shape name>...] | slide <n> | dump | open <file> | save [<file>] | new | close | show | endshow | master <layout> [<shape name>...] | ctrl down|up | quit")
             End Select
         Catch ex As Exception
             Report(ex)
@@ -225,6 +232,28 @@ Public Module Program
                                       End If
                                   End Sub)
         DeckDump.WriteSelection(win.Selection)
+    End Sub
+
+    ''' <summary>Slide Master view of the active window at the master's layout (0: the master) and its named shapes selected.</summary>
+    Public Sub SlideMasterView(layout As Integer, names As String())
+        Dim win = App.ActiveWindow
+        Dim master = win.Presentation.SlideMaster
+        win.ViewType = NetOffice.PowerPointApi.Enums.PpViewType.ppViewSlideMaster
+        win.View.Slide = If(layout = 0, CObj(master), master.CustomLayouts(layout))
+        Dim shapes = If(layout = 0, master.Shapes, master.CustomLayouts(layout).Shapes)
+        If names.Length > 0 Then Guard("selection events", Sub() shapes.Range(names).Select())
+        Console.WriteLine("Slide Master view: " & If(layout = 0, "the master", master.CustomLayouts(layout).Name) &
+                          If(names.Length > 0, "; selected " & win.Selection.ShapeRange.Count & " shape(s)", ""))
+    End Sub
+
+    ''' <summary>Holds the Ctrl key down (or lets it go) in the key state WinForms keeps, as a key press on the
+    ''' program's window sets it (Mono's X11 keyboard table).</summary>
+    Public Sub HoldCtrl(down As Boolean)
+        Dim xplat = GetType(Control).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Dim driver = xplat.GetField("driver", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim keyboard = driver.GetType().GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance).GetValue(driver)
+        Dim table = DirectCast(keyboard.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(keyboard), Byte())
+        table(CInt(Keys.ControlKey)) = If(down, CByte(&H80), CByte(0))
     End Sub
 
     Private Sub GoToSlide(index As Integer)

@@ -304,6 +304,21 @@ Public Class ShapeCommandTests
         Assert.Equal({"R1", "R2", "R3"}, Selected())
     End Sub
 
+    <Fact>
+    Public Sub SelectSameAttributesWithCtrlAddsToTheSelection()
+        Dim sld = NewDeck().Slides(1)
+        Dim r1 = Box(sld, 10, 10, 50, 40, "R1"), r2 = Box(sld, 100, 10, 50, 60, "R2")
+        Box(sld, 200, 10, 80, 60, "R3")
+        SelectShapes(r1, r2)
+        PowerPointHost.Program.HoldCtrl(True)
+        Try
+            Filling(Sub(f) AllControls(f).OfType(Of CheckBox)().First(Function(c) c.Text = "Height").Checked = True, "OK", Sub() Click("SameAttributes"))
+        Finally
+            PowerPointHost.Program.HoldCtrl(False)
+        End Try
+        Assert.Equal({"R1", "R2", "R3"}, Selected())
+    End Sub
+
     ' J39
     <Fact>
     Public Sub SelectTheNeighbourCountingTheOffsetAcrossTwice()
@@ -360,22 +375,42 @@ Public Class ShapeCommandTests
     <Fact>
     Public Sub LockingRewritesTheFileWithShapeLocksAndUnlockingRemovesThem()
         Dim pres = NewDeck()
-        Box(pres.Slides(1), 10, 10, 50, 40)
-        Dim r2 = Box(pres.Slides(1), 100, 10, 50, 40)
+        Box(pres.Slides(1), 10, 10, 50, 40, "R1")
+        Box(pres.Slides(1), 100, 10, 50, 40, "R2")
         Dim file = Path.Combine(Path.GetTempPath(), "lock" & Guid.NewGuid().ToString("N") & ".pptx")
         pres.SaveAs(file)
         Settings.promptForShapeLocking = False
-        SelectShapes(r2)
-        Click("LockShapes")
-        Assert.Equal(1, CountLocks(file))
+        For Each name In {"R1", "R2"}
+            App.ActivePresentation.Slides(1).Shapes(name).Select()
+            Click("LockShapes")
+        Next
+        Assert.Equal(2, CountLocks(file))
         Assert.Equal(file, App.ActivePresentation.FullName)
         Click("LockShapesRemove")
         Assert.Equal(0, CountLocks(file))
     End Sub
 
-    Private Shared Function CountLocks(file As String) As Integer
+    <Fact>
+    Public Sub LockingInSlideMasterViewLocksTheLayoutShapeInTheLayoutsPart()
+        Dim pres = NewDeck()
+        Dim shp = pres.SlideMaster.CustomLayouts(6).Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, 100, 100, 50, 50)
+        Dim file = Path.Combine(Path.GetTempPath(), "lock" & Guid.NewGuid().ToString("N") & ".pptx")
+        pres.SaveAs(file)
+        Settings.promptForShapeLocking = False
+        PowerPointHost.Program.SlideMasterView(6, {shp.Name})
+        Click("LockShapesSM")
+        Assert.Equal({0, 1}, {CountLocks(file), CountLocks(file, "Title Only")})
+        PowerPointHost.Program.SlideMasterView(6, {})
+        Click("LockShapesRemoveSM")
+        Assert.Equal(0, CountLocks(file, "Title Only"))
+    End Sub
+
+    ''' <summary>The shape locks on the file's slide, or on its layout of the given name.</summary>
+    Private Shared Function CountLocks(file As String, Optional layout As String = Nothing) As Integer
         Using doc = PresentationDocument.Open(file, False)
-            Return doc.PresentationPart.SlideParts.Single().Slide.Descendants(Of DocumentFormat.OpenXml.Drawing.ShapeLocks)().Count()
+            Dim part As OpenXmlPart = doc.PresentationPart.SlideParts.Single()
+            If layout IsNot Nothing Then part = doc.PresentationPart.SlideMasterParts.Single().SlideLayoutParts.Single(Function(p) p.SlideLayout.CommonSlideData.Name = layout)
+            Return part.RootElement.Descendants(Of DocumentFormat.OpenXml.Drawing.ShapeLocks)().Count()
         End Using
     End Function
 

@@ -7,7 +7,8 @@ Public Class TextAndFormatTests
     ''' <summary>The text settings these commands read; they are put back after each test, which starts from
     ''' the declared defaults of the text ones.</summary>
     Private Shared ReadOnly Touched As String() = {"firstTitleFontSize", "restTitleFontSize", "TickCharacter", "TickFont", "TickSize",
-        "TickColor", "CrossCharacter", "CrossFont", "CrossSize", "ReplaceTextMode", "ReplaceTextRedactChar"}
+        "TickColor", "CrossCharacter", "CrossFont", "CrossSize", "ReplaceTextMode", "ReplaceTextRedactChar",
+        "DefaultColorGreen", "DefaultColorAmber", "DefaultColorRed", "HarveyBallFillColour"}
     Private ReadOnly _saved As New Dictionary(Of String, Object)
 
     Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
@@ -27,6 +28,7 @@ Public Class TextAndFormatTests
         For Each name In Touched
             Settings(name) = _saved(name)
         Next
+        ColorMapper.Reload()
     End Sub
 
     Private Shared Function Text(slide As Slide, value As String, Optional left As Single = 50, Optional top As Single = 50) As Shape
@@ -283,6 +285,47 @@ Public Class TextAndFormatTests
         Assert.Equal(45.0F, arrows(0).Rotation)
         Click("ToggleShape")
         Assert.Equal("Arrow5", Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE").Single().Tags("PP_SHAPEIMAGETYPE"))
+    End Sub
+
+    <Fact>
+    Public Sub StatusIndicatorsTakeTheStatusColourSettings()
+        Dim pres = NewDeck()
+        Licensed()
+        Settings.DefaultColorGreen = "255,10,200,20"
+        Settings.DefaultColorAmber = "255,250,150,5"
+        Settings.DefaultColorRed = "255,200,10,10"
+        ColorMapper.Reload() ' as saving the Settings dialog does
+        For Each id In {"Arrow1", "Arrow3", "Arrow5", "CircleRed", "Plus"}
+            pres.Slides(1).Select()
+            Click(id)
+        Next
+        Dim colours = Tagged(pres.Slides(1), "PP_SHAPEIMAGE").Select(Function(s) If(s.Type = MsoShapeType.msoTextBox, s.TextFrame.TextRange.Font.Color.RGB, s.Fill.ForeColor.RGB))
+        Assert.Equal({RGB(10, 200, 20), RGB(250, 150, 5), RGB(200, 10, 10), RGB(200, 10, 10), RGB(10, 200, 20)}, colours)
+    End Sub
+
+    <Fact>
+    Public Sub ToggledIndicatorKeepsItsSizeThroughTheDiagonalArrows()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("Arrow1")
+        For i = 1 To 5
+            Click("ToggleShape")
+        Next
+        Dim arrow = Tagged(pres.Slides(1), "PP_SHAPEIMAGE").Single()
+        Assert.Equal("Arrow1", arrow.Tags("PP_SHAPEIMAGETYPE"))
+        Assert.Equal(20.0F, arrow.Height, 3)
+    End Sub
+
+    <Fact>
+    Public Sub HarveyBallTakesTheColourSettingAndItsEmptyPartTheBackground()
+        Dim pres = NewDeck()
+        Licensed()
+        Settings.HarveyBallFillColour = "10,20,30"
+        Click("HarveyBall50")
+        Dim ball = Tagged(pres.Slides(1), "PP_HARVEYBALL").Single()
+        Assert.Equal({RGB(10, 20, 30), RGB(10, 20, 30)}, {ball.GroupItems(1).Line.ForeColor.RGB, ball.GroupItems(2).Fill.ForeColor.RGB})
+        ' ChangeHarveyBallColor recolours only a fill that is not the background.
+        Assert.Equal(PpColorSchemeIndex.ppBackground, ball.GroupItems(1).Fill.ForeColor.SchemeColor)
     End Sub
 
     ' J51
