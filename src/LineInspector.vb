@@ -210,7 +210,7 @@ Public Class LineInspector
         End Try
     End Function
 
-    Private Shared Function GetXYFromPoints(points As Object) As PointF
+    Friend Shared Function GetXYFromPoints(points As Object) As PointF
         Dim arr = TryCast(points, System.Array)
         If arr Is Nothing OrElse arr.Rank <> 2 Then
             Throw New InvalidOperationException("Unexpected Points array (not 2-D).")

@@ -14,11 +14,17 @@ Namespace ShapeJson
 #Region "Build"
         ''' <summary>
         ''' Builds every shape of the element on the slide, in order, and returns the new shapes.
+        ''' Connectors are then joined to the new shapes their ends were joined to.
         ''' </summary>
         Public Shared Function BuildShapesFromJson(item As GuidesModel.ThumbnailItem, slide As Slide) As List(Of Shape)
             Dim newShapes As New List(Of Shape)
             For Each sd As ShapeData In item.ShapeData
                 newShapes.Add(BuildShape(sd, slide))
+            Next
+            For i As Integer = 0 To newShapes.Count - 1
+                Dim sd As ShapeData = item.ShapeData(i)
+                If sd.ConnectorStart?.Shape > 0 Then newShapes(i).ConnectorFormat.BeginConnect(newShapes(sd.ConnectorStart.Shape - 1), sd.ConnectorStart.Site)
+                If sd.ConnectorEnd?.Shape > 0 Then newShapes(i).ConnectorFormat.EndConnect(newShapes(sd.ConnectorEnd.Shape - 1), sd.ConnectorEnd.Site)
             Next
             Return newShapes
         End Function
@@ -32,12 +38,17 @@ Namespace ShapeJson
                 Case MsoShapeType.msoTable
                     shp = slide.Shapes.AddTable(sd.Table.RowCount, sd.Table.ColCount, sd.Left, sd.Top, sd.Width, sd.Height)
                     WriteTable(sd.Table, shp.Table)
+                Case MsoShapeType.msoFreeform
+                    shp = BuildFreeform(sd, slide)
                 Case MsoShapeType.msoTextBox
                     shp = slide.Shapes.AddTextbox(If(sd.TextFrame?.Orientation, MsoTextOrientation.msoTextOrientationHorizontal), sd.Left, sd.Top, sd.Width, sd.Height)
                 Case MsoShapeType.msoLine
-                    shp = slide.Shapes.AddLine(sd.Left, sd.Top, sd.Left + sd.Width, sd.Top + sd.Height)
+                    If sd.ConnectorType > 0 Then
+                        shp = slide.Shapes.AddConnector(sd.ConnectorType, sd.Left, sd.Top, sd.Left + sd.Width, sd.Top + sd.Height)
+                    Else
+                        shp = slide.Shapes.AddLine(sd.Left, sd.Top, sd.Left + sd.Width, sd.Top + sd.Height)
+                    End If
                 Case Else
-                    ' Freeform nodes cannot be rebuilt; they come back as their autoshape type.
                     shp = slide.Shapes.AddShape(If(sd.AutoShapeType > 0, sd.AutoShapeType, MsoAutoShapeType.msoShapeRectangle), sd.Left, sd.Top, sd.Width, sd.Height)
             End Select
 
@@ -64,8 +75,23 @@ Namespace ShapeJson
                         sd.Shadow.ForeColor?.ApplyTo(.ForeColor)
                     End With
                 End If
-                If sd.Glow IsNot Nothing Then shp.Glow.Radius = sd.Glow.Radius : shp.Glow.Transparency = sd.Glow.Transparency
+                If sd.Glow IsNot Nothing Then shp.Glow.Radius = sd.Glow.Radius : shp.Glow.Transparency = sd.Glow.Transparency : sd.Glow.Color?.ApplyTo(shp.Glow.Color)
                 If sd.SoftEdge IsNot Nothing Then shp.SoftEdge.Radius = sd.SoftEdge.Radius
+                If sd.Reflection IsNot Nothing Then
+                    With shp.Reflection
+                        .Type = sd.Reflection.Type
+                        .Transparency = sd.Reflection.Transparency : .Size = sd.Reflection.Size
+                        .Offset = sd.Reflection.Offset : .Blur = sd.Reflection.Blur
+                    End With
+                End If
+                If sd.ThreeDFormat IsNot Nothing Then
+                    With shp.ThreeD
+                        .Depth = sd.ThreeDFormat.ExtrusionHeight
+                        sd.ThreeDFormat.ExtrusionColor?.ApplyTo(.ExtrusionColor)
+                        .BevelTopType = sd.ThreeDFormat.BevelType
+                        .RotationX = sd.ThreeDFormat.RotationX : .RotationY = sd.ThreeDFormat.RotationY
+                    End With
+                End If
                 If sd.TextFrame IsNot Nothing AndAlso shp.HasTextFrame = MsoTriState.msoTrue Then WriteTextFrame(sd.TextFrame, shp)
             End If
 
@@ -75,6 +101,22 @@ Namespace ShapeJson
                 Next
             End If
             Return shp
+        End Function
+
+        ''' <summary>
+        ''' Draws the freeform from its nodes as PowerPoint's FreeformBuilder does: the first node
+        ''' starts it, each next node adds a segment (a curve with its control points).
+        ''' </summary>
+        Private Shared Function BuildFreeform(sd As ShapeData, slide As Slide) As Shape
+            Dim ff As FreeformBuilder = slide.Shapes.BuildFreeform(sd.Nodes(0).EditingType, sd.Nodes(0).X, sd.Nodes(0).Y)
+            For Each n As FreeformNode In sd.Nodes.Skip(1)
+                If n.HasCurveControlPoints Then
+                    ff.AddNodes(n.SegmentType, MsoEditingType.msoEditingCorner, n.X, n.Y, n.X2, n.Y2, n.X3, n.Y3)
+                Else
+                    ff.AddNodes(n.SegmentType, n.EditingType, n.X, n.Y)
+                End If
+            Next
+            Return ff.ConvertToShape()
         End Function
 
         Private Shared Sub WriteTextFrame(tfd As TextFrameData, shp As Shape)
@@ -154,6 +196,7 @@ Namespace ShapeJson
         End Sub
 
         Private Shared Sub WriteTable(td As Table, tbl As NetOffice.PowerPointApi.Table)
+            If Not String.IsNullOrEmpty(td.Style) Then tbl.ApplyStyle(td.Style, False)
             tbl.FirstRow = td.FirstRow : tbl.LastRow = td.LastRow
             tbl.FirstCol = td.FirstCol : tbl.LastCol = td.LastCol
             tbl.HorizBanding = td.HorizBanding : tbl.VertBanding = td.VertBanding
@@ -171,6 +214,17 @@ Namespace ShapeJson
                 End If
                 If cd.TextFrame IsNot Nothing Then WriteTextFrame(cd.TextFrame, cs)
             Next
+            ' Each merged block is merged from its first cell to the last one merged into it.
+            For Each kv In td.Cells.Where(Function(c) Not c.Value.MergeLeft AndAlso Not c.Value.MergeUp)
+                Dim lastRow As Integer = kv.Key.Row, lastCol As Integer = kv.Key.Col
+                While td.Cells.ContainsKey((kv.Key.Row, lastCol + 1)) AndAlso td.Cells((kv.Key.Row, lastCol + 1)).MergeLeft
+                    lastCol += 1
+                End While
+                While td.Cells.ContainsKey((lastRow + 1, kv.Key.Col)) AndAlso td.Cells((lastRow + 1, kv.Key.Col)).MergeUp
+                    lastRow += 1
+                End While
+                If lastRow > kv.Key.Row OrElse lastCol > kv.Key.Col Then tbl.Cell(kv.Key.Row, kv.Key.Col).Merge(tbl.Cell(lastRow, lastCol))
+            Next
         End Sub
 #End Region
 
@@ -184,8 +238,17 @@ Namespace ShapeJson
         Public Shared Function UpdateThumbnailItem(item As GuidesModel.ThumbnailItem, setOverride As Boolean, updateName As Boolean) As GuidesModel.ThumbnailItem
             Dim sr As ShapeRange = AddinCore.Appl.ActiveWindow.Selection.ShapeRange
             Dim data As New List(Of ShapeData)
+            Dim ids As List(Of Integer) = sr.Cast(Of Shape).Select(Function(s) s.Id).ToList
             For Each shp As Shape In sr
                 Dim sd As ShapeData = ReadShape(shp)
+                ' A connector's ends keep the 1-based position, among the element's shapes, of the
+                ' shape each is joined to (0 when that shape is not in the element).
+                If shp.Connector = MsoTriState.msoTrue Then
+                    With shp.ConnectorFormat
+                        If .BeginConnected = MsoTriState.msoTrue Then sd.ConnectorStart = New ConnectorSite(ids.IndexOf(.BeginConnectedShape.Id) + 1, .BeginConnectionSite)
+                        If .EndConnected = MsoTriState.msoTrue Then sd.ConnectorEnd = New ConnectorSite(ids.IndexOf(.EndConnectedShape.Id) + 1, .EndConnectionSite)
+                    End With
+                End If
                 sd.Tags.RemoveAll(Function(t) t.Name = TagConstants.GuidName)
                 sd.Tags.Add(New TagData With {.Name = TagConstants.GuidName, .Value = item.GUID.ToString("B")})
                 data.Add(sd)
@@ -219,6 +282,8 @@ Namespace ShapeJson
             For i As Integer = 1 To shp.Tags.Count
                 sd.Tags.Add(New TagData With {.Name = shp.Tags.Name(i), .Value = shp.Tags.Value(i)})
             Next
+            If shp.Connector = MsoTriState.msoTrue Then sd.ConnectorType = shp.ConnectorFormat.Type
+            If shp.Type = MsoShapeType.msoFreeform Then ReadNodes(shp, sd)
 
             If shp.Type = MsoShapeType.msoGroup Then
                 sd.ChildShapes = shp.GroupItems.Cast(Of Shape).Select(Function(s) ReadShape(s)).ToList
@@ -234,12 +299,38 @@ Namespace ShapeJson
                 Next
                 sd.Shadow = New Shadow With {.Visible = shp.Shadow.Visible, .Blur = shp.Shadow.Blur, .OffsetX = shp.Shadow.OffsetX,
                     .OffsetY = shp.Shadow.OffsetY, .Transparency = shp.Shadow.Transparency, .ForeColor = ColorT.FromFormat(shp.Shadow.ForeColor)}
-                sd.Glow = New Glow With {.Radius = shp.Glow.Radius, .Transparency = shp.Glow.Transparency}
+                sd.Glow = New Glow With {.Radius = shp.Glow.Radius, .Transparency = shp.Glow.Transparency, .Color = ColorT.FromFormat(shp.Glow.Color)}
                 sd.SoftEdge = New SoftEdges With {.Radius = shp.SoftEdge.Radius}
+                sd.Reflection = New Reflection With {.Type = shp.Reflection.Type, .Transparency = shp.Reflection.Transparency,
+                    .Size = shp.Reflection.Size, .Offset = shp.Reflection.Offset, .Blur = shp.Reflection.Blur}
+                sd.ThreeDFormat = New ThreeDFormat With {.ExtrusionHeight = shp.ThreeD.Depth, .ExtrusionColor = ColorT.FromFormat(shp.ThreeD.ExtrusionColor),
+                    .BevelType = shp.ThreeD.BevelTopType, .RotationX = shp.ThreeD.RotationX, .RotationY = shp.ThreeD.RotationY}
                 If shp.HasTextFrame = MsoTriState.msoTrue Then sd.TextFrame = ReadTextFrame(shp)
             End If
             Return sd
         End Function
+
+        ''' <summary>
+        ''' Reads the freeform's nodes: a curve's two control points and its end are one node of the
+        ''' record, every other node one node. The freeform is open unless its last node is back at the first.
+        ''' </summary>
+        Private Shared Sub ReadNodes(shp As Shape, sd As ShapeData)
+            sd.Nodes = New List(Of FreeformNode)
+            Dim pts As List(Of PointF) = Enumerable.Range(1, shp.Nodes.Count).Select(Function(k) LineInspector.GetXYFromPoints(shp.Nodes(k).Points)).ToList
+            Dim i As Integer = 0
+            While i < pts.Count
+                Dim n As ShapeNode = shp.Nodes(i + 1)
+                Dim fn As New FreeformNode With {.X = pts(i).X, .Y = pts(i).Y, .SegmentType = n.SegmentType, .EditingType = n.EditingType}
+                If i > 0 AndAlso n.SegmentType = MsoSegmentType.msoSegmentCurve Then
+                    fn.HasCurveControlPoints = True
+                    fn.X2 = pts(i + 1).X : fn.Y2 = pts(i + 1).Y : fn.X3 = pts(i + 2).X : fn.Y3 = pts(i + 2).Y
+                    i += 2
+                End If
+                sd.Nodes.Add(fn)
+                i += 1
+            End While
+            sd.IsOpen = pts.Count < 2 OrElse pts(0) <> pts.Last
+        End Sub
 
         Private Shared Function ReadTextFrame(shp As Shape) As TextFrameData
             Dim tfd As New TextFrameData With {.Paragraphs = New List(Of ParagraphData)}
@@ -282,14 +373,17 @@ Namespace ShapeJson
         End Function
 
         Private Shared Function ReadTable(tbl As NetOffice.PowerPointApi.Table) As Table
-            Dim td As New Table With {.RowCount = tbl.Rows.Count, .ColCount = tbl.Columns.Count,
+            Dim td As New Table With {.RowCount = tbl.Rows.Count, .ColCount = tbl.Columns.Count, .Style = tbl.Style.Id,
                 .FirstRow = tbl.FirstRow, .LastRow = tbl.LastRow, .FirstCol = tbl.FirstCol, .LastCol = tbl.LastCol,
                 .HorizBanding = tbl.HorizBanding, .VertBanding = tbl.VertBanding,
                 .Cells = New Dictionary(Of (Row As Integer, Col As Integer), Cell)}
             For r As Integer = 1 To td.RowCount
                 For c As Integer = 1 To td.ColCount
                     Dim cs As Shape = tbl.Cell(r, c).Shape
-                    Dim cd As New Cell With {.Width = tbl.Columns(c).Width, .Height = tbl.Rows(r).Height,
+                    ' The cells of a merged block all have the block's rectangle: a cell that starts where
+                    ' its left (upper) neighbour starts is merged into it.
+                    Dim cd As New Cell With {.Width = tbl.Columns(c).Width, .Height = tbl.Rows(r).Height, .Left = cs.Left, .Top = cs.Top,
+                        .MergeLeft = c > 1 AndAlso cs.Left = td.Cells((r, c - 1)).Left, .MergeUp = r > 1 AndAlso cs.Top = td.Cells((r - 1, c)).Top,
                         .Fill = Fill.FromFormat(cs.Fill), .TextFrame = ReadTextFrame(cs),
                         .Borders = New Dictionary(Of Integer, Line) From {
                             {PpBorderType.ppBorderTop, New Line}, {PpBorderType.ppBorderLeft, New Line},

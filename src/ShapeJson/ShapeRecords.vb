@@ -5,7 +5,8 @@ Namespace ShapeJson
 
     ''' <summary>
     ''' A serialisable colour: the theme colour index with its brightness and tint when one is set,
-    ''' otherwise the fixed RGB value.
+    ''' otherwise the fixed RGB value. It is read from and written to PowerPoint's ColorFormat or
+    ''' Office's (a glow's colour).
     ''' </summary>
     Public Class ColorT
         Public Property RGB As Integer
@@ -13,12 +14,12 @@ Namespace ShapeJson
         Public Property Brightness As Single
         Public Property TintAndShade As Single
 
-        Friend Shared Function FromFormat(cf As ColorFormat) As ColorT
+        Friend Shared Function FromFormat(cf As Object) As ColorT
             If cf Is Nothing Then Return Nothing
             Return New ColorT With {.RGB = cf.RGB, .ObjectThemeColor = cf.ObjectThemeColor, .Brightness = cf.Brightness, .TintAndShade = cf.TintAndShade}
         End Function
 
-        Friend Sub ApplyTo(cf As ColorFormat)
+        Friend Sub ApplyTo(cf As Object)
             ' A theme colour (index above 0) keeps following the theme, as Section.ReplaceSection does.
             If ObjectThemeColor > 0 Then
                 cf.ObjectThemeColor = ObjectThemeColor

@@ -3,7 +3,9 @@
 ' Mapped: slide size, theme colours and fonts, layouts by name, slides (and whether hidden), shapes (id, name, position and size,
 ' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
 ' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
-' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
+' columns, cell text and fill, merged cells), tags (user-tag parts) and the notes text (notes slides); a freeform's
+' nodes as its custom geometry, connectors' joined ends, a reflection, the top bevel and the extrusion depth.
+' Nothing else is kept.
 
 Imports System.IO
 Imports System.Xml.Linq
@@ -33,6 +35,7 @@ Namespace NetOffice.PowerPointApi
         Private ReadOnly Dashes As String() = {"", "solid", "sysDot", "sysDot", "dash", "dashDot", "lgDashDotDot", "lgDash", "lgDashDot", "lgDashDotDot", "sysDash", "sysDashDot", "sysDashDotDot"}
         Private ReadOnly Arrows As String() = {"", "none", "triangle", "arrow", "stealth", "diamond", "oval"}
         Private ReadOnly Aligns As String() = {"", "l", "ctr", "r", "just", "dist"}
+        Private ReadOnly Bevels As String() = {"relaxedInset", "circle", "slope", "cross", "angle", "softRound", "convex", "coolSlant", "divot", "riblet", "hardEdge", "artDeco"}
 
         Private Function E(v As Single) As Long
             Return CLng(Math.Round(v * Emu))
@@ -265,7 +268,11 @@ Namespace NetOffice.PowerPointApi
                     Next
                     Return g
                 Case MsoShapeType.msoLine
-                    Return New XElement(NsP + "cxnSp", New XElement(NsP + "nvCxnSpPr", CNvPr(s), New XElement(NsP + "cNvCxnSpPr"), NvPr(s, part)),
+                    Dim cxn = New XElement(NsP + "cNvCxnSpPr")
+                    Dim cf = s.ConnectorFormat
+                    If cf.BeginConnected = MsoTriState.msoTrue Then cxn.Add(New XElement(NsA + "stCxn", New XAttribute("id", cf.BeginId), New XAttribute("idx", cf.BeginSite - 1)))
+                    If cf.EndConnected = MsoTriState.msoTrue Then cxn.Add(New XElement(NsA + "endCxn", New XAttribute("id", cf.EndId), New XAttribute("idx", cf.EndSite - 1)))
+                    Return New XElement(NsP + "cxnSp", New XElement(NsP + "nvCxnSpPr", CNvPr(s), cxn, NvPr(s, part)),
                         New XElement(NsP + "spPr", Xfrm(s), New XElement(NsA + "prstGeom", New XAttribute("prst", If(s.PresetName, "line")), New XElement(NsA + "avLst")), LineXml(s.Line, "ln")))
                 Case MsoShapeType.msoTable
                     Return TableXml(s, part)
@@ -288,12 +295,38 @@ Namespace NetOffice.PowerPointApi
             Next
             Dim spPr = New XElement(NsP + "spPr")
             If s.Type <> MsoShapeType.msoPlaceholder OrElse TypeOf s.ParentObject Is _Slide Then spPr.Add(Xfrm(s))
-            spPr.Add(New XElement(NsA + "prstGeom", New XAttribute("prst", prst), av), FillXml(s.Fill), LineXml(s.Line, "ln"))
+            spPr.Add(If(s.Nodes.Count > 0, FreeformXml(s), New XElement(NsA + "prstGeom", New XAttribute("prst", prst), av)), FillXml(s.Fill), LineXml(s.Line, "ln"))
+            Dim rf = s.Reflection
+            If rf.Size > 0 Then spPr.Add(New XElement(NsA + "effectLst", New XElement(NsA + "reflection", New XAttribute("blurRad", E(rf.Blur)),
+                New XAttribute("stA", CInt((1 - rf.Transparency) * 100000)), New XAttribute("endPos", CInt(rf.Size * 1000)), New XAttribute("dist", E(rf.Offset)),
+                New XAttribute("dir", 5400000), New XAttribute("sy", -100000), New XAttribute("algn", "bl"), New XAttribute("rotWithShape", 0))))
+            If s.ThreeD.BevelTopType > 1 Then spPr.Add(New XElement(NsA + "sp3d", New XAttribute("extrusionH", E(s.ThreeD.Depth)),
+                New XElement(NsA + "bevelT", New XAttribute("prst", Bevels(s.ThreeD.BevelTopType - 2)))))
             Dim cNvSpPr = New XElement(NsP + "cNvSpPr")
             If s.Type = MsoShapeType.msoTextBox Then cNvSpPr.SetAttributeValue("txBox", 1)
             Dim sp = New XElement(NsP + "sp", New XElement(NsP + "nvSpPr", CNvPr(s), cNvSpPr, NvPr(s, part)), spPr)
             If s.HasTextFrame = MsoTriState.msoTrue Then sp.Add(TextXml(s, NsP))
             Return sp
+        End Function
+
+        ''' <summary>The freeform's nodes as one path in its frame: a line to each node, a curve through its two control points;
+        ''' closed when the last node is back at the first.</summary>
+        Private Function FreeformXml(s As Shape) As XElement
+            Dim w = E(s.Width), h = E(s.Height), nodes = s.Nodes.Items
+            Dim pt = Function(n As ShapeNode) New XElement(NsA + "pt", New XAttribute("x", CLng(n.FX * w)), New XAttribute("y", CLng(n.FY * h)))
+            Dim path = New XElement(NsA + "path", New XAttribute("w", w), New XAttribute("h", h), New XElement(NsA + "moveTo", pt(nodes(0))))
+            Dim i = 1
+            While i < nodes.Count
+                If nodes(i).SegmentType = MsoSegmentType.msoSegmentCurve Then
+                    path.Add(New XElement(NsA + "cubicBezTo", pt(nodes(i)), pt(nodes(i + 1)), pt(nodes(i + 2))))
+                    i += 3
+                Else
+                    path.Add(New XElement(NsA + "lnTo", pt(nodes(i))))
+                    i += 1
+                End If
+            End While
+            If nodes.Count > 1 AndAlso nodes(0).FX = nodes.Last().FX AndAlso nodes(0).FY = nodes.Last().FY Then path.Add(New XElement(NsA + "close"))
+            Return New XElement(NsA + "custGeom", New XElement(NsA + "pathLst", path))
         End Function
 
         Private Function TextXml(s As Shape, ns As XNamespace) As XElement
@@ -359,14 +392,23 @@ Namespace NetOffice.PowerPointApi
             Dim tbl = New XElement(NsA + "tbl", tblPr, grid)
             For r = 0 To t.Grid.Count - 1
                 Dim tr = New XElement(NsA + "tr", New XAttribute("h", E(DirectCast(t.Rows.InnerList(r), Row).Height)))
-                For Each cell In t.Grid(r)
+                For c = 0 To t.Grid(r).Count - 1
+                    Dim cell = t.Grid(r)(c)
                     Dim tcPr = New XElement(NsA + "tcPr")
                     For Each b In {New With {.n = "lnL", .t = PpBorderType.ppBorderLeft}, New With {.n = "lnR", .t = PpBorderType.ppBorderRight},
                                    New With {.n = "lnT", .t = PpBorderType.ppBorderTop}, New With {.n = "lnB", .t = PpBorderType.ppBorderBottom}}
                         tcPr.Add(LineXml(cell.Borders(b.t), b.n))
                     Next
                     tcPr.Add(FillXml(cell.Shape.Fill))
-                    tr.Add(New XElement(NsA + "tc", TextXml(cell.Shape, NsA), tcPr))
+                    Dim tc = New XElement(NsA + "tc", TextXml(cell.Shape, NsA), tcPr)
+                    ' A merged block: its first cell spans it, the others are merged into their left or upper neighbour.
+                    Dim root = If(cell.MergedInto, cell)
+                    Dim cols = t.Grid(r).Where(Function(x) x.MergedInto Is cell).Count(), rows = t.Grid.Where(Function(x) x(c).MergedInto Is cell).Count()
+                    If cols > 0 Then tc.SetAttributeValue("gridSpan", cols + 1)
+                    If rows > 0 Then tc.SetAttributeValue("rowSpan", rows + 1)
+                    If cell.MergedInto IsNot Nothing AndAlso c > 0 AndAlso If(t.Grid(r)(c - 1).MergedInto, t.Grid(r)(c - 1)) Is root Then tc.SetAttributeValue("hMerge", 1)
+                    If cell.MergedInto IsNot Nothing AndAlso r > 0 AndAlso If(t.Grid(r - 1)(c).MergedInto, t.Grid(r - 1)(c)) Is root Then tc.SetAttributeValue("vMerge", 1)
+                    tr.Add(tc)
                 Next
                 tbl.Add(tr)
             Next
@@ -526,6 +568,9 @@ Namespace NetOffice.PowerPointApi
                     s.Type = MsoShapeType.msoLine
                     s.AutoShapeType = CType(-2, MsoAutoShapeType)
                     s.Connector = MsoTriState.msoTrue
+                    Dim st = nv.Element(NsP + "cNvCxnSpPr")?.Element(NsA + "stCxn"), en = nv.Element(NsP + "cNvCxnSpPr")?.Element(NsA + "endCxn")
+                    If st IsNot Nothing Then s.ConnectorFormat.BeginId = CInt(st.Attribute("id")) : s.ConnectorFormat.BeginSite = CInt(st.Attribute("idx")) + 1
+                    If en IsNot Nothing Then s.ConnectorFormat.EndId = CInt(en.Attribute("id")) : s.ConnectorFormat.EndSite = CInt(en.Attribute("idx")) + 1
                 Case "pic"
                     s.Type = MsoShapeType.msoPicture
                     s.AutoShapeType = CType(-2, MsoAutoShapeType)
@@ -551,6 +596,7 @@ Namespace NetOffice.PowerPointApi
                 Dim prst = CStr(geom.Attribute("prst"))
                 Dim kv = Presets.FirstOrDefault(Function(p) p.Value = prst)
                 If s.Type <> MsoShapeType.msoLine Then s.AutoShapeType = CType(If(kv.Value Is Nothing, 1, kv.Key), MsoAutoShapeType)
+                If s.Connector = MsoTriState.msoTrue Then s.ConnectorFormat.Type = If(prst.StartsWith("bent"), MsoConnectorType.msoConnectorElbow, MsoConnectorType.msoConnectorStraight)
                 If kv.Value Is Nothing Then s.PresetName = prst
                 Dim i = 1
                 For Each gd In geom.Descendants(NsA + "gd")
@@ -559,8 +605,21 @@ Namespace NetOffice.PowerPointApi
                     i += 1
                 Next
             End If
+            Dim custPath = spPr?.Element(NsA + "custGeom")?.Element(NsA + "pathLst")?.Element(NsA + "path")
+            If custPath IsNot Nothing Then ReadFreeform(custPath, s)
             ReadFill(spPr?.Elements().FirstOrDefault(Function(x) x.Name = NsA + "solidFill" OrElse x.Name = NsA + "noFill"), s.Fill)
             ReadLine(spPr?.Element(NsA + "ln"), s.Line)
+            Dim rf = spPr?.Element(NsA + "effectLst")?.Element(NsA + "reflection")
+            If rf IsNot Nothing Then
+                s.Reflection.Blur = Pt(rf.Attribute("blurRad")) : s.Reflection.Offset = Pt(rf.Attribute("dist"))
+                s.Reflection.Size = CInt(If(CStr(rf.Attribute("endPos")), "100000")) / 1000.0F
+                s.Reflection.Transparency = 1 - CInt(If(CStr(rf.Attribute("stA")), "100000")) / 100000.0F
+            End If
+            Dim sp3d = spPr?.Element(NsA + "sp3d")
+            If sp3d IsNot Nothing Then
+                s.ThreeD.Depth = Pt(sp3d.Attribute("extrusionH"))
+                s.ThreeD.BevelTopType = CType(Array.IndexOf(Bevels, CStr(sp3d.Element(NsA + "bevelT")?.Attribute("prst"))) + 2, MsoBevelType)
+            End If
             Dim style = el.Element(NsP + "style")
             If style IsNot Nothing AndAlso spPr?.Element(NsA + "solidFill") Is Nothing AndAlso spPr?.Element(NsA + "noFill") Is Nothing AndAlso kind = "sp" Then
                 s.Fill.Visible = MsoTriState.msoTrue : s.Fill.Type = MsoFillType.msoFillSolid
@@ -574,6 +633,24 @@ Namespace NetOffice.PowerPointApi
             If tx IsNot Nothing Then ReadText(tx, s)
             Return s
         End Function
+
+        ''' <summary>A custom geometry's path as a freeform's nodes (a closed path ends back at its first node).</summary>
+        Private Sub ReadFreeform(path As XElement, s As Shape)
+            s.Type = MsoShapeType.msoFreeform
+            s.AutoShapeType = MsoAutoShapeType.msoShapeNotPrimitive
+            Dim w = If(path.Attribute("w") Is Nothing, E(s.W), CLng(path.Attribute("w"))), h = If(path.Attribute("h") Is Nothing, E(s.H), CLng(path.Attribute("h")))
+            For Each seg In path.Elements()
+                Dim curve = seg.Name = NsA + "cubicBezTo"
+                For Each p In seg.Elements(NsA + "pt")
+                    s.Nodes.Add(If(w = 0, 0, CLng(p.Attribute("x")) / w), If(h = 0, 0, CLng(p.Attribute("y")) / h),
+                                If(curve, MsoSegmentType.msoSegmentCurve, MsoSegmentType.msoSegmentLine), MsoEditingType.msoEditingCorner)
+                Next
+            Next
+            Dim first = s.Nodes.Items.FirstOrDefault(), last = s.Nodes.Items.LastOrDefault()
+            If path.Element(NsA + "close") IsNot Nothing AndAlso first IsNot Nothing AndAlso (first.FX <> last.FX OrElse first.FY <> last.FY) Then
+                s.Nodes.Add(first.FX, first.FY, MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner)
+            End If
+        End Sub
 
         Private Sub ReadColor(holder As XElement, c As ColorFormat)
             Dim el = holder?.Elements().FirstOrDefault(Function(x) x.Name = NsA + "srgbClr" OrElse x.Name = NsA + "schemeClr" OrElse x.Name = NsA + "sysClr")
@@ -727,6 +804,8 @@ Namespace NetOffice.PowerPointApi
                 For Each tc In tr.Elements(NsA + "tc")
                     If c >= t.Grid(r).Count Then Exit For
                     Dim cell = t.Grid(r)(c)
+                    If CStr(tc.Attribute("hMerge")) = "1" AndAlso c > 0 Then cell.MergedInto = If(t.Grid(r)(c - 1).MergedInto, t.Grid(r)(c - 1))
+                    If CStr(tc.Attribute("vMerge")) = "1" AndAlso r > 0 Then cell.MergedInto = If(t.Grid(r - 1)(c).MergedInto, t.Grid(r - 1)(c))
                     Dim tcPr = tc.Element(NsA + "tcPr")
                     If tcPr IsNot Nothing Then
                         ReadFill(tcPr.Elements().FirstOrDefault(Function(x) x.Name = NsA + "solidFill" OrElse x.Name = NsA + "noFill"), cell.Shape.Fill)

@@ -1,7 +1,8 @@
 ' Stand-in for PowerPoint's shapes behind NetOffice 1.7.3 PowerPointApi.Shapes/Shape/ShapeRange/GroupShapes/
 ' Placeholders: shapes live in their slide's (or layout's, or master's) Shapes list in z-order; ids are unique
 ' per slide; names default to the kind and number ("Rectangle 3"); groups hold their items. With the aspect ratio
-' locked, setting the width or the height scales the other.
+' locked, setting the width or the height scales the other. A freeform (Shapes.BuildFreeform) keeps its nodes;
+' a connector's ends joined to shapes (ConnectorFormat) sit on their connection sites.
 
 Imports System.Runtime.InteropServices
 Imports NetOffice.OfficeApi.Enums
@@ -91,8 +92,16 @@ Namespace NetOffice.PowerPointApi
 
         Public Function AddConnector(type As MsoConnectorType, beginX As Single, beginY As Single, endX As Single, endY As Single) As Shape
             Dim s = AddLine(beginX, beginY, endX, endY)
+            s.ConnectorFormat.Type = type
             If CInt(type) = 2 Then s.Name = "Elbow Connector " & (s.IdValue - 1) : s.PresetName = "bentConnector3"
             Return s
+        End Function
+
+        ''' <summary>Starts a freeform at (x1, y1); its FreeformBuilder adds the next nodes and makes the shape.</summary>
+        Public Function BuildFreeform(editingType As MsoEditingType, x1 As Single, y1 As Single) As FreeformBuilder
+            Dim b = NewChild(Of FreeformBuilder)()
+            b.AddNodes(MsoSegmentType.msoSegmentLine, editingType, x1, y1)
+            Return b
         End Function
 
         ''' <summary>A table of numRows x numColumns equal cells (row height 40 unless a height is given).</summary>
@@ -304,6 +313,23 @@ Namespace NetOffice.PowerPointApi
                 Return IdValue
             End Get
         End Property
+
+        ''' <summary>A line's begin and end points {x1, y1, x2, y2}: the flips say at which corners they are.</summary>
+        Friend Function Ends() As Single()
+            Return {If(HFlip, L + W, L), If(VFlip, T + H, T), If(HFlip, L, L + W), If(VFlip, T, T + H)}
+        End Function
+
+        Friend Sub SetEnds(x1 As Single, y1 As Single, x2 As Single, y2 As Single)
+            L = Math.Min(x1, x2) : T = Math.Min(y1, y2) : W = Math.Abs(x2 - x1) : H = Math.Abs(y2 - y1)
+            HFlip = x2 < x1 : VFlip = y2 < y1
+        End Sub
+
+        ''' <summary>Connection site 1 to 4 {x, y}: the middles of the frame's top, left, bottom and right sides, as a rectangle's.</summary>
+        Friend Function SitePoint(site As Integer) As Single()
+            Dim sites = {New Single() {Left + Width / 2, Top}, New Single() {Left, Top + Height / 2},
+                         New Single() {Left + Width / 2, Top + Height}, New Single() {Left + Width, Top + Height / 2}}
+            Return sites(site - 1)
+        End Function
 
         Private Function Bounds() As Single()
             If TypeOf ParentObject Is Cell Then Return DirectCast(ParentObject, Cell).Bounds()
@@ -544,6 +570,123 @@ Namespace NetOffice.PowerPointApi
             Owner = Nothing
             Return ShapeRange.Create(ParentObject, items)
         End Function
+    End Class
+
+    ''' <summary>The nodes of a freeform being drawn, on the slide, until ConvertToShape makes the shape.</summary>
+    Public Class FreeformBuilder
+        Inherits COMObject
+        Private ReadOnly Nodes As New List(Of (X As Single, Y As Single, Segment As MsoSegmentType, Editing As MsoEditingType))
+
+        ''' <summary>A segment to the next node: a corner curve has its two control points (x1, y1), (x2, y2) and ends at
+        ''' (x3, y3); any other curve ends at (x1, y1), its control points on the straight way there.</summary>
+        Public Sub AddNodes(segmentType As MsoSegmentType, editingType As MsoEditingType, x1 As Single, y1 As Single,
+                            Optional x2 As Single = 0, Optional y2 As Single = 0, Optional x3 As Single = 0, Optional y3 As Single = 0)
+            If segmentType = MsoSegmentType.msoSegmentCurve AndAlso editingType <> MsoEditingType.msoEditingCorner Then
+                Dim p = Nodes.Last()
+                x3 = x1 : y3 = y1
+                x1 = p.X + (x3 - p.X) / 3 : y1 = p.Y + (y3 - p.Y) / 3 : x2 = p.X + (x3 - p.X) * 2 / 3 : y2 = p.Y + (y3 - p.Y) * 2 / 3
+            End If
+            Nodes.Add((x1, y1, segmentType, editingType))
+            If segmentType = MsoSegmentType.msoSegmentCurve Then Nodes.Add((x2, y2, segmentType, editingType)) : Nodes.Add((x3, y3, segmentType, editingType))
+        End Sub
+
+        ''' <summary>The freeform, styled as an autoshape, its frame around its nodes.</summary>
+        Public Function ConvertToShape() As Shape
+            Dim l = Nodes.Min(Function(n) n.X), t = Nodes.Min(Function(n) n.Y)
+            Dim w = Nodes.Max(Function(n) n.X) - l, h = Nodes.Max(Function(n) n.Y) - t
+            Dim s = DirectCast(ParentObject, Shapes).AddShape(MsoAutoShapeType.msoShapeNotPrimitive, l, t, w, h)
+            s.Type = MsoShapeType.msoFreeform
+            s.Name = "Freeform " & (s.IdValue - 1)
+            For Each n In Nodes
+                s.Nodes.Add(If(w = 0, 0, (n.X - l) / w), If(h = 0, 0, (n.Y - t) / h), n.Segment, n.Editing)
+            Next
+            Return s
+        End Function
+    End Class
+
+    Partial Public Class ShapeNodes
+        Friend Sub Add(fx As Single, fy As Single, segment As MsoSegmentType, editing As MsoEditingType)
+            Items.Add(New ShapeNode With {.ParentObject = Me, .FX = fx, .FY = fy, .SegmentType = segment, .EditingType = editing})
+        End Sub
+    End Class
+
+    ''' <summary>A freeform's node: its place as a fraction of the shape's frame (so it moves and scales with the shape) and
+    ''' the segment it belongs to (a curve's two control points and its end are three nodes).</summary>
+    Partial Public Class ShapeNode
+        Friend FX, FY As Single
+        Public Property SegmentType As MsoSegmentType
+        Public Property EditingType As MsoEditingType
+
+        ''' <summary>The node on the slide: a 1 x 2 array (x, y).</summary>
+        Public ReadOnly Property Points As Object
+            Get
+                Dim s = FindParent(Of Shape)()
+                Dim p(0, 1) As Single
+                p(0, 0) = s.Left + FX * s.Width : p(0, 1) = s.Top + FY * s.Height
+                Return p
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>A connector's ends joined to connection sites of shapes on its slide (kept by the shapes' ids); joining an
+    ''' end moves it onto the site.</summary>
+    Partial Public Class ConnectorFormat
+        Friend BeginId, BeginSite, EndId, EndSite As Integer
+
+        Public Sub BeginConnect(connectedShape As Shape, connectionSite As Integer)
+            BeginId = connectedShape.Id : BeginSite = connectionSite
+            Dim s = FindParent(Of Shape)(), p = connectedShape.SitePoint(connectionSite), e = s.Ends()
+            s.SetEnds(p(0), p(1), e(2), e(3))
+        End Sub
+
+        Public Sub EndConnect(connectedShape As Shape, connectionSite As Integer)
+            EndId = connectedShape.Id : EndSite = connectionSite
+            Dim s = FindParent(Of Shape)(), p = connectedShape.SitePoint(connectionSite), e = s.Ends()
+            s.SetEnds(e(0), e(1), p(0), p(1))
+        End Sub
+
+        ''' <summary>The shape with this id on the connector's slide (Nothing: none, or not joined).</summary>
+        Private Function Joined(id As Integer) As Shape
+            Dim owner = FindParent(Of Shape)().Owner
+            If id = 0 OrElse owner Is Nothing Then Return Nothing
+            Return owner.Items.SelectMany(Function(x) {x}.Concat(x.Children)).FirstOrDefault(Function(x) x.Id = id)
+        End Function
+
+        Public ReadOnly Property BeginConnected As MsoTriState
+            Get
+                Return If(Joined(BeginId) Is Nothing, MsoTriState.msoFalse, MsoTriState.msoTrue)
+            End Get
+        End Property
+
+        Public ReadOnly Property BeginConnectedShape As Shape
+            Get
+                Return Joined(BeginId)
+            End Get
+        End Property
+
+        Public ReadOnly Property BeginConnectionSite As Integer
+            Get
+                Return BeginSite
+            End Get
+        End Property
+
+        Public ReadOnly Property EndConnected As MsoTriState
+            Get
+                Return If(Joined(EndId) Is Nothing, MsoTriState.msoFalse, MsoTriState.msoTrue)
+            End Get
+        End Property
+
+        Public ReadOnly Property EndConnectedShape As Shape
+            Get
+                Return Joined(EndId)
+            End Get
+        End Property
+
+        Public ReadOnly Property EndConnectionSite As Integer
+            Get
+                Return EndSite
+            End Get
+        End Property
     End Class
 
     Partial Public Class GroupShapes

@@ -434,6 +434,58 @@ Public Class PaneColourChartTests
     End Sub
 
     <Fact>
+    Public Sub AnElementKeepsFreeformNodesConnectionsEffectsAndTableStyleAndMerge()
+        Dim pres = NewDeck(2)
+        Dim sl = pres.Slides(1)
+        Dim ff = sl.Shapes.BuildFreeform(MsoEditingType.msoEditingCorner, 20, 20)
+        ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 120, 20)
+        ff.AddNodes(MsoSegmentType.msoSegmentCurve, MsoEditingType.msoEditingCorner, 140, 60, 100, 100, 60, 90)
+        ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 20, 20)
+        Dim free = ff.ConvertToShape()
+        Dim a = Box(sl, 200, 40, 80, 40, "A"), b = Box(sl, 400, 140, 80, 40, "B")
+        Dim cx = sl.Shapes.AddConnector(MsoConnectorType.msoConnectorElbow, 0, 0, 10, 10)
+        cx.ConnectorFormat.BeginConnect(a, 4)
+        cx.ConnectorFormat.EndConnect(b, 2)
+        With a.Reflection
+            .Type = CType(1, MsoReflectionType) : .Size = 50 : .Offset = 4 : .Blur = 0.5F : .Transparency = 0.5F
+        End With
+        a.ThreeD.BevelTopType = MsoBevelType.msoBevelCircle
+        a.Glow.Color.RGB = &HFF00
+        Dim tbl = sl.Shapes.AddTable(2, 3, 40, 250, 300, 80)
+        tbl.Table.ApplyStyle("{5C22544A-7EE6-4342-B048-85BDC9FD1C3A}", False)
+        tbl.Table.Cell(1, 1).Merge(tbl.Table.Cell(1, 2))
+        SelectShapes(free, a, b, cx, tbl)
+        Licensed()
+        Settings.ToolkitShapes = "[null]"
+        AddinCore.ButtonActions("UpdateShapeElement")
+        pres.Slides(2).Select()
+        AddinCore.ButtonActions("InsertShape#" & free.Name)
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pptx")
+        pres.SaveAs(file)
+        Dim back = App.Presentations.Open(file)
+        Dim nodes = Function(s As Shape) Enumerable.Range(1, s.Nodes.Count).Select(Function(i) $"{s.Nodes(i).SegmentType} {Math.Round(CSng(s.Nodes(i).Points(0, 0)), 1)},{Math.Round(CSng(s.Nodes(i).Points(0, 1)), 1)}").ToList()
+        Dim madeHere = pres.Slides(2).Shapes.Cast(Of Shape).ToList()
+        Assert.Equal(CType(1, MsoReflectionType), madeHere(1).Reflection.Type)
+        Assert.Equal(&HFF00, madeHere(1).Glow.Color.RGB)
+        For Each made In {madeHere, back.Slides(2).Shapes.Cast(Of Shape).ToList()}
+            Assert.Equal(MsoShapeType.msoFreeform, made(0).Type)
+            Assert.Equal(nodes(free), nodes(made(0)))
+            Dim c = made(3).ConnectorFormat
+            Assert.Equal({"A", "4", "B", "2"}, {c.BeginConnectedShape.Name, CStr(c.BeginConnectionSite), c.EndConnectedShape.Name, CStr(c.EndConnectionSite)})
+            Assert.Equal({cx.Left, cx.Top, cx.Width, cx.Height}, {made(3).Left, made(3).Top, made(3).Width, made(3).Height})
+            Assert.Equal(MsoConnectorType.msoConnectorElbow, c.Type)
+            Assert.Equal({50.0F, 4, 0.5F, 0.5F}, {made(1).Reflection.Size, made(1).Reflection.Offset, made(1).Reflection.Blur, made(1).Reflection.Transparency})
+            Assert.Equal(MsoBevelType.msoBevelCircle, made(1).ThreeD.BevelTopType)
+            Dim t = made(4).Table
+            Assert.Equal("{5C22544A-7EE6-4342-B048-85BDC9FD1C3A}", t.Style.Id)
+            Assert.Equal(t.Cell(1, 1).Shape.Left, t.Cell(1, 2).Shape.Left)
+            Assert.NotEqual(t.Cell(2, 1).Shape.Left, t.Cell(2, 2).Shape.Left)
+        Next
+        back.Close()
+        IO.File.Delete(file)
+    End Sub
+
+    <Fact>
     Public Sub AShapeLeftNearAGuideSnapsOntoIt()
         Dim pres = NewDeck()
         Settings.GuidesSnap = True

@@ -53,6 +53,7 @@ Namespace NetOffice.OfficeApi.Enums
         msoShapeLineCallout4 = 112
         msoShapeMixed = -2
         msoShapeNotchedRightArrow = 50
+        msoShapeNotPrimitive = 138
         msoShapeOval = 9
         msoShapeOvalCallout = 107
         msoShapeParallelogram = 2

@@ -533,10 +533,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class ConnectorFormat
         Inherits NetOffice.COMObject
-        Public Sub BeginConnect(connectedShape As NetOffice.PowerPointApi.Shape, connectionSite As Integer)
-        End Sub
-        Public Sub EndConnect(connectedShape As NetOffice.PowerPointApi.Shape, connectionSite As Integer)
-        End Sub
         Public Property Type As NetOffice.OfficeApi.Enums.MsoConnectorType
     End Class
 
@@ -1752,7 +1748,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class ShapeNode
         Inherits NetOffice.COMObject
-        Public Property Points As Object
     End Class
 
     Partial Public Class ShapeNodes
