@@ -112,10 +112,9 @@ Partial Public Class PTRibbon
                 If arrSlideIndex.Length <> AddinCore.Appl.ActiveWindow.Presentation.Slides.Count OrElse hasSections Then
                     Try
                         ' deleteAllSections is never set to True here, so only hasSections decides
-                        ' the route. hasSections is passed as the deleteAllSections argument, so a
-                        ' presentation with sections always loses all its sections in the copy.
+                        ' the route. The copy keeps its sections, less those left empty.
                         If deleteAllSections OrElse hasSections Then
-                            If Not SaveSelectedNonOpenXML(strResultFilename, arrSlideIndex, False, hasSections, True) Then
+                            If Not SaveSelectedNonOpenXML(strResultFilename, arrSlideIndex, False, deleteAllSections, True) Then
                                 Exit Sub
                             End If
                         Else
@@ -123,7 +122,7 @@ Partial Public Class PTRibbon
                         End If
                     Catch ex As Exception
                         CommonBL.SaveLog("ERROR", LogType.LogError, "Save selected slides:" & ex.ToString, False)
-                        If Not SaveSelectedNonOpenXML(strResultFilename, arrSlideIndex, False, hasSections, True) Then
+                        If Not SaveSelectedNonOpenXML(strResultFilename, arrSlideIndex, False, deleteAllSections, True) Then
                             Exit Sub
                         End If
                     End Try

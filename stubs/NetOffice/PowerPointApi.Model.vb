@@ -624,6 +624,7 @@ Namespace NetOffice.PowerPointApi
 
         Friend Sub Insert(index As Integer, s As Slide)
             InnerList.Insert(If(index < 1 OrElse index > InnerList.Count, InnerList.Count, index - 1), s)
+            Pres.SectionProperties.Place(s)
             Pres.Saved = MsoTriState.msoFalse
         End Sub
 
@@ -729,12 +730,6 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
-        Public ReadOnly Property sectionIndex As Integer
-            Get
-                Return 1
-            End Get
-        End Property
-
         Public ReadOnly Property Name As String
             Get
                 Return "Slide" & SlideIdValue
@@ -803,6 +798,7 @@ Namespace NetOffice.PowerPointApi
             Dim slides = Pres.Slides
             slides.InnerList.Remove(Me)
             slides.InnerList.Insert(Math.Max(0, Math.Min(toPos - 1, slides.InnerList.Count)), Me)
+            Pres.SectionProperties.Place(Me)
         End Sub
 
         Public Sub Copy()
@@ -869,6 +865,10 @@ Namespace NetOffice.PowerPointApi
                 list.Remove(s)
             Next
             list.InsertRange(Math.Max(0, Math.Min(toPos - 1, list.Count)), Items)
+            For Each s In Items
+                s.Section = Nothing
+                s.Pres.SectionProperties.Place(s)
+            Next
         End Sub
 
         ''' <summary>The notes pages of the range's slides.</summary>

@@ -3,7 +3,7 @@
 ' Mapped: slide size, theme colours and fonts, layouts by name, slides, shapes (id, name, position and size,
 ' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
 ' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
-' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
+' columns, cell text and fill), tags (user-tag parts), the notes text (notes slides) and sections. Nothing else is kept.
 
 Imports System.IO
 Imports System.Xml.Linq
@@ -131,6 +131,8 @@ Namespace NetOffice.PowerPointApi
                             New XElement(NsP + "notesSz", New XAttribute("cx", 6858000), New XAttribute("cy", 9144000)))
                 Dim tags = TagsXml(pres.Tags, pp)
                 If tags IsNot Nothing Then presXml.Add(New XElement(NsP + "custDataLst", tags))
+                Dim sections = pres.SectionProperties.ToXml()
+                If sections IsNot Nothing Then presXml.Add(New XElement(NsP + "extLst", sections))
                 WriteXml(pp, presXml)
             End Using
         End Sub
@@ -419,6 +421,7 @@ Namespace NetOffice.PowerPointApi
                     Dim notesBody = If(sp.NotesSlidePart Is Nothing, Nothing, ReadXml(sp.NotesSlidePart).Descendants(NsP + "ph").FirstOrDefault(Function(ph) CStr(ph.Attribute("type")) = "body"))
                     If notesBody IsNot Nothing Then ReadText(notesBody.Parent.Parent.Parent.Element(NsP + "txBody"), s.NotesPage.Shapes.Placeholders(2))
                 Next
+                pres.SectionProperties.FromXml(presXml)
             End Using
         End Sub
 

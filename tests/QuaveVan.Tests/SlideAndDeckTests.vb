@@ -276,6 +276,25 @@ Public Class SlideAndDeckTests
         Assert.Equal(3, pres.Slides.Count)
     End Sub
 
+    ' A deck's sections are kept through save and open; Save Selected of slides 2-3 drops the section left empty.
+    <Fact>
+    Public Sub SaveSelectedOfASavedDeckKeepsItsSectionsLessTheEmptyOnes()
+        Dim pres = NewDeck(4)
+        pres.SectionProperties.AddBeforeSlide(3, "Beta")
+        pres.SectionProperties.AddBeforeSlide(4, "Gamma")
+        Dim file = TempFile("sections.pptx")
+        pres.SaveAs(file)
+        Dim opened = App.Presentations.Open(file)
+        Assert.Equal("Default Section@1,Beta@3,Gamma@4", Sections(opened))
+        opened.Slides.Range({2, 3}).Select()
+        Licensed()
+        Dim part = TempFile("sections-part.pptx")
+        SavingAs(part, Sub() Click("SaveSelected"))
+        Dim saved = App.Presentations.Open(part)
+        Assert.Equal("Default Section@1,Beta@2", Sections(saved))
+        saved.Close()
+    End Sub
+
     <Fact>
     Public Sub PrintSelectedPrintsTheSelectedSlides()
         Dim pres = NewDeck(3)
@@ -447,5 +466,56 @@ Public Class SlideAndDeckTests
         Assert.Equal("Cover,D,Intro,D,Plan,D,Budget,D,Risks,D,Next Steps", order())
         Answer(user, Sub() Click("Agenda"))
         Assert.Equal("Cover,D,Intro,D,Plan,D,Budget,D,Risks,D,Next Steps,D", order())
+    End Sub
+
+    ''' <summary>Each section's name and first slide.</summary>
+    Private Shared Function Sections(pres As Presentation) As String
+        Dim sp = pres.SectionProperties
+        Return String.Join(",", Enumerable.Range(1, sp.Count).Select(Function(i) sp.Name(i) & "@" & sp.FirstSlide(i)))
+    End Function
+
+    ' J76: with Create Sections ticked each item gets a section from its divider; the sections follow a renamed and an
+    ' added item on Update (found by the ids kept with the agenda) and go when the box is unticked.
+    <Fact>
+    Public Sub AgendaSectionsFollowTheItemsAndGoWhenUnticked()
+        Dim pres = NewDeck(0)
+        For Each title In {"Intro", "Plan", "Budget", "Risks"}
+            pres.Slides.Add(pres.Slides.Count + 1, NetOffice.PowerPointApi.Enums.PpSlideLayout.ppLayoutTitleOnly).Shapes.Title.TextFrame.TextRange.Text = title
+        Next
+        pres.Slides(1).Select()
+        Licensed()
+        Dim run = 0
+        Dim handled As New HashSet(Of Form)
+        Dim user = Sub(f As Form)
+                       If Not handled.Add(f) Then Return
+                       Dim find = Function(name As String) AllControls(f).First(Function(c) c.Name = name)
+                       Dim press = Sub(name As String) CObj(find(name)).PerformClick()
+                       f.BeginInvoke(Sub()
+                                         If TypeOf f Is AgendaImport Then
+                                             press("rbAllSlideTitles")
+                                             press("btnOK")
+                                         ElseIf TypeOf f Is FlexibleMessageBox Then
+                                             press("BtnYes")
+                                         Else
+                                             run += 1
+                                             If run = 1 Then press("btnImportData")
+                                             If run = 2 Then
+                                                 AllControls(f).OfType(Of Features.AgendaLine)().First().AgendaItem = "Welcome"
+                                                 AllControls(f).OfType(Of Features.AgendaLine)().Last().AgendaItem = "Q and A"
+                                             End If
+                                             DirectCast(find("cbCreateSections"), CheckBox).Checked = run < 3
+                                             press("BtnNext")
+                                             press(If(run = 1, "btnCreateAgenda", "btnUpdateAgenda"))
+                                         End If
+                                     End Sub)
+                   End Sub
+        Answer(user, Sub() Click("Agenda"))
+        Assert.Equal("Default Section@1,Intro@2,Plan@4,Budget@6,Risks@8", Sections(pres))
+        Dim id = pres.SectionProperties.SectionID(2)
+        Answer(user, Sub() Click("Agenda"))
+        Assert.Equal("Default Section@1,Welcome@2,Plan@4,Budget@6,Risks@8,Q and A@10", Sections(pres))
+        Assert.Equal(id, pres.SectionProperties.SectionID(2))
+        Answer(user, Sub() Click("Agenda"))
+        Assert.Equal(0, pres.SectionProperties.Count)
     End Sub
 End Class

@@ -1435,23 +1435,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class SectionProperties
         Inherits NetOffice.COMObject
-        Friend ReadOnly Items As New System.Collections.Generic.List(Of Object)
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-        Public Sub Delete(sectionIndex As Integer, deleteSlides As Boolean)
-        End Sub
-        Public Function Name(sectionIndex As Integer) As String
-            Return Nothing
-        End Function
-        Public Function SectionID(sectionIndex As Integer) As String
-            Return Nothing
-        End Function
-        Public Function SlidesCount(sectionIndex As Integer) As Integer
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class Sequence
