@@ -3,8 +3,8 @@
 ' Mapped: slide size, theme colours and fonts, layouts by name (with their shapes), slides (and whether hidden), shapes (id,
 ' name, locks, position and size, rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with
 ' font name, size, bold, italic, underline, colour and language, alignment, bullets, indent level), lines, groups,
-' pictures, tables (rows, columns, cell text and fill, merged cells), tags (user-tag parts) and the notes text (notes
-' slides); a freeform's nodes as its custom geometry, connectors' joined ends, a reflection, the top bevel and the
+' pictures, tables (rows, columns, cell text and fill, merged cells), tags (user-tag parts), the notes text (notes
+' slides) and sections; a freeform's nodes as its custom geometry, connectors' joined ends, a reflection, the top bevel and the
 ' extrusion depth. Nothing else is kept.
 
 Imports System.IO
@@ -136,6 +136,8 @@ Namespace NetOffice.PowerPointApi
                             New XElement(NsP + "notesSz", New XAttribute("cx", 6858000), New XAttribute("cy", 9144000)))
                 Dim tags = TagsXml(pres.Tags, pp)
                 If tags IsNot Nothing Then presXml.Add(New XElement(NsP + "custDataLst", tags))
+                Dim sections = pres.SectionProperties.ToXml()
+                If sections IsNot Nothing Then presXml.Add(New XElement(NsP + "extLst", sections))
                 WriteXml(pp, presXml)
             End Using
         End Sub
@@ -476,6 +478,7 @@ Namespace NetOffice.PowerPointApi
                     Dim notesBody = If(sp.NotesSlidePart Is Nothing, Nothing, ReadXml(sp.NotesSlidePart).Descendants(NsP + "ph").FirstOrDefault(Function(ph) CStr(ph.Attribute("type")) = "body"))
                     If notesBody IsNot Nothing Then ReadText(notesBody.Parent.Parent.Parent.Element(NsP + "txBody"), s.NotesPage.Shapes.Placeholders(2))
                 Next
+                pres.SectionProperties.FromXml(presXml)
             End Using
         End Sub
 
