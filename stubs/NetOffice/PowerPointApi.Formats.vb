@@ -1,7 +1,8 @@
 ' Stand-in for PowerPoint's colours and formats behind NetOffice 1.7.3 PowerPointApi.ColorFormat/FillFormat and
-' OfficeApi.ColorFormat/FillFormat/ThemeColorScheme/ThemeFontScheme: a colour is an RGB value (Office BGR order,
+' OfficeApi.ColorFormat/FillFormat/GradientStops/ThemeColorScheme/ThemeFontScheme: a colour is an RGB value (Office BGR order,
 ' R + G*256 + B*65536) or a theme colour taken from the presentation's theme (the default Office palette),
-' lightened or darkened by Brightness.
+' lightened or darkened by Brightness. A fill is solid, patterned (fore colour on back colour) or a gradient (stops of
+' colour, position and transparency in a style's direction or at an angle).
 
 Imports NetOffice.OfficeApi.Enums
 
@@ -194,9 +195,67 @@ Namespace NetOffice.PowerPointApi
 
         Public Property PictureFile As String
 
+        ''' <summary>A pattern in the fore colour on the back colour.</summary>
+        Public Sub Patterned(pattern As MsoPatternType)
+            Visible = MsoTriState.msoTrue
+            Type = MsoFillType.msoFillPatterned
+            Me.Pattern = pattern
+        End Sub
+
+        ''' <summary>A texture by kind, held in memory only (the texture pictures aren't had here; the file keeps the fore colour).</summary>
+        Public Sub PresetTextured(presetTexture As MsoPresetTexture)
+            Visible = MsoTriState.msoTrue
+            Type = MsoFillType.msoFillTextured
+            Me.PresetTexture = presetTexture
+        End Sub
+
+        ''' <summary>Linear angles (degrees) of the gradient styles horizontal, vertical, diagonal up and diagonal down.</summary>
+        Friend Shared ReadOnly StyleAngles As Integer() = {90, 0, 45, 135}
+
+        ''' <summary>A gradient of the fore colour and its shade: darker towards black below degree 0.5, lighter towards white above.</summary>
+        Public Sub OneColorGradient(style As MsoGradientStyle, [variant] As Integer, degree As Single)
+            Dim shade As New ColorFormat
+            shade.RGB = ApplyBrightness(ForeColor.RGB, degree * 2 - 1)
+            Gradient(style, [variant], MsoGradientColorType.msoGradientOneColor, ForeColor, shade)
+            GradientDegree = degree
+        End Sub
+
+        ''' <summary>A gradient of the fore and the back colour.</summary>
+        Public Sub TwoColorGradient(style As MsoGradientStyle, [variant] As Integer)
+            Gradient(style, [variant], MsoGradientColorType.msoGradientTwoColors, ForeColor, BackColor)
+        End Sub
+
+        ''' <summary>A preset gradient by kind; its own colours aren't had here, so the fore and back colours stand in for them.</summary>
+        Public Sub PresetGradient(style As MsoGradientStyle, [variant] As Integer, presetGradientType As MsoPresetGradientType)
+            Gradient(style, [variant], MsoGradientColorType.msoGradientPresetColors, ForeColor, BackColor)
+            Me.PresetGradientType = presetGradientType
+        End Sub
+
+        ''' <summary>New stops of two colours in the style's direction: variants 2 and 4 begin with the second colour, 3 and 4 mirror
+        ''' the two about the middle.</summary>
+        Private Sub Gradient(style As MsoGradientStyle, [variant] As Integer, colorType As MsoGradientColorType, first As ColorFormat, second As ColorFormat)
+            Visible = MsoTriState.msoTrue
+            Type = MsoFillType.msoFillGradient
+            GradientStyle = style : GradientVariant = [variant] : GradientColorType = colorType
+            If style >= 1 AndAlso style <= 4 Then GradientAngle = StyleAngles(style - 1)
+            Dim order = If([variant] Mod 2 = 0, {second, first}, {first, second})
+            If [variant] >= 3 Then order = {order(0), order(1), order(0)}
+            GradientStops.Items.Clear()
+            For i = 0 To order.Length - 1
+                GradientStops.Append(CSng(i / (order.Length - 1)), 0).Color.Inner.CopyFrom(order(i))
+            Next
+        End Sub
+
         Friend Sub CopyFrom(o As FillFormat)
             Visible = o.Visible : Type = o.Type : Transparency = o.Transparency : PictureFile = o.PictureFile
             ForeColor.CopyFrom(o.ForeColor) : BackColor.CopyFrom(o.BackColor)
+            Pattern = o.Pattern : PresetTexture = o.PresetTexture : PresetGradientType = o.PresetGradientType
+            GradientStyle = o.GradientStyle : GradientVariant = o.GradientVariant : GradientColorType = o.GradientColorType
+            GradientDegree = o.GradientDegree : GradientAngle = o.GradientAngle
+            GradientStops.Items.Clear()
+            For Each g In o.GradientStops.Items
+                GradientStops.Append(g.Position, g.Transparency).Color.Inner.CopyFrom(g.Color.Inner)
+            Next
         End Sub
     End Class
 
@@ -312,6 +371,22 @@ Namespace NetOffice.OfficeApi
 
         Public Sub Solid()
             Visible = MsoTriState.msoTrue
+        End Sub
+    End Class
+
+    ''' <summary>A fill's gradient stops, in the order they were laid down.</summary>
+    Partial Public Class GradientStops
+        Friend Function Append(position As Single, transparency As Single) As GradientStop
+            Dim g = NewChild(Of GradientStop)()
+            g.Position = position
+            g.Transparency = transparency
+            Items.Add(g)
+            Return g
+        End Function
+
+        ''' <summary>A stop of the RGB colour after the others (as with no index given).</summary>
+        Public Sub Insert(rGB As Integer, position As Single, transparency As Object)
+            Append(position, CSng(If(transparency, 0F))).Color.RGB = rGB
         End Sub
     End Class
 

@@ -1,8 +1,8 @@
 ' Stand-in for PowerPoint's .pptx reading and writing (Presentations.Open, Presentation.Save/SaveAs/SaveCopyAs,
 ' Slides.InsertFromFile): the package through DocumentFormat.OpenXml, the part XML through System.Xml.Linq.
 ' Mapped: slide size, theme colours and fonts, layouts by name, slides (and whether hidden), shapes (id, name, position and size,
-' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
-' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
+' rotation, flips, preset geometry, fill (solid, pattern, gradient) and line colour, text paragraphs and runs with font name, size, bold,
+' italic, underline, colour and language, alignment, bullets, indent level, tab stops), lines, groups, pictures, tables (rows,
 ' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
 
 Imports System.IO
@@ -33,6 +33,15 @@ Namespace NetOffice.PowerPointApi
         Private ReadOnly Dashes As String() = {"", "solid", "sysDot", "sysDot", "dash", "dashDot", "lgDashDotDot", "lgDash", "lgDashDot", "lgDashDotDot", "sysDash", "sysDashDot", "sysDashDotDot"}
         Private ReadOnly Arrows As String() = {"", "none", "triangle", "arrow", "stealth", "diamond", "oval"}
         Private ReadOnly Aligns As String() = {"", "l", "ctr", "r", "just", "dist"}
+        Private ReadOnly TabAligns As String() = {"", "l", "ctr", "r", "dec"}
+        ''' <summary>MsoPatternType 1-54 as DrawingML's preset patterns.</summary>
+        Private ReadOnly Patterns As String() = {"pct5", "pct10", "pct20", "pct25", "pct30", "pct40", "pct50", "pct60", "pct70", "pct75", "pct80",
+            "pct90", "dkHorz", "dkVert", "dkDnDiag", "dkUpDiag", "smCheck", "trellis", "ltHorz", "ltVert", "ltDnDiag", "ltUpDiag", "smGrid", "dotDmnd",
+            "wdDnDiag", "wdUpDiag", "dashUpDiag", "dashDnDiag", "narVert", "narHorz", "dashVert", "dashHorz", "lgConfetti", "lgGrid", "horzBrick",
+            "lgCheck", "smConfetti", "zigZag", "solidDmnd", "diagBrick", "openDmnd", "plaid", "sphere", "weave", "dotGrid", "divot", "shingle", "wave",
+            "horz", "vert", "cross", "dnDiag", "upDiag", "diagCross"}
+        ''' <summary>The gradient styles from corner, from title and from center as DrawingML's path gradients.</summary>
+        Private ReadOnly GradientPaths As String() = {"rect", "shape", "circle"}
 
         Private Function E(v As Single) As Long
             Return CLng(Math.Round(v * Emu))
@@ -192,7 +201,7 @@ Namespace NetOffice.PowerPointApi
             Return New XElement(NsP + "tags", New XAttribute(NsR + "id", part.GetIdOfPart(tp)))
         End Function
 
-        Private Function ColorXml(c As ColorFormat) As XElement
+        Private Function ColorXml(c As ColorFormat, Optional transparency As Single = 0) As XElement
             Dim d = c.All()(0)
             Dim el As XElement
             If d.ThemeColor > 0 AndAlso d.ThemeColor <= 16 Then
@@ -206,14 +215,25 @@ Namespace NetOffice.PowerPointApi
             ElseIf b < 0 Then
                 el.Add(New XElement(NsA + "lumMod", New XAttribute("val", CInt((1 + b) * 100000))))
             End If
+            If transparency > 0 Then el.Add(New XElement(NsA + "alpha", New XAttribute("val", CInt((1 - transparency) * 100000))))
             Return el
         End Function
 
         Private Function FillXml(f As FillFormat) As XElement
             If f.Visible = MsoTriState.msoFalse Then Return New XElement(NsA + "noFill")
-            Dim c = ColorXml(f.ForeColor)
-            If f.Transparency > 0 Then c.Add(New XElement(NsA + "alpha", New XAttribute("val", CInt((1 - f.Transparency) * 100000))))
-            Return New XElement(NsA + "solidFill", c)
+            Select Case f.Type
+                Case MsoFillType.msoFillPatterned
+                    Return New XElement(NsA + "pattFill", New XAttribute("prst", Patterns(f.Pattern - 1)),
+                        New XElement(NsA + "fgClr", ColorXml(f.ForeColor)), New XElement(NsA + "bgClr", ColorXml(f.BackColor)))
+                Case MsoFillType.msoFillGradient
+                    Dim stops = f.GradientStops.Items.Select(Function(g) New XElement(NsA + "gs", New XAttribute("pos", CInt(g.Position * 100000)), ColorXml(g.Color.Inner, g.Transparency)))
+                    Dim path = CInt(f.GradientStyle) - 5
+                    Dim way = If(path >= 0 AndAlso path < GradientPaths.Length,
+                        New XElement(NsA + "path", New XAttribute("path", GradientPaths(path)), New XElement(NsA + "fillToRect", {"l", "t", "r", "b"}.Select(Function(n) New XAttribute(n, 50000)))),
+                        New XElement(NsA + "lin", New XAttribute("ang", CLng(f.GradientAngle * 60000)), New XAttribute("scaled", 0)))
+                    Return New XElement(NsA + "gradFill", New XAttribute("rotWithShape", 1), New XElement(NsA + "gsLst", stops), way)
+            End Select
+            Return New XElement(NsA + "solidFill", ColorXml(f.ForeColor, f.Transparency))
         End Function
 
         Private Function LineXml(l As LineFormat, name As String) As XElement
@@ -316,6 +336,7 @@ Namespace NetOffice.PowerPointApi
                 Else
                     pPr.Add(New XElement(NsA + "buFont", New XAttribute("typeface", pf.BulletFont.Name)), New XElement(NsA + "buChar", New XAttribute("char", ChrW(pf.BulletChar))))
                 End If
+                If pf.Tabs.Length > 0 Then pPr.Add(New XElement(NsA + "tabLst", pf.Tabs.Select(Function(t) New XElement(NsA + "tab", New XAttribute("pos", E(t(0))), New XAttribute("algn", TabAligns(CInt(t(1))))))))
                 Dim p = New XElement(NsA + "p", pPr)
                 Dim pStart = paras(pi)(0), pLen = paras(pi)(1)
                 If pLen > 0 AndAlso store.Text(pStart + pLen - 1) = vbCr Then pLen -= 1
@@ -559,10 +580,10 @@ Namespace NetOffice.PowerPointApi
                     i += 1
                 Next
             End If
-            ReadFill(spPr?.Elements().FirstOrDefault(Function(x) x.Name = NsA + "solidFill" OrElse x.Name = NsA + "noFill"), s.Fill)
+            ReadFill(FillOf(spPr), s.Fill)
             ReadLine(spPr?.Element(NsA + "ln"), s.Line)
             Dim style = el.Element(NsP + "style")
-            If style IsNot Nothing AndAlso spPr?.Element(NsA + "solidFill") Is Nothing AndAlso spPr?.Element(NsA + "noFill") Is Nothing AndAlso kind = "sp" Then
+            If style IsNot Nothing AndAlso FillOf(spPr) Is Nothing AndAlso kind = "sp" Then
                 s.Fill.Visible = MsoTriState.msoTrue : s.Fill.Type = MsoFillType.msoFillSolid
                 ReadColor(style.Element(NsA + "fillRef"), s.Fill.ForeColor)
             End If
@@ -595,6 +616,16 @@ Namespace NetOffice.PowerPointApi
             End If
         End Sub
 
+        ''' <summary>The fill among the children of spPr or tcPr.</summary>
+        Private Function FillOf(holder As XElement) As XElement
+            Return holder?.Elements().FirstOrDefault(Function(x) x.Name.Namespace = NsA AndAlso {"noFill", "solidFill", "gradFill", "pattFill"}.Contains(x.Name.LocalName))
+        End Function
+
+        Private Function Transparency(el As XElement) As Single
+            Dim alpha = el.Descendants(NsA + "alpha").FirstOrDefault()
+            Return If(alpha Is Nothing, 0, CSng(1 - CInt(alpha.Attribute("val")) / 100000))
+        End Function
+
         Private Sub ReadFill(el As XElement, f As FillFormat)
             If el Is Nothing Then Return
             If el.Name = NsA + "noFill" Then
@@ -602,10 +633,29 @@ Namespace NetOffice.PowerPointApi
                 Return
             End If
             f.Visible = MsoTriState.msoTrue
-            f.Type = MsoFillType.msoFillSolid
-            ReadColor(el, f.ForeColor)
-            Dim alpha = el.Descendants(NsA + "alpha").FirstOrDefault()
-            If alpha IsNot Nothing Then f.Transparency = CSng(1 - CInt(alpha.Attribute("val")) / 100000)
+            Select Case el.Name.LocalName
+                Case "pattFill"
+                    f.Type = MsoFillType.msoFillPatterned
+                    f.Pattern = CType(Array.IndexOf(Patterns, CStr(el.Attribute("prst"))) + 1, MsoPatternType)
+                    ReadColor(el.Element(NsA + "fgClr"), f.ForeColor)
+                    ReadColor(el.Element(NsA + "bgClr"), f.BackColor)
+                Case "gradFill"
+                    ' A file doesn't tell how its gradient was made: it reads as a multi-colour one, of the style its direction matches.
+                    f.Type = MsoFillType.msoFillGradient
+                    f.GradientColorType = MsoGradientColorType.msoGradientMultiColor
+                    f.GradientVariant = 1
+                    For Each gs In el.Descendants(NsA + "gs")
+                        ReadColor(gs, f.GradientStops.Append(CSng(CInt(gs.Attribute("pos")) / 100000), Transparency(gs)).Color.Inner)
+                    Next
+                    f.GradientAngle = CSng(CLng(If(CStr(el.Element(NsA + "lin")?.Attribute("ang")), "0")) / 60000)
+                    Dim path = CStr(el.Element(NsA + "path")?.Attribute("path"))
+                    Dim style = If(path Is Nothing, Array.IndexOf(FillFormat.StyleAngles, CInt(f.GradientAngle)) + 1, Array.IndexOf(GradientPaths, path) + 5)
+                    f.GradientStyle = CType(If(style < 1, -2, style), MsoGradientStyle)
+                Case Else
+                    f.Type = MsoFillType.msoFillSolid
+                    ReadColor(el, f.ForeColor)
+                    f.Transparency = Transparency(el)
+            End Select
         End Sub
 
         Private Sub ReadLine(ln As XElement, l As LineFormat)
@@ -651,6 +701,7 @@ Namespace NetOffice.PowerPointApi
                     ElseIf pPr.Element(NsA + "buAutoNum") IsNot Nothing Then
                         pf.BulletVisible = True : pf.BulletType = 2
                     End If
+                    pf.Tabs = pPr.Descendants(NsA + "tab").Select(Function(t) New Single() {Pt(t.Attribute("pos")), Math.Max(1, Array.IndexOf(TabAligns, CStr(t.Attribute("algn"))))}).ToArray()
                 End If
                 If pPr?.Element(NsA + "buNone") Is Nothing AndAlso pPr?.Element(NsA + "buChar") Is Nothing AndAlso pPr?.Element(NsA + "buAutoNum") Is Nothing AndAlso
                    s.Type = MsoShapeType.msoPlaceholder AndAlso s.PlaceholderFormat.Type = PpPlaceholderType.ppPlaceholderBody Then
@@ -729,7 +780,7 @@ Namespace NetOffice.PowerPointApi
                     Dim cell = t.Grid(r)(c)
                     Dim tcPr = tc.Element(NsA + "tcPr")
                     If tcPr IsNot Nothing Then
-                        ReadFill(tcPr.Elements().FirstOrDefault(Function(x) x.Name = NsA + "solidFill" OrElse x.Name = NsA + "noFill"), cell.Shape.Fill)
+                        ReadFill(FillOf(tcPr), cell.Shape.Fill)
                         For Each b In {New With {.n = "lnL", .t = PpBorderType.ppBorderLeft}, New With {.n = "lnR", .t = PpBorderType.ppBorderRight},
                                        New With {.n = "lnT", .t = PpBorderType.ppBorderTop}, New With {.n = "lnB", .t = PpBorderType.ppBorderBottom}}
                             ReadLine(tcPr.Element(NsA + b.n), cell.Borders(b.t))

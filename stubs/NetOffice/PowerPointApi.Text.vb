@@ -3,7 +3,8 @@
 ' paragraph format per paragraph); a TextRange is a (start, length) view on it, cut into units
 ' (paragraphs, runs, characters, words, lines) when asked. Paragraphs end with vbCr, as in PowerPoint.
 ' Lines are the paragraph's line breaks (vbVerticalTab); there is no layout engine. A ruler's five levels set and read the
-' indents of their paragraphs; the built-in font size steps change the selected text's size.
+' indents of their paragraphs; the built-in font size steps change the selected text's size. A paragraph's tab stops are
+' (position, type) pairs; the ruler's TabStops are those of the frame's paragraphs, ParagraphFormat2's those of the range's.
 
 Imports NetOffice.OfficeApi.Enums
 Imports NetOffice.PowerPointApi.Enums
@@ -43,6 +44,8 @@ Namespace NetOffice.PowerPointApi
         Public BulletType As Integer
         Public BulletChar As Integer = 8226
         Public BulletFont As New CharFormat With {.Name = "Arial"}
+        ''' <summary>Tab stops, (position, type) pairs; replaced as a whole, never changed in place.</summary>
+        Public Tabs As Single()() = {}
         Public Extra As New Dictionary(Of String, Object)
 
         Public Function Clone() As ParaFormat
@@ -756,6 +759,25 @@ Namespace NetOffice.PowerPointApi
                 SetExtra("TextDirection", value)
             End Set
         End Property
+
+        ''' <summary>The first paragraph's tab stops, a copy; set, they go to every paragraph.</summary>
+        Friend Property Tabs As List(Of Single())
+            Get
+                Return All()(0).Tabs.Select(Function(t) DirectCast(t.Clone(), Single())).ToList()
+            End Get
+            Set(value As List(Of Single()))
+                Dim a = value.ToArray()
+                For Each p In All()
+                    p.Tabs = a
+                Next
+            End Set
+        End Property
+
+        Friend Sub EditTabs(change As Action(Of List(Of Single())))
+            Dim l = Tabs
+            change(l)
+            Tabs = l
+        End Sub
     End Class
 
     ''' <summary>The bullet of the paragraphs of a text range.</summary>
@@ -993,6 +1015,65 @@ Namespace NetOffice.PowerPointApi
             Set(value As Single)
                 _left = value
                 Apply()
+            End Set
+        End Property
+    End Class
+
+    ''' <summary>The tab stops of a text frame's paragraphs (its ruler's), or of those given: read from the first, set on them all.</summary>
+    Partial Public Class TabStops
+        Friend Paras As ParagraphFormat
+
+        Friend Function Format() As ParagraphFormat
+            Return If(Paras, FindParent(Of TextFrame)().TextRange.ParagraphFormat)
+        End Function
+
+        Public Overrides ReadOnly Property Count As Integer
+            Get
+                Return Format().Tabs.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(index As Integer) As TabStop
+            Get
+                PickItem(Format().Tabs, index)
+                Return New TabStop With {.ParentObject = Me, .Index = index}
+            End Get
+        End Property
+
+        ''' <summary>A new stop, put among the others in the order of their positions.</summary>
+        Public Function Add(type As PpTabStopType, position As Single) As TabStop
+            Dim i = Format().Tabs.Where(Function(t) t(0) <= position).Count()
+            Format().EditTabs(Sub(l) l.Insert(i, {position, type}))
+            Return Item(i + 1)
+        End Function
+    End Class
+
+    Partial Public Class TabStop
+        Friend Index As Integer
+
+        Private Function Format() As ParagraphFormat
+            Return DirectCast(ParentObject, TabStops).Format()
+        End Function
+
+        Public Sub Clear()
+            Format().EditTabs(Sub(l) l.RemoveAt(Index - 1))
+        End Sub
+
+        Public Property Position As Single
+            Get
+                Return Format().Tabs(Index - 1)(0)
+            End Get
+            Set(value As Single)
+                Format().EditTabs(Sub(l) l(Index - 1)(0) = value)
+            End Set
+        End Property
+
+        Public Property Type As PpTabStopType
+            Get
+                Return CType(CInt(Format().Tabs(Index - 1)(1)), PpTabStopType)
+            End Get
+            Set(value As PpTabStopType)
+                Format().EditTabs(Sub(l) l(Index - 1)(1) = value)
             End Set
         End Property
     End Class
@@ -1511,9 +1592,56 @@ Namespace NetOffice.OfficeApi
         Private m_TabStops As TabStops2
         Public ReadOnly Property TabStops As TabStops2
             Get
-                If m_TabStops Is Nothing Then m_TabStops = NewChild(Of TabStops2)()
+                If m_TabStops Is Nothing Then m_TabStops = New TabStops2 With {.ParentObject = Me, .Inner = New NetOffice.PowerPointApi.TabStops With {.Paras = Inner}}
                 Return m_TabStops
             End Get
+        End Property
+    End Class
+
+    ''' <summary>Office's tab stops of the paragraphs: the same as PowerPoint's TabStops.</summary>
+    Partial Public Class TabStops2
+        Friend Inner As NetOffice.PowerPointApi.TabStops
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Inner.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(index As Object) As TabStop2
+            Get
+                Return New TabStop2 With {.ParentObject = Me, .Inner = Inner(CInt(index))}
+            End Get
+        End Property
+
+        Public Function Add(type As MsoTabStopType, position As Single) As TabStop2
+            Return New TabStop2 With {.ParentObject = Me, .Inner = Inner.Add(CType(CInt(type), NetOffice.PowerPointApi.Enums.PpTabStopType), position)}
+        End Function
+    End Class
+
+    Partial Public Class TabStop2
+        Friend Inner As NetOffice.PowerPointApi.TabStop
+
+        Public Sub Clear()
+            Inner.Clear()
+        End Sub
+
+        Public Property Position As Single
+            Get
+                Return Inner.Position
+            End Get
+            Set(value As Single)
+                Inner.Position = value
+            End Set
+        End Property
+
+        Public Property Type As MsoTabStopType
+            Get
+                Return CType(CInt(Inner.Type), MsoTabStopType)
+            End Get
+            Set(value As MsoTabStopType)
+                Inner.Type = CType(CInt(value), NetOffice.PowerPointApi.Enums.PpTabStopType)
+            End Set
         End Property
     End Class
 

@@ -146,6 +146,80 @@ Public Class TextAndFormatTests
         Assert.Equal(4.0F, dst.Line.Weight)
     End Sub
 
+    ''' <summary>The deck as saved and opened again.</summary>
+    Private Shared Function Reopened(pres As Presentation) As Presentation
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pptx")
+        pres.SaveAs(file)
+        Return App.Presentations.Open(file)
+    End Function
+
+    ''' <summary>Opens the deck again, paints shape "Source" with the painter onto shape "Target" and gives back "Target" as saved.</summary>
+    Private Shared Function PaintedAfterOpening(pres As Presentation, painter As String) As Shape
+        Dim opened = Reopened(pres)
+        opened.Slides(1).Shapes("Source").Select()
+        Licensed()
+        Click(painter)
+        opened.Slides(1).Shapes("Target").Select()
+        Return Reopened(opened).Slides(1).Shapes("Target")
+    End Function
+
+    ''' <summary>Box "Source" with red fore and blue back colours, beside a plain box "Target".</summary>
+    Private Shared Function TwoColouredSource(pres As Presentation) As Shape
+        Box(pres.Slides(1), 100, 10, 50, 50, "Target")
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50, "Source")
+        src.Fill.ForeColor.RGB = RGB(200, 10, 10)
+        src.Fill.BackColor.RGB = RGB(10, 10, 200)
+        Return src
+    End Function
+
+    ' J42: a deck's gradient (stops' colour, position and transparency, angle) goes onto a plain shape.
+    <Fact>
+    Public Sub PaintStyleGivesAPlainShapeTheGradient()
+        Dim pres = NewDeck()
+        Dim src = TwoColouredSource(pres)
+        src.Fill.TwoColorGradient(MsoGradientStyle.msoGradientVertical, 1)
+        src.Fill.GradientStops(2).Position = 0.8F
+        src.Fill.GradientStops(2).Transparency = 0.5F
+        src.Fill.GradientAngle = 30
+        Dim fill = PaintedAfterOpening(pres, "PaintStyle").Fill
+        Dim stops = {fill.GradientStops(1), fill.GradientStops(2)}
+        Assert.Equal(MsoFillType.msoFillGradient, fill.Type)
+        Assert.Equal({2.0F, 30.0F}, {fill.GradientStops.Count, fill.GradientAngle})
+        Assert.Equal({RGB(200, 10, 10), RGB(10, 10, 200)}, stops.Select(Function(g) g.Color.RGB))
+        Assert.Equal({0F, 0.8F, 0F, 0.5F}, stops.Select(Function(g) g.Position).Concat(stops.Select(Function(g) g.Transparency)))
+    End Sub
+
+    ' J42: a deck's pattern, in its fore and back colours, goes onto a plain shape.
+    <Fact>
+    Public Sub PaintStyleGivesAPlainShapeThePattern()
+        Dim pres = NewDeck()
+        Dim src = TwoColouredSource(pres)
+        src.Fill.Patterned(MsoPatternType.msoPattern20Percent)
+        Dim fill = PaintedAfterOpening(pres, "PaintStyle").Fill
+        Assert.Equal({MsoFillType.msoFillPatterned, MsoPatternType.msoPattern20Percent}, {fill.Type, fill.Pattern})
+        Assert.Equal({RGB(200, 10, 10), RGB(10, 10, 200)}, {fill.ForeColor.RGB, fill.BackColor.RGB})
+    End Sub
+
+    ' J42: a deck's tab stops go onto plain text, from the source shape (the ruler) and from its selected text (ParagraphFormat2).
+    <Fact>
+    Public Sub PaintTextFormatGivesPlainTextTheTabStops()
+        Dim pres = NewDeck()
+        Dim src = Text(pres.Slides(1), "a" & vbTab & "b")
+        src.Name = "Source"
+        Text(pres.Slides(1), "plain", 50, 150).Name = "Target"
+        src.TextFrame.Ruler.TabStops.Add(PpTabStopType.ppTabStopRight, 144)
+        src.TextFrame.Ruler.TabStops.Add(PpTabStopType.ppTabStopLeft, 72)
+        Dim stops = PaintedAfterOpening(pres, "PaintTextFormat").TextFrame.Ruler.TabStops
+        Assert.Equal({2.0F, 72.0F, 144.0F}, {stops.Count, stops(1).Position, stops(2).Position})
+        Assert.Equal({PpTabStopType.ppTabStopLeft, PpTabStopType.ppTabStopRight}, {stops(1).Type, stops(2).Type})
+        Dim opened = App.ActivePresentation
+        Dim plain = Text(opened.Slides(1), "plain")
+        opened.Slides(1).Shapes("Target").TextFrame.TextRange.Characters(1, 2).Select()
+        Click("PaintTextFormat")
+        plain.Select()
+        Assert.Equal({72.0F, 144.0F}, {plain.TextFrame2.TextRange.ParagraphFormat.TabStops(1).Position, plain.TextFrame2.TextRange.ParagraphFormat.TabStops(2).Position})
+    End Sub
+
     ' J42 (PowerPoint 2007's ruler painter): the levels read the source's paragraph indents.
     <Fact>
     Public Sub TheRulerPainterCopiesTheParagraphIndents()

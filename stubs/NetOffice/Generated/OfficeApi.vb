@@ -86,8 +86,6 @@ Namespace NetOffice.OfficeApi
                 Return Items.Count
             End Get
         End Property
-        Public Sub Insert(rGB As Integer, position As Single, transparency As Object)
-        End Sub
         Default Public ReadOnly Property Item(index As Integer) As NetOffice.OfficeApi.GradientStop
             Get
                 Return PickItem(Items, index)
@@ -144,29 +142,11 @@ Namespace NetOffice.OfficeApi
 
     Partial Public Class TabStop2
         Inherits NetOffice.COMObject
-        Public Sub Clear()
-        End Sub
-        Public Property Position As Single
-        Public Property Type As NetOffice.OfficeApi.Enums.MsoTabStopType
     End Class
 
     Partial Public Class TabStops2
         Inherits NetOffice.COMObject
-        Friend ReadOnly Items As New System.Collections.Generic.List(Of NetOffice.OfficeApi.TabStop2)
-        Public Function Add(type As NetOffice.OfficeApi.Enums.MsoTabStopType, position As Single) As NetOffice.OfficeApi.TabStop2
-            Return Nothing
-        End Function
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
         Public Property DefaultSpacing As Single
-        Default Public ReadOnly Property Item(index As Object) As NetOffice.OfficeApi.TabStop2
-            Get
-                Return PickItem(Items, index)
-            End Get
-        End Property
     End Class
 
     Partial Public Class ThemeColor

@@ -858,17 +858,9 @@ Namespace NetOffice.PowerPointApi
         End Property
         Public Property GradientStyle As NetOffice.OfficeApi.Enums.MsoGradientStyle
         Public Property GradientVariant As Integer
-        Public Sub OneColorGradient(style As NetOffice.OfficeApi.Enums.MsoGradientStyle, [variant] As Integer, degree As Single)
-        End Sub
         Public Property Pattern As NetOffice.OfficeApi.Enums.MsoPatternType
-        Public Sub Patterned(pattern As NetOffice.OfficeApi.Enums.MsoPatternType)
-        End Sub
-        Public Sub PresetGradient(style As NetOffice.OfficeApi.Enums.MsoGradientStyle, [variant] As Integer, presetGradientType As NetOffice.OfficeApi.Enums.MsoPresetGradientType)
-        End Sub
         Public Property PresetGradientType As NetOffice.OfficeApi.Enums.MsoPresetGradientType
         Public Property PresetTexture As NetOffice.OfficeApi.Enums.MsoPresetTexture
-        Public Sub PresetTextured(presetTexture As NetOffice.OfficeApi.Enums.MsoPresetTexture)
-        End Sub
         Public Property RotateWithObject As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property TextureAlignment As NetOffice.OfficeApi.Enums.MsoTextureAlignment
         Public Property TextureHorizontalScale As Single
@@ -877,8 +869,6 @@ Namespace NetOffice.PowerPointApi
         Public Property TextureTile As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property TextureVerticalScale As Single
         Public Property Transparency As Single
-        Public Sub TwoColorGradient(style As NetOffice.OfficeApi.Enums.MsoGradientStyle, [variant] As Integer)
-        End Sub
         Public Property Type As NetOffice.OfficeApi.Enums.MsoFillType
         Public Property Visible As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
@@ -1872,23 +1862,11 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class TabStop
         Inherits NetOffice.COMObject
-        Public Sub Clear()
-        End Sub
-        Public Property Position As Single
-        Public Property Type As NetOffice.PowerPointApi.Enums.PpTabStopType
     End Class
 
     Partial Public Class TabStops
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add(type As NetOffice.PowerPointApi.Enums.PpTabStopType, position As Single) As NetOffice.PowerPointApi.TabStop
-            Return Nothing
-        End Function
         Public Property DefaultSpacing As Single
-        Default Public ReadOnly Property Item(index As Integer) As NetOffice.PowerPointApi.TabStop
-            Get
-                Return PickItem(InnerList, index)
-            End Get
-        End Property
     End Class
 
     Partial Public Class Table
