@@ -1,9 +1,11 @@
 ' Stand-in for PowerPoint's .pptx reading and writing (Presentations.Open, Presentation.Save/SaveAs/SaveCopyAs,
 ' Slides.InsertFromFile): the package through DocumentFormat.OpenXml, the part XML through System.Xml.Linq.
-' Mapped: slide size, theme colours and fonts, layouts by name, slides (and whether hidden), shapes (id, name, position and size,
-' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
-' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
-' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
+' Mapped: slide size, theme colours and fonts, layouts by name (with their shapes), slides (and whether hidden), shapes (id,
+' name, locks, position and size, rotation, flips, preset geometry, fill (solid, pattern, gradient) and line colour, text
+' paragraphs and runs with font name, size, bold, italic, underline, colour and language, alignment, bullets, indent level,
+' tab stops), lines, groups, pictures, tables (rows, columns, cell text and fill, merged cells), tags (user-tag parts), the
+' notes text (notes slides) and sections; a freeform's nodes as its custom geometry, connectors' joined ends, a
+' reflection, the top bevel and the extrusion depth. Nothing else is kept.
 
 Imports System.IO
 Imports System.Xml.Linq
@@ -33,6 +35,16 @@ Namespace NetOffice.PowerPointApi
         Private ReadOnly Dashes As String() = {"", "solid", "sysDot", "sysDot", "dash", "dashDot", "lgDashDotDot", "lgDash", "lgDashDot", "lgDashDotDot", "sysDash", "sysDashDot", "sysDashDotDot"}
         Private ReadOnly Arrows As String() = {"", "none", "triangle", "arrow", "stealth", "diamond", "oval"}
         Private ReadOnly Aligns As String() = {"", "l", "ctr", "r", "just", "dist"}
+        Private ReadOnly Bevels As String() = {"relaxedInset", "circle", "slope", "cross", "angle", "softRound", "convex", "coolSlant", "divot", "riblet", "hardEdge", "artDeco"}
+        Private ReadOnly TabAligns As String() = {"", "l", "ctr", "r", "dec"}
+        ''' <summary>MsoPatternType 1-54 as DrawingML's preset patterns.</summary>
+        Private ReadOnly Patterns As String() = {"pct5", "pct10", "pct20", "pct25", "pct30", "pct40", "pct50", "pct60", "pct70", "pct75", "pct80",
+            "pct90", "dkHorz", "dkVert", "dkDnDiag", "dkUpDiag", "smCheck", "trellis", "ltHorz", "ltVert", "ltDnDiag", "ltUpDiag", "smGrid", "dotDmnd",
+            "wdDnDiag", "wdUpDiag", "dashUpDiag", "dashDnDiag", "narVert", "narHorz", "dashVert", "dashHorz", "lgConfetti", "lgGrid", "horzBrick",
+            "lgCheck", "smConfetti", "zigZag", "solidDmnd", "diagBrick", "openDmnd", "plaid", "sphere", "weave", "dotGrid", "divot", "shingle", "wave",
+            "horz", "vert", "cross", "dnDiag", "upDiag", "diagCross"}
+        ''' <summary>The gradient styles from corner, from title and from center as DrawingML's path gradients.</summary>
+        Private ReadOnly GradientPaths As String() = {"rect", "shape", "circle"}
 
         Private Function E(v As Single) As Long
             Return CLng(Math.Round(v * Emu))
@@ -133,6 +145,8 @@ Namespace NetOffice.PowerPointApi
                             New XElement(NsP + "notesSz", New XAttribute("cx", 6858000), New XAttribute("cy", 9144000)))
                 Dim tags = TagsXml(pres.Tags, pp)
                 If tags IsNot Nothing Then presXml.Add(New XElement(NsP + "custDataLst", tags))
+                Dim sections = pres.SectionProperties.ToXml()
+                If sections IsNot Nothing Then presXml.Add(New XElement(NsP + "extLst", sections))
                 WriteXml(pp, presXml)
             End Using
         End Sub
@@ -168,7 +182,7 @@ Namespace NetOffice.PowerPointApi
                     New XElement(NsA + "ext", New XAttribute("cx", 0), New XAttribute("cy", 0)), New XElement(NsA + "chOff", New XAttribute("x", 0), New XAttribute("y", 0)),
                     New XElement(NsA + "chExt", New XAttribute("cx", 0), New XAttribute("cy", 0)))))
             For Each s In shapes.Items
-                tree.Add(ShapeXml(s, part))
+                tree.Add(WithLocks(ShapeXml(s, part), s))
             Next
             Dim cSld = New XElement(NsP + "cSld", tree)
             If layoutName IsNot Nothing Then cSld.SetAttributeValue("name", layoutName)
@@ -192,7 +206,7 @@ Namespace NetOffice.PowerPointApi
             Return New XElement(NsP + "tags", New XAttribute(NsR + "id", part.GetIdOfPart(tp)))
         End Function
 
-        Private Function ColorXml(c As ColorFormat) As XElement
+        Private Function ColorXml(c As ColorFormat, Optional transparency As Single = 0) As XElement
             Dim d = c.All()(0)
             Dim el As XElement
             If d.ThemeColor > 0 AndAlso d.ThemeColor <= 16 Then
@@ -206,14 +220,25 @@ Namespace NetOffice.PowerPointApi
             ElseIf b < 0 Then
                 el.Add(New XElement(NsA + "lumMod", New XAttribute("val", CInt((1 + b) * 100000))))
             End If
+            If transparency > 0 Then el.Add(New XElement(NsA + "alpha", New XAttribute("val", CInt((1 - transparency) * 100000))))
             Return el
         End Function
 
         Private Function FillXml(f As FillFormat) As XElement
             If f.Visible = MsoTriState.msoFalse Then Return New XElement(NsA + "noFill")
-            Dim c = ColorXml(f.ForeColor)
-            If f.Transparency > 0 Then c.Add(New XElement(NsA + "alpha", New XAttribute("val", CInt((1 - f.Transparency) * 100000))))
-            Return New XElement(NsA + "solidFill", c)
+            Select Case f.Type
+                Case MsoFillType.msoFillPatterned
+                    Return New XElement(NsA + "pattFill", New XAttribute("prst", Patterns(f.Pattern - 1)),
+                        New XElement(NsA + "fgClr", ColorXml(f.ForeColor)), New XElement(NsA + "bgClr", ColorXml(f.BackColor)))
+                Case MsoFillType.msoFillGradient
+                    Dim stops = f.GradientStops.Items.Select(Function(g) New XElement(NsA + "gs", New XAttribute("pos", CInt(g.Position * 100000)), ColorXml(g.Color.Inner, g.Transparency)))
+                    Dim path = CInt(f.GradientStyle) - 5
+                    Dim way = If(path >= 0 AndAlso path < GradientPaths.Length,
+                        New XElement(NsA + "path", New XAttribute("path", GradientPaths(path)), New XElement(NsA + "fillToRect", {"l", "t", "r", "b"}.Select(Function(n) New XAttribute(n, 50000)))),
+                        New XElement(NsA + "lin", New XAttribute("ang", CLng(f.GradientAngle * 60000)), New XAttribute("scaled", 0)))
+                    Return New XElement(NsA + "gradFill", New XAttribute("rotWithShape", 1), New XElement(NsA + "gsLst", stops), way)
+            End Select
+            Return New XElement(NsA + "solidFill", ColorXml(f.ForeColor, f.Transparency))
         End Function
 
         Private Function LineXml(l As LineFormat, name As String) As XElement
@@ -265,7 +290,11 @@ Namespace NetOffice.PowerPointApi
                     Next
                     Return g
                 Case MsoShapeType.msoLine
-                    Return New XElement(NsP + "cxnSp", New XElement(NsP + "nvCxnSpPr", CNvPr(s), New XElement(NsP + "cNvCxnSpPr"), NvPr(s, part)),
+                    Dim cxn = New XElement(NsP + "cNvCxnSpPr")
+                    Dim cf = s.ConnectorFormat
+                    If cf.BeginConnected = MsoTriState.msoTrue Then cxn.Add(New XElement(NsA + "stCxn", New XAttribute("id", cf.BeginId), New XAttribute("idx", cf.BeginSite - 1)))
+                    If cf.EndConnected = MsoTriState.msoTrue Then cxn.Add(New XElement(NsA + "endCxn", New XAttribute("id", cf.EndId), New XAttribute("idx", cf.EndSite - 1)))
+                    Return New XElement(NsP + "cxnSp", New XElement(NsP + "nvCxnSpPr", CNvPr(s), cxn, NvPr(s, part)),
                         New XElement(NsP + "spPr", Xfrm(s), New XElement(NsA + "prstGeom", New XAttribute("prst", If(s.PresetName, "line")), New XElement(NsA + "avLst")), LineXml(s.Line, "ln")))
                 Case MsoShapeType.msoTable
                     Return TableXml(s, part)
@@ -288,12 +317,47 @@ Namespace NetOffice.PowerPointApi
             Next
             Dim spPr = New XElement(NsP + "spPr")
             If s.Type <> MsoShapeType.msoPlaceholder OrElse TypeOf s.ParentObject Is _Slide Then spPr.Add(Xfrm(s))
-            spPr.Add(New XElement(NsA + "prstGeom", New XAttribute("prst", prst), av), FillXml(s.Fill), LineXml(s.Line, "ln"))
+            spPr.Add(If(s.Nodes.Count > 0, FreeformXml(s), New XElement(NsA + "prstGeom", New XAttribute("prst", prst), av)), FillXml(s.Fill), LineXml(s.Line, "ln"))
+            Dim rf = s.Reflection
+            If rf.Size > 0 Then spPr.Add(New XElement(NsA + "effectLst", New XElement(NsA + "reflection", New XAttribute("blurRad", E(rf.Blur)),
+                New XAttribute("stA", CInt((1 - rf.Transparency) * 100000)), New XAttribute("endPos", CInt(rf.Size * 1000)), New XAttribute("dist", E(rf.Offset)),
+                New XAttribute("dir", 5400000), New XAttribute("sy", -100000), New XAttribute("algn", "bl"), New XAttribute("rotWithShape", 0))))
+            If s.ThreeD.BevelTopType > 1 Then spPr.Add(New XElement(NsA + "sp3d", New XAttribute("extrusionH", E(s.ThreeD.Depth)),
+                New XElement(NsA + "bevelT", New XAttribute("prst", Bevels(s.ThreeD.BevelTopType - 2)))))
             Dim cNvSpPr = New XElement(NsP + "cNvSpPr")
             If s.Type = MsoShapeType.msoTextBox Then cNvSpPr.SetAttributeValue("txBox", 1)
             Dim sp = New XElement(NsP + "sp", New XElement(NsP + "nvSpPr", CNvPr(s), cNvSpPr, NvPr(s, part)), spPr)
             If s.HasTextFrame = MsoTriState.msoTrue Then sp.Add(TextXml(s, NsP))
             Return sp
+        End Function
+
+        ''' <summary>The shape's element with the locks the file it was read from gave it (PowerPoint keeps them).</summary>
+        Private Function WithLocks(x As XElement, s As Shape) As XElement
+            If s.Locks Is Nothing Then Return x
+            Dim properties = x.Elements().First().Elements().ElementAt(1)
+            properties.Elements().Where(Function(e) e.Name.LocalName.EndsWith("Locks")).Remove()
+            properties.AddFirst(New XElement(s.Locks))
+            Return x
+        End Function
+
+        ''' <summary>The freeform's nodes as one path in its frame: a line to each node, a curve through its two control points;
+        ''' closed when the last node is back at the first.</summary>
+        Private Function FreeformXml(s As Shape) As XElement
+            Dim w = E(s.Width), h = E(s.Height), nodes = s.Nodes.Items
+            Dim pt = Function(n As ShapeNode) New XElement(NsA + "pt", New XAttribute("x", CLng(n.FX * w)), New XAttribute("y", CLng(n.FY * h)))
+            Dim path = New XElement(NsA + "path", New XAttribute("w", w), New XAttribute("h", h), New XElement(NsA + "moveTo", pt(nodes(0))))
+            Dim i = 1
+            While i < nodes.Count
+                If nodes(i).SegmentType = MsoSegmentType.msoSegmentCurve Then
+                    path.Add(New XElement(NsA + "cubicBezTo", pt(nodes(i)), pt(nodes(i + 1)), pt(nodes(i + 2))))
+                    i += 3
+                Else
+                    path.Add(New XElement(NsA + "lnTo", pt(nodes(i))))
+                    i += 1
+                End If
+            End While
+            If nodes.Count > 1 AndAlso nodes(0).FX = nodes.Last().FX AndAlso nodes(0).FY = nodes.Last().FY Then path.Add(New XElement(NsA + "close"))
+            Return New XElement(NsA + "custGeom", New XElement(NsA + "pathLst", path))
         End Function
 
         Private Function TextXml(s As Shape, ns As XNamespace) As XElement
@@ -316,6 +380,7 @@ Namespace NetOffice.PowerPointApi
                 Else
                     pPr.Add(New XElement(NsA + "buFont", New XAttribute("typeface", pf.BulletFont.Name)), New XElement(NsA + "buChar", New XAttribute("char", ChrW(pf.BulletChar))))
                 End If
+                If pf.Tabs.Length > 0 Then pPr.Add(New XElement(NsA + "tabLst", pf.Tabs.Select(Function(t) New XElement(NsA + "tab", New XAttribute("pos", E(t(0))), New XAttribute("algn", TabAligns(CInt(t(1))))))))
                 Dim p = New XElement(NsA + "p", pPr)
                 Dim pStart = paras(pi)(0), pLen = paras(pi)(1)
                 If pLen > 0 AndAlso store.Text(pStart + pLen - 1) = vbCr Then pLen -= 1
@@ -359,14 +424,23 @@ Namespace NetOffice.PowerPointApi
             Dim tbl = New XElement(NsA + "tbl", tblPr, grid)
             For r = 0 To t.Grid.Count - 1
                 Dim tr = New XElement(NsA + "tr", New XAttribute("h", E(DirectCast(t.Rows.InnerList(r), Row).Height)))
-                For Each cell In t.Grid(r)
+                For c = 0 To t.Grid(r).Count - 1
+                    Dim cell = t.Grid(r)(c)
                     Dim tcPr = New XElement(NsA + "tcPr")
                     For Each b In {New With {.n = "lnL", .t = PpBorderType.ppBorderLeft}, New With {.n = "lnR", .t = PpBorderType.ppBorderRight},
                                    New With {.n = "lnT", .t = PpBorderType.ppBorderTop}, New With {.n = "lnB", .t = PpBorderType.ppBorderBottom}}
                         tcPr.Add(LineXml(cell.Borders(b.t), b.n))
                     Next
                     tcPr.Add(FillXml(cell.Shape.Fill))
-                    tr.Add(New XElement(NsA + "tc", TextXml(cell.Shape, NsA), tcPr))
+                    Dim tc = New XElement(NsA + "tc", TextXml(cell.Shape, NsA), tcPr)
+                    ' A merged block: its first cell spans it, the others are merged into their left or upper neighbour.
+                    Dim root = If(cell.MergedInto, cell)
+                    Dim cols = t.Grid(r).Where(Function(x) x.MergedInto Is cell).Count(), rows = t.Grid.Where(Function(x) x(c).MergedInto Is cell).Count()
+                    If cols > 0 Then tc.SetAttributeValue("gridSpan", cols + 1)
+                    If rows > 0 Then tc.SetAttributeValue("rowSpan", rows + 1)
+                    If cell.MergedInto IsNot Nothing AndAlso c > 0 AndAlso If(t.Grid(r)(c - 1).MergedInto, t.Grid(r)(c - 1)) Is root Then tc.SetAttributeValue("hMerge", 1)
+                    If cell.MergedInto IsNot Nothing AndAlso r > 0 AndAlso If(t.Grid(r - 1)(c).MergedInto, t.Grid(r - 1)(c)) Is root Then tc.SetAttributeValue("vMerge", 1)
+                    tr.Add(tc)
                 Next
                 tbl.Add(tr)
             Next
@@ -402,7 +476,10 @@ Namespace NetOffice.PowerPointApi
                         If name Is Nothing Then Continue For
                         Dim exists = m.CustomLayouts.InnerList.Cast(Of CustomLayout)().Any(Function(l) l.Name = name)
                         Dim l2 = pres.LayoutByName(name)
-                        If Not exists Then ReadTree(lx.Element(NsP + "cSld")?.Element(NsP + "spTree"), lp, l2.Shapes, Nothing)
+                        Dim own = l2.Shapes.Items.ToList()
+                        ReadTree(lx.Element(NsP + "cSld")?.Element(NsP + "spTree"), lp, l2.Shapes, Nothing)
+                        ' A layout the presentation has keeps its own placeholders (the file gives them no frame) and takes the file's other shapes.
+                        If exists Then l2.Shapes.Items.RemoveAll(Function(s) Not own.Contains(s) AndAlso s.Type = MsoShapeType.msoPlaceholder)
                     Next
                 End If
                 Dim ids = presXml.Element(NsP + "sldIdLst")
@@ -422,6 +499,7 @@ Namespace NetOffice.PowerPointApi
                     Dim notesBody = If(sp.NotesSlidePart Is Nothing, Nothing, ReadXml(sp.NotesSlidePart).Descendants(NsP + "ph").FirstOrDefault(Function(ph) CStr(ph.Attribute("type")) = "body"))
                     If notesBody IsNot Nothing Then ReadText(notesBody.Parent.Parent.Parent.Element(NsP + "txBody"), s.NotesPage.Shapes.Placeholders(2))
                 Next
+                pres.SectionProperties.FromXml(presXml)
             End Using
         End Sub
 
@@ -495,6 +573,7 @@ Namespace NetOffice.PowerPointApi
             Dim s = shapes.NewShape(MsoShapeType.msoAutoShape, MsoAutoShapeType.msoShapeRectangle, "", 0, 0, 0, 0)
             s.IdValue = CInt(cNvPr.Attribute("id"))
             s.Name = CStr(cNvPr.Attribute("name"))
+            s.Locks = nv.Elements().ElementAtOrDefault(1)?.Elements().FirstOrDefault(Function(x) x.Name.LocalName.EndsWith("Locks"))
             Dim ph = nvPr?.Element(NsP + "ph")
             If ph IsNot Nothing Then
                 s.Type = MsoShapeType.msoPlaceholder
@@ -526,6 +605,9 @@ Namespace NetOffice.PowerPointApi
                     s.Type = MsoShapeType.msoLine
                     s.AutoShapeType = CType(-2, MsoAutoShapeType)
                     s.Connector = MsoTriState.msoTrue
+                    Dim st = nv.Element(NsP + "cNvCxnSpPr")?.Element(NsA + "stCxn"), en = nv.Element(NsP + "cNvCxnSpPr")?.Element(NsA + "endCxn")
+                    If st IsNot Nothing Then s.ConnectorFormat.BeginId = CInt(st.Attribute("id")) : s.ConnectorFormat.BeginSite = CInt(st.Attribute("idx")) + 1
+                    If en IsNot Nothing Then s.ConnectorFormat.EndId = CInt(en.Attribute("id")) : s.ConnectorFormat.EndSite = CInt(en.Attribute("idx")) + 1
                 Case "pic"
                     s.Type = MsoShapeType.msoPicture
                     s.AutoShapeType = CType(-2, MsoAutoShapeType)
@@ -551,6 +633,7 @@ Namespace NetOffice.PowerPointApi
                 Dim prst = CStr(geom.Attribute("prst"))
                 Dim kv = Presets.FirstOrDefault(Function(p) p.Value = prst)
                 If s.Type <> MsoShapeType.msoLine Then s.AutoShapeType = CType(If(kv.Value Is Nothing, 1, kv.Key), MsoAutoShapeType)
+                If s.Connector = MsoTriState.msoTrue Then s.ConnectorFormat.Type = If(prst.StartsWith("bent"), MsoConnectorType.msoConnectorElbow, MsoConnectorType.msoConnectorStraight)
                 If kv.Value Is Nothing Then s.PresetName = prst
                 Dim i = 1
                 For Each gd In geom.Descendants(NsA + "gd")
@@ -559,10 +642,23 @@ Namespace NetOffice.PowerPointApi
                     i += 1
                 Next
             End If
-            ReadFill(spPr?.Elements().FirstOrDefault(Function(x) x.Name = NsA + "solidFill" OrElse x.Name = NsA + "noFill"), s.Fill)
+            Dim custPath = spPr?.Element(NsA + "custGeom")?.Element(NsA + "pathLst")?.Element(NsA + "path")
+            If custPath IsNot Nothing Then ReadFreeform(custPath, s)
+            ReadFill(FillOf(spPr), s.Fill)
             ReadLine(spPr?.Element(NsA + "ln"), s.Line)
+            Dim rf = spPr?.Element(NsA + "effectLst")?.Element(NsA + "reflection")
+            If rf IsNot Nothing Then
+                s.Reflection.Blur = Pt(rf.Attribute("blurRad")) : s.Reflection.Offset = Pt(rf.Attribute("dist"))
+                s.Reflection.Size = CInt(If(CStr(rf.Attribute("endPos")), "100000")) / 1000.0F
+                s.Reflection.Transparency = 1 - CInt(If(CStr(rf.Attribute("stA")), "100000")) / 100000.0F
+            End If
+            Dim sp3d = spPr?.Element(NsA + "sp3d")
+            If sp3d IsNot Nothing Then
+                s.ThreeD.Depth = Pt(sp3d.Attribute("extrusionH"))
+                s.ThreeD.BevelTopType = CType(Array.IndexOf(Bevels, CStr(sp3d.Element(NsA + "bevelT")?.Attribute("prst"))) + 2, MsoBevelType)
+            End If
             Dim style = el.Element(NsP + "style")
-            If style IsNot Nothing AndAlso spPr?.Element(NsA + "solidFill") Is Nothing AndAlso spPr?.Element(NsA + "noFill") Is Nothing AndAlso kind = "sp" Then
+            If style IsNot Nothing AndAlso FillOf(spPr) Is Nothing AndAlso kind = "sp" Then
                 s.Fill.Visible = MsoTriState.msoTrue : s.Fill.Type = MsoFillType.msoFillSolid
                 ReadColor(style.Element(NsA + "fillRef"), s.Fill.ForeColor)
             End If
@@ -574,6 +670,24 @@ Namespace NetOffice.PowerPointApi
             If tx IsNot Nothing Then ReadText(tx, s)
             Return s
         End Function
+
+        ''' <summary>A custom geometry's path as a freeform's nodes (a closed path ends back at its first node).</summary>
+        Private Sub ReadFreeform(path As XElement, s As Shape)
+            s.Type = MsoShapeType.msoFreeform
+            s.AutoShapeType = MsoAutoShapeType.msoShapeNotPrimitive
+            Dim w = If(path.Attribute("w") Is Nothing, E(s.W), CLng(path.Attribute("w"))), h = If(path.Attribute("h") Is Nothing, E(s.H), CLng(path.Attribute("h")))
+            For Each seg In path.Elements()
+                Dim curve = seg.Name = NsA + "cubicBezTo"
+                For Each p In seg.Elements(NsA + "pt")
+                    s.Nodes.Add(If(w = 0, 0, CLng(p.Attribute("x")) / w), If(h = 0, 0, CLng(p.Attribute("y")) / h),
+                                If(curve, MsoSegmentType.msoSegmentCurve, MsoSegmentType.msoSegmentLine), MsoEditingType.msoEditingCorner)
+                Next
+            Next
+            Dim first = s.Nodes.Items.FirstOrDefault(), last = s.Nodes.Items.LastOrDefault()
+            If path.Element(NsA + "close") IsNot Nothing AndAlso first IsNot Nothing AndAlso (first.FX <> last.FX OrElse first.FY <> last.FY) Then
+                s.Nodes.Add(first.FX, first.FY, MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner)
+            End If
+        End Sub
 
         Private Sub ReadColor(holder As XElement, c As ColorFormat)
             Dim el = holder?.Elements().FirstOrDefault(Function(x) x.Name = NsA + "srgbClr" OrElse x.Name = NsA + "schemeClr" OrElse x.Name = NsA + "sysClr")
@@ -595,6 +709,16 @@ Namespace NetOffice.PowerPointApi
             End If
         End Sub
 
+        ''' <summary>The fill among the children of spPr or tcPr.</summary>
+        Private Function FillOf(holder As XElement) As XElement
+            Return holder?.Elements().FirstOrDefault(Function(x) x.Name.Namespace = NsA AndAlso {"noFill", "solidFill", "gradFill", "pattFill"}.Contains(x.Name.LocalName))
+        End Function
+
+        Private Function Transparency(el As XElement) As Single
+            Dim alpha = el.Descendants(NsA + "alpha").FirstOrDefault()
+            Return If(alpha Is Nothing, 0, CSng(1 - CInt(alpha.Attribute("val")) / 100000))
+        End Function
+
         Private Sub ReadFill(el As XElement, f As FillFormat)
             If el Is Nothing Then Return
             If el.Name = NsA + "noFill" Then
@@ -602,10 +726,29 @@ Namespace NetOffice.PowerPointApi
                 Return
             End If
             f.Visible = MsoTriState.msoTrue
-            f.Type = MsoFillType.msoFillSolid
-            ReadColor(el, f.ForeColor)
-            Dim alpha = el.Descendants(NsA + "alpha").FirstOrDefault()
-            If alpha IsNot Nothing Then f.Transparency = CSng(1 - CInt(alpha.Attribute("val")) / 100000)
+            Select Case el.Name.LocalName
+                Case "pattFill"
+                    f.Type = MsoFillType.msoFillPatterned
+                    f.Pattern = CType(Array.IndexOf(Patterns, CStr(el.Attribute("prst"))) + 1, MsoPatternType)
+                    ReadColor(el.Element(NsA + "fgClr"), f.ForeColor)
+                    ReadColor(el.Element(NsA + "bgClr"), f.BackColor)
+                Case "gradFill"
+                    ' A file doesn't tell how its gradient was made: it reads as a multi-colour one, of the style its direction matches.
+                    f.Type = MsoFillType.msoFillGradient
+                    f.GradientColorType = MsoGradientColorType.msoGradientMultiColor
+                    f.GradientVariant = 1
+                    For Each gs In el.Descendants(NsA + "gs")
+                        ReadColor(gs, f.GradientStops.Append(CSng(CInt(gs.Attribute("pos")) / 100000), Transparency(gs)).Color.Inner)
+                    Next
+                    f.GradientAngle = CSng(CLng(If(CStr(el.Element(NsA + "lin")?.Attribute("ang")), "0")) / 60000)
+                    Dim path = CStr(el.Element(NsA + "path")?.Attribute("path"))
+                    Dim style = If(path Is Nothing, Array.IndexOf(FillFormat.StyleAngles, CInt(f.GradientAngle)) + 1, Array.IndexOf(GradientPaths, path) + 5)
+                    f.GradientStyle = CType(If(style < 1, -2, style), MsoGradientStyle)
+                Case Else
+                    f.Type = MsoFillType.msoFillSolid
+                    ReadColor(el, f.ForeColor)
+                    f.Transparency = Transparency(el)
+            End Select
         End Sub
 
         Private Sub ReadLine(ln As XElement, l As LineFormat)
@@ -651,6 +794,7 @@ Namespace NetOffice.PowerPointApi
                     ElseIf pPr.Element(NsA + "buAutoNum") IsNot Nothing Then
                         pf.BulletVisible = True : pf.BulletType = 2
                     End If
+                    pf.Tabs = pPr.Descendants(NsA + "tab").Select(Function(t) New Single() {Pt(t.Attribute("pos")), Math.Max(1, Array.IndexOf(TabAligns, CStr(t.Attribute("algn"))))}).ToArray()
                 End If
                 If pPr?.Element(NsA + "buNone") Is Nothing AndAlso pPr?.Element(NsA + "buChar") Is Nothing AndAlso pPr?.Element(NsA + "buAutoNum") Is Nothing AndAlso
                    s.Type = MsoShapeType.msoPlaceholder AndAlso s.PlaceholderFormat.Type = PpPlaceholderType.ppPlaceholderBody Then
@@ -727,9 +871,11 @@ Namespace NetOffice.PowerPointApi
                 For Each tc In tr.Elements(NsA + "tc")
                     If c >= t.Grid(r).Count Then Exit For
                     Dim cell = t.Grid(r)(c)
+                    If CStr(tc.Attribute("hMerge")) = "1" AndAlso c > 0 Then cell.MergedInto = If(t.Grid(r)(c - 1).MergedInto, t.Grid(r)(c - 1))
+                    If CStr(tc.Attribute("vMerge")) = "1" AndAlso r > 0 Then cell.MergedInto = If(t.Grid(r - 1)(c).MergedInto, t.Grid(r - 1)(c))
                     Dim tcPr = tc.Element(NsA + "tcPr")
                     If tcPr IsNot Nothing Then
-                        ReadFill(tcPr.Elements().FirstOrDefault(Function(x) x.Name = NsA + "solidFill" OrElse x.Name = NsA + "noFill"), cell.Shape.Fill)
+                        ReadFill(FillOf(tcPr), cell.Shape.Fill)
                         For Each b In {New With {.n = "lnL", .t = PpBorderType.ppBorderLeft}, New With {.n = "lnR", .t = PpBorderType.ppBorderRight},
                                        New With {.n = "lnT", .t = PpBorderType.ppBorderTop}, New With {.n = "lnB", .t = PpBorderType.ppBorderBottom}}
                             ReadLine(tcPr.Element(NsA + b.n), cell.Borders(b.t))
