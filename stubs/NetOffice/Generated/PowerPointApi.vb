@@ -1818,6 +1818,7 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class SlideShowTransition
         Inherits NetOffice.COMObject
+        Public Property EntryEffect As Integer
         Public Property Hidden As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
 
