@@ -2,15 +2,11 @@ Imports QuaveVan.Features.Colors.ColorExtensions
 
 ''' <summary>
 ''' Behaviour of the colour drop-down: the swatches are filled from the active presentation's
-''' theme when it opens, a pick is reported to the owning ColorPickerButton, and colours added
-''' through "Add more colors" are kept as recent colours for every drop-down of the session.
+''' theme when it opens, a pick is reported to the owning ColorPickerButton. Colours added
+''' through "Add more colors" are the active presentation's custom colours (PowerPoint's extra
+''' colours, saved with it); those added through "Add Color" go to the QuaveVan colour toolbar.
 ''' </summary>
 Partial Public Class ColorPickerDropDown
-
-    ''' <summary>
-    ''' Most recent first; at most as many as there are Recent swatches.
-    ''' </summary>
-    Private Shared ReadOnly RecentColors As New List(Of ColorDef)
 
     Public Sub New()
         InitializeComponent()
@@ -22,6 +18,7 @@ Partial Public Class ColorPickerDropDown
         _Style = parentButton.Style
         _ShowNoFillMenu = parentButton.ShowNoFillMenu
         _ShowRecentPPTFileCustomColors = True
+        _ShowQuaveVanColorToolbarColors = True
         _selectedColor = parentButton.ColorDef
     End Sub
 
@@ -50,13 +47,16 @@ Partial Public Class ColorPickerDropDown
             swatch.ParentDropdown = Me
             swatch.ResolveValue()
         Next
-        Dim recentIcons = RecentColorPanel.Controls.OfType(Of ColorPickerColorIcon).ToList()
-        For i As Integer = 0 To recentIcons.Count - 1
-            recentIcons(i).ColorDef = If(i < RecentColors.Count, RecentColors(i), Nothing)
-            recentIcons(i).Visible = i < RecentColors.Count
-        Next
+        Dim recentColors = PresentationColors()
+        ShowColors(RecentColorPanel, recentColors)
+        ' The palette is WPF: where it cannot load, the toolbar's section stays empty.
+        Try
+            ShowColors(CustomColorPanel, ToolbarColors())
+        Catch ex As Exception
+            ShowColors(CustomColorPanel, New List(Of ColorDef))
+        End Try
         lblRecent.Visible = _ShowRecentPPTFileCustomColors
-        RecentColorPanel.Visible = _ShowRecentPPTFileCustomColors AndAlso RecentColors.Count > 0
+        RecentColorPanel.Visible = _ShowRecentPPTFileCustomColors AndAlso recentColors.Count > 0
         MenuAddCustomColors.Visible = _ShowRecentPPTFileCustomColors
         LineControlUnderRecentPresentationColors.Visible = _ShowRecentPPTFileCustomColors
         lblValviLorColors.Visible = _ShowQuaveVanColorToolbarColors
@@ -72,6 +72,37 @@ Partial Public Class ColorPickerDropDown
             If swatch.Selected Then selectedIcon = swatch
         Next
     End Sub
+
+    Private Shared Sub ShowColors(panel As FlowLayoutPanel, colors As List(Of ColorDef))
+        Dim icons = panel.Controls.OfType(Of ColorPickerColorIcon).ToList()
+        For i As Integer = 0 To icons.Count - 1
+            icons(i).ColorDef = If(i < colors.Count, colors(i), Nothing)
+            icons(i).Visible = i < colors.Count
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The active presentation's custom colours; none without a presentation.
+    ''' </summary>
+    Private Shared Function PresentationColors() As List(Of ColorDef)
+        Try
+            Dim extra = AddinCore.Appl.ActivePresentation.ExtraColors
+            Return Enumerable.Range(1, extra.Count).Select(Function(i) New ColorDef(ColorTranslator.FromOle(extra(i)))).ToList()
+        Catch ex As Exception
+            Return New List(Of ColorDef)
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The user-defined colours of the QuaveVan colour toolbar (not their variants), at most 50.
+    ''' </summary>
+    Private Shared Function ToolbarColors() As List(Of ColorDef)
+        Dim colors As New List(Of ColorDef)
+        For Each item In coreColorTools._palette.List
+            If item.Type = GUI.PaletteItemType.UserDefined AndAlso item.Brightness = 0 AndAlso colors.Count < 50 Then colors.Add(New ColorDef(item.Color.ToDrawingColor))
+        Next
+        Return colors
+    End Function
 
     ''' <summary>
     ''' Opens below the button, or above it when there is no room below.
@@ -117,27 +148,54 @@ Partial Public Class ColorPickerDropDown
     End Sub
 
     ''' <summary>
-    ''' Any colour from the colour dialog becomes the first recent colour and the pick.
+    ''' The colour dialog's colour (Nothing when cancelled), starting from the button's.
     ''' </summary>
-    Private Sub MenuAddCustomColors_Click(sender As Object, e As EventArgs) Handles MenuAddCustomColors.Click
+    Private Function AskColor() As ColorDef
         ' ColorDialog keeps custom colours as BGR integers (ToOle order).
-        dlgColour.CustomColors = RecentColors.Select(Function(c) ColorTranslator.ToOle(c.Colour)).ToArray()
+        dlgColour.CustomColors = PresentationColors().Select(Function(c) ColorTranslator.ToOle(c.Colour)).ToArray()
         If _selectedColor IsNot Nothing AndAlso Not _selectedColor.IsEmpty() Then dlgColour.Color = _selectedColor.Colour
         allowClose = False
-        If dlgColour.ShowDialog(Me) = DialogResult.OK Then
-            Dim cd As New ColorDef(Color.FromArgb(255, dlgColour.Color))
-            AddRecentColor(cd)
-            ReportColor(cd)
-        End If
-        allowClose = True
+        Try
+            If dlgColour.ShowDialog(Me) <> DialogResult.OK Then Return Nothing
+            Return New ColorDef(Color.FromArgb(255, dlgColour.Color))
+        Finally
+            allowClose = True
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Any colour from the colour dialog becomes a custom colour of the presentation and the pick.
+    ''' </summary>
+    Private Sub MenuAddCustomColors_Click(sender As Object, e As EventArgs) Handles MenuAddCustomColors.Click
+        Dim cd = AskColor()
+        If cd Is Nothing Then Return
+        Try
+            AddinCore.Appl.ActivePresentation.ExtraColors.Add(ColorTranslator.ToOle(cd.Colour))
+        Catch ex As Exception
+            CommonBL.SaveLog("ERROR", LogType.ColorTools, "AddCustomColor " & ex.ToString, False)
+        End Try
+        ReportColor(cd)
     End Sub
 
-    Protected Friend Shared Sub AddRecentColor(cd As ColorDef)
-        RecentColors.RemoveAll(Function(c) c.IsEqual(cd))
-        RecentColors.Insert(0, cd)
-        While RecentColors.Count > 20
-            RecentColors.RemoveAt(RecentColors.Count - 1)
-        End While
+    ''' <summary>
+    ''' Any colour from the colour dialog becomes a user-defined colour of the QuaveVan colour
+    ''' toolbar (for every presentation) and the pick.
+    ''' </summary>
+    Private Sub MenuAddValviLorColor_Click(sender As Object, e As EventArgs) Handles MenuAddValviLorColor.Click
+        Dim cd = AskColor()
+        If cd Is Nothing Then Return
+        Try
+            AddToolbarColor(cd.Colour)
+        Catch ex As Exception
+            CommonBL.SaveLog("ERROR", LogType.ColorTools, "AddToolbarColor " & ex.ToString, False)
+        End Try
+        ReportColor(cd)
+    End Sub
+
+    ''' <summary>The step on the (WPF) palette in a method of its own.</summary>
+    Private Shared Sub AddToolbarColor(c As Color)
+        coreColorTools._palette.AddUserColor(c.ToWMColor, GUI.PaletteItemType.UserDefined, False, False)
+        coreColorTools.RefreshPalette(True, True, True)
     End Sub
 
     Private Sub ColorPickerDropDown_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown

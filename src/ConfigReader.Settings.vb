@@ -224,10 +224,18 @@ Partial Public Class ConfigReader
                 If chosen(ItemFilter.ColorToolbar) Then c.ColorToolbar.ForEach(Sub(x) x.SaveSettings())
                 If (chosen(ItemFilter.ColorToolbarCustom) OrElse chosen(ItemFilter.ColorToolbarThemeAndStandard)) AndAlso
                     c.ColorPalette.Count > 0 AndAlso AddinCore.coreColorTools IsNot Nothing Then
+                    ' Only the chosen part comes from the file: theme and standard colours (which
+                    ' lock the palette, to keep them), or user-defined colours in place of the
+                    ' user's own, or after them with Append.
                     Dim live As GUI.Palette = AddinCore.coreColorTools._palette
-                    If live IsNot Nothing AndAlso Not ReferenceEquals(live, c.ColorPalette(0)) Then
-                        live.List = c.ColorPalette(0).List
-                        live.Save(True)
+                    Dim imported As GUI.Palette = c.ColorPalette(0)
+                    If live IsNot Nothing AndAlso Not ReferenceEquals(live, imported) Then
+                        Dim custom = chosen(ItemFilter.ColorToolbarCustom), themeStandard = chosen(ItemFilter.ColorToolbarThemeAndStandard)
+                        Dim users = If(custom, imported, live).GetSubList(True)
+                        If custom AndAlso filters IsNot Nothing AndAlso chosen(ItemFilter.ColorToolbarCustomAppend) Then users.InsertRange(0, live.GetSubList(True))
+                        live.List = If(themeStandard, imported, live).GetSubList(False).Concat(users).ToList()
+                        If themeStandard Then live.IsLocked = True
+                        AddinCore.coreColorTools.RefreshPalette(True, True, True)
                     End If
                 End If
                 If chosen(ItemFilter.Email) Then c.Email.ForEach(Sub(x) x.SaveSettings())

@@ -130,4 +130,19 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
+    ''' <summary>A presentation's extra colours (PowerPoint's recent custom colours) as RGB values, saved with it; a colour already there is not added again.</summary>
+    Public Class ExtraColors
+        Inherits Collection
+
+        Public Sub Add(type As Integer)
+            If Not InnerList.Contains(type) Then InnerList.Add(type)
+        End Sub
+
+        Default Public ReadOnly Property Item(index As Integer) As Integer
+            Get
+                Return CInt(InnerList(index - 1))
+            End Get
+        End Property
+    End Class
+
 End Namespace

@@ -210,6 +210,14 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
+        Private m_ExtraColors As ExtraColors
+        Public ReadOnly Property ExtraColors As ExtraColors
+            Get
+                If m_ExtraColors Is Nothing Then m_ExtraColors = NewChild(Of ExtraColors)()
+                Return m_ExtraColors
+            End Get
+        End Property
+
         Public Sub SaveAs(fileName As String)
             Dim cancel = False
             Application?.RaisePresentationBeforeSaveEvent(Me, cancel)

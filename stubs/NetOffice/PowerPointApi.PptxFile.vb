@@ -3,7 +3,8 @@
 ' Mapped: slide size, theme colours and fonts, layouts by name, slides, shapes (id, name, position and size,
 ' rotation, flips, preset geometry, fill and line colour, text paragraphs and runs with font name, size, bold,
 ' italic, underline, colour and language, alignment, bullets, indent level), lines, groups, pictures, tables (rows,
-' columns, cell text and fill), tags (user-tag parts) and the notes text (notes slides). Nothing else is kept.
+' columns, cell text and fill), tags (user-tag parts), the notes text (notes slides) and the extra colours
+' (presentation properties). Nothing else is kept.
 
 Imports System.IO
 Imports System.Xml.Linq
@@ -132,6 +133,11 @@ Namespace NetOffice.PowerPointApi
                 Dim tags = TagsXml(pres.Tags, pp)
                 If tags IsNot Nothing Then presXml.Add(New XElement(NsP + "custDataLst", tags))
                 WriteXml(pp, presXml)
+                If pres.ExtraColors.Count > 0 Then
+                    Dim props = Root(NsP + "presentationPr")
+                    props.Add(New XElement(NsP + "clrMru", pres.ExtraColors.Cast(Of Integer).Select(Function(c) New XElement(NsA + "srgbClr", New XAttribute("val", RgbToHex(c))))))
+                    WriteXml(pp.AddNewPart(Of PresentationPropertiesPart)(), props)
+                End If
             End Using
         End Sub
 
@@ -386,6 +392,11 @@ Namespace NetOffice.PowerPointApi
                     pres.PageSetup.SlideHeight = Pt(sz.Attribute("cy"))
                 End If
                 ReadTags(presXml.Element(NsP + "custDataLst"), pp, pres.Tags)
+                If pp.PresentationPropertiesPart IsNot Nothing Then
+                    For Each c In ReadXml(pp.PresentationPropertiesPart).Element(NsP + "clrMru")?.Elements(NsA + "srgbClr")
+                        pres.ExtraColors.Add(HexToRgb(CStr(c.Attribute("val"))))
+                    Next
+                End If
                 ' One design a presentation here: the master (with its theme and layouts) that the first slide uses, else the first.
                 Dim first = presXml.Element(NsP + "sldIdLst")?.Element(NsP + "sldId")
                 Dim masterPart = If(If(first Is Nothing, Nothing, DirectCast(pp.GetPartById(CStr(first.Attribute(NsR + "id"))), SlidePart).SlideLayoutPart?.SlideMasterPart),

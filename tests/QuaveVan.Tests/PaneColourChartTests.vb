@@ -202,6 +202,44 @@ Public Class PaneColourChartTests
         Dim accent2 = pres.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent2).RGB
         Assert.Equal(accent2, tshp.Table.Cell(1, 2).Borders(PpBorderType.ppBorderBottom).ForeColor.RGB)
     End Sub
+
+    ' "Add more colors" keeps the colour with the presentation, where the drop-down finds it again.
+    <Fact>
+    Public Sub ACustomPresentationColourIsThereWhenTheDeckIsOpenedAgain()
+        Dim pres = NewDeck()
+        SelectShapes(pres.Slides(1).Shapes.AddTable(3, 3, 50, 50, 300, 120))
+        Licensed()
+        Dim colour = Drawing.Color.FromArgb(255, 10, 120, 200)
+        Dim seen As New List(Of String)
+        Application.DoEvents()
+        Ticking(150, Sub()
+                         Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+                         If TypeOf top Is TableFormatOptions AndAlso seen.Count = 0 Then
+                             Dim btn = AllControls(top).OfType(Of ColorPickerButton)().First()
+                             btn.ColorDef = New Global.QuaveVan.Features.Colors.ColorExtensions.ColorDef(colour)
+                             btn.PerformClick()
+                         ElseIf TypeOf top Is TableFormatOptions Then
+                             DirectCast(top, TableFormatOptions).CancelButton.PerformClick()
+                         ElseIf TypeOf top Is ColorPickerDropDown Then
+                             seen.Add(String.Join("|", AllTexts(top)))
+                             ' Posted, so this tick ends before the colour dialog's loop begins.
+                             top.BeginInvoke(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(DirectCast(top, ColorPickerDropDown).MenuAddCustomColors, {EventArgs.Empty}))
+                         ElseIf top IsNot Nothing Then
+                             AllControls(top).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                         End If
+                     End Sub, Sub() Click("ExpressFormat"))
+        Assert.Contains("QuaveVan Colors", seen(0))
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "qv-custom-colours.pptx")
+        pres.SaveAs(file)
+        pres.Close()
+        Dim again = App.Presentations.Open(file)
+        Assert.Equal(Drawing.ColorTranslator.ToOle(colour), again.ExtraColors(1))
+        Using dd As New ColorPickerDropDown(New ColorPickerButton)
+            dd.Show()
+            Assert.Equal(colour.ToArgb(), dd.Recent1.ColorDef.Colour.ToArgb())
+            Assert.True(dd.RecentColorPanel.Visible)
+        End Using
+    End Sub
 #End Region
 
 #Region "Charts (J21)"

@@ -93,15 +93,18 @@ Namespace ColorTaskpane.BL
         End Sub
 
         ''' <summary>
-        ''' components "Default" goes back to the company default palette; anything else clears the
-        ''' user palette.
+        ''' The Settings dialog's resets rebuild their part of the palette from the active theme:
+        ''' "fullreset" all of it, "custom" the user-defined colours, "themeStandard" the theme and
+        ''' standard colours. The ribbon's (no components, or "Default") goes back to the company
+        ''' default palette.
         ''' </summary>
         Protected Friend Sub ResetPalette(components As String)
-            If components = "Default" Then
-                _palette = GetPalette(My.Settings.PaletteVariationsDefault)
-            Else
-                _palette = New GUI.Palette()
-            End If
+            Select Case components
+                Case "fullreset" : _palette.UpdateColors(Features.Colors.ColorHelper.ThemeColorScheme(), GUI.Palette.ResetMode.All)
+                Case "custom" : _palette.UpdateColors(Features.Colors.ColorHelper.ThemeColorScheme(), GUI.Palette.ResetMode.UserDefined)
+                Case "themeStandard" : _palette.UpdateColors(Features.Colors.ColorHelper.ThemeColorScheme(), GUI.Palette.ResetMode.StandardAndTheme)
+                Case Else : _palette = GetPalette(My.Settings.PaletteVariationsDefault)
+            End Select
             RefreshPalette(True, True, True)
         End Sub
 
@@ -152,12 +155,49 @@ Namespace ColorTaskpane.BL
             Next
         End Sub
 
+        Private _onboardTimer As Timer
+
+        ''' <summary>
+        ''' The palette setup (onboarding) shows once, 15 seconds after a slide navigation while it
+        ''' has not been shown; force (the Settings dialog's Setup Assistant) shows it at once.
+        ''' </summary>
         Protected Friend Sub OnboardPaletteVariations(force As Boolean)
-            If force Then RefreshPalette(True, True, False)
+            If force Then
+                ShowOnboarding()
+            ElseIf Not My.Settings.ColorToolbarUpgradeOnboardPaletteVariations AndAlso _onboardTimer Is Nothing Then
+                _onboardTimer = New Timer With {.Interval = 15000, .Enabled = True}
+                AddHandler _onboardTimer.Tick, Sub()
+                                                   _onboardTimer.Dispose()
+                                                   _onboardTimer = Nothing
+                                                   If Not My.Settings.ColorToolbarUpgradeOnboardPaletteVariations Then ShowOnboarding()
+                                               End Sub
+            End If
         End Sub
 
+        ''' <summary>
+        ''' The onboarding shows again after the next slide navigation.
+        ''' </summary>
         Protected Friend Sub OnboardPaletteVariationsDelayShow()
-            CommonBL.SaveLog("DEBUG", LogType.ColorTools, "OnboardPaletteVariationsDelayShow", False)
+            My.Settings.ColorToolbarUpgradeOnboardPaletteVariations = False
+            CommonBL.SaveMySettings(False)
+        End Sub
+
+        Private Sub ShowOnboarding()
+            My.Settings.ColorToolbarUpgradeOnboardPaletteVariations = True
+            CommonBL.SaveMySettings(False)
+            Try
+                ShowOnboardingWindow()
+            Catch ex As Exception
+                CommonBL.SaveLog("ERROR", LogType.ColorTools, "OnboardPaletteVariations " & ex.ToString, False)
+            End Try
+        End Sub
+
+        ''' <summary>The (WPF) window in a method of its own, so the rest runs where WPF is missing.</summary>
+        Private Sub ShowOnboardingWindow()
+            Dim vm As New Onboarding.PaletteUpgradeViewModel
+            Dim win As New Onboarding.PaletteUpgradeWindow With {.DataContext = vm}
+            AddHandler vm.OnRequestClose, Sub() win.Close()
+            win.Show()
         End Sub
 #End Region
 
@@ -397,8 +437,26 @@ Namespace ColorTaskpane.BL
             Toolbox.Guides.ResetSlideElement()
         End Sub
 
+        ''' <summary>
+        ''' After the proofing settings were reset or imported, each Inspect view reloads its rules
+        ''' or its settings, so its next run does not write the old values back.
+        ''' </summary>
         Protected Friend Sub RefreshProofingSettingsUI(reloadRules As Boolean, reloadSettings As Boolean)
-            GetActiveWindowTaskPaneControl()?.UpdateThemeColor()
+            For Each pane In _customTaskPanes.Values
+                Try
+                    ReloadProofing(pane, reloadRules, reloadSettings)
+                Catch ex As Exception
+                    CommonBL.SaveLog("ERROR", LogType.ColorTools, ex.ToString, False)
+                End Try
+            Next
+        End Sub
+
+        ''' <summary>The step on the (WPF) Inspect view in a method of its own.</summary>
+        Private Sub ReloadProofing(pane As NetOffice.OfficeApi._CustomTaskPane, reloadRules As Boolean, reloadSettings As Boolean)
+            Dim vm = TryCast(CType(pane.ContentControl, ColorControl).UcProofing.DataContext, ProofingLib.ViewModels.vmProofing)
+            If vm Is Nothing Then Return
+            If reloadSettings Then vm.LoadDefaultConfigValues(loadSettings:=True)
+            If reloadRules Then vm.LoadRules()
         End Sub
 
         Protected Friend Sub PresentationClosed()
