@@ -276,6 +276,12 @@ Namespace NetOffice.PowerPointApi
                 Return If(p Is Nothing, 960, p.PageSetup.SlideWidth)
             End Get
         End Property
+
+        Public ReadOnly Property Design As Design
+            Get
+                Return FindParent(Of Design)()
+            End Get
+        End Property
     End Class
 
     Partial Public Class CustomLayouts
@@ -301,6 +307,13 @@ Namespace NetOffice.PowerPointApi
     End Class
 
     Partial Public Class CustomLayout
+        ''' <summary>Its place among its master's layouts.</summary>
+        Public ReadOnly Property Index As Integer
+            Get
+                Return DirectCast(ParentObject, CustomLayouts).InnerList.IndexOf(Me) + 1
+            End Get
+        End Property
+
         Public Sub Delete()
             Dim c = TryCast(ParentObject, CustomLayouts)
             If c IsNot Nothing Then c.InnerList.Remove(Me)
@@ -388,6 +401,7 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class View
         Private _slide As Slide
+        Private _master As Object
 
         Private ReadOnly Property Window As DocumentWindow
             Get
@@ -395,9 +409,11 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
-        ''' <summary>The slide shown: the one last gone to, else the first.</summary>
+        ''' <summary>The slide shown: the one last gone to, else the first. In Slide Master view the layout or master
+        ''' being edited (set as the slide is), else the master.</summary>
         Public Property Slide As Object
             Get
+                If Window.ViewType = PpViewType.ppViewSlideMaster Then Return If(_master, Window.Pres.SlideMaster)
                 Dim slides = Window.Pres.Slides
                 If _slide Is Nothing OrElse Not slides.InnerList.Contains(_slide) Then
                     _slide = If(slides.Count = 0, Nothing, DirectCast(slides.InnerList(0), Slide))
@@ -405,7 +421,7 @@ Namespace NetOffice.PowerPointApi
                 Return _slide
             End Get
             Set(value As Object)
-                _slide = DirectCast(value, Slide)
+                If TypeOf value Is Slide Then _slide = DirectCast(value, Slide) Else _master = value
             End Set
         End Property
 
@@ -498,7 +514,7 @@ Namespace NetOffice.PowerPointApi
             Next
             _text = Nothing
             _type = PpSelectionType.ppSelectionShapes
-            Dim slideChanged = _slides.Count <> 1 OrElse _slides(0) IsNot sld
+            Dim slideChanged = sld IsNot Nothing AndAlso (_slides.Count <> 1 OrElse _slides(0) IsNot sld)
             If sld IsNot Nothing Then
                 _slides = New List(Of Slide) From {sld}
                 Window.View.Slide = sld
@@ -632,6 +648,7 @@ Namespace NetOffice.PowerPointApi
 
         Friend Sub Insert(index As Integer, s As Slide)
             InnerList.Insert(If(index < 1 OrElse index > InnerList.Count, InnerList.Count, index - 1), s)
+            Pres.SectionProperties.Place(s)
             Pres.Saved = MsoTriState.msoFalse
         End Sub
 
@@ -737,15 +754,23 @@ Namespace NetOffice.PowerPointApi
             End Get
         End Property
 
-        Public ReadOnly Property sectionIndex As Integer
-            Get
-                Return 1
-            End Get
-        End Property
-
         Public ReadOnly Property Name As String
             Get
                 Return "Slide" & SlideIdValue
+            End Get
+        End Property
+
+        ''' <summary>The layout's kind, from the name Slides.Add gives each kind; any other layout is a custom one.</summary>
+        Public ReadOnly Property Layout As PpSlideLayout
+            Get
+                Select Case CustomLayout?.Name
+                    Case "Title Slide" : Return PpSlideLayout.ppLayoutTitle
+                    Case "Title and Content" : Return PpSlideLayout.ppLayoutText
+                    Case "Title Only" : Return PpSlideLayout.ppLayoutTitleOnly
+                    Case "Blank" : Return PpSlideLayout.ppLayoutBlank
+                    Case "Two Content" : Return PpSlideLayout.ppLayoutTwoObjects
+                    Case Else : Return PpSlideLayout.ppLayoutCustom
+                End Select
             End Get
         End Property
 
@@ -811,6 +836,7 @@ Namespace NetOffice.PowerPointApi
             Dim slides = Pres.Slides
             slides.InnerList.Remove(Me)
             slides.InnerList.Insert(Math.Max(0, Math.Min(toPos - 1, slides.InnerList.Count)), Me)
+            Pres.SectionProperties.Place(Me)
         End Sub
 
         Public Sub Copy()
@@ -877,6 +903,10 @@ Namespace NetOffice.PowerPointApi
                 list.Remove(s)
             Next
             list.InsertRange(Math.Max(0, Math.Min(toPos - 1, list.Count)), Items)
+            For Each s In Items
+                s.Section = Nothing
+                s.Pres.SectionProperties.Place(s)
+            Next
         End Sub
 
         ''' <summary>The notes pages of the range's slides.</summary>

@@ -7,7 +7,8 @@ Public Class TextAndFormatTests
     ''' <summary>The text settings these commands read; they are put back after each test, which starts from
     ''' the declared defaults of the text ones.</summary>
     Private Shared ReadOnly Touched As String() = {"firstTitleFontSize", "restTitleFontSize", "TickCharacter", "TickFont", "TickSize",
-        "TickColor", "CrossCharacter", "CrossFont", "CrossSize", "ReplaceTextMode", "ReplaceTextRedactChar"}
+        "TickColor", "CrossCharacter", "CrossFont", "CrossSize", "ReplaceTextMode", "ReplaceTextRedactChar",
+        "DefaultColorGreen", "DefaultColorAmber", "DefaultColorRed", "HarveyBallFillColour"}
     Private ReadOnly _saved As New Dictionary(Of String, Object)
 
     Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
@@ -27,6 +28,7 @@ Public Class TextAndFormatTests
         For Each name In Touched
             Settings(name) = _saved(name)
         Next
+        ColorMapper.Reload()
     End Sub
 
     Private Shared Function Text(slide As Slide, value As String, Optional left As Single = 50, Optional top As Single = 50) As Shape
@@ -146,6 +148,80 @@ Public Class TextAndFormatTests
         Assert.Equal(4.0F, dst.Line.Weight)
     End Sub
 
+    ''' <summary>The deck as saved and opened again.</summary>
+    Private Shared Function Reopened(pres As Presentation) As Presentation
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pptx")
+        pres.SaveAs(file)
+        Return App.Presentations.Open(file)
+    End Function
+
+    ''' <summary>Opens the deck again, paints shape "Source" with the painter onto shape "Target" and gives back "Target" as saved.</summary>
+    Private Shared Function PaintedAfterOpening(pres As Presentation, painter As String) As Shape
+        Dim opened = Reopened(pres)
+        opened.Slides(1).Shapes("Source").Select()
+        Licensed()
+        Click(painter)
+        opened.Slides(1).Shapes("Target").Select()
+        Return Reopened(opened).Slides(1).Shapes("Target")
+    End Function
+
+    ''' <summary>Box "Source" with red fore and blue back colours, beside a plain box "Target".</summary>
+    Private Shared Function TwoColouredSource(pres As Presentation) As Shape
+        Box(pres.Slides(1), 100, 10, 50, 50, "Target")
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50, "Source")
+        src.Fill.ForeColor.RGB = RGB(200, 10, 10)
+        src.Fill.BackColor.RGB = RGB(10, 10, 200)
+        Return src
+    End Function
+
+    ' J42: a deck's gradient (stops' colour, position and transparency, angle) goes onto a plain shape.
+    <Fact>
+    Public Sub PaintStyleGivesAPlainShapeTheGradient()
+        Dim pres = NewDeck()
+        Dim src = TwoColouredSource(pres)
+        src.Fill.TwoColorGradient(MsoGradientStyle.msoGradientVertical, 1)
+        src.Fill.GradientStops(2).Position = 0.8F
+        src.Fill.GradientStops(2).Transparency = 0.5F
+        src.Fill.GradientAngle = 30
+        Dim fill = PaintedAfterOpening(pres, "PaintStyle").Fill
+        Dim stops = {fill.GradientStops(1), fill.GradientStops(2)}
+        Assert.Equal(MsoFillType.msoFillGradient, fill.Type)
+        Assert.Equal({2.0F, 30.0F}, {fill.GradientStops.Count, fill.GradientAngle})
+        Assert.Equal({RGB(200, 10, 10), RGB(10, 10, 200)}, stops.Select(Function(g) g.Color.RGB))
+        Assert.Equal({0F, 0.8F, 0F, 0.5F}, stops.Select(Function(g) g.Position).Concat(stops.Select(Function(g) g.Transparency)))
+    End Sub
+
+    ' J42: a deck's pattern, in its fore and back colours, goes onto a plain shape.
+    <Fact>
+    Public Sub PaintStyleGivesAPlainShapeThePattern()
+        Dim pres = NewDeck()
+        Dim src = TwoColouredSource(pres)
+        src.Fill.Patterned(MsoPatternType.msoPattern20Percent)
+        Dim fill = PaintedAfterOpening(pres, "PaintStyle").Fill
+        Assert.Equal({MsoFillType.msoFillPatterned, MsoPatternType.msoPattern20Percent}, {fill.Type, fill.Pattern})
+        Assert.Equal({RGB(200, 10, 10), RGB(10, 10, 200)}, {fill.ForeColor.RGB, fill.BackColor.RGB})
+    End Sub
+
+    ' J42: a deck's tab stops go onto plain text, from the source shape (the ruler) and from its selected text (ParagraphFormat2).
+    <Fact>
+    Public Sub PaintTextFormatGivesPlainTextTheTabStops()
+        Dim pres = NewDeck()
+        Dim src = Text(pres.Slides(1), "a" & vbTab & "b")
+        src.Name = "Source"
+        Text(pres.Slides(1), "plain", 50, 150).Name = "Target"
+        src.TextFrame.Ruler.TabStops.Add(PpTabStopType.ppTabStopRight, 144)
+        src.TextFrame.Ruler.TabStops.Add(PpTabStopType.ppTabStopLeft, 72)
+        Dim stops = PaintedAfterOpening(pres, "PaintTextFormat").TextFrame.Ruler.TabStops
+        Assert.Equal({2.0F, 72.0F, 144.0F}, {stops.Count, stops(1).Position, stops(2).Position})
+        Assert.Equal({PpTabStopType.ppTabStopLeft, PpTabStopType.ppTabStopRight}, {stops(1).Type, stops(2).Type})
+        Dim opened = App.ActivePresentation
+        Dim plain = Text(opened.Slides(1), "plain")
+        opened.Slides(1).Shapes("Target").TextFrame.TextRange.Characters(1, 2).Select()
+        Click("PaintTextFormat")
+        plain.Select()
+        Assert.Equal({72.0F, 144.0F}, {plain.TextFrame2.TextRange.ParagraphFormat.TabStops(1).Position, plain.TextFrame2.TextRange.ParagraphFormat.TabStops(2).Position})
+    End Sub
+
     ' J42 (PowerPoint 2007's ruler painter): the levels read the source's paragraph indents.
     <Fact>
     Public Sub TheRulerPainterCopiesTheParagraphIndents()
@@ -189,6 +265,28 @@ Public Class TextAndFormatTests
         Assert.Equal(dst.Id, copy.Shape.Id)
         Assert.Equal({MsoAnimEffect.msoAnimEffectFly, MsoAnimTriggerType.msoAnimTriggerAfterPrevious, MsoTriState.msoTrue}, {copy.EffectType, copy.Timing.TriggerType, copy.Exit})
         Assert.Equal({2.0F, 2.0F}, {copy.Timing.Duration, copy.Behaviors(2).Timing.Duration})
+    End Sub
+
+    ' J42: Paint Format Advanced with Append chosen in its dialog keeps the target's own effect and adds the source's.
+    <Fact>
+    Public Sub PaintFormatAdvancedWithAppendKeepsTheTargetsEffect()
+        Dim pres = NewDeck()
+        Dim src = Box(pres.Slides(1), 10, 10, 50, 50)
+        Dim dst = Box(pres.Slides(1), 100, 10, 50, 50)
+        Dim effects = pres.Slides(1).TimeLine.MainSequence
+        effects.AddEffect(src, MsoAnimEffect.msoAnimEffectFly, MsoAnimateByLevel.msoAnimateLevelNone, MsoAnimTriggerType.msoAnimTriggerOnPageClick, -1)
+        effects.AddEffect(dst, MsoAnimEffect.msoAnimEffectFade, MsoAnimateByLevel.msoAnimateLevelNone, MsoAnimTriggerType.msoAnimTriggerOnPageClick, -1)
+        src.Select()
+        Licensed()
+        Windows.Forms.Application.DoEvents()
+        Ticking(150, Sub()
+                         Dim dlg = Windows.Forms.Application.OpenForms.OfType(Of Features.PaintFormat)().FirstOrDefault(Function(f) f.Visible)
+                         If dlg Is Nothing Then Return
+                         dlg.RbAppend.Checked = True
+                         dlg.AcceptButton.PerformClick()
+                     End Sub, Sub() Click("PaintFormatAdvanced"))
+        dst.Select()
+        Assert.Equal({MsoAnimEffect.msoAnimEffectFade, MsoAnimEffect.msoAnimEffectFly}, effects.Cast(Of Effect)().Where(Function(e) e.Shape.Id = dst.Id).Select(Function(e) e.EffectType).ToArray())
     End Sub
 
     ' J43
@@ -283,6 +381,47 @@ Public Class TextAndFormatTests
         Assert.Equal(45.0F, arrows(0).Rotation)
         Click("ToggleShape")
         Assert.Equal("Arrow5", Tagged(pres.Slides(1), "PP_SHAPEIMAGETYPE").Single().Tags("PP_SHAPEIMAGETYPE"))
+    End Sub
+
+    <Fact>
+    Public Sub StatusIndicatorsTakeTheStatusColourSettings()
+        Dim pres = NewDeck()
+        Licensed()
+        Settings.DefaultColorGreen = "255,10,200,20"
+        Settings.DefaultColorAmber = "255,250,150,5"
+        Settings.DefaultColorRed = "255,200,10,10"
+        ColorMapper.Reload() ' as saving the Settings dialog does
+        For Each id In {"Arrow1", "Arrow3", "Arrow5", "CircleRed", "Plus"}
+            pres.Slides(1).Select()
+            Click(id)
+        Next
+        Dim colours = Tagged(pres.Slides(1), "PP_SHAPEIMAGE").Select(Function(s) If(s.Type = MsoShapeType.msoTextBox, s.TextFrame.TextRange.Font.Color.RGB, s.Fill.ForeColor.RGB))
+        Assert.Equal({RGB(10, 200, 20), RGB(250, 150, 5), RGB(200, 10, 10), RGB(200, 10, 10), RGB(10, 200, 20)}, colours)
+    End Sub
+
+    <Fact>
+    Public Sub ToggledIndicatorKeepsItsSizeThroughTheDiagonalArrows()
+        Dim pres = NewDeck()
+        Licensed()
+        Click("Arrow1")
+        For i = 1 To 5
+            Click("ToggleShape")
+        Next
+        Dim arrow = Tagged(pres.Slides(1), "PP_SHAPEIMAGE").Single()
+        Assert.Equal("Arrow1", arrow.Tags("PP_SHAPEIMAGETYPE"))
+        Assert.Equal(20.0F, arrow.Height, 3)
+    End Sub
+
+    <Fact>
+    Public Sub HarveyBallTakesTheColourSettingAndItsEmptyPartTheBackground()
+        Dim pres = NewDeck()
+        Licensed()
+        Settings.HarveyBallFillColour = "10,20,30"
+        Click("HarveyBall50")
+        Dim ball = Tagged(pres.Slides(1), "PP_HARVEYBALL").Single()
+        Assert.Equal({RGB(10, 20, 30), RGB(10, 20, 30)}, {ball.GroupItems(1).Line.ForeColor.RGB, ball.GroupItems(2).Fill.ForeColor.RGB})
+        ' ChangeHarveyBallColor recolours only a fill that is not the background.
+        Assert.Equal(PpColorSchemeIndex.ppBackground, ball.GroupItems(1).Fill.ForeColor.SchemeColor)
     End Sub
 
     ' J51
@@ -488,6 +627,24 @@ Public Class TextAndFormatTests
         Click("MergeText")
         Assert.Equal(1, pres.Slides(1).Shapes.Count)
         Assert.Equal("A" & vbCr & "B", pres.Slides(1).Shapes(1).TextFrame.TextRange.Text)
+    End Sub
+
+    ' J62: the merged paragraph keeps its level and bullet, and its run the theme colour.
+    <Fact>
+    Public Sub MergeTextKeepsTheParagraphFormatAndThemeColour()
+        Dim pres = NewDeck()
+        Dim a = Text(pres.Slides(1), "A")
+        Dim b = Text(pres.Slides(1), "B", 50, 150)
+        b.TextFrame.TextRange.IndentLevel = 2
+        b.TextFrame.TextRange.ParagraphFormat.Bullet.Visible = MsoTriState.msoTrue
+        b.TextFrame.TextRange.Font.Color.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent2
+        SelectShapes(a, b)
+        Licensed()
+        Click("MergeText")
+        Dim para = a.TextFrame.TextRange.Paragraphs(2)
+        Assert.Equal({1, 2}, {a.TextFrame.TextRange.Paragraphs(1).IndentLevel, para.IndentLevel})
+        Assert.Equal(MsoTriState.msoTrue, para.ParagraphFormat.Bullet.Visible)
+        Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent2, para.Font.Color.ObjectThemeColor)
     End Sub
 
     ' J62
@@ -785,6 +942,26 @@ Public Class TextAndFormatTests
             AddinCore.PTR.savedBullets.AddRange(kept)
             AddinCore.PTR.savedBullets.SaveSettings()
         End Try
+    End Sub
+
+    ' With the override on, each paragraph of each selected shape moves one level from its own and takes that level's saved style.
+    <Fact>
+    Public Sub IndentIncreaseWithTheOverrideMovesEachParagraphFromItsOwnLevel()
+        Dim pres = NewDeck()
+        Dim t = Text(pres.Slides(1), "One" & vbCr & "Two")
+        t.TextFrame.TextRange.Paragraphs(2).IndentLevel = 2
+        Dim u = Text(pres.Slides(1), "Three", 50, 200)
+        Dim keptOverride = Settings.changeBulletLevelsWhenSettingIndents
+        Settings.changeBulletLevelsWhenSettingIndents = True
+        SelectShapes(t, u)
+        Licensed()
+        Try
+            Click("IndentIncrease")
+        Finally
+            Settings.changeBulletLevelsWhenSettingIndents = keptOverride
+        End Try
+        Assert.Equal({2, 3, 2}, {t.TextFrame.TextRange.Paragraphs(1).IndentLevel, t.TextFrame.TextRange.Paragraphs(2).IndentLevel, u.TextFrame.TextRange.IndentLevel})
+        Assert.Equal(AddinCore.PTR.savedBullets(2).LeftIndent, t.TextFrame2.TextRange.Paragraphs(2).ParagraphFormat.LeftIndent)
     End Sub
 
     <Fact>
