@@ -4,8 +4,8 @@
 ' name, locks, position and size, rotation, flips, preset geometry, fill (solid, pattern, gradient) and line colour, text
 ' paragraphs and runs with font name, size, bold, italic, underline, colour and language, alignment, bullets, indent level,
 ' tab stops), lines, groups, pictures, tables (rows, columns, cell text and fill, merged cells), tags (user-tag parts), the
-' notes text (notes slides) and sections; a freeform's nodes as its custom geometry, connectors' joined ends, a
-' reflection, the top bevel and the extrusion depth. Nothing else is kept.
+' notes text (notes slides), sections and the extra colours (presentation properties); a freeform's nodes as its custom
+' geometry, connectors' joined ends, a reflection, the top bevel and the extrusion depth. Nothing else is kept.
 
 Imports System.IO
 Imports System.Xml.Linq
@@ -148,6 +148,11 @@ Namespace NetOffice.PowerPointApi
                 Dim sections = pres.SectionProperties.ToXml()
                 If sections IsNot Nothing Then presXml.Add(New XElement(NsP + "extLst", sections))
                 WriteXml(pp, presXml)
+                If pres.ExtraColors.Count > 0 Then
+                    Dim props = Root(NsP + "presentationPr")
+                    props.Add(New XElement(NsP + "clrMru", pres.ExtraColors.Cast(Of Integer).Select(Function(c) New XElement(NsA + "srgbClr", New XAttribute("val", RgbToHex(c))))))
+                    WriteXml(pp.AddNewPart(Of PresentationPropertiesPart)(), props)
+                End If
             End Using
         End Sub
 
@@ -462,6 +467,11 @@ Namespace NetOffice.PowerPointApi
                     pres.PageSetup.SlideHeight = Pt(sz.Attribute("cy"))
                 End If
                 ReadTags(presXml.Element(NsP + "custDataLst"), pp, pres.Tags)
+                If pp.PresentationPropertiesPart IsNot Nothing Then
+                    For Each c In ReadXml(pp.PresentationPropertiesPart).Elements(NsP + "clrMru").Elements(NsA + "srgbClr")
+                        pres.ExtraColors.Add(HexToRgb(CStr(c.Attribute("val"))))
+                    Next
+                End If
                 ' One design a presentation here: the master (with its theme and layouts) that the first slide uses, else the first.
                 Dim first = presXml.Element(NsP + "sldIdLst")?.Element(NsP + "sldId")
                 Dim masterPart = If(If(first Is Nothing, Nothing, DirectCast(pp.GetPartById(CStr(first.Attribute(NsR + "id"))), SlidePart).SlideLayoutPart?.SlideMasterPart),
