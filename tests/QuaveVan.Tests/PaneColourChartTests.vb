@@ -202,6 +202,44 @@ Public Class PaneColourChartTests
         Dim accent2 = pres.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent2).RGB
         Assert.Equal(accent2, tshp.Table.Cell(1, 2).Borders(PpBorderType.ppBorderBottom).ForeColor.RGB)
     End Sub
+
+    ' "Add more colors" keeps the colour with the presentation, where the drop-down finds it again.
+    <Fact>
+    Public Sub ACustomPresentationColourIsThereWhenTheDeckIsOpenedAgain()
+        Dim pres = NewDeck()
+        SelectShapes(pres.Slides(1).Shapes.AddTable(3, 3, 50, 50, 300, 120))
+        Licensed()
+        Dim colour = Drawing.Color.FromArgb(255, 10, 120, 200)
+        Dim seen As New List(Of String)
+        Application.DoEvents()
+        Ticking(150, Sub()
+                         Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
+                         If TypeOf top Is TableFormatOptions AndAlso seen.Count = 0 Then
+                             Dim btn = AllControls(top).OfType(Of ColorPickerButton)().First()
+                             btn.ColorDef = New Global.QuaveVan.Features.Colors.ColorExtensions.ColorDef(colour)
+                             btn.PerformClick()
+                         ElseIf TypeOf top Is TableFormatOptions Then
+                             DirectCast(top, TableFormatOptions).CancelButton.PerformClick()
+                         ElseIf TypeOf top Is ColorPickerDropDown Then
+                             seen.Add(String.Join("|", AllTexts(top)))
+                             ' Posted, so this tick ends before the colour dialog's loop begins.
+                             top.BeginInvoke(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(DirectCast(top, ColorPickerDropDown).MenuAddCustomColors, {EventArgs.Empty}))
+                         ElseIf top IsNot Nothing Then
+                             AllControls(top).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
+                         End If
+                     End Sub, Sub() Click("ExpressFormat"))
+        Assert.Contains("QuaveVan Colors", seen(0))
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "qv-custom-colours.pptx")
+        pres.SaveAs(file)
+        pres.Close()
+        Dim again = App.Presentations.Open(file)
+        Assert.Equal(Drawing.ColorTranslator.ToOle(colour), again.ExtraColors(1))
+        Using dd As New ColorPickerDropDown(New ColorPickerButton)
+            dd.Show()
+            Assert.Equal(colour.ToArgb(), dd.Recent1.ColorDef.Colour.ToArgb())
+            Assert.True(dd.RecentColorPanel.Visible)
+        End Using
+    End Sub
 #End Region
 
 #Region "Charts (J21)"
@@ -326,12 +364,29 @@ Public Class PaneColourChartTests
         Return pres
     End Function
 
-    ''' <summary>The view model as the proofing view makes it, run by the view's Run button.</summary>
-    Private Shared Function Run() As vmProofing
+    ''' <summary>
+    ''' The view model as the proofing view makes it, run by the view's Run button; options (key, value, ...)
+    ''' are set in the Options tab for this run only (the saved settings get their values back).
+    ''' </summary>
+    Private Shared Function Run(ParamArray options As String()) As vmProofing
         Dim vm As New vmProofing With {.ShowFindingsBySlide = True}
         vm.AllSlidesOption = True
+        vm.LoadRules()
+        Dim rows = Enumerable.Range(0, options.Length \ 2).Select(Function(i) vm.Configurations.Single(Function(c) c.Key = options(2 * i))).ToList()
+        Dim saved = rows.Select(Function(c) c.Value).ToList()
+        For i = 0 To rows.Count - 1
+            rows(i).Value = options(2 * i + 1)
+        Next
         vm.RunProofFindings.Execute(Nothing)
+        For i = 0 To rows.Count - 1
+            rows(i).Value = saved(i)
+        Next
+        vm.SaveRuleSelection()
         Return vm
+    End Function
+
+    Private Shared Function Found(vm As vmProofing, ruleId As String) As List(Of FindingItem)
+        Return vm.Rules.SelectMany(Function(c) c.Items).Single(Function(r) r.Id = ruleId).FindingsItems
     End Function
 
     Private Shared Function Groups(cat As FindingCategory) As IEnumerable(Of FindingGroupItem)
@@ -376,6 +431,131 @@ Public Class PaneColourChartTests
         finding.FixCommand.Execute(finding)
         Assert.False(finding.Fixed)
         Assert.Equal(6.0F, small.TextFrame.TextRange.Font.Size)
+    End Sub
+
+    ''' <summary>A fault for each rule the Inspect categories added hold, on three slides.</summary>
+    Private Shared Sub DeckForEveryRule()
+        If Settings.LastSessionMeasurementMetricSet = "" Then Settings.LastSessionMeasurementMetricSet = "False"
+        Dim pres = NewDeck(0)
+        For i = 1 To 3
+            pres.Slides.Add(i, PpSlideLayout.ppLayoutText)
+        Next
+        Dim s1 = pres.Slides(1), s2 = pres.Slides(2), s3 = pres.Slides(3)
+        s1.Shapes.AddLine(10, 300, 200, 300).Line.Weight = 0.1F
+        s1.Shapes.AddLine(10, 320, 200, 320).Line.EndArrowheadStyle = MsoArrowheadStyle.msoArrowheadOval
+        Box(s1, 300, 300, 100, 60, "Rounded").AutoShapeType = MsoAutoShapeType.msoShapeRoundedRectangle
+        Box(s1, 450, 300, 100, 60, "Bordered").Line.Weight = 4
+        s1.Shapes.AddTable(2, 2, 600, 300, 200, 80).Table.Cell(1, 1).Borders(PpBorderType.ppBorderTop).Weight = 4
+        Box(s1, 900, 10, 100, 60, "Past the edge")
+        Box(s1, 305, 380, 100, 60, "Misaligned").TextFrame.TextRange.Text = "Salt and / or pepper"
+        Dim body = s2.Shapes(2)
+        body.TextFrame.TextRange.Text = "First point" & vbCr & "Second point"
+        body.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.RelativeSize = 0.5F
+        body.TextFrame2.TextRange.Paragraphs(1).ParagraphFormat.LeftIndent = 100
+        body.TextFrame.TextRange.Paragraphs(2).LanguageID = MsoLanguageID.msoLanguageIDGerman
+        CObj(s2).SlideShowTransition.EntryEffect = 1793 ' ppEffectFade
+        s3.Shapes(1).TextFrame.TextRange.Text = "Title in Arial"
+        s3.Shapes(1).TextFrame.TextRange.Font.Name = "Arial"
+        ' A picture of noise, which no compression makes small: over 1 MB in the file.
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "noise.png")
+        Dim rnd As New Random(1)
+        Using bmp As New Drawing.Bitmap(600, 600)
+            For x = 0 To 599
+                For y = 0 To 599
+                    bmp.SetPixel(x, y, Drawing.Color.FromArgb(rnd.Next(256), rnd.Next(256), rnd.Next(256)))
+                Next
+            Next
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        s3.Shapes.AddPicture(file, MsoTriState.msoFalse, MsoTriState.msoTrue, 10, 300, 100, 100)
+        Licensed()
+    End Sub
+
+    <Fact>
+    Public Sub EachAddedRuleFindsItsFaultAndEveryOptionBelongsToARule()
+        DeckForEveryRule()
+        Dim vm = Run(vmProofing.Id_FullStopBullet, "True")
+
+        Assert.Equal({"Colors", "Fonts & Titles", "Lines & Outlines", "Layout, Transitions & Animations", "Punctuation & Language",
+                      "Margins, Bullets & Indents", "File size", "Confidentiality"}, vm.Rules.Select(Function(c) c.Name))
+        Dim rules = vm.Rules.SelectMany(Function(c) c.Items).ToList()
+        Assert.All(vm.Configurations, Sub(c) Assert.Contains(c.RuleName, rules.Select(Function(r) r.Id)))
+        Assert.Subset(New HashSet(Of String)(rules.Where(Function(r) r.FindingsItems.Count > 0).Select(Function(r) r.Id)),
+                      New HashSet(Of String) From {"Lines", "LineArrows", "Borders", "TableBorders", "ShapesOutsideBoundary", "ShapeAlignment",
+                      "ShapeCorners", "SlideTransitions", "SlideProofingLanguage", "SlashSpacing", "FullStopBullet", "BulletSize", "Indents",
+                      "LargeImages", "LayoutStyles"})
+
+        ' Fixes that rewrite text find their paragraph again: the full stop goes after "First point", and back off.
+        Dim stop1 = Found(vm, "FullStopBullet").Single(Function(f) f.Name = """First point""")
+        stop1.FixCommand.Execute(stop1)
+        Assert.Equal("First point." & vbCr & "Second point", stop1.Shape.TextFrame.TextRange.Text)
+        stop1.FixCommand.Execute(stop1)
+        Assert.Equal("First point" & vbCr & "Second point", stop1.Shape.TextFrame.TextRange.Text)
+        Dim slash = Found(vm, "SlashSpacing").Single()
+        slash.FixCommand.Execute(slash)
+        Assert.Equal("Salt and/or pepper", slash.Shape.TextFrame.TextRange.Text)
+        Dim fade = Found(vm, "SlideTransitions").Single()
+        fade.FixCommand.Execute(fade)
+        Assert.Equal(0, CObj(fade.Slide).SlideShowTransition.EntryEffect)
+    End Sub
+
+    <Fact>
+    Public Sub TheMarginAndBoundaryOptionsChangeWhatIsFoundAndHowItIsFixed()
+        Dim nfz = {"AutoNoFlyZone", "noFlyZoneLeftOffset", "noFlyZoneRightOffset", "noFlyZoneTopOffset", "noFlyZoneBottomOffset"}
+        Dim saved = nfz.Select(Function(n) Settings(n)).ToList()
+        Try
+            Settings.AutoNoFlyZone = False
+            For Each n In nfz.Skip(1)
+                Settings(n) = 50.0F
+            Next
+            Dim sld = NewDeck().Slides(1)
+            Dim narrow = Box(sld, 100, 100, 200, 100, "Narrow")
+            ' The margin presets as the add-in's start sets them (a settings reset of another test may have cleared them).
+            Global.QuaveVan.Margins.BL.MarginsLogic.SetDefaultSettings()
+            Global.QuaveVan.Margins.BL.MarginsLogic.SetMargin(narrow, Settings.MarginsNew.Narrow)
+            Dim nearEdge = Box(sld, 20, 200, 100, 50, "Near the edge")
+            Dim wide = Box(sld, -10, 300, 1000, 50, "Too wide")
+            Licensed()
+
+            Dim vm = Run(vmProofing.Id_ShapeMargins, "Normal", vmProofing.Id_ShapeOutsideBoundary, "Slide", vmProofing.Id_ShapeOutsideBoundarySqueeze, "False")
+            Assert.Equal("Margins Narrow → Normal", Found(vm, "ShapeMargins").Single(Function(f) f.Shape Is narrow).GroupName)
+            Dim outside = Found(vm, "ShapesOutsideBoundary").Single()
+            Assert.Equal({"Shape outside Slide → move inside", "Too wide"}, {outside.GroupName, outside.Name})
+            outside.FixCommand.Execute(outside)
+            Assert.Equal({0.0F, 1000.0F}, {wide.Left, wide.Width})
+            outside.FixCommand.Execute(outside)
+            Assert.Equal(-10.0F, wide.Left)
+
+            vm = Run(vmProofing.Id_ShapeMargins, "Narrow", vmProofing.Id_ShapeOutsideBoundary, "No Fly Zone", vmProofing.Id_ShapeOutsideBoundarySqueeze, "True")
+            Assert.DoesNotContain(Found(vm, "ShapeMargins"), Function(f) f.Shape Is narrow)
+            Dim groups = Found(vm, "ShapesOutsideBoundary").ToDictionary(Function(f) f.Name, Function(f) f.GroupName)
+            Assert.Equal("Shape outside No Fly Zone → move inside", groups("Near the edge"))
+            Assert.Equal("Shape outside No Fly Zone → squeeze inside", groups("Too wide"))
+            Dim squeeze = Found(vm, "ShapesOutsideBoundary").Single(Function(f) f.Shape Is wide)
+            squeeze.FixCommand.Execute(squeeze)
+            Assert.Equal({50.0F, 860.0F}, {wide.Left, wide.Width})
+        Finally
+            For i = 0 To nfz.Length - 1
+                Settings(nfz(i)) = saved(i)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextInAnotherFontThanItsLayoutIsFoundAndGetsTheLayoutsFont()
+        Dim sld = NewDeck(0).Slides.Add(1, PpSlideLayout.ppLayoutText)
+        Dim title = sld.Shapes(1).TextFrame.TextRange, body = sld.Shapes(2).TextFrame.TextRange
+        title.Text = "Title in Arial"
+        title.Font.Name = "Arial"
+        body.Text = "2024"
+        body.Font.Size = 40
+        Licensed()
+
+        Dim styles = Found(Run(), "LayoutStyles").OrderBy(Function(f) f.GroupName).ToList()
+        Assert.Equal({"Numbers found", "Styles removed for linked master layout from Slide Title"}, styles.Select(Function(f) f.GroupName))
+        styles.ForEach(Sub(f) f.FixCommand.Execute(f))
+        Assert.Equal("Calibri Light", title.Font.Name)
+        Assert.Equal(28.0F, body.Font.Size)
     End Sub
 #End Region
 
@@ -431,6 +611,58 @@ Public Class PaneColourChartTests
             Assert.Equal(pair.Item1.TextFrame.TextRange.Text, pair.Item2.TextFrame.TextRange.Text)
         Next
         Assert.NotEqual("", made(0).Tags("PP_GUID"))
+    End Sub
+
+    <Fact>
+    Public Sub AnElementKeepsFreeformNodesConnectionsEffectsAndTableStyleAndMerge()
+        Dim pres = NewDeck(2)
+        Dim sl = pres.Slides(1)
+        Dim ff = sl.Shapes.BuildFreeform(MsoEditingType.msoEditingCorner, 20, 20)
+        ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 120, 20)
+        ff.AddNodes(MsoSegmentType.msoSegmentCurve, MsoEditingType.msoEditingCorner, 140, 60, 100, 100, 60, 90)
+        ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 20, 20)
+        Dim free = ff.ConvertToShape()
+        Dim a = Box(sl, 200, 40, 80, 40, "A"), b = Box(sl, 400, 140, 80, 40, "B")
+        Dim cx = sl.Shapes.AddConnector(MsoConnectorType.msoConnectorElbow, 0, 0, 10, 10)
+        cx.ConnectorFormat.BeginConnect(a, 4)
+        cx.ConnectorFormat.EndConnect(b, 2)
+        With a.Reflection
+            .Type = CType(1, MsoReflectionType) : .Size = 50 : .Offset = 4 : .Blur = 0.5F : .Transparency = 0.5F
+        End With
+        a.ThreeD.BevelTopType = MsoBevelType.msoBevelCircle
+        a.Glow.Color.RGB = &HFF00
+        Dim tbl = sl.Shapes.AddTable(2, 3, 40, 250, 300, 80)
+        tbl.Table.ApplyStyle("{5C22544A-7EE6-4342-B048-85BDC9FD1C3A}", False)
+        tbl.Table.Cell(1, 1).Merge(tbl.Table.Cell(1, 2))
+        SelectShapes(free, a, b, cx, tbl)
+        Licensed()
+        Settings.ToolkitShapes = "[null]"
+        AddinCore.ButtonActions("UpdateShapeElement")
+        pres.Slides(2).Select()
+        AddinCore.ButtonActions("InsertShape#" & free.Name)
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pptx")
+        pres.SaveAs(file)
+        Dim back = App.Presentations.Open(file)
+        Dim nodes = Function(s As Shape) Enumerable.Range(1, s.Nodes.Count).Select(Function(i) $"{s.Nodes(i).SegmentType} {Math.Round(CSng(s.Nodes(i).Points(0, 0)), 1)},{Math.Round(CSng(s.Nodes(i).Points(0, 1)), 1)}").ToList()
+        Dim madeHere = pres.Slides(2).Shapes.Cast(Of Shape).ToList()
+        Assert.Equal(CType(1, MsoReflectionType), madeHere(1).Reflection.Type)
+        Assert.Equal(&HFF00, madeHere(1).Glow.Color.RGB)
+        For Each made In {madeHere, back.Slides(2).Shapes.Cast(Of Shape).ToList()}
+            Assert.Equal(MsoShapeType.msoFreeform, made(0).Type)
+            Assert.Equal(nodes(free), nodes(made(0)))
+            Dim c = made(3).ConnectorFormat
+            Assert.Equal({"A", "4", "B", "2"}, {c.BeginConnectedShape.Name, CStr(c.BeginConnectionSite), c.EndConnectedShape.Name, CStr(c.EndConnectionSite)})
+            Assert.Equal({cx.Left, cx.Top, cx.Width, cx.Height}, {made(3).Left, made(3).Top, made(3).Width, made(3).Height})
+            Assert.Equal(MsoConnectorType.msoConnectorElbow, c.Type)
+            Assert.Equal({50.0F, 4, 0.5F, 0.5F}, {made(1).Reflection.Size, made(1).Reflection.Offset, made(1).Reflection.Blur, made(1).Reflection.Transparency})
+            Assert.Equal(MsoBevelType.msoBevelCircle, made(1).ThreeD.BevelTopType)
+            Dim t = made(4).Table
+            Assert.Equal("{5C22544A-7EE6-4342-B048-85BDC9FD1C3A}", t.Style.Id)
+            Assert.Equal(t.Cell(1, 1).Shape.Left, t.Cell(1, 2).Shape.Left)
+            Assert.NotEqual(t.Cell(2, 1).Shape.Left, t.Cell(2, 2).Shape.Left)
+        Next
+        back.Close()
+        IO.File.Delete(file)
     End Sub
 
     <Fact>

@@ -533,10 +533,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class ConnectorFormat
         Inherits NetOffice.COMObject
-        Public Sub BeginConnect(connectedShape As NetOffice.PowerPointApi.Shape, connectionSite As Integer)
-        End Sub
-        Public Sub EndConnect(connectedShape As NetOffice.PowerPointApi.Shape, connectionSite As Integer)
-        End Sub
         Public Property Type As NetOffice.OfficeApi.Enums.MsoConnectorType
     End Class
 
@@ -858,17 +854,9 @@ Namespace NetOffice.PowerPointApi
         End Property
         Public Property GradientStyle As NetOffice.OfficeApi.Enums.MsoGradientStyle
         Public Property GradientVariant As Integer
-        Public Sub OneColorGradient(style As NetOffice.OfficeApi.Enums.MsoGradientStyle, [variant] As Integer, degree As Single)
-        End Sub
         Public Property Pattern As NetOffice.OfficeApi.Enums.MsoPatternType
-        Public Sub Patterned(pattern As NetOffice.OfficeApi.Enums.MsoPatternType)
-        End Sub
-        Public Sub PresetGradient(style As NetOffice.OfficeApi.Enums.MsoGradientStyle, [variant] As Integer, presetGradientType As NetOffice.OfficeApi.Enums.MsoPresetGradientType)
-        End Sub
         Public Property PresetGradientType As NetOffice.OfficeApi.Enums.MsoPresetGradientType
         Public Property PresetTexture As NetOffice.OfficeApi.Enums.MsoPresetTexture
-        Public Sub PresetTextured(presetTexture As NetOffice.OfficeApi.Enums.MsoPresetTexture)
-        End Sub
         Public Property RotateWithObject As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property TextureAlignment As NetOffice.OfficeApi.Enums.MsoTextureAlignment
         Public Property TextureHorizontalScale As Single
@@ -877,8 +865,6 @@ Namespace NetOffice.PowerPointApi
         Public Property TextureTile As NetOffice.OfficeApi.Enums.MsoTriState
         Public Property TextureVerticalScale As Single
         Public Property Transparency As Single
-        Public Sub TwoColorGradient(style As NetOffice.OfficeApi.Enums.MsoGradientStyle, [variant] As Integer)
-        End Sub
         Public Property Type As NetOffice.OfficeApi.Enums.MsoFillType
         Public Property Visible As NetOffice.OfficeApi.Enums.MsoTriState
     End Class
@@ -1435,23 +1421,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class SectionProperties
         Inherits NetOffice.COMObject
-        Friend ReadOnly Items As New System.Collections.Generic.List(Of Object)
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-        Public Sub Delete(sectionIndex As Integer, deleteSlides As Boolean)
-        End Sub
-        Public Function Name(sectionIndex As Integer) As String
-            Return Nothing
-        End Function
-        Public Function SectionID(sectionIndex As Integer) As String
-            Return Nothing
-        End Function
-        Public Function SlidesCount(sectionIndex As Integer) As Integer
-            Return Nothing
-        End Function
     End Class
 
     Partial Public Class Sequence
@@ -1752,7 +1721,6 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class ShapeNode
         Inherits NetOffice.COMObject
-        Public Property Points As Object
     End Class
 
     Partial Public Class ShapeNodes
@@ -1848,6 +1816,12 @@ Namespace NetOffice.PowerPointApi
         End Property
     End Class
 
+    Partial Public Class SlideShowTransition
+        Inherits NetOffice.COMObject
+        Public Property EntryEffect As Integer
+        Public Property Hidden As NetOffice.OfficeApi.Enums.MsoTriState
+    End Class
+
     Partial Public Class SlideShowWindow
         Inherits NetOffice.COMObject
     End Class
@@ -1867,23 +1841,11 @@ Namespace NetOffice.PowerPointApi
 
     Partial Public Class TabStop
         Inherits NetOffice.COMObject
-        Public Sub Clear()
-        End Sub
-        Public Property Position As Single
-        Public Property Type As NetOffice.PowerPointApi.Enums.PpTabStopType
     End Class
 
     Partial Public Class TabStops
         Inherits NetOffice.PowerPointApi.Collection
-        Public Function Add(type As NetOffice.PowerPointApi.Enums.PpTabStopType, position As Single) As NetOffice.PowerPointApi.TabStop
-            Return Nothing
-        End Function
         Public Property DefaultSpacing As Single
-        Default Public ReadOnly Property Item(index As Integer) As NetOffice.PowerPointApi.TabStop
-            Get
-                Return PickItem(InnerList, index)
-            End Get
-        End Property
     End Class
 
     Partial Public Class Table
@@ -2514,6 +2476,13 @@ Namespace NetOffice.PowerPointApi
             Set(value As NetOffice.PowerPointApi.Tags)
                 m_Tags = value
             End Set
+        End Property
+        Private m_SlideShowTransition As NetOffice.PowerPointApi.SlideShowTransition
+        Public ReadOnly Property SlideShowTransition As NetOffice.PowerPointApi.SlideShowTransition
+            Get
+                If m_SlideShowTransition Is Nothing Then m_SlideShowTransition = NewChild(Of NetOffice.PowerPointApi.SlideShowTransition)()
+                Return m_SlideShowTransition
+            End Get
         End Property
         Private m_TimeLine As NetOffice.PowerPointApi.TimeLine
         Public Property TimeLine As NetOffice.PowerPointApi.TimeLine
