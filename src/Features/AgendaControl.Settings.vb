@@ -181,8 +181,9 @@ Partial Public Class AgendaControl
     End Sub
 
     ''' <summary>
-    ''' Applies the cover style's default colours and columns; an unknown style name selects the
-    ''' first style. refresh redraws the style previews and layout.
+    ''' Applies the cover style's default colours; an unknown style name selects the first style.
+    ''' refresh (a style picked) also applies its columns and redraws the style previews and layout:
+    ''' a new agenda keeps the columns saved as defaults.
     ''' </summary>
     Private Sub LoadStyleDefaults(refresh As Boolean)
         If CoverStyleName = "" OrElse Not StyleDefinition.Styles.ContainsKey(CoverStyleName) Then CoverStyleName = StyleDefinition.Styles.Keys.First
@@ -191,15 +192,16 @@ Partial Public Class AgendaControl
         If Not st.DefaultPrimaryFillColor.IsEmpty Then PrimaryFillColorCover = st.DefaultPrimaryFillColor
         If Not st.DefaultSecondaryFontColor.IsEmpty Then SecondaryFontColorCover = st.DefaultSecondaryFontColor
         If Not st.DefaultSecondaryFillColor.IsEmpty Then SecondaryFillColorCover = st.DefaultSecondaryFillColor
-        ApplyStyleColumns(st)
         If refresh Then
+            ApplyStyleColumns(st)
             CoverStyleControl.UpdateThumbnail()
             SetLayout(True)
         End If
     End Sub
 
     ''' <summary>
-    ''' Applies the divider style's default colours, columns and divider type.
+    ''' Applies the divider style's default colours and divider type, and when refresh (a style
+    ''' picked) its columns, as LoadStyleDefaults.
     ''' </summary>
     Private Sub LoadDividerStyles(refresh As Boolean)
         If DividerStyleName = "" OrElse Not StyleDefinition.Styles.ContainsKey(DividerStyleName) Then DividerStyleName = StyleDefinition.Styles.Keys.First
@@ -209,8 +211,8 @@ Partial Public Class AgendaControl
         If Not st.DefaultSecondaryFontColor.IsEmpty Then SecondaryFontColorDivider = st.DefaultSecondaryFontColor
         If Not st.DefaultSecondaryFillColor.IsEmpty Then SecondaryFillColorDivider = st.DefaultSecondaryFillColor
         DividerSlideStyleType = If(st.DividerStyle = DividerType.SingleItem, AgendaStyleThumbnail.StyleType.DividerSingle, AgendaStyleThumbnail.StyleType.DividerRepeat)
-        ApplyStyleColumns(st)
         If refresh Then
+            ApplyStyleColumns(st)
             DividerStyleControl.UpdateThumbnail()
             SetLayout(True)
         End If

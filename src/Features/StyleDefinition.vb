@@ -77,7 +77,7 @@ Namespace Features
                                 ' first, so a cover entry shadows a divider entry with the same
                                 ' description. Colours are those in the shared accent properties
                                 ' at the moment of the call.
-                                _styles.Add(galShape.DescriptionPlain, New Style(StyleDefinition.PrimaryFontColorAccent, StyleDefinition.Transparent, HighlightFontColorAccent, Transparent, PrimaryFontColorAccent, HighlightFontColorAccent) With {.GalleryShape = galShape, .DividerStyle = DividerType.SingleItem, .CoverStyle = If(cover, DividerType.SingleItem, DividerType.RepeatAgenda), .ImageCover = GalleryControl.ConvertBase64ToImage(galShape.Base64Image)})
+                                _styles.Add(galShape.DescriptionPlain, New Style(StyleDefinition.PrimaryFontColorAccent, StyleDefinition.Transparent, HighlightFontColorAccent, Transparent, PrimaryFontColorAccent, HighlightFontColorAccent) With {.GalleryShape = galShape, .StyleName = galShape.DescriptionPlain, .DividerStyle = DividerType.SingleItem, .CoverStyle = If(cover, DividerType.SingleItem, DividerType.RepeatAgenda), .ImageCover = GalleryControl.ConvertBase64ToImage(galShape.Base64Image)})
                             End If
                         Next
                     End If
@@ -433,12 +433,11 @@ Namespace Features
                     HighlightFontColorAccent = StyleDefinition.Styles(styleName).DefaultSecondaryFontColor
                     HighlightFillColorAccent = StyleDefinition.Styles(styleName).DefaultSecondaryFillColor
                 Else
-                    ' Only the primary colours depend on toc. The highlight colours always come
-                    ' from the divider settings, even for the cover.
+                    ' The cover (toc) takes the cover's colours, a divider the divider's.
                     PrimaryFontColorAccent = If(toc, m_pane.PrimaryFontColorCover, m_pane.PrimaryFontColorDivider)
                     PrimaryFillColorAccent = If(toc, m_pane.PrimaryFillColorCover, m_pane.PrimaryFillColorDivider)
-                    HighlightFontColorAccent = m_pane.SecondaryFontColorDivider
-                    HighlightFillColorAccent = m_pane.SecondaryFillColorDivider
+                    HighlightFontColorAccent = If(toc, m_pane.SecondaryFontColorCover, m_pane.SecondaryFontColorDivider)
+                    HighlightFillColorAccent = If(toc, m_pane.SecondaryFillColorCover, m_pane.SecondaryFillColorDivider)
                 End If
                 ' Must come after the accent properties are set above, because ResetStyles builds
                 ' every style from the accent values current at that moment. Swapping the order
@@ -454,6 +453,8 @@ Namespace Features
             ' gets at least that bottom margin.
             returnStyle.AgendaBounds = GetSlideMargin(cl, returnStyle, 0, CInt(NoFlyZone.Bottom))
             returnStyle.ReferenceShape = FindLargestShapeOnCustomLayout(cl, False)
+            ' The meeting agenda is a single column.
+            If TryCast(m_pane, AgendaControl)?.AgendaMeetingLayout Then returnStyle.Columns = 1
             ' A pane FontSize below 6 counts as unset and is treated like autofit.
             If m_pane.FontSizeAutofit OrElse m_pane.FontSize < 6 Then
                 ' Sizes are scaled against a 540 pt slide height. On an 810 pt high slide the
@@ -465,6 +466,11 @@ Namespace Features
                 Else
                     returnStyle.FontSize = defaultFontSize * defaultFontScale
                 End If
+                ' Autofit also shrinks the font until the rows fit the agenda's height: rowCount rows in the style's
+                ' columns, a row 1.8 times the font's size.
+                Dim rowsPerColumn As Integer = CInt(Math.Ceiling(rowCount / Math.Max(1, returnStyle.Columns)))
+                Dim agendaHeight As Single = AddinCore.Appl.ActivePresentation.PageSetup.SlideHeight - returnStyle.AgendaBounds.Top - returnStyle.AgendaBounds.Bottom
+                returnStyle.FontSize = Math.Min(returnStyle.FontSize, agendaHeight / rowsPerColumn / 1.8F)
             Else
                 returnStyle.FontSize = m_pane.FontSize
             End If

@@ -1,4 +1,4 @@
-' Stand-in for PowerPoint's Shape.Export, Shape.PickUp/Apply and Chart.SaveChartTemplate/ApplyChartTemplate.
+' Stand-in for PowerPoint's Shape.Export and Slide.Export, Shape.PickUp/Apply and Chart.SaveChartTemplate/ApplyChartTemplate.
 ' Export writes a placeholder (nothing renders here); PickUp keeps the shape's fill, line, shadow and font on the
 ' application until Apply puts them on another shape; a chart template is an XML file of the formatting the chart's
 ' model holds (type, legend, title, plot area, labels, axes, chart groups, series formats), without its data.
@@ -54,6 +54,15 @@ Namespace NetOffice.PowerPointApi
                 TextStore.Formats(i) = font.Clone()
             Next
             TextStore.EndFormat = font.Clone()
+        End Sub
+    End Class
+
+    Partial Public Class _Slide
+        ''' <summary>A placeholder for the slide's picture, as Shape.Export: a blank (white) PNG of the slide's size.</summary>
+        Public Sub Export(fileName As String, filterName As String)
+            Dim ps = Pres.PageSetup
+            Dim page As New Shape With {.Width = ps.SlideWidth, .Height = ps.SlideHeight}
+            page.Export(fileName, NetOffice.PowerPointApi.Enums.PpShapeFormat.ppShapeFormatPNG)
         End Sub
     End Class
 

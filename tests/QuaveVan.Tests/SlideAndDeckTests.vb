@@ -185,6 +185,27 @@ Public Class SlideAndDeckTests
         Assert.Equal({"3", "4", "7"}, numbers)
     End Sub
 
+    ''' <summary>Runs the agenda wizard: change sets the pane up, then Next and the finishing button.</summary>
+    Private Shared Sub AgendaWizard(finish As String, Optional change As Action(Of Features.AgendaControl) = Nothing)
+        Dim handled As New HashSet(Of Form)
+        Answer(Sub(f)
+                   Dim pane = AllControls(f).OfType(Of Features.AgendaControl)().FirstOrDefault()
+                   If Not handled.Add(f) Then Return
+                   If pane Is Nothing Then f.Close() : Return
+                   f.BeginInvoke(Sub()
+                                     change?.Invoke(pane)
+                                     For Each name In {"BtnNext", finish}
+                                         CObj(AllControls(f).First(Function(c) c.Name = name)).PerformClick()
+                                     Next
+                                 End Sub)
+               End Sub, Sub() Click("Agenda"))
+    End Sub
+
+    Private Shared Function AgendaCover(pres As Presentation) As Slide
+        Return pres.Slides.Cast(Of Slide)().Single(Function(s) s.Tags("PPAGENDACONTENT") <> "")
+    End Function
+
+    ' J76: a slide added to the cover styles is listed with its name and picture, and a cover in that style is built on it.
     <Fact>
     Public Sub ASelectedSlideIsAddedToTheAgendaCoverStyles()
         Dim pres = NewDeck(2)
@@ -195,12 +216,45 @@ Public Class SlideAndDeckTests
         If IO.File.Exists(file) Then IO.File.Delete(file)
         Try
             Click("SlideNumberingMenuAgendaAddCover")
-            Dim styles = App.Presentations.Open(file)
-            Assert.Equal("Cover style", Assert.Single(styles.Slides.Cast(Of Slide)()).Shapes(1).TextFrame.TextRange.Text)
-            styles.Close()
+            Assert.NotNull(Features.StyleDefinition.Styles("Agenda Cover 1").ImageCover)
+            pres.Slides(1).Select()
+            AgendaWizard("btnCreateAgenda")
+            Assert.Contains(AgendaCover(pres).Shapes.Cast(Of Shape)(), Function(s) s.TextFrame.TextRange.Text = "Cover style")
         Finally
             IO.File.Delete(file)
+            ' The template style has no colours of its own: the built-in styles need one again.
+            Features.StyleDefinition.PrimaryFontColorAccent = Features.StyleDefinition.Transparent
+            Features.StyleDefinition.ResetStyles()
         End Try
+    End Sub
+
+    ' J76: Update gives the dividers already there the layout chosen in the pane.
+    <Fact>
+    Public Sub UpdateGivesTheDividersTheChosenLayout()
+        Dim pres = NewDeck(3)
+        Licensed()
+        AgendaWizard("btnCreateAgenda")
+        AgendaWizard("btnUpdateAgenda", Sub(p)
+                                            Dim picker = AllControls(p).OfType(Of SlideLayoutControl)().Single(Function(c) c.Name = "DividerSlideLayout")
+                                            picker.SetDesign(picker.SelectedSlideMasterDesignName, "Title Only", True)
+                                        End Sub)
+        Dim dividers = pres.Slides.Cast(Of Slide)().Where(Function(s) s.Tags("PPAGENDAITEMCONTENT") <> "")
+        Assert.Equal({"Title Only", "Title Only", "Title Only"}, dividers.Select(Function(s) s.CustomLayout.Name))
+    End Sub
+
+    ' J76: the meeting agenda is one column without slide numbers, even in a two-column style.
+    <Fact>
+    Public Sub TheMeetingAgendaIsOneColumnWithoutSlideNumbers()
+        Dim pres = NewDeck(3)
+        Licensed()
+        AgendaWizard("btnCreateAgenda", Sub(p)
+                                            p.CoverStyleControl.StyleName = "Two columns"
+                                            p.CoverStyleControl.TriggerStyleChange()
+                                            p.rbAgenda.Checked = True
+                                        End Sub)
+        Dim shapes = AgendaCover(pres).Shapes.Cast(Of Shape)()
+        Assert.Single(shapes.Where(Function(s) s.Tags("ASH") <> "").Select(Function(s) s.Left).Distinct())
+        Assert.DoesNotContain(shapes, Function(s) s.Tags("ASNS") <> "")
     End Sub
 
     ' J77: with the settings' defaults hidden slides are skipped; a move is followed only while auto-update is on.
