@@ -181,13 +181,13 @@ Partial Public Class GalleryControl
         If AddinCore.myRibbon IsNot Nothing Then AddinCore.myRibbon.InvalidateControl("Gallery")
     End Sub
 
-    ''' <summary>Copies the item into the corporate library chosen in ddCorpShapes (its file in the corporate folder); Move also takes it out of its own library.</summary>
+    ''' <summary>Copies the item into the corporate library chosen in ddCorpShapes (its file in the corporate folder); Move also takes it out of its own library once the copy is in.</summary>
     Private Sub CopyToCorporate_Click(sender As Object, e As EventArgs) Handles copyToCorporate.Click, moveToCorporate.Click
         Dim tag As String = ""
         Dim item As GalleryShape = SelectedGalleryShape(tag)
         If item Is Nothing Then Exit Sub
-        FastCopySlide(item.Filename, IO.Path.Combine(My.Settings.corpGalleryServerLocation, ddCorpShapes.Text, CommonBL.corporateGalleryPPTFile), item.SlideNumber - 1, True)
-        If sender Is moveToCorporate Then FastDelete(item.Filename, item.SlideNumber)
+        If FastCopySlide(item.Filename, IO.Path.Combine(My.Settings.corpGalleryServerLocation, ddCorpShapes.Text, CommonBL.corporateGalleryPPTFile), item.SlideNumber - 1, True) AndAlso
+            sender Is moveToCorporate Then FastDelete(item.Filename, item.SlideNumber)
         LoadGallery()
     End Sub
 
@@ -212,9 +212,11 @@ Partial Public Class GalleryControl
     End Sub
 
     Private Sub ddCorpShapes_Click(sender As Object, e As EventArgs) Handles ddCorpShapes.Click
+        ' The corporate libraries are the folders in the corporate share.
         ddCorpShapes.Items.Clear()
-        For Each library In galleryHelper.GetAllGalleries(False).Values
-            If Not ddCorpShapes.Items.Contains(library.DisplayName) Then ddCorpShapes.Items.Add(library.DisplayName)
+        If Not IO.Directory.Exists(My.Settings.corpGalleryServerLocation) Then Exit Sub
+        For Each folder In IO.Directory.GetDirectories(My.Settings.corpGalleryServerLocation)
+            ddCorpShapes.Items.Add(IO.Path.GetFileName(folder))
         Next
     End Sub
 

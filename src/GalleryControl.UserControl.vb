@@ -383,9 +383,9 @@ Partial Public Class GalleryControl
         End Try
     End Sub
 
-    ' copies a slide or shape to the TOP of a pptx gallery file
-    Private Shared Sub FastCopySlide(sourcePresentation As String, destPresentation As String,
-                                     slidePosition As Integer, append As Boolean)
+    ' copies a slide or shape to the TOP of a pptx gallery file; True once the gallery file is built
+    Private Shared Function FastCopySlide(sourcePresentation As String, destPresentation As String,
+                                          slidePosition As Integer, append As Boolean) As Boolean
 
         Try
             Dim sources As List(Of SlideSource)
@@ -407,9 +407,10 @@ Partial Public Class GalleryControl
                 }
             End If
 
-            ' A failed build is only logged. The timestamp below is still updated.
+            ' A failed build is logged and returns False. The timestamp below is still updated.
             Try
                 PresentationBuilder.BuildPresentation(sources, destPresentation)
+                FastCopySlide = True
             Catch ex As Exception
                 SaveLog("ERROR", LogType.LogError, "CopySlide " & ex.ToString, False)
             End Try
@@ -419,7 +420,7 @@ Partial Public Class GalleryControl
         Catch ex As Exception
             SaveLog("ERROR", LogType.LogError, ex.ToString, False)
         End Try
-    End Sub
+    End Function
 
     ''' <summary>
     ''' Any failure here is only logged and leaves the file as it was last written.

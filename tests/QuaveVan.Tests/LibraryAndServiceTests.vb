@@ -338,6 +338,25 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
+    ' J24: a Move whose copy fails (the chosen corporate library's folder is gone) leaves the item in its library.
+    <Fact>
+    Public Sub AMoveToCorporateThatFailsKeepsTheItem()
+        Dim a = App
+        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover", "Agenda")
+        Dim before = Settings.corpGalleryServerLocation
+        Try
+            Settings.corpGalleryServerLocation = NewFolder("corporate")
+            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
+            pane.ddCorpShapes.Text = "Org"
+            SelectItem(pane, "Agenda")
+            pane.moveToCorporate.PerformClick()
+            Assert.Equal({"_whole Cover", "_whole Agenda"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
+        Finally
+            Settings.corpGalleryServerLocation = before
+            Delete(CommonBL.shapesGalleryPathPPTFile)
+        End Try
+    End Sub
+
     ' J25: with automatic download on, opening the pane copies a changed corporate library once the period has
     ' passed (not before), lists it and tells of it.
     <Fact>
