@@ -325,8 +325,13 @@ Namespace NetOffice.PowerPointApi
             HFlip = x2 < x1 : VFlip = y2 < y1
         End Sub
 
-        ''' <summary>Connection site 1 to 4 {x, y}: the middles of the frame's top, left, bottom and right sides, as a rectangle's.</summary>
+        ''' <summary>Connection site 1 to 4 {x, y}: the middles of the frame's top, left, bottom and right sides, as a rectangle's;
+        ''' an oval's 1 to 8 lie on its outline at 45 degree steps anticlockwise from the top, as the ellipse preset lists them.</summary>
         Friend Function SitePoint(site As Integer) As Single()
+            If AutoShapeType = MsoAutoShapeType.msoShapeOval Then
+                Dim a = (site + 1) * Math.PI / 4
+                Return {CSng(Left + Width / 2 * (1 + Math.Cos(a))), CSng(Top + Height / 2 * (1 - Math.Sin(a)))}
+            End If
             Dim sites = {New Single() {Left + Width / 2, Top}, New Single() {Left, Top + Height / 2},
                          New Single() {Left + Width / 2, Top + Height}, New Single() {Left + Width, Top + Height / 2}}
             Return sites(site - 1)

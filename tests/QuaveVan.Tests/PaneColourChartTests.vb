@@ -622,10 +622,11 @@ Public Class PaneColourChartTests
         ff.AddNodes(MsoSegmentType.msoSegmentCurve, MsoEditingType.msoEditingCorner, 140, 60, 100, 100, 60, 90)
         ff.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, 20, 20)
         Dim free = ff.ConvertToShape()
-        Dim a = Box(sl, 200, 40, 80, 40, "A"), b = Box(sl, 400, 140, 80, 40, "B")
+        Dim a = Box(sl, 200, 40, 80, 40, "A"), b = sl.Shapes.AddShape(MsoAutoShapeType.msoShapeOval, 400, 140, 80, 40)
+        b.Name = "B"
         Dim cx = sl.Shapes.AddConnector(MsoConnectorType.msoConnectorElbow, 0, 0, 10, 10)
         cx.ConnectorFormat.BeginConnect(a, 4)
-        cx.ConnectorFormat.EndConnect(b, 2)
+        cx.ConnectorFormat.EndConnect(b, 6)
         With a.Reflection
             .Type = CType(1, MsoReflectionType) : .Size = 50 : .Offset = 4 : .Blur = 0.5F : .Transparency = 0.5F
         End With
@@ -651,8 +652,10 @@ Public Class PaneColourChartTests
             Assert.Equal(MsoShapeType.msoFreeform, made(0).Type)
             Assert.Equal(nodes(free), nodes(made(0)))
             Dim c = made(3).ConnectorFormat
-            Assert.Equal({"A", "4", "B", "2"}, {c.BeginConnectedShape.Name, CStr(c.BeginConnectionSite), c.EndConnectedShape.Name, CStr(c.EndConnectionSite)})
-            Assert.Equal({cx.Left, cx.Top, cx.Width, cx.Height}, {made(3).Left, made(3).Top, made(3).Width, made(3).Height})
+            Assert.Equal({"A", "4", "B", "6"}, {c.BeginConnectedShape.Name, CStr(c.BeginConnectionSite), c.EndConnectedShape.Name, CStr(c.EndConnectionSite)})
+            ' From A's right middle to the oval's sixth site: its outline at 45 degrees below the right.
+            Assert.Equal({280, 60, Math.Round(440 + 40 * Math.Sqrt(0.5), 1), Math.Round(160 + 20 * Math.Sqrt(0.5), 1)},
+                         {Math.Round(made(3).Left, 1), Math.Round(made(3).Top, 1), Math.Round(made(3).Left + made(3).Width, 1), Math.Round(made(3).Top + made(3).Height, 1)})
             Assert.Equal(MsoConnectorType.msoConnectorElbow, c.Type)
             Assert.Equal({50.0F, 4, 0.5F, 0.5F}, {made(1).Reflection.Size, made(1).Reflection.Offset, made(1).Reflection.Blur, made(1).Reflection.Transparency})
             Assert.Equal(MsoBevelType.msoBevelCircle, made(1).ThreeD.BevelTopType)
