@@ -557,6 +557,31 @@ Public Class PaneColourChartTests
         Assert.Equal("Calibri Light", title.Font.Name)
         Assert.Equal(28.0F, body.Font.Size)
     End Sub
+
+    <Fact>
+    Public Sub TheFirstLoadTakesTheDecksLineAndOutlineDefaultsAndGivesTheFontRowsTheirList()
+        Dim stored = Settings.ProofingConfigSettings
+        Try
+            If Settings.LastSessionMeasurementMetricSet = "" Then Settings.LastSessionMeasurementMetricSet = "False"
+            Settings.ProofingConfigSettings = ""
+            Dim sld = NewDeck().Slides(1)
+            Box(sld, 10, 10, 100, 60, "Default outline")
+            Box(sld, 200, 10, 100, 60, "Thick outline").Line.Weight = 4
+            Licensed()
+            Dim vm = Run()
+
+            ' The stand-in draws a line 0.75pt and a shape outline 1pt wide (the fixed defaults are 0.5pt).
+            Dim row = Function(key As String) vm.Configurations.Single(Function(c) c.Key = key)
+            Assert.Equal({0.75F, 1.0F}, {CSng(row(vmProofing.Id_LineWeight).Value), CSng(row(vmProofing.Id_BorderWeight).Value)})
+            Assert.Equal({"Thick outline"}, Found(vm, "Borders").Select(Function(f) f.Shape.Name))
+            For Each key In {vmProofing.Id_DefaultFont, vmProofing.Id_SlideTitleFont}
+                Assert.NotNull(row(key).Options)
+                Assert.Same(vm.AllFontList, row(key).Options)
+            Next
+        Finally
+            Settings.ProofingConfigSettings = stored
+        End Try
+    End Sub
 #End Region
 
 #Region "Slide elements toolbox and guides (J27)"

@@ -233,8 +233,6 @@ Partial Public Class vmProofing
                 ' below.
                 If AllFontList Is Nothing OrElse Not AllFontList.Contains(ftheme.MinorFont(MsoFontLanguageIndex.msoThemeLatin).Name & CommonBL.bodyTextIdentifier) OrElse Not AllFontList.Contains(ftheme.MajorFont(MsoFontLanguageIndex.msoThemeLatin).Name & CommonBL.headingTextIdentifier) Then
                     AllFontList = CommonBL.FontListAll(True)
-                    FindConfigItemByKey(Id_DefaultFont).Options = AllFontList
-                    FindConfigItemByKey(Id_SlideTitleFont).Options = AllFontList
                 End If
 
                 ' A theme font gets the suffix so it follows later theme changes. Without a theme,
