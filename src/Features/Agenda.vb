@@ -296,18 +296,18 @@ Public Class Agenda
             If sl.Tags(AgendaTag.AgendaItemContent) <> "" AndAlso Not wanted.ContainsKey(sl.Tags(AgendaTag.GUID.Value)) Then sl.Delete()
         Next
         Dim dividers As New Dictionary(Of String, Slide)
+        ' The slide a new divider goes in front of: its item's slide, else its section's first (none for an empty section).
+        Dim starts As New Dictionary(Of String, Integer)
+        For Each line In wanted.Values
+            Dim own As Slide = If(line.SlideIdItemImportSource > 0, FindSlideById(line.SlideIdItemImportSource), SectionSlide(line.SectionID))
+            If own IsNot Nothing AndAlso FindDivider(line.GUID) Is Nothing Then starts(line.GUID) = own.SlideID
+        Next
         Dim nextIndex As Integer = If(cover IsNot Nothing, cover.SlideIndex + 1, InsertionIndex())
         For Each line In wanted.Values
             Dim sl As Slide = FindDivider(line.GUID)
-            Dim hasSlides As Boolean = sl IsNot Nothing
+            Dim hasSlides As Boolean = sl IsNot Nothing OrElse starts.ContainsKey(line.GUID)
             If sl Is Nothing Then
-                Dim idx As Integer = nextIndex
-                If line.SlideIdItemImportSource > 0 Then
-                    Dim src As Slide = FindSlideById(line.SlideIdItemImportSource)
-                    If src IsNot Nothing Then idx = src.SlideIndex
-                ElseIf SectionSlide(line.SectionID) IsNot Nothing Then
-                    idx = SectionSlide(line.SectionID).SlideIndex
-                End If
+                Dim idx As Integer = If(starts.ContainsKey(line.GUID), FindSlideById(starts(line.GUID)).SlideIndex, nextIndex)
                 sl = NewAgendaSlide(Math.Min(idx, Pres.Slides.Count + 1), DividerLayout(), m_pane.DividerStyleName)
                 sl.Tags.Add(AgendaTag.GUID.Value, line.GUID)
             Else
@@ -316,8 +316,10 @@ Public Class Agenda
             sl.Tags.Add(AgendaTag.AgendaItemContent, "{" & line.JsonFormat & "}")
             dividers(line.GUID) = sl
             nextIndex = sl.SlideIndex + 1
-            ' A new divider after one already there goes after its slides: before the next agenda slide, or at the end.
-            Do While hasSlides AndAlso nextIndex <= Pres.Slides.Count AndAlso Pres.Slides(nextIndex).Tags(AgendaTag.AgendaContent) = "" AndAlso Pres.Slides(nextIndex).Tags(AgendaTag.AgendaItemContent) = ""
+            starts.Remove(line.GUID)
+            ' A divider already there, or a new one in front of its item's slide or section, is followed by its item's slides:
+            ' a new divider after it goes after them, before the next agenda slide or new divider's slide, or at the end.
+            Do While hasSlides AndAlso nextIndex <= Pres.Slides.Count AndAlso Pres.Slides(nextIndex).Tags(AgendaTag.AgendaContent) = "" AndAlso Pres.Slides(nextIndex).Tags(AgendaTag.AgendaItemContent) = "" AndAlso Not starts.ContainsValue(Pres.Slides(nextIndex).SlideID)
                 nextIndex += 1
             Loop
         Next

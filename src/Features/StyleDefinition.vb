@@ -466,9 +466,9 @@ Namespace Features
                 Else
                     returnStyle.FontSize = defaultFontSize * defaultFontScale
                 End If
-                ' Autofit also shrinks the font until the rows fit the agenda's height: rowCount rows in the style's
-                ' columns, a row 1.8 times the font's size.
-                Dim rowsPerColumn As Integer = CInt(Math.Ceiling(rowCount / Math.Max(1, returnStyle.Columns)))
+                ' Autofit also shrinks the font until the rows fit the agenda's height: the rows the slide shows (rowCount,
+                ' one on a single-item divider) in the style's columns, a row 1.8 times the font's size.
+                Dim rowsPerColumn As Integer = CInt(Math.Ceiling(If(Not toc AndAlso returnStyle.DividerStyle = DividerType.SingleItem, 1, rowCount) / Math.Max(1, returnStyle.Columns)))
                 Dim agendaHeight As Single = AddinCore.Appl.ActivePresentation.PageSetup.SlideHeight - returnStyle.AgendaBounds.Top - returnStyle.AgendaBounds.Bottom
                 returnStyle.FontSize = Math.Min(returnStyle.FontSize, agendaHeight / rowsPerColumn / 1.8F)
             Else

@@ -242,6 +242,23 @@ Public Class SlideAndDeckTests
         Assert.Equal({"Title Only", "Title Only", "Title Only"}, dividers.Select(Function(s) s.CustomLayout.Name))
     End Sub
 
+    ' J76: with autofit a single-item divider sets its one row at the style's own size (20 pt here); the cover shrinks
+    ' its 24 rows to fit.
+    <Fact>
+    Public Sub ASingleItemDividerIsNotShrunkForAllTheItems()
+        Dim pres = NewDeck(1)
+        Licensed()
+        Clipboard.SetText(String.Join(vbCrLf, Enumerable.Range(1, 24).Select(Function(i) "Item " & i)))
+        AgendaWizard("btnCreateAgenda", Sub(p)
+                                            p.btnPaste.PerformClick()
+                                            p.DividerStyleControl.StyleName = "Single item divider"
+                                            p.DividerStyleControl.TriggerStyleChange()
+                                        End Sub)
+        Dim size = Function(s As Slide) s.Shapes("ASH 1").TextFrame.TextRange.Font.Size
+        Assert.Equal(20.0F, size(pres.Slides.Cast(Of Slide)().First(Function(s) s.Tags("PPAGENDAITEMCONTENT") <> "")))
+        Assert.True(size(AgendaCover(pres)) < 10)
+    End Sub
+
     ' J76: the meeting agenda is one column without slide numbers, even in a two-column style.
     <Fact>
     Public Sub TheMeetingAgendaIsOneColumnWithoutSlideNumbers()
@@ -543,7 +560,8 @@ Public Class SlideAndDeckTests
     End Function
 
     ' J76: with Create Sections ticked each item gets a section from its divider; the sections follow a renamed and an
-    ' added item on Update (found by the ids kept with the agenda) and go when the box is unticked.
+    ' added item on Update (found by the ids kept with the agenda), and the items imported from the section names (the
+    ' last one's section empty once its divider is replaced) on Update; they go when the box is unticked.
     <Fact>
     Public Sub AgendaSectionsFollowTheItemsAndGoWhenUnticked()
         Dim pres = NewDeck(0)
@@ -560,18 +578,18 @@ Public Class SlideAndDeckTests
                        Dim press = Sub(name As String) CObj(find(name)).PerformClick()
                        f.BeginInvoke(Sub()
                                          If TypeOf f Is AgendaImport Then
-                                             press("rbAllSlideTitles")
+                                             press(If(run = 3, "rbSectionNames", "rbAllSlideTitles"))
                                              press("btnOK")
                                          ElseIf TypeOf f Is FlexibleMessageBox Then
                                              press("BtnYes")
                                          Else
                                              run += 1
-                                             If run = 1 Then press("btnImportData")
+                                             If run = 1 OrElse run = 3 Then press("btnImportData")
                                              If run = 2 Then
                                                  AllControls(f).OfType(Of Features.AgendaLine)().First().AgendaItem = "Welcome"
                                                  AllControls(f).OfType(Of Features.AgendaLine)().Last().AgendaItem = "Q and A"
                                              End If
-                                             DirectCast(find("cbCreateSections"), CheckBox).Checked = run < 3
+                                             DirectCast(find("cbCreateSections"), CheckBox).Checked = run < 4
                                              press("BtnNext")
                                              press(If(run = 1, "btnCreateAgenda", "btnUpdateAgenda"))
                                          End If
@@ -583,6 +601,9 @@ Public Class SlideAndDeckTests
         Answer(user, Sub() Click("Agenda"))
         Assert.Equal("Default Section@1,Welcome@2,Plan@4,Budget@6,Risks@8,Q and A@10", Sections(pres))
         Assert.Equal(id, pres.SectionProperties.SectionID(2))
+        Answer(user, Sub() Click("Agenda"))
+        Assert.Equal("Default Section@1,Welcome@2,Plan@4,Budget@6,Risks@8,Q and A@10", Sections(pres))
+        Assert.Equal({"2", "4", "6", "8", "10"}, AgendaCover(pres).Shapes.Cast(Of Shape)().Where(Function(s) s.Tags("ASNS") <> "").Select(Function(s) s.TextFrame.TextRange.Text))
         Answer(user, Sub() Click("Agenda"))
         Assert.Equal(0, pres.SectionProperties.Count)
     End Sub
