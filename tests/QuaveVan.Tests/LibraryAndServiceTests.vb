@@ -313,7 +313,8 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J24: an administrator copies a personal item into the corporate library chosen in the pane, and moves another.
+    ' J24: an administrator copies a personal item into the corporate library chosen in the pane, and moves another;
+    ' a Move whose copy fails keeps the item.
     <Fact>
     Public Sub CopyAndMoveToCorporatePutTheItemIntoTheChosenCorporateLibrary()
         Dim a = App
@@ -332,25 +333,11 @@ Public Class LibraryAndServiceTests
             pane.moveToCorporate.PerformClick()
             Assert.Equal({"_whole Org chart", "_whole Cover", "_whole Agenda"}, LibraryItems(corporate))
             Assert.Equal({"_whole Cover"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
-        Finally
-            Settings.corpGalleryServerLocation = before
-            Delete(CommonBL.shapesGalleryPathPPTFile)
-        End Try
-    End Sub
-
-    ' J24: a Move whose copy fails (the chosen corporate library's folder is gone) leaves the item in its library.
-    <Fact>
-    Public Sub AMoveToCorporateThatFailsKeepsTheItem()
-        Dim a = App
-        MakeLibrary(CommonBL.shapesGalleryPathPPTFile, "Cover", "Agenda")
-        Dim before = Settings.corpGalleryServerLocation
-        Try
-            Settings.corpGalleryServerLocation = NewFolder("corporate")
-            Dim pane = PaneOnNewDeck(CommonBL.shapesGalleryPathPPTFile)
-            pane.ddCorpShapes.Text = "Org"
-            SelectItem(pane, "Agenda")
+            ' A Move whose copy fails (the chosen corporate library's folder is gone) leaves the item in its library.
+            pane.ddCorpShapes.Text = "Gone"
+            SelectItem(pane, "Cover")
             pane.moveToCorporate.PerformClick()
-            Assert.Equal({"_whole Cover", "_whole Agenda"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
+            Assert.Equal({"_whole Cover"}, LibraryItems(CommonBL.shapesGalleryPathPPTFile))
         Finally
             Settings.corpGalleryServerLocation = before
             Delete(CommonBL.shapesGalleryPathPPTFile)
