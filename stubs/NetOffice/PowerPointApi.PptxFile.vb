@@ -615,7 +615,7 @@ Namespace NetOffice.PowerPointApi
                     s.Type = MsoShapeType.msoLine
                     s.AutoShapeType = CType(-2, MsoAutoShapeType)
                     s.Connector = MsoTriState.msoTrue
-                    Dim st = nv.Element(NsP + "cNvCxnSpPr")?.Element(NsA + "stCxn"), en = nv.Element(NsP + "cNvCxnSpPr")?.Element(NsA + "endCxn")
+                    Dim cxn = nv.Element(NsP + "cNvCxnSpPr"), st = cxn?.Element(NsA + "stCxn"), en = cxn?.Element(NsA + "endCxn")
                     If st IsNot Nothing Then s.ConnectorFormat.BeginId = CInt(st.Attribute("id")) : s.ConnectorFormat.BeginSite = CInt(st.Attribute("idx")) + 1
                     If en IsNot Nothing Then s.ConnectorFormat.EndId = CInt(en.Attribute("id")) : s.ConnectorFormat.EndSite = CInt(en.Attribute("idx")) + 1
                 Case "pic"
