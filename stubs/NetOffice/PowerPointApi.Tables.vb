@@ -33,8 +33,6 @@ Namespace NetOffice.PowerPointApi
             s.Fill.Visible = MsoTriState.msoTrue
             s.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoThemeColorAccent1
             s.TextStore.EndFormat.Color.ThemeColor = MsoThemeColorIndex.msoThemeColorText1
-            s.TextFrame.MarginLeft = 7.2F : s.TextFrame.MarginRight = 7.2F
-            s.TextFrame.MarginTop = 3.6F : s.TextFrame.MarginBottom = 3.6F
             For Each b In {PpBorderType.ppBorderTop, PpBorderType.ppBorderLeft, PpBorderType.ppBorderBottom, PpBorderType.ppBorderRight}
                 c.Borders(b).Visible = MsoTriState.msoTrue
                 c.Borders(b).Weight = 1
