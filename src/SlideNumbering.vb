@@ -156,8 +156,9 @@ Public Class SlideNumbering
         Next
         For i As Integer = 1 To pres.Slides.Count
             Dim sl As Slide = pres.Slides(i)
-            If sl.Tags(TagConstants.SlideNumbering_TagPrefix) = "Y" AndAlso counted.Contains(i) AndAlso (showOnTitle OrElse sl.Layout <> PpSlideLayout.ppLayoutTitle) Then
-                Dim text As String = fmt.Replace("##", CStr(counted.Count)).Replace("#", CStr(counted.IndexOf(i) + 1))
+            Dim n As Integer = counted.IndexOf(i)
+            If sl.Tags(TagConstants.SlideNumbering_TagPrefix) = "Y" AndAlso n >= 0 AndAlso (showOnTitle OrElse sl.Layout <> PpSlideLayout.ppLayoutTitle) Then
+                Dim text As String = fmt.Replace("##", CStr(counted.Count)).Replace("#", CStr(n + 1))
                 Dim shp As Shape = FindNumberShape(sl)
                 If shp Is Nothing Then shp = AddNumberShape(pres, sl)
                 If shp.TextFrame.TextRange.Text <> text Then shp.TextFrame.TextRange.Text = text

@@ -436,7 +436,8 @@ Public Class Agenda
         If m_pane.CreateSections = SectionAction.Sync Then
             For Each item As JObject In ReadStoredItems()
                 Dim id As String = CStr(item("SectionID"))
-                If FindSection(id) > 0 AndAlso Not items.Any(Function(l) l.SectionID = id) Then sp.Delete(FindSection(id), False)
+                Dim idx As Integer = FindSection(id)
+                If idx > 0 AndAlso Not items.Any(Function(l) l.SectionID = id) Then sp.Delete(idx, False)
             Next
         End If
         Dim kept As New List(Of String)
