@@ -97,11 +97,7 @@ Partial Public Class ColorPickerDropDown
     ''' The user-defined colours of the QuaveVan colour toolbar (not their variants), at most 50.
     ''' </summary>
     Private Shared Function ToolbarColors() As List(Of ColorDef)
-        Dim colors As New List(Of ColorDef)
-        For Each item In coreColorTools._palette.List
-            If item.Type = GUI.PaletteItemType.UserDefined AndAlso item.Brightness = 0 AndAlso colors.Count < 50 Then colors.Add(New ColorDef(item.Color.ToDrawingColor))
-        Next
-        Return colors
+        Return coreColorTools._palette.GetSubList(True).Where(Function(item) item.Brightness = 0).Take(50).Select(Function(item) New ColorDef(item.Color.ToDrawingColor)).ToList()
     End Function
 
     ''' <summary>

@@ -304,10 +304,7 @@ Namespace ProofingLib.ViewModels
         End Sub
 
         Private Sub Fix_PresentationFontFamilies(actionCmd As ActionCommand)
-            Dim fi = actionCmd.FindingItem
-            If Not CheckShapeSlideExists(fi) Then Exit Sub
-            fi.TextRange.Font.Name = If(fi.Fixed, fi.Before, fi.After)
-            fi.Fixed = Not fi.Fixed
+            Fix_FontReplace(actionCmd)
         End Sub
 
         ''' <summary>
