@@ -136,12 +136,13 @@ Namespace NetOffice.PowerPointApi
 
         ''' <summary>Reads the sections of a presentation's XML, after its slides.</summary>
         Friend Sub FromXml(presXml As XElement)
+            Dim list = Slides
             For Each x In presXml.Descendants(NsP14 + "section")
                 Dim sec As New SlideSection With {.Name = CStr(x.Attribute("name"))}
                 If x.Attribute("id") IsNot Nothing Then sec.ID = CStr(x.Attribute("id"))
                 Items.Add(sec)
                 For Each id In x.Descendants(NsP14 + "sldId")
-                    Dim s = Slides.FirstOrDefault(Function(o) o.SlideID = CInt(id.Attribute("id")))
+                    Dim s = list.FirstOrDefault(Function(o) o.SlideID = CInt(id.Attribute("id")))
                     If s IsNot Nothing Then s.Section = sec
                 Next
             Next
