@@ -177,7 +177,7 @@ Partial Public Class AddinCore
             If runOnce OrElse IsUpgradePoint("3.1.0.9114") Then
             End If
 
-            If runOnce OrElse IsUpgradePoint("3.1.0.9131") OrElse My.Settings.stickyNoteBackgroundColor1Name = "" Then
+            If runOnce OrElse IsUpgradePoint("3.1.0.9131") OrElse My.Settings.HandDrawnCircleColorName1 = "" Then
                 My.Settings.HandDrawnCircleColorName1 = BL.ColorFinder.GetClosestColorName(My.Settings.DefaultHanddrawnCircleRedColor, True)
                 My.Settings.HandDrawnCircleColorName2 = BL.ColorFinder.GetClosestColorName(My.Settings.DefaultHanddrawnCircleAmberColor, True)
                 My.Settings.HandDrawnCircleColorName3 = BL.ColorFinder.GetClosestColorName(My.Settings.DefaultHanddrawnCircleYellowColor, True)
