@@ -101,7 +101,7 @@ Partial Public Class AddinCore
     ''' HasFlag with the combined value is true only when both SettingsConfig and SettingsFull are
     ''' set, and only that content goes to worker 1. Everything else, including Palette and Beta,
     ''' goes to worker 2. When a worker is busy, the new content and force flag overwrite its shared
-    ''' fields and a cancellation is requested, but no new run is started here.
+    ''' fields and a cancellation is requested; the run for them starts when the busy one completes.
     ''' </summary>
     Friend Shared Sub ExportSettings(content As Contents, Optional force As Boolean = False)
         If content.HasFlag(Contents.SettingsConfig Or Contents.SettingsFull) Then
@@ -128,14 +128,24 @@ Partial Public Class AddinCore
     ''' Assigning Nothing resets the flag to False and the content to no flags.
     ''' </summary>
     Private Shared Sub BackgroundWorker_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        SaveAndBackup(loadContents1, forceUpload1)
+        Dim content = loadContents1
+        Dim force = forceUpload1
         forceUpload1 = Nothing
         loadContents1 = Nothing
+        SaveAndBackup(content, force)
     End Sub
     Private Shared Sub BackgroundWorker2_DoWork(sender As Object, e As DoWorkEventArgs) Handles BackgroundWorker2.DoWork
-        SaveAndBackup(loadContents2, forceUpload2)
+        Dim content = loadContents2
+        Dim force = forceUpload2
         forceUpload2 = Nothing
         loadContents2 = Nothing
+        SaveAndBackup(content, force)
+    End Sub
+    Private Shared Sub BackgroundWorker1_ExportCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        If loadContents1 <> Nothing Then BackgroundWorker1.RunWorkerAsync()
+    End Sub
+    Private Shared Sub BackgroundWorker2_ExportCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles BackgroundWorker2.RunWorkerCompleted
+        If loadContents2 <> Nothing Then BackgroundWorker2.RunWorkerAsync()
     End Sub
     ''' <summary>
     ''' Builds up to four multipart parts and posts them in one request. Each part has its own Try,
@@ -191,7 +201,7 @@ Partial Public Class AddinCore
                     End Try
                 End If
                 'Settings
-                If content.HasFlag(Contents.SettingsConfig Or Contents.SettingsFull) AndAlso (CType(My.Settings.SettingsLastUpdate, Date?) Is Nothing OrElse My.Settings.SettingsLastUpdate.Month <> Date.Today.Month OrElse force) Then 'option upload once a month
+                If content.HasFlag(Contents.SettingsConfig Or Contents.SettingsFull) AndAlso (CType(My.Settings.SettingsLastUpdate, Date?) Is Nothing OrElse My.Settings.SettingsLastUpdate.Month <> Date.Today.Month OrElse My.Settings.SettingsLastUpdate.Year <> Date.Today.Year OrElse force) Then 'option upload once a month
                     Try
                         Dim json As New SortedDictionary(Of String, Object)
                         ' With SettingsConfig the dictionary starts from the initial config. With
@@ -247,16 +257,18 @@ Partial Public Class AddinCore
                     End Try
                 End If
                 If formDataContent.Count > 0 Then
+                    Try
                     ' Only the first upload URL is used. Reading Result blocks this worker thread
                     ' until the post finishes.
                     Dim response = RequestHelper.PostMultipart(CommonBL.uploadURL(0), formDataContent)
+                    Using response.Result
                     If response.Result IsNot Nothing Then
                         response.Result.Content.ReadAsStringAsync()
                         Dim statusCode = response.Result.StatusCode
                         ' A 200 and any other status are handled alike: the streams are disposed,
                         ' and if the settings part was built, SettingsLastUpdate is stamped. A
                         ' failed post therefore still counts as this month's upload. When Result
-                        ' is Nothing, nothing is disposed or stamped.
+                        ' is Nothing, nothing is stamped.
                         If statusCode = 200 Then
                             memoryStream1?.Dispose()
                             memoryStream2?.Dispose()
@@ -276,6 +288,13 @@ Partial Public Class AddinCore
                             memoryStream4?.Dispose()
                         End If
                     End If
+                    End Using
+                    Finally
+                        memoryStream1?.Dispose()
+                        memoryStream2?.Dispose()
+                        memoryStream3?.Dispose()
+                        memoryStream4?.Dispose()
+                    End Try
                 End If
             End If
         Catch ex As Exception
