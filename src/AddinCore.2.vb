@@ -377,7 +377,7 @@ Partial Public Class AddinCore
                 returnvalue = "Set angles of selected chevron/valuechain/arrow to the same as the first selected shape"
 
             Case "BlackAndWhiteGrayscale"
-                returnvalue = "Set the grayscale attributes of the selected shapes/slides for optimized B&amp;W printing"
+                returnvalue = "Set the grayscale attributes of the selected shapes/slides for optimized B&W printing"
 
             Case "FooterUpdate", "FooterUpdateRibbonInsert"
                 returnvalue = "Automatically add/update the footer with the filename on Save, Save As, and Print. If no footer is found, it is added automatically. Click button again to toggle off to remove."
