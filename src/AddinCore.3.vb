@@ -285,7 +285,7 @@ windowIsNothing:
                     Return RibbonControlSize.RibbonControlSizeRegular
             End Select
         Catch ex As Exception
-            Return "False"
+            Return RibbonControlSize.RibbonControlSizeRegular
         End Try
     End Function
     Public Function GetSepVisibility(control As IRibbonControl) As Boolean
@@ -479,7 +479,7 @@ windowIsNothing:
         Dim nowTick As Integer = Environment.TickCount
         ' Throttles this check: a call within 500 ms of the last one that ran returns without
         ' touching the panes, so bursts of ribbon callbacks query the pane at most twice a second.
-        If nowTick - _lastPaneCheckTick < 500 Then Return
+        If ((CLng(nowTick) - _lastPaneCheckTick) And &HFFFFFFFFL) < 500 Then Return
         _lastPaneCheckTick = nowTick
 
         ' If the color pane is hidden while the settings still expect it, the guides, proofing,
