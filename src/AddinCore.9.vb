@@ -69,7 +69,7 @@ Partial Public Class AddinCore
                     Appl.CommandBars.ExecuteMso("TextBoxInsertHorizontal")
                     CommonBL.SaveLog("ERROR", LogType.ShapeTools, "TextBoxInsertHorizontal success - " & Appl.CommandBars.GetVisibleMso("TextBoxInsertHorizontal") & Appl.CommandBars.GetEnabledMso("TextBoxInsertHorizontal"), False)
                 Catch e As Exception
-                    CommonBL.SaveLog("ERROR", LogType.ShapeTools, "TextBoxInsertHorizontal GetEnabledMso: " & Appl.CommandBars.GetEnabledMso(msoCmdName) & " GetVisibleMso:" & Appl.CommandBars.GetVisibleMso(msoCmdName) & " " & ex.ToString, False)
+                    CommonBL.SaveLog("ERROR", LogType.ShapeTools, "TextBoxInsertHorizontal GetEnabledMso: " & Appl.CommandBars.GetEnabledMso(msoCmdName) & " GetVisibleMso:" & Appl.CommandBars.GetVisibleMso(msoCmdName) & " " & e.ToString, False)
                     ' Last resort when both text-box commands fail: a rectangle with its styles
                     ' removed.
                     Dim shpNew = coreShapeTools.InsertShape(MsoAutoShapeType.msoShapeRectangle)
