@@ -19,6 +19,10 @@ Public Class Navigate
                 _slide = slide
                 ' Closing master view does not finish at once, so this timer checks every 50 ms
                 ' and only goes to the slide once normal view is active.
+                If _slideTimer IsNot Nothing Then
+                    RemoveHandler _slideTimer.Tick, AddressOf SlideTimer_Tick
+                    _slideTimer.Dispose()
+                End If
                 _slideTimer = New System.Windows.Forms.Timer() With {.Interval = checkInterval, .Enabled = True}
                 AddHandler _slideTimer.Tick, AddressOf SlideTimer_Tick
             Else
@@ -40,6 +44,10 @@ Public Class Navigate
                 ' tick.
                 CommonBL.GotoSlideMasterView()
                 _customLayout = cl
+                If _designlayoutTimer IsNot Nothing Then
+                    RemoveHandler _designlayoutTimer.Tick, AddressOf LayoutTimer_Tick
+                    _designlayoutTimer.Dispose()
+                End If
                 _designlayoutTimer = New System.Windows.Forms.Timer() With {.Interval = checkInterval, .Enabled = True}
                 AddHandler _designlayoutTimer.Tick, AddressOf LayoutTimer_Tick
             End If
@@ -56,8 +64,8 @@ Public Class Navigate
         Try
             ' Selects the layout once, on the first tick after master view becomes active.
             If _customLayout IsNot Nothing AndAlso _designlayoutTimer IsNot Nothing AndAlso CommonBL.IsMasterSlideView Then
-                _customLayout.Select()
                 _designlayoutTimer.Stop()
+                _customLayout.Select()
                 _customLayout = Nothing
             End If
         Catch ex As System.Exception
@@ -69,12 +77,12 @@ Public Class Navigate
             ' The timer keeps ticking until master view has closed; only then is the slide index
             ' used.
             If _slideTimer IsNot Nothing AndAlso Not CommonBL.IsMasterSlideView Then
-                If _slide IsNot Nothing Then
-                    AddinCore.Appl.ActiveWindow.View.GotoSlide(_slide.SlideIndex)
-                End If
                 ' The timer stops even with no target slide, so leaving master view alone also
                 ' ends the polling.
                 _slideTimer.Stop()
+                If _slide IsNot Nothing Then
+                    AddinCore.Appl.ActiveWindow.View.GotoSlide(_slide.SlideIndex)
+                End If
                 _slide = Nothing
             End If
         Catch ex As System.Exception
