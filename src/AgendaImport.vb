@@ -21,6 +21,7 @@ Public Class AgendaImport
     End Sub
 
     Private _prefillSelection As AgendaControl.PreFill = PreFill.None
+    Private _activatedOnce As Boolean
     Friend Property PrefillSelection As AgendaControl.PreFill
         Get
             Return _prefillSelection
@@ -166,7 +167,7 @@ Public Class AgendaImport
                 If rbBlank.Enabled Then
                     rbBlank.Checked = True
                 End If
-            ElseIf ParentControl.GetCurrentItems() = currentItems AndAlso currentItems <> "" Then
+            ElseIf Not _activatedOnce AndAlso ParentControl.GetCurrentItems() = currentItems AndAlso currentItems <> "" Then
                 ' PreFill.Current has no case in the setter, so only the stored value changes; the
                 ' radio buttons and preview stay as they are.
                 PrefillSelection = PreFill.Current
@@ -190,5 +191,6 @@ Public Class AgendaImport
     ''' </summary>
     Private Sub AgendaImport_Activated(sender As Object, e As EventArgs) Handles Me.Activated
         PopulatePreviews(False)
+        _activatedOnce = True
     End Sub
 End Class
