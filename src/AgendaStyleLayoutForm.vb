@@ -53,7 +53,7 @@ Public Class AgendaStyleLayoutForm
         End If
         Me.Location = loc
     End Sub
-    Private Sub SetLocationAndSize(Optional panel As FlowLayoutPanel = Nothing)
+    Private Sub SetLocationAndSize(panel As FlowLayoutPanel)
         Dim currentScreen = Windows.Forms.Screen.FromPoint(Windows.Forms.Cursor.Position)
         Dim locateOnScreen = ParentButton.PointToScreen(Point.Empty)
         ' The extra 2 pixels cover the panel's one-pixel margin above and below.
@@ -74,7 +74,7 @@ Public Class AgendaStyleLayoutForm
         End If
         ' When the popup would pass the right edge, its right edge is aligned with the button's
         ' right edge instead.
-        If locateOnScreen.X + Me.Width > currentScreen.Bounds.Width Then
+        If locateOnScreen.X + Me.Width > currentScreen.Bounds.Right Then
             Loc.X = locateOnScreen.X + ParentButton.Width - Me.Width - 1
         Else
             Loc.X = locateOnScreen.X + 1
