@@ -343,8 +343,7 @@ Public Class ColorsLogic
     End Function
     ''' <summary>
     ''' Overload for Office ColorFormat. It also skips theme index -2, and it uses the palette
-    ''' Brightness rounded by CInt as the tint argument. CInt rounds halves to even, so 0.4 gives 0,
-    ''' 0.5 gives 0, 0.75 gives 1 and -0.6 gives -1. Returns the applied theme index, or
+    ''' tint index as the tint argument. Returns the applied theme index, or
     ''' msoNotThemeColor when the RGB stays plain.
     ''' </summary>
     Protected Friend Shared Function ApplyRGBOrColorIndex(ByRef colorformat As NetOffice.OfficeApi.ColorFormat, info As GUI.ChangeColorInfo, Optional ByRef RGBused As Long = 0) As MsoThemeColorIndex
@@ -355,7 +354,7 @@ Public Class ColorsLogic
             If info.PaletteItem.Type = GUI.PaletteItemType.Theme AndAlso info.PaletteItem.ThemeColorIndex <> MsoThemeColorIndex.msoNotThemeColor AndAlso info.PaletteItem.ThemeColorIndex <> -2 Then
                 Dim slideindex = AddinCore.Appl.ActiveWindow.Selection.SlideRange.SlideIndex
 
-                If ColorHelper.GetSlideThemeRGB(AddinCore.Appl.ActivePresentation.Slides(slideindex), info.PaletteItem.ThemeColorIndex, CInt(info.PaletteItem.Brightness)) = colorformat.RGB Then
+                If ColorHelper.GetSlideThemeRGB(AddinCore.Appl.ActivePresentation.Slides(slideindex), info.PaletteItem.ThemeColorIndex, info.PaletteItem.TintIndex) = colorformat.RGB Then
                     colorformat.ObjectThemeColor = ColorHelper.MapSchemeIndex(info.PaletteItem.ThemeColorIndex)
                     colorformat.Brightness = info.PaletteItem.Brightness
                     Return colorformat.ObjectThemeColor
@@ -479,7 +478,7 @@ Public Class ColorsLogic
                                 ' Names starting with HanddrawnCircle, or the together-setting,
                                 ' let the cycle pass through "no fill" after Background2.
                                 Dim allowInvisibleOnSingleUpdate = item.Name.ToLower.StartsWith("HanddrawnCircle".ToLower) OrElse My.Settings.FillAndOutlineTogether
-                                UpdateShapeColor(item, True, allowInvisibleOnSingleUpdate, False)
+                                UpdateShapeColor(item, True, My.Settings.FillAndOutlineTogether, allowInvisibleOnSingleUpdate)
 
                             End If
                         End If
@@ -1162,7 +1161,7 @@ Final2:
                 ' A child of a group is swapped for its parent group. The exception is an outline
                 ' request on a tagged oval, which is coloured alone.
                 If Not item.IsShapeType(MsoShapeType.msoGroup) AndAlso Not item.ParentGroup Is Nothing Then
-                    If info.Type = ChangeColorInfoType.Outline AndAlso item.IsAutoShapeType(MsoAutoShapeType.msoShapeOval) AndAlso ShapeExtensions.IsTagged(item, "{74163654-2245-4f3e-983e-3d1943d19262}", Nothing) Then
+                    If info.Type = ChangeColorInfoType.Outline AndAlso item.IsAutoShapeType(MsoAutoShapeType.msoShapeOval) AndAlso ShapeExtensions.IsTagged(item, "PP_GUID", "{74163654-2245-4f3e-983e-3d1943d19262}") Then
                         arrowList.Add(item)
                     Else
                         item = item.ParentGroup
