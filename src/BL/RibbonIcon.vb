@@ -216,7 +216,12 @@ Public Class RibbonIcon
         Try
             If My.Settings.stampDefaultsv2 <> "" Then
                 Try
+                    ' Stamps missing from stampDefaultsv2 are taken from the built-in ones, as
+                    ' filling them from here again would never end.
+                    Dim unset = DefaultStamps Is Nothing
+                    If unset Then DefaultStamps = DeserializeStamps(StampDefaultsPPP, True)
                     jsonStamps = DeserializeStamps(My.Settings.stampDefaultsv2, True)
+                    If unset Then DefaultStamps = Nothing
                     CommonBL.SaveLog("DEBUG", LogType.GalleryTools, "GetDefaultStamps stampDefaultsv2 " & My.Settings.stampDefaultsv2, False)
                     CommonBL.SaveLog("DEBUG", LogType.GalleryTools, "GetDefaultStamps ribbonIcons " & My.Settings.ribbonIcons, False)
                     Return jsonStamps
@@ -239,7 +244,7 @@ Public Class RibbonIcon
     <DataMember(Name:="Stamps")> _
     Public Shared Property Stamps As New Dictionary(Of Icon, Stamp)
 
-    Private Shared DefaultStamps As New Dictionary(Of Icon, Stamp)
+    Private Shared DefaultStamps As Dictionary(Of Icon, Stamp)
 
 #End Region
 
@@ -339,7 +344,7 @@ Public Class RibbonIcon
                             curStamp.Anchor = CInt(reader.Value.ToString)
                         ElseIf (jsonName = "OffsetX" And section = 2) OrElse (jsonName = "X" And section = 3) Then
                             lastOffset.X = CInt(reader.Value.ToString)
-                        ElseIf (jsonName = "OffsetX" And section = 2) OrElse (jsonName = "Y" And section = 3) Then
+                        ElseIf (jsonName = "OffsetY" And section = 2) OrElse (jsonName = "Y" And section = 3) Then
                             lastOffset.Y = CInt(reader.Value.ToString)
                         ElseIf jsonName = "BorderStyle" Then
                             curStamp.BorderStyle = CInt(reader.Value.ToString)
@@ -438,8 +443,8 @@ Public Class RibbonIcon
     ''' <summary>
     ''' Always tries to return all eight stamps, Stamp1 to Stamp8. A stamp missing from the JSON is
     ''' taken from DefaultStamps and gets ShowOnRibbon = enableMissingItems: hidden when loading
-    ''' user settings (False), shown when building defaults (True). Every exception is swallowed, so
-    ''' a failure partway returns only the stamps added so far, and possibly an empty dictionary.
+    ''' user settings (False), shown when building defaults (True). Any exception is passed on to
+    ''' the caller.
     ''' </summary>
     Protected Friend Shared Function DeserializeStamps(ByVal Json As String, enableMissingItems As Boolean) As Dictionary(Of Icon, Stamp)
         Dim tmpStamps As New Dictionary(Of Icon, Stamp)
@@ -542,7 +547,7 @@ Public Class RibbonIcon
             ' SaveIconSettings may start an upload.
             If updatedFont Then SaveIconSettings(tmpStamps)
         Catch ex As Exception
-
+            Throw
         End Try
 
         Return tmpStamps
@@ -831,7 +836,7 @@ Public Class RibbonIcon
     ''' by (h-5) scaled. At scale 100 and 16x16 that box is 14x11.
     ''' </summary>
     Private Shared Function GetFontSize(minSize As Size, scale As Single) As Single
-        Dim font As New Font("Arial", 7 * If(scale = 0, 100, scale) / 100, FontStyle.Bold)
+        Using font As New Font("Arial", 7 * If(scale = 0, 100, scale) / 100, FontStyle.Bold)
         Dim fontSize As SizeF
         Dim minWidth As Single = (minSize.Width - 2) * scale / 100
         Dim minHeight As Single = (minSize.Height - 5) * scale / 100
@@ -840,7 +845,9 @@ Public Class RibbonIcon
         Using img As Image = New Bitmap(1, 1)
             Using g As Graphics = Graphics.FromImage(img)
                 While Not sizeSet
-                    fontSize = g.MeasureString("W", New Font(font.FontFamily, workingFontSize, font.Style))
+                    Using measureFont As New Font(font.FontFamily, workingFontSize, font.Style)
+                        fontSize = g.MeasureString("W", measureFont)
+                    End Using
                     If Not minSize.IsEmpty Then
                         If fontSize.Width > minWidth Or fontSize.Height > minHeight Then
                             workingFontSize = workingFontSize - 0.5
@@ -850,6 +857,7 @@ Public Class RibbonIcon
                     End If
                 End While
             End Using
+        End Using
         End Using
         Return 5
     End Function
