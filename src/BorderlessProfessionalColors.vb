@@ -28,7 +28,7 @@ Class BorderlessProfessionalColors
 
     Public Overrides ReadOnly Property ButtonCheckedHighlightBorder() As Color
         Get
-            Return Color.Red
+            Return AddinCore.StyleSheet.ColorAccentMid
 
         End Get
     End Property
