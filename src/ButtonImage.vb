@@ -119,6 +119,8 @@ Public Class ButtonImage
         Catch ex As Exception
             resultImage = inputImg
         End Try
+        dropDownImage.Dispose()
+        sourceDropDownArrow.Dispose()
         Return resultImage
     End Function
 
