@@ -168,6 +168,7 @@ Friend Class ColorMapper
             ' original size.
             gfx.DrawImage(inBMP, New Rectangle(0, 0, inBMP.Width, inBMP.Height), 0, 0, inBMP.Width, inBMP.Height, GraphicsUnit.Pixel, attributes)
         End Using
+        attributes.Dispose()
         Return newImage
     End Function
 
