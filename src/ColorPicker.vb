@@ -39,8 +39,12 @@ Public Class ColorPicker
                 Dim center = Utility.GetCursorPostionOnScreen
 
                 'Get enlarged screen preview (to show what beneath our cursor)
+                Dim previousPreview As Bitmap = ScreenPreviewBmp
                 UpdateEnlargedScreenPreview(center)
                 PictureBox1.Image = ScreenPreviewBmp
+                If previousPreview IsNot Nothing AndAlso previousPreview IsNot ScreenPreviewBmp Then
+                    previousPreview.Dispose()
+                End If
                 ' Get the color at the center of the enlarged preview
                 drawingColor = ScreenPreviewBmp.GetPixel(ScreenPreviewBmp.Width / 2, ScreenPreviewBmp.Height / 2)
                 ' FromRgb always gives an opaque WPF color, which is the type the color editing
@@ -90,6 +94,7 @@ Public Class ColorPicker
 
         'Determine part of the screen we are about to capture
         _ScreenShot = New Bitmap(SmallBMPsz, SmallBMPsz)
+        Try
 
         'Copy region from the screen
         Using graph As Graphics = Graphics.FromImage(_ScreenShot)
@@ -113,10 +118,14 @@ Public Class ColorPicker
             Dim c As Integer = PictureBox1.Size.Width / 2
             ' The outline runs from 75 to 85 (center 80 minus 5, size 10), so pixel (80,80) stays
             ' inside it and GetPixel never reads the black border.
-            graph.DrawRectangle(New Pen(Color.Black, 1), c - CeterSz, c - CeterSz, EnlargeRatio + 0, EnlargeRatio + 0)
+            Using centerPen As New Pen(Color.Black, 1)
+                graph.DrawRectangle(centerPen, c - CeterSz, c - CeterSz, EnlargeRatio + 0, EnlargeRatio + 0)
+            End Using
         End Using
 
-        _ScreenShot.Dispose()
+        Finally
+            _ScreenShot.Dispose()
+        End Try
     End Sub
     Private Sub EyedropperButton_Click_1(sender As Object, e As EventArgs) Handles ReselectButton.Click
         bActivePicking = True
@@ -140,7 +149,10 @@ Public Class ColorPicker
     End Sub
 
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
-        Timer1.Interval = CInt(TextBox1.Text)
+        Dim newInterval As Integer
+        If Integer.TryParse(TextBox1.Text, newInterval) AndAlso newInterval > 0 Then
+            Timer1.Interval = newInterval
+        End If
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs)
