@@ -54,8 +54,8 @@ Namespace ColorTaskpane.BL
             bi.EndInit()
             Dim resultImg As New System.Windows.Controls.Image With {
                 .Source = bi,
-                .Height = icon.Width,
-                .Width = icon.Height
+                .Height = icon.Height,
+                .Width = icon.Width
             }
 
             ms = Nothing
@@ -96,14 +96,14 @@ Namespace ColorTaskpane.BL
                 End Try
                 result = New System.Windows.Controls.Image With {
                     .Source = RTB,
-                    .Height = icon.Width,
-                    .Width = icon.Height
+                    .Height = icon.Height,
+                    .Width = icon.Width
                 }
             Catch ex As Exception
             End Try
             ' Frees the native render target held in a non-public field now rather than at
             ' finalization; the ?. calls make this a no-op if the field is not found.
-            TryCast(RTB.GetType().GetField("_renderTargetBitmap", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(RTB), IDisposable)?.Dispose()
+            TryCast(RTB?.GetType().GetField("_renderTargetBitmap", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(RTB), IDisposable)?.Dispose()
             Return result
         End Function
 
