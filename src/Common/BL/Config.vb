@@ -30,7 +30,7 @@ Public Class Config
     Private Shared Sub WriteValue(ByVal name As String, ByVal value As Object)
         Try
             If Registry.CurrentUser IsNot Nothing Then
-                Dim Key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\QuaveVan", RegistryKeyPermissionCheck.ReadWriteSubTree)
+                Using Key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\QuaveVan", RegistryKeyPermissionCheck.ReadWriteSubTree)
                 If Key IsNot Nothing Then
                     ' Integer and Decimal values are stored as DWORD. A Decimal outside the 32-bit
                     ' range throws and is dropped by the Catch. Other types use the kind SetValue
@@ -43,6 +43,7 @@ Public Class Config
                         Key.SetValue(name, value)
                     End If
                 End If
+                End Using
             End If
         Catch
 
