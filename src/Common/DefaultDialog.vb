@@ -95,7 +95,7 @@ Public Class DefaultDialog
         vControls.All(Function(Control)
                           Try
                               ' Enumerating web browser controls throws an exception, so ignore this type.
-                              If Not GetType(Control) Is GetType(WebBrowser) Then
+                              If Not TypeOf Control Is WebBrowser Then
                                   If Control.Text.Contains("QuaveVan") Then Control.Text = Control.Text.Replace("QuaveVan", CommonBL.ProductName)
                               End If
                           Catch ex As Exception
