@@ -277,11 +277,15 @@ Partial Public Class CommonBL
 
                             Dim commonFolder As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments)
                             ' Moves files from Public Documents into its "QuaveVan"
-                            ' subfolder. The helper swallows all exceptions, so the flag below is
-                            ' set even if the move failed part-way.
-                            MoveFilesToCorrectFolderFix(commonFolder, My.Computer.FileSystem.CombinePath(commonFolder, QuaveVan))
+                            ' subfolder. The flag below is only set when the move completed, so a
+                            ' failed move is tried again on the next run.
+                            Try
+                                MoveFilesToCorrectFolderFix(commonFolder, My.Computer.FileSystem.CombinePath(commonFolder, QuaveVan))
 
-                            My.Settings.fixCommonDataFolderFiles = True
+                                My.Settings.fixCommonDataFolderFiles = True
+                            Catch ex As Exception
+                                DelayWriteDebugSettingsIssue($"Moving files to {QuaveVan} folder failed: {ex.Message}")
+                            End Try
                         End If
 
                     End If
@@ -355,7 +359,16 @@ Partial Public Class CommonBL
                     ' Documents" value\<name>.
                     If Not My.Settings.CommonDataFolderRegistry = "" Then
 
-                        _CommonDataFolder = My.Settings.CommonDataFolderRegistry
+                        Dim registryFolder As String
+                        Try
+                            registryFolder = Environment.ExpandEnvironmentVariables(My.Settings.CommonDataFolderRegistry)
+                            If Not (registryFolder.EndsWith(name) Or registryFolder.EndsWith(name & "\")) Then
+                                registryFolder = My.Computer.FileSystem.CombinePath(registryFolder, name)
+                            End If
+                        Catch ex As Exception
+                            registryFolder = My.Settings.CommonDataFolder
+                        End Try
+                        _CommonDataFolder = registryFolder
 
 
                     ElseIf Not My.Settings.CommonDataFolder = "" Then
@@ -461,6 +474,7 @@ Partial Public Class CommonBL
             FileMoveHelper.MoveFoldersContainingOnlyCorporateGallery(oldFolder, newFolder)
 
         Catch ex As Exception
+            Throw
         End Try
     End Sub
 
