@@ -243,7 +243,7 @@ Partial Public Class CommonBL
         MyMsgBox("You must have an editable presentation open to use this function", MsgBoxStyle.Information, "", False, False)
       End If
       result = False
-    ElseIf AddinCore.Appl.IsAnyActiveWindow AndAlso AddinCore.Appl.ActiveWindow.Presentation.Slides.Count = 0 AndAlso Not allowWhenNoSlides Then
+    ElseIf Not AddinCore.Appl.IsAnyActiveWindow OrElse (AddinCore.Appl.ActiveWindow.Presentation.Slides.Count = 0 AndAlso Not allowWhenNoSlides) Then
       result = False
     ElseIf LicenceMgt.licenceType <> 2 Then
       If showMsg Then
