@@ -230,6 +230,8 @@ Partial Public Class CommonBL
                                                      End Sub)
 
                                 If Not validDelim Then clipboardSeparator = Nothing
+                                If (lastRow = 1 Or maxCols = 1) AndAlso Not highLevelCheckOnly _
+                                    AndAlso clipboardSeparator = "," Then clipboardSeparator = Nothing
                             Case Else
                                 If (lastRow = 1 Or maxCols = 1) AndAlso Not highLevelCheckOnly _
                                     AndAlso (clipboardSeparator) = "," Then
@@ -257,11 +259,11 @@ Partial Public Class CommonBL
 #End Region
 
     ''' <summary>
-    ''' Office lock files start with "~$". A file name shorter than two characters makes
-    ''' Substring throw.
+    ''' Office lock files start with "~$". A file name shorter than two characters is not
+    ''' one.
     ''' </summary>
     Protected Friend Shared Function IsTemporaryFilename(filename As String) As Boolean
-        Return Path.GetFileName(filename).Substring(0, 2) = "~$"
+        Return Path.GetFileName(filename).StartsWith("~$", StringComparison.Ordinal)
     End Function
     ''' <summary>
     ''' Convert initialCaps to English words 
@@ -498,7 +500,7 @@ Partial Public Class CommonBL
             If Registry.CurrentUser IsNot Nothing Then
                 ' Writes always go under RegistryBranch in HKEY_CURRENT_USER, creating the key
                 ' when absent. No registry view is chosen here, unlike in ReadRegistry.
-                Dim regKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.CreateSubKey(RegistryBranch,
+                Using regKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.CreateSubKey(RegistryBranch,
                     Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
                 If regKey IsNot Nothing Then
                     ' Integer and Decimal are written as DWORD and byte arrays as binary.
@@ -512,6 +514,7 @@ Partial Public Class CommonBL
                         regKey.SetValue(name, value)
                     End If
                 End If
+                End Using
             End If
 
         Catch
