@@ -795,8 +795,8 @@ Partial Public Class CommonBL
             ' on their first call and are not reloaded here.
             If allFonts Is Nothing OrElse refreshFonts Then
                 ' allFonts is set to an empty list before it is filled. If anything below throws,
-                ' for example when there is no active presentation, that empty list stays cached
-                ' and is returned until refreshFonts is True.
+                ' for example when there is no active presentation, the cache is cleared so the
+                ' next call builds the list again.
                 allFonts = New List(Of String)
                 Dim temp As New List(Of String)
                 ' Only the Latin theme script is read, so East Asian and complex-script fonts used
@@ -819,6 +819,8 @@ Partial Public Class CommonBL
             End If
         Catch ex As Exception
             SaveLog("ERROR", LogType.LogError, $"FontListAll {ex.ToString()}", False)
+            allFonts = Nothing
+            Return New List(Of String)
         End Try
         Return allFonts
     End Function
