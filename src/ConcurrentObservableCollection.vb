@@ -9,6 +9,15 @@ Public Class ConcurrentObservableCollection(Of T)
     Private ReadOnly _syncLock As New Object()
     Public Sub New()
         _syncRoot = New Object()
+        ' WPF's binding library may be missing (no WPF view to bind then).
+        Try
+            HandleCollectionRegistering()
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Sub HandleCollectionRegistering()
+        AddHandler BindingOperations.CollectionRegistering, AddressOf BindingOperations_CollectionRegistering
     End Sub
 
     Public Sub AddRange(oc As ConcurrentObservableCollection(Of T))
@@ -21,8 +30,9 @@ Public Class ConcurrentObservableCollection(Of T)
     Private Sub BindingOperations_CollectionRegistering(sender As Object, e As CollectionRegisteringEventArgs)
         If Items Is Nothing Then Exit Sub
         Dim list As IList(Of T) = Items
-        If Object.Equals(e.Collection, list) Then
-            BindingOperations.EnableCollectionSynchronization(list, _syncLock)
+        If Object.Equals(e.Collection, Me) Then
+            BindingOperations.EnableCollectionSynchronization(Me, _syncLock)
+            RemoveHandler BindingOperations.CollectionRegistering, AddressOf BindingOperations_CollectionRegistering
         End If
     End Sub
 End Class
