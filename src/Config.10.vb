@@ -121,11 +121,12 @@ Partial Friend Class Config
 
                         st.Read(fileBytes, 0, Convert.ToInt32(st.Length))
 
-                        Dim fs As New System.IO.FileStream(path, System.IO.FileMode.Create)
-                        fs.Write(fileBytes, 0, fileBytes.Length)
-                        ' The stream must be closed before ImportIfStampsJson reads the same path,
-                        ' or the read can fail on a file still held open for writing.
-                        fs.Close()
+                        Using fs As New System.IO.FileStream(path, System.IO.FileMode.Create)
+                            fs.Write(fileBytes, 0, fileBytes.Length)
+                            ' The stream must be closed before ImportIfStampsJson reads the same path,
+                            ' or the read can fail on a file still held open for writing.
+                            fs.Close()
+                        End Using
                         ImportIfStampsJson(path)
                     End Using
 
@@ -271,6 +272,7 @@ Partial Friend Class Config
                                 IO.Directory.Delete(sNewPath, True)
                             Catch ex As Exception
                                 'error deleting directory
+                                Throw
                             End Try
                         End If
                         Try
@@ -319,9 +321,10 @@ Partial Friend Class Config
     End Sub
 
     Private Sub Button2_Click_2(sender As Object, e As EventArgs) Handles btnImportNFZ.Click
+        Dim currentlyEnabled As Boolean = False
         Try
             If MyMsgBox("Set the No Fly Zone to largest shape on current Slide Master these values?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "") = vbYes Then
-                Dim currentlyEnabled As Boolean = NoFlyZone.Enabled
+                currentlyEnabled = NoFlyZone.Enabled
                 ' Disabled first so Reset and the auto-location reads work on a zone that isn't
                 ' showing. It is re-enabled at the end only if it was on before.
                 If currentlyEnabled Then NoFlyZone.Disable(False, False, NoFlyZone.DisablePrompt.None)
@@ -344,7 +347,8 @@ Partial Friend Class Config
                 If currentlyEnabled Then NoFlyZone.Enable(False, True)
             End If
         Catch ex As Exception
-
+            If currentlyEnabled AndAlso Not NoFlyZone.Enabled Then NoFlyZone.Enable(False, True)
+            MyMsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error importing No Fly Zone")
         End Try
 
     End Sub
