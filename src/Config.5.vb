@@ -86,7 +86,7 @@ Partial Class Config
 				My.Settings.FooterSize = If(IsNumeric(txtFooterSize.Text), Math.Round(CommonBL.GetTextNumberAsSingle(txtFooterSize.Text), 1), 7)
 				My.Settings.FooterColor = footerColor
 				' CInt rounds fractional input to the nearest integer with ties to even, so "2.5"
-				' gives 2. Numeric text outside the Integer range throws, and the empty Catch then
+				' gives 2. Numeric text outside the Integer range throws, and the Catch logs it and then
 				' skips the rest of the footer block.
 				My.Settings.FooterOffsetX = If(IsNumeric(txtFooterOffsetX.Text), CInt(txtFooterOffsetX.Text), cFooterOffsetX)
 				My.Settings.FooterOffsetY = If(IsNumeric(txtFooterOffsetY.Text), CInt(txtFooterOffsetY.Text), cFooterOffsetY)
@@ -96,9 +96,10 @@ Partial Class Config
 				If RbFooterPositionAuto.Checked Then FooterFileName.Position = FooterFileName.Location.Auto
 				If RbFooterPositionManual.Checked Then FooterFileName.Position = FooterFileName.Location.Manual
 				' The footer is refreshed only when runUpdateFooter is set. Any earlier failure in
-				' this block skips the refresh silently.
+				' this block skips the refresh and is logged.
 				If runUpdateFooter Then FooterFileName.Update(True)
 			Catch ex As Exception
+				SaveLog("ERROR", LogType.LogError, "SaveConfigChanges Footer " + ex.ToString, False)
 			End Try
 
 			' Debug Settings
@@ -631,7 +632,7 @@ Partial Class Config
 					Case "French"
 						tmpLanguage = "fr-FR"
 					Case "German"
-						tmpLanguage = "ge-GE"
+						tmpLanguage = "de-DE"
 					Case "Japanese"
 						tmpLanguage = "ja-JP"
 					Case "Spanish"

@@ -119,7 +119,7 @@ Partial Friend Class Config
         Select Case My.Settings.LanguageNotifications
             Case "fr-FR"
                 lang = "French"
-            Case "ge-GE"
+            Case "de-DE", "ge-GE"
                 lang = "German"
             Case "ja-JP"
                 lang = "Japanese"
