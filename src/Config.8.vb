@@ -320,8 +320,7 @@ Partial Friend Class Config
     Private Sub btnBulletColor_Click(sender As Object, e As EventArgs)
         With dlgColour
             .Color = CType(sender.BackColor, System.Drawing.Color)
-            .ShowDialog()
-            If .Color.ToArgb = -1 Then Exit Sub
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             sender.BackColor = .Color
             UpdatePreview()
         End With
@@ -531,7 +530,7 @@ Partial Friend Class Config
     Private Sub TabControl_Selected(sender As Object, e As TabControlEventArgs)
 
         ' Prevent text being selected as it can cause a small preview flicker
-        tbCorpGalleryLocation.Select(Text.Length, 0)
+        tbCorpGalleryLocation.Select(tbCorpGalleryLocation.Text.Length, 0)
 
     End Sub
 
