@@ -261,6 +261,9 @@ Partial Public Class ConfigReader
                 My.Settings.changeFontItalicWhenSettingBullets = Me.ChangeFontItalicWhenSettingBullets
             End If
 
+            My.Settings.changeBulletLevelsWhenSettingIndents = Me.ChangeBulletLevelsWhenSettingIndents
+            My.Settings.msgBoxIndentInterceptShowAgain = Me.RemindBulletShortcuts
+
         End Sub
 
     End Class
