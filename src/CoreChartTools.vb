@@ -180,7 +180,7 @@ Partial Public Class CoreChartTools
                 End If
             End If
         Catch ex As Exception
-
+            CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
         End Try
 
     End Sub
