@@ -107,13 +107,13 @@ Public Class Length
     End Property
 
     ''' <summary>
-    ''' The number is in cm when CommonBL.IsMetric is set, otherwise inches, while the suffix
-    ''' follows RegionInfo.CurrentRegion.IsMetric.
+    ''' The number is in cm when CommonBL.IsMetric is set, otherwise inches, and the suffix
+    ''' follows CommonBL.IsMetric too.
     ''' </summary>
     Public ReadOnly Property GetTextString(Optional ByVal dec As Int32 = 2, Optional ByVal showUnits As Boolean = True) As String
         Get
             Return (Math.Round(If(CommonBL.IsMetric, Centimeters, Inch), dec) / 1).ToString & _
-                     If(showUnits, If(System.Globalization.RegionInfo.CurrentRegion.IsMetric, Trim(CommonBL.MetricString), CommonBL.ImperialString), "")
+                     If(showUnits, If(CommonBL.IsMetric, Trim(CommonBL.MetricString), CommonBL.ImperialString), "")
         End Get
     End Property
 
