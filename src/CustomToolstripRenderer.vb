@@ -30,6 +30,7 @@ Public Class MyRenderer
         End Set
     End Property
     Sub New(ByVal professionalColorTable As ProfessionalColorTable)
+        MyBase.New(professionalColorTable)
         _Renderer = New ToolStripProfessionalRenderer(New BorderlessProfessionalColors)
     End Sub
 
