@@ -259,7 +259,7 @@ Partial Public Class DownloadGallery
         End If
 
         If e.Error IsNot Nothing Then
-            Throw e.Error
+            CommonBL.SaveLog("ERROR", LogType.LogError, e.Error.ToString, False)
         End If
 
         If e.Cancelled Then
