@@ -20,11 +20,10 @@ Partial Public Class AgendaControl
                 ' anything else.
                 If CType(flowPanel.Controls.Item(i), AgendaLine).ChangesPending Then Return True
             Next
-            ' Option Compare Text makes these string comparisons case-insensitive, so an edit that
-            ' only changes letter case in the config or content JSON does not count as a pending
-            ' change.
-            If originalConfig <> AgendaConfigJson Then Return True
-            If originalContent <> AgendaContentAllJson Then
+            ' These string comparisons are ordinal, so an edit that only changes letter case in
+            ' the config or content JSON still counts as a pending change.
+            If Not String.Equals(If(originalConfig, ""), If(AgendaConfigJson, ""), StringComparison.Ordinal) Then Return True
+            If Not String.Equals(If(originalContent, ""), If(AgendaContentAllJson, ""), StringComparison.Ordinal) Then
                 Return True
             End If
             Return False
