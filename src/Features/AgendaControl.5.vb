@@ -499,7 +499,7 @@ Namespace Features
             End If
             Return pastedString
         End Function
-        Private Function AddSlideTitle(slide As PowerPointApi.Slide, current As AgendaLine, populateLines As Boolean, lineitemAdded As Boolean, i As Integer) As String
+        Private Function AddSlideTitle(slide As PowerPointApi.Slide, current As AgendaLine, populateLines As Boolean, ByRef lineitemAdded As Boolean, i As Integer) As String
             Try
                 ' Slides without a title, or with empty title text, add nothing. Any error reading
                 ' a slide is swallowed and yields "" for that slide.
@@ -651,7 +651,8 @@ Namespace Features
                     ' selected.
                     If lastSelectedLine Is Nothing OrElse linExc.Equals(line) Then
                         collecting = True
-                    ElseIf linExc.Equals(lastSelectedLine) Then
+                    End If
+                    If linExc.Equals(lastSelectedLine) Then
                         collectCount = True
                     End If
                     If collecting OrElse collectCount Then
@@ -698,7 +699,7 @@ Namespace Features
                         lastLine.SetStatus(AgendaLine.Status.Inactive)
                     End If
                 ElseIf line.isLastLine AndAlso line.GetStatus = AgendaLine.Status.Editing AndAlso Not line.Selected Then
-                    lastLine.SetStatus(AgendaLine.Status.Inactive)
+                    line.SetStatus(AgendaLine.Status.Inactive)
 
                 End If
             Next
