@@ -275,7 +275,7 @@ Partial Public Class AgendaControl
                         Case "topic"
                         Case "responsible"
                             Me.PresentersChecked = If(Not itemColumn.Attributes.Item("checked") Is Nothing, CBool(itemColumn.Attributes.Item("checked").Value), False)
-                            Me.AgendaMeetingLayout = Me.TimeSlotChecked Or Me.AgendaMeetingLayout
+                            Me.AgendaMeetingLayout = Me.PresentersChecked Or Me.AgendaMeetingLayout
                             Exit Select
                         Case "freecolumn"
                         Case "timeslot"
@@ -463,6 +463,7 @@ Partial Public Class AgendaControl
             ' Returns the user to the edit page so the imported rows are visible.
             If Me.Page <> Me.EditPage Then Me.Navigate(Me.EditPage)
         End If
+        importForm.Dispose()
     End Sub
 
     Private Sub ImportAgendaItems(ImportMode As AgendaControl.PreFill)
