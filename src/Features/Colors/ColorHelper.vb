@@ -189,7 +189,7 @@ Namespace Features.Colors
     Public Shared Function GetSlideThemeColor(ByVal slide As Slide,
                                               ByVal schemeIndex As MsoThemeColorSchemeIndex,
                                               Optional tintIndex As Integer = 0) As Color
-        Return RGBToColor(GetSlideThemeRGB(slide, schemeIndex, tintIndex))
+        Return ColorTranslator.FromOle(GetSlideThemeRGB(slide, schemeIndex, tintIndex))
     End Function
 
     Public Shared Sub AssignColorPaletteAsColorThemeForCurrentPresentation(slide As Slide)
