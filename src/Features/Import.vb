@@ -43,9 +43,10 @@ Public Class Import
                 For Each imageFile As String In ofd.FileNames
                     ' A file that fails is skipped, and imageCount counts only pictures that were
                     ' placed.
+                    Dim slide As Slide = Nothing
                     Try
                         ' Each new slide is appended after the current last slide.
-                        Dim slide As Slide = pres.Slides.Add(pres.Slides.Count + 1, PpSlideLayout.ppLayoutTitleOnly)
+                        slide = pres.Slides.Add(pres.Slides.Count + 1, PpSlideLayout.ppLayoutTitleOnly)
 
                         Dim fileName As String = Path.GetFileNameWithoutExtension(imageFile)
                         Dim notesText As String = fileName
@@ -66,13 +67,12 @@ Public Class Import
                         newImageShape.Top = (pres.PageSetup.SlideHeight - newImageShape.Height) / 2
                         newImageShape.Left = (pres.PageSetup.SlideWidth - newImageShape.Width) / 2
 
-                        shapeList.Add(newImageShape)
-
                         slide.Shapes.Title.TextFrame.TextRange.Text = fileName
                         slide.NotesPage.Shapes.Placeholders(2).TextFrame.TextRange.Text = notesText
+                        shapeList.Add(newImageShape)
                         imageCount += 1
                     Catch ex As Exception
-
+                        If slide IsNot Nothing Then slide.Delete()
                     End Try
                 Next
 
@@ -86,7 +86,7 @@ Public Class Import
             End If
 
         Catch ex As Exception
-
+            MyMsgBox($"The images could not be imported.{vbNewLine}{vbNewLine}{ex.Message}", MsgBoxStyle.Exclamation)
         End Try
     End Sub
 
