@@ -56,7 +56,7 @@ Namespace Features
             Return AutoMargin.Top
         End Get
         Set(value As Single)
-            StaticMargin.Top = value
+            My.Settings.noFlyZoneTopOffset = value
         End Set
     End Property
     Friend Shared Property Right() As Single
@@ -65,7 +65,7 @@ Namespace Features
             Return AutoMargin.Right
         End Get
         Set(value As Single)
-            StaticMargin.Right = value
+            My.Settings.noFlyZoneRightOffset = value
         End Set
     End Property
 
@@ -90,7 +90,7 @@ Namespace Features
             Return AutoMargin.Bottom
         End Get
         Set(value As Single)
-            StaticMargin.Bottom = value
+            My.Settings.noFlyZoneBottomOffset = value
         End Set
     End Property
     Friend Shared Property Left() As Single
@@ -99,7 +99,7 @@ Namespace Features
             Return AutoMargin.Left
         End Get
         Set(value As Single)
-            StaticMargin.Left = value
+            My.Settings.noFlyZoneLeftOffset = value
         End Set
     End Property
     Friend Shared ReadOnly Property AsRectangle() As RectangleSingle
@@ -378,7 +378,8 @@ Namespace Features
             Next
             UpdateGuides()
 
-        Catch
+        Catch ex As Exception
+            SaveLog("ERROR", LogType.LogError, "NFZ.Disable():" & ex.ToString())
         Finally
 
             If createLogEntry Then SaveLog("NoFlyZone Off", LogType.Action)
@@ -502,6 +503,8 @@ Namespace Features
 
                 If GuidesAddNFZ Then
                     Dim guidesEnabled = master.Guides.Count > 0
+                    DeleteAllOurGuides(master)
+                    If Enabled() Then
 
 
                     ' Positions are rounded to whole points. The tag key holds this rounded value,
@@ -510,6 +513,7 @@ Namespace Features
                     AddGuide(master, PpGuideOrientation.ppGuideVertical, CInt(Math.Round((Appl.ActivePresentation.PageSetup.SlideWidth - Right), 0)))
                     AddGuide(master, PpGuideOrientation.ppGuideHorizontal, CInt(Math.Round(Top, 0)))
                     AddGuide(master, PpGuideOrientation.ppGuideHorizontal, CInt(Math.Round(Appl.ActivePresentation.PageSetup.SlideHeight - Bottom, 0)))
+                    End If
 
 
                 End If
