@@ -182,6 +182,7 @@ Public Class PaintFormat
                     b.Enabled = Not ShowSlideFieldsOnly
                 End If
             ElseIf b.Name.StartsWith("chkLine") Then
+                b.Enabled = Not ShowSlideFieldsOnly
                 If NoLine Then
                     If b.Name = chkLineSolidPattern.Name Then
                         b.Text = "No Line"
