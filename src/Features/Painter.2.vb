@@ -24,9 +24,11 @@ Partial Public Class Painter
         Dim sw = Stopwatch.StartNew()
         Try
             If sourceLine.Pattern = -2 Then
+                PerfMonitor.AddTime(System.Reflection.MethodBase.GetCurrentMethod().Name, sw.ElapsedMilliseconds)
                 Return False
             Else
                 destinationLine.Pattern = sourceLine.Pattern
+                PerfMonitor.AddTime(System.Reflection.MethodBase.GetCurrentMethod().Name, sw.ElapsedMilliseconds)
                 Return True
             End If
         Catch ex As Exception
