@@ -26,7 +26,7 @@ Partial Public Class Painter
                         ' every property after it, including the colour at the end.
                         If .Font.Bold <> sourceTR.Font.Bold Then .Font.Bold = sourceTR.Font.Bold
                         If .Font.Name <> sourceTR.Font.Name Then .Font.Name = sourceTR.Font.Name
-                        If .Font.NameAscii <> sourceTR.Font.Name Then .Font.NameAscii = sourceTR.Font.Name
+                        If .Font.NameAscii <> sourceTR.Font.NameAscii Then .Font.NameAscii = sourceTR.Font.NameAscii
                         If .Font.NameComplexScript <> sourceTR.Font.NameComplexScript Then .Font.NameComplexScript = sourceTR.Font.NameComplexScript
                         If .Font.NameFarEast <> sourceTR.Font.NameFarEast Then .Font.NameFarEast = sourceTR.Font.NameFarEast
                         If .Font.NameOther <> sourceTR.Font.NameOther Then .Font.NameOther = sourceTR.Font.NameOther
