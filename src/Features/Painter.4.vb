@@ -95,7 +95,10 @@ Namespace Features
                 ' The catch below is empty. A property that throws silently skips every property
                 ' after it in this list, so the order decides what still gets applied.
                 If sourceShp.ThreeD.Visible <> MsoTriState.msoFalse Then
-                    If destShp.ThreeD.RotationX = sourceShp.ThreeD.RotationX Then
+                    If destShp.ThreeD.RotationX <> sourceShp.ThreeD.RotationX Then
+                        destShp.ThreeD.RotationX = sourceShp.ThreeD.RotationX
+                    End If
+                    If destShp.ThreeD.RotationY <> sourceShp.ThreeD.RotationY Then
                         destShp.ThreeD.RotationY = sourceShp.ThreeD.RotationY
                     End If
                     ' Mixed values are skipped, so only a single concrete preset is written. The
