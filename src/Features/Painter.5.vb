@@ -268,12 +268,12 @@ Partial Public Class Painter
                     PaintTableCellFormat(shp.Table.Cell(cellMappings(i).Source.Row, cellMappings(i).Source.Col), destCell)
 
                     ' For a source of exactly tmp + 3 rows with a distinct last row, cells mapped
-                    ' from the last body row (source row tmp + 2) get their top and bottom borders
+                    ' from the last body row (selection row tmp + 2) get their top and bottom borders
                     ' passed again. This happens only when the last row's top border differs from
                     ' the row above.
                     If srcHasLastRowShading AndAlso
                     fromCells.Last.Row - fromCells.First.Row - tmp = 2 AndAlso
-                    cellMappings(i).Source.Row - tmp = 2 AndAlso
+                    cellMappings(i).Source.Row - fromCells.First.Row + 1 - tmp = 2 AndAlso
                     Not SameBorder(SourceSelection.Shape, fromCells, fromCells.Last.Row - fromCells.First.Row, fromCells.Last.Row - fromCells.First.Row - 1, New Collection From {PpBorderType.ppBorderTop}) Then
                         PaintBorder(shp.Table.Cell(cellMappings(i).Source.Row, cellMappings(i).Source.Col), destCell,
                                         Tuple.Create(PpBorderType.ppBorderTop, PpBorderType.ppBorderBottom))
