@@ -274,6 +274,7 @@ Namespace Features
             Public Sub Start(ByVal command As String, Optional ByVal interval As Double = 10)
                 ' Detects when the mouse button has been released
                 MouseDownCommand = command
+                MouseUpCheck?.Dispose()
                 MouseUpCheck = New Timer
                 ' A nonzero SM_SWAPBUTTON means the buttons are swapped, so the primary button is
                 ' the right one (2).
