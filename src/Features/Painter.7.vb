@@ -551,6 +551,10 @@ Partial Public Class Painter
                         If averageMs >= minMs Then
                             Dim maxms As Long = 0
                             If PerformanceTimes IsNot Nothing AndAlso Not PerformanceTimes.TryGetValue(key, maxms) Then maxms = 0
+                            For n As Integer = 2 To calls
+                                Dim t As Long = 0
+                                If PerformanceTimes IsNot Nothing AndAlso PerformanceTimes.TryGetValue(key & n, t) Then maxms = Math.Max(maxms, t)
+                            Next
                             ' {0,50} right-aligns the key in 50 characters so that the columns
                             ' line up.
                             ret = ret & String.Format("{0,50} Time: {1,8}, Calls:{2,5}, Avg time: {3:0.0}, Max: {4}", key, totalTime, calls, averageMs, maxms) & vbCrLf
