@@ -184,6 +184,7 @@ Partial Public Class Painter
                             End With
                         End With
                     Catch ex As Exception
+                        CaptureException(MethodBase.GetCurrentMethod.Name & " Effect", ex)
                     End Try
 
                 End If
@@ -265,7 +266,7 @@ Partial Public Class Painter
                     ' The delay comes from the parent effect's timing, not from the source
                     ' behaviour.
                     .TriggerDelayTime = sourceEffect.Timing.TriggerDelayTime
-                    If .TriggerShape IsNot Nothing Then .TriggerShape = srcBeh.Timing.TriggerShape
+                    If srcBeh.Timing.TriggerShape IsNot Nothing Then .TriggerShape = srcBeh.Timing.TriggerShape
                 Catch ex As Exception
                 End Try
 
@@ -320,7 +321,7 @@ Partial Public Class Painter
                             trgBeh.PropertyEffect.From = srcBeh.PropertyEffect.From
                             trgBeh.PropertyEffect.To = srcBeh.PropertyEffect.To
                             With trgBeh.PropertyEffect.Points
-                                For j = 1 To .Count
+                                For j = 1 To srcBeh.PropertyEffect.Points.Count
                                     With .Add(j)
                                         .Formula = srcBeh.PropertyEffect.Points(j).Formula
                                         .Time = srcBeh.PropertyEffect.Points(j).Time
