@@ -179,7 +179,7 @@ Namespace Features
                                 newsld.Shapes.Item(sh.Index).Width *= scaleCoeff
                                 Centre(newsld.Shapes.Item(sh.Index))
                                 ' delete other shapes
-                                newsld.Shapes.Range(indsToDelete.ToArray).Delete()
+                                If indsToDelete.Count > 0 Then newsld.Shapes.Range(indsToDelete.ToArray).Delete()
                                 GalleryControl.RemoveGalleryTagFromSlide(newsld.Item(1))
                             Next
                         Next
@@ -197,8 +197,10 @@ Namespace Features
 
                 Catch ex As Exception
 #If DEBUG Then
-                    ' Outside DEBUG, exceptions are swallowed and only the summary is shown.
+                    ' Outside DEBUG, only the exception message is shown before the summary.
                     Call MsgBox(ex.ToString)
+#Else
+                    Call MsgBox(ex.Message, vbExclamation)
 #End If
                 Finally
                     ' The error block appears only when at least one counter is non-zero.
