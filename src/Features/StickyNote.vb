@@ -152,7 +152,7 @@ Namespace Features
 								' The callout extends 100 pt beside the note. Its begin point
 								' (left-side notes, site 4) or end point (right-side notes, site
 								' 2) is glued to the note, so it follows the note when moved.
-								Dim myConnector As NetOffice.PowerPointApi.Shape = appl.ActiveWindow.Selection.GetSelectedSlide(False).Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, intLeft, startTop, startLeft, stopTop)
+								Dim myConnector As NetOffice.PowerPointApi.Shape = appl.ActiveWindow.Selection.SlideRange(i).Shapes.AddConnector(MsoConnectorType.msoConnectorStraight, intLeft, startTop, startLeft, stopTop)
 
 								If My.Settings.StickyNotePositionLeft Then
 									myConnector.ConnectorFormat.BeginConnect(mySh, 4)
@@ -259,7 +259,7 @@ Namespace Features
 				Return False
 			ElseIf Math.Round(shpOnSlide.Left) >= Math.Round(left + width) Then
 				Return False
-			ElseIf Math.Round(shpOnSlide.Top + shpOnSlide.Height) > Math.Round(top) AndAlso Math.Round(shpOnSlide.Top + shpOnSlide.Height) < Math.Round(top + height) Then
+			ElseIf Math.Round(shpOnSlide.Top + shpOnSlide.Height) > Math.Round(top) Then
 				Return True
 			ElseIf Math.Round(shpOnSlide.Top) >= Math.Round(top) AndAlso Math.Round(shpOnSlide.Top) < Math.Round(top + height) Then
 				Return True
