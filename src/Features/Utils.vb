@@ -27,7 +27,7 @@ Namespace Features
                 End Sub
                 <Extension()>
                 Public Sub SetColor(cf As ColorFormat, csi As NetOffice.OfficeApi.Enums.MsoThemeColorSchemeIndex)
-                    cf.SchemeColor = csi
+                    cf.ObjectThemeColor = csi
                 End Sub
                 <System.Runtime.CompilerServices.Extension>
                 Public Sub SetColor(cf As ColorFormat, cd As ColorDef)
@@ -372,9 +372,10 @@ Namespace Features
                         _Brightness = tintIdx
                         _RGB = ColorHelper.GetThemeVariationRGBFromTheme(tcsi, tintIdx)
                         _Colour = ColorHelper.GetThemeColor(tcsi, tintIdx)
-                    ElseIf Not colorRGB = 0 Then
+                    ElseIf Not colorRGB = 0 OrElse color.IsEmpty Then
                         _RGB = colorRGB
-                        _Colour = ColorHelper.RGBToColor(Me.RGB)
+                        ' The number 0 is black, not a colour with alpha 0.
+                        _Colour = If(colorRGB = 0, Color.FromArgb(255, 0, 0, 0), ColorHelper.RGBToColor(Me.RGB))
                         _ThemeColorSchemeIndex = 0
                         _Brightness = 0
                     Else
@@ -399,8 +400,8 @@ Namespace Features
                 End Sub
 
                 ''' <summary>
-                ''' This overload never sets _IsSet, so an object built from an MsoThemeColorIndex
-                ''' stays IsEmpty and ToText returns an empty string.
+                ''' Like the scheme index overload, this marks the object set, so an object built
+                ''' from an MsoThemeColorIndex is not IsEmpty.
                 ''' </summary>
                 Private Sub SetAttributes(tci As NetOffice.OfficeApi.Enums.MsoThemeColorIndex, tintIdx As Integer)
                     If tci > 0 Then
@@ -409,11 +410,11 @@ Namespace Features
                         _RGB = ColorHelper.GetThemeVariationRGBFromTheme(tci, tintIdx)
                         _Colour = ColorHelper.GetThemeColor(tci, tintIdx)
                     End If
+                    _IsSet = True
                 End Sub
 
                 ''' <summary>
-                ''' Like the MsoThemeColorIndex overload, this never sets _IsSet, so the object
-                ''' stays IsEmpty.
+                ''' Like the MsoThemeColorIndex overload, this marks the object set.
                 ''' </summary>
                 Private Sub SetThemeAttributes(theme As NetOffice.OfficeApi.ThemeColorScheme, tci As NetOffice.OfficeApi.Enums.MsoThemeColorIndex, tintIdx As Integer)
                     If tci > 0 Then
@@ -422,6 +423,7 @@ Namespace Features
                         _RGB = ColorHelper.GetThemeVariationRGBFromTheme(theme, tci, tintIdx)
                         _Colour = ColorHelper.GetThemeColor(theme, tci, tintIdx)
                     End If
+                    _IsSet = True
                 End Sub
 
 
