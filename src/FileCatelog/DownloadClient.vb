@@ -16,9 +16,11 @@ Class DownloadClient
     End Sub
 
     Public Sub CancelFileAsync()
-        If Not httpClient.BaseAddress Is Nothing Then
+        If Not httpClient Is Nothing Then
             httpClient.CancelPendingRequests()
             httpClient.Dispose()
+            httpClient = New HttpClient()
+            httpClient.Timeout = TimeSpan.FromMinutes(30)
         End If
     End Sub
 
@@ -29,7 +31,7 @@ Class DownloadClient
     Public Async Function DownloadFileAsync(url As String, progress As IProgress(Of Double), token As CancellationToken, ByVal fileDirectoryPath As String) As Task
         ' ResponseHeadersRead lets the call return once headers arrive, so the body is streamed to
         ' disk rather than buffered in memory.
-        Using responseMessage As HttpResponseMessage = httpClient.GetAsync(url, HttpCompletionOption.ResponseHeadersRead).Result
+        Using responseMessage As HttpResponseMessage = Await httpClient.GetAsync(url, HttpCompletionOption.ResponseHeadersRead, token)
             responseMessage.EnsureSuccessStatusCode()
 
             ' A missing Content-Length becomes -1, which turns off percentage reporting.
@@ -45,7 +47,7 @@ Class DownloadClient
                     Dim isMoreToRead As Boolean = True
 
                     Do
-                        Dim count As Integer = Await readStream.ReadAsync(buffer, 0, buffer.Length)
+                        Dim count As Integer = Await readStream.ReadAsync(buffer, 0, buffer.Length, token)
                         If count = 0 Then
                             isMoreToRead = False
                             Continue Do
@@ -57,7 +59,7 @@ Class DownloadClient
                         ' This counts buffer reads, not bytes.
                         bytesRead += 1
 
-                        If (bytesRead Mod 2000 = 0) OrElse canReportProgress Then
+                        If canReportProgress Then
                             If Not isProcessCancel = True Then
                                 ' For example, 4096 of 8192 bytes reports 50.
                                 progress.Report(totalBytesRead * 1.0 / (contentLength * 1.0) * 100)
