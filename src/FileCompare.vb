@@ -1,5 +1,6 @@
 Option Compare Text
 
+Imports System.Globalization
 Imports System.IO
 Imports System.Runtime.InteropServices
 
@@ -34,7 +35,9 @@ Public Class FileCompare
         Implements IEqualityComparer(Of FileInfo).GetHashCode
         ' DirectoryName is left out of the hash, so same-named files of equal length in
         ' different folders share a hash and are told apart by Equals.
-        Return (fi.Name & fi.Length).GetHashCode()
+        Return CultureInfo.CurrentCulture.CompareInfo.GetHashCode(fi.Name,
+            CompareOptions.IgnoreCase Or CompareOptions.IgnoreKanaType Or CompareOptions.IgnoreWidth) Xor
+            fi.Length.GetHashCode()
 
     End Function
 
