@@ -892,7 +892,7 @@ Public Class FontReplacerVM
         Set(ByVal value As Boolean)
             CurrentSettings.InheritThemeFonts = value
             OnPropertyChanged("InheritThemeFonts")
-            OnPropertyChanged(CustomTitleFontName)
+            OnPropertyChanged("CustomTitleFontName")
             Settings.FontReplaceThemeFonts = value
         End Set
     End Property
