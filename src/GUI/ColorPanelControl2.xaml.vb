@@ -750,9 +750,11 @@ Public Class ColorPanelControl2
         Try
             If _editButton IsNot Nothing Then
                 CurrentPaletteGrid.Children.Remove(_editButton)
+                _editButton.Content = Nothing
             End If
             If _deleteButton IsNot Nothing Then
                 CurrentPaletteGrid.Children.Remove(_deleteButton)
+                _deleteButton.Content = Nothing
             End If
             _editButton = Nothing
             _deleteButton = Nothing
@@ -983,7 +985,8 @@ Public Class ColorPanelControl2
             _vertical = vertical
             If Not _vertical Then RefreshPalette()
         ElseIf vertical <> _vertical Then
-            RefreshPalette()
+            PaletteItemsControl.Items.Clear()
+            RefreshPalette(force:=True)
             _vertical = vertical
         End If
     End Sub
@@ -1088,6 +1091,7 @@ Public Class ColorPanelControl2
     ''' </summary>
     Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
         MyBase.OnMouseMove(e)
+        If e.LeftButton <> MouseButtonState.Pressed Then _mouseDownControl = Nothing
         If _mouseDownControl IsNot Nothing And Not IsEditMode Then
             If AllowDragDrop OrElse My.Settings.ColorToolbarChangeMouseCursorWhenDragDropOff Then
                 Dim data As New DataObject
@@ -1095,6 +1099,7 @@ Public Class ColorPanelControl2
                 ' The data is keyed by this control's type, so OnDragEnter and OnDrop accept only
                 ' drags from this class.
                 DragDrop.DoDragDrop(Me, data, DragDropEffects.Move)
+                _mouseDownControl = Nothing
             End If
         End If
     End Sub
