@@ -125,9 +125,10 @@ Namespace GUI
         End Sub
         ''' <summary>
         ''' ShowDialog blocks until the picker closes. SelectedColor then takes the shared RGB,
-        ''' which is the previous stored value if the picker stored none.
+        ''' which still holds the current color if the picker stored none.
         ''' </summary>
         Private Sub EyeDropperClick(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs)
+            RGB_Value(SelectedColor)
             Dim ColorPickr As New ColorPicker
             ColorPickr.ShowDialog()
             SelectedColor = RGB
