@@ -211,18 +211,16 @@ Namespace GUI
                     If .TintIndex <> -1 Then 'we can update based on the tint index
                         'get the brightness from the pic's rgb color in the ColorThemeBase value
                         Dim bri As Single = GetBrightnessFromColor(.SDColorThemeBase, .TintIndex)
-                        ' The Single is converted to Boolean here, so a computed brightness of 0
-                        ' counts as False. The base swatch then keeps its stored Brightness and
-                        ' never sets differentColor.
-                        If bri AndAlso bri <> .Brightness Then
-                            'get the color from the colorthemebase value 
-                            Dim actualColor As System.Drawing.Color = RGBToColorWithAlpha(GetThemeVariationFromRGB(.SDColorThemeBase.ToRGB, .TintIndex))
-                            Dim pcolor = .Color.ToDrawingColor
+                        'get the color from the colorthemebase value 
+                        Dim actualColor As System.Drawing.Color = RGBToColorWithAlpha(GetThemeVariationFromRGB(.SDColorThemeBase.ToRGB, .TintIndex))
+                        Dim pcolor = .Color.ToDrawingColor
 
-                            ' differentColor is raised only when the brightness had to change and
-                            ' the colour derived from the theme base no longer matches the stored
-                            ' colour by hex. Alpha is not compared.
-                            If actualColor.ToHex <> .Color.ToHex Then differentColor = True
+                        ' differentColor is raised when the colour derived from the theme base no
+                        ' longer matches the stored colour by hex. Alpha is not compared.
+                        If actualColor.ToHex <> .Color.ToHex Then differentColor = True
+                        ' The Single is converted to Boolean here, so a computed brightness of 0
+                        ' counts as False. The base swatch then keeps its stored Brightness.
+                        If bri AndAlso bri <> .Brightness Then
                             .Brightness = bri
                         End If
                         ' The name is rebuilt even when the brightness was already in line.
@@ -443,15 +441,15 @@ Namespace GUI
             End Sub
 
             ''' <summary>
-            ''' Writes the byte fields without switching modes. GetSDColor sees the new value at
-            ''' once, but GetWMColor, ToString and A to B keep returning __color while isColor is
-            ''' True.
+            ''' Writes the byte fields and leaves colour mode, so GetSDColor, GetWMColor, ToString
+            ''' and A to B all return the new value.
             ''' </summary>
             Public Sub SetColor(ByVal col As System.Drawing.Color)
                 _A = col.A
                 _R = col.R
                 _G = col.G
                 _B = col.B
+                isColor = False
             End Sub
 
             Public Function GetWMColor() As Color
@@ -735,7 +733,7 @@ Namespace GUI
                 Dim serializer As New Xml.Serialization.XmlSerializer(Me.GetType)
                 Dim palette As Palette2pt0
 
-                Using fs As New IO.FileStream(fromFile, IO.FileMode.Open)
+                Using fs As New IO.FileStream(fromFile, IO.FileMode.Open, IO.FileAccess.Read)
                     palette = CType(serializer.Deserialize(fs), Palette2pt0)
                 End Using
 
