@@ -68,7 +68,7 @@ Public Class TabUnderline_UNUSED
     ''' target's size unchanged.
     ''' </summary>
     Private Sub TargetControl_LayoutUpdated(sender As Object, e As EventArgs)
-        Dim target As FrameworkElement = TryCast(sender, FrameworkElement)
+        Dim target As FrameworkElement = TargetControl
         If target IsNot Nothing Then
             UpdateArrowPosition(target)
         End If
@@ -107,7 +107,8 @@ Public Class TabUnderline_UNUSED
 
                 ' With centre 50 and width 400 this gives "M 0,8 L 43.5,8 L 50,0 L 56.5,8 L
                 ' 400,8". Y grows downward, so the peak at y 0 points up.
-                Dim arrowData As String = String.Format("M 0,{0} L {1},{2} L {3},0 L {4},{5} L {6},{7}",
+                Dim arrowData As String = String.Format(System.Globalization.CultureInfo.InvariantCulture,
+                                                        "M 0,{0} L {1},{2} L {3},0 L {4},{5} L {6},{7}",
                                                         lineHeight, lineLeft, lineHeight,
                                                         targetCenterX, lineRight, lineHeight,
                                                         containerWidth, lineHeight)
