@@ -24,11 +24,26 @@ Public Class ToolboxNavigationView
         End If
     End Sub
 
+    Private _subscribedViewModel As ToolboxNavigationViewModel
+
     Private Sub ParentControl_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        DetachViewModel()
         Dim viewModel = TryCast(DataContext, ToolboxNavigationViewModel)
         If viewModel IsNot Nothing Then
             AddHandler viewModel.PropertyChanged, AddressOf OnViewModelPropertyChanged
+            _subscribedViewModel = viewModel
             UpdateTabLineTarget(viewModel.SelectedTargetName)
+        End If
+    End Sub
+
+    Private Sub ParentControl_Unloaded(sender As Object, e As RoutedEventArgs) Handles Me.Unloaded
+        DetachViewModel()
+    End Sub
+
+    Private Sub DetachViewModel()
+        If _subscribedViewModel IsNot Nothing Then
+            RemoveHandler _subscribedViewModel.PropertyChanged, AddressOf OnViewModelPropertyChanged
+            _subscribedViewModel = Nothing
         End If
     End Sub
 
