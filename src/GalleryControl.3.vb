@@ -135,7 +135,6 @@ Partial Public Class GalleryControl
                                             win.Close()
                                         End Using
                                     Else
-                                        .Close()
                                         If pres IsNot Nothing Then
                                             .Saved = MsoTriState.msoTrue
                                             .Close()
@@ -195,7 +194,7 @@ Partial Public Class GalleryControl
                         For countz = 1 To _application.Presentations.Count
                             If _application.Presentations(countz).FullName = CommonBL.shapesGalleryPathPPTFile Then
                                 CommonBL.MyMsgBox("The Shape Library presentation is open. " & vbCrLf & "It must be closed before you add new items.", MsgBoxStyle.Information, "", False, False)
-                                Exit For
+                                Exit Function
                             End If
                         Next
                     Catch
