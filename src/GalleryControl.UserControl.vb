@@ -277,8 +277,9 @@ Partial Public Class GalleryControl
     ''' <remarks></remarks>
     Public Sub SaveSelectionToGallery(selectionType As PpSelectionType, fileToAppend As String, iconType As String,
                                         imgFile As String, pName As String, Optional base64String As String = "")
+        Dim tempPresentation As NetOffice.PowerPointApi.Presentation = Nothing
         Try
-            Dim currentPresentation As NetOffice.PowerPointApi.Presentation, tempPresentation As NetOffice.PowerPointApi.Presentation
+            Dim currentPresentation As NetOffice.PowerPointApi.Presentation
 
             currentPresentation = _application.ActivePresentation
             Dim newSlide As NetOffice.PowerPointApi.Slide
@@ -346,6 +347,7 @@ Partial Public Class GalleryControl
                     newSlide.Tags.Add("QUAVEVAN_GALLERY_IMAGE", sc)
                     tempPresentation.SaveAs(temp)
                     tempPresentation.Close()
+                    tempPresentation = Nothing
                     FastCopySlide(temp, fileToAppend, 0, True)
 
                 Case Else
@@ -380,6 +382,14 @@ Partial Public Class GalleryControl
             End If
         Catch ex As Exception
             SaveLog("ERROR", LogType.LogError, ex.ToString, False)
+            If tempPresentation IsNot Nothing Then
+                Try
+                    tempPresentation.Close()
+                Catch closeEx As Exception
+                    SaveLog("ERROR", LogType.LogError, closeEx.ToString, False)
+                End Try
+                tempPresentation = Nothing
+            End If
         End Try
     End Sub
 
@@ -461,7 +471,7 @@ Partial Public Class GalleryControl
             PresentationBuilder.BuildPresentation(sources, destPresentation)
 
             ' update the timestamp on the shape/slide file so it refreshes in the gallery (which watches the file timestamp on disk)
-            UpdateFileTimestamp(sourcePresentation)
+            UpdateFileTimestamp(destPresentation)
 
         Catch ex As Exception
             SaveLog("ERROR", LogType.LogError, ex.ToString, False)
