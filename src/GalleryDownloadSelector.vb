@@ -56,10 +56,11 @@ Partial Public Class GalleryDownloadSelector : Inherits Common.DefaultDialog
         ' Distinguish between "Add", "Update" and "Both"
         ' Then re-add to listbox
 
-        DownloadCheckedListBox.galleryDictionary = DownloadGallery.ShowGalleries(mode)
+        Dim galleries = DownloadGallery.ShowGalleries(mode)
 
         ' A Nothing result keeps the previous items and checks in the list.
-        If DownloadCheckedListBox.galleryDictionary IsNot Nothing Then
+        If galleries IsNot Nothing Then
+            DownloadCheckedListBox.galleryDictionary = galleries
 
             DownloadCheckedListBox.Items.Clear()
 
