@@ -122,7 +122,7 @@ Imports QuaveVan.Common
         ' Height shared by both lists, from the top of the team list down to the button row less
         ' the button gap.
         Dim totalHeight = BtnOK.Top - CommonBL.ButtonGap - CheckedListBox.Top
-        If PPTCheckedListBox.Items.Count = 1 Then
+        If PPTCheckedListBox.Items.Count <= 1 Then
             PPTCheckedListBox.Visible = False
             PPTLabel.Visible = False
             CheckedListBox.Height = totalHeight
@@ -199,6 +199,10 @@ Imports QuaveVan.Common
     End Sub
 
     Private Sub AllDownloadsCompleted(sender As Object, e As EventArgs)
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New EventHandler(AddressOf AllDownloadsCompleted), sender, e)
+            Return
+        End If
 
         LoadGalleries()
         RefreshGalleryList()
