@@ -44,7 +44,7 @@ Public Class FullItemSquareSizeConverter
             maxAllowedSize = (availableHeight - 20) / rows
         End If
 
-        Return maxAllowedSize
+        Return Math.Max(0, maxAllowedSize)
     End Function
 
     Public Function ConvertBack(value As Object, targetTypes() As Type, parameter As Object, culture As CultureInfo) As Object() Implements IMultiValueConverter.ConvertBack
