@@ -43,8 +43,11 @@ Partial Public Class Hotkeys
                                 smallIcon = DirectCast(My.Resources.ResourceManager.GetObject(name & "Print"), Bitmap)
                             End If
 
-                            smallIcon = ColorizedIcon(shortcut.Key, smallIcon)
+                            Dim sourceIcon = smallIcon
+                            smallIcon = ColorizedIcon(shortcut.Key, sourceIcon)
+                            sourceIcon.Dispose()
                         Catch ex As Exception
+                            CommonBL.SaveLog("ERROR", LogType.LogError, "Colorize icon: " & name & " " & ex.ToString, False)
                         End Try
 
                     Case Else
@@ -72,6 +75,8 @@ Partial Public Class Hotkeys
                         destImage.Save(location, System.Drawing.Imaging.ImageFormat.Png)
 
                     End Using
+                    ' Only the colour icons are this loop's own bitmaps; the others may be shared.
+                    If name = "ColorFill" OrElse name = "ColorOutline" OrElse name = "ColorFont" Then smallIcon.Dispose()
                 End If
 
             Catch ex As Exception
@@ -82,7 +87,7 @@ Partial Public Class Hotkeys
         Dim otherImages() As String = {"ppt_logo_at200_transp_bg", "ColorFill", "ColorFont", "ColorOutline"}
         For Each currentImage In otherImages
             Try
-                Dim smallIcon As Bitmap = DirectCast(My.Resources.ResourceManager.GetObject(currentImage), Bitmap)
+                Using smallIcon As Bitmap = DirectCast(My.Resources.ResourceManager.GetObject(currentImage), Bitmap)
                 CommonBL.SaveLog("DEBUG", LogType.LogError, currentImage, False)
 
                 ' These images keep their own size rather than 32 pixels. A missing resource
@@ -95,7 +100,7 @@ Partial Public Class Hotkeys
                     location = GetLocation(currentImage)
                     destImage.Save(location, System.Drawing.Imaging.ImageFormat.Png)
                 End Using
-                smallIcon = Nothing
+                End Using
             Catch ex As Exception
                 CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
             End Try
