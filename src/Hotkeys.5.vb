@@ -274,17 +274,37 @@ Partial Public Class Hotkeys
             Hotkeys.Add(New Shortcut(True, False, True, Keys.B, "ColorFont", False, New QuaveVan.GUI.ChangeColorInfo(GUI.ChangeColorInfoType.Font, New QuaveVan.GUI.PaletteItem("Black", GUI.PaletteItemType.Standard, QuaveVan.ColorTaskpane.BL.Toolkit.GetColorFromRgb(CByte(0), CByte(0), CByte(0)), False, False))), , , IsDefaultShortcuts)
     End Sub
 
+    Private Shared exportHotkeysPending As Boolean
+    Private Shared exportHotkeysCompletedHooked As Boolean
+    Private Shared ReadOnly exportHotkeysLock As New Object
+
     Friend Shared Sub ExportAsync()
-        ' A call while an export is running only requests cancellation of that run. It does not
-        ' queue a new one, so the caller has to call again to save the current state.
-        If BackgroundWorkerHotkeys.IsBusy Then
-            ' BackgroundWorker.CancelAsync throws InvalidOperationException unless
-            ' WorkerSupportsCancellation is True, so the flag must be set before the cancel.
-            BackgroundWorkerHotkeys.WorkerSupportsCancellation = True
-            BackgroundWorkerHotkeys.CancelAsync()
-        Else
-            BackgroundWorkerHotkeys.RunWorkerAsync()
-        End If
+        ' A call while an export is running requests cancellation of that run and queues a new
+        ' one, which starts when the running export completes.
+        SyncLock exportHotkeysLock
+            If Not exportHotkeysCompletedHooked Then
+                AddHandler BackgroundWorkerHotkeys.RunWorkerCompleted, AddressOf BackgroundWorkerShortcuts_RunWorkerCompleted
+                exportHotkeysCompletedHooked = True
+            End If
+            If BackgroundWorkerHotkeys.IsBusy Then
+                ' BackgroundWorker.CancelAsync throws InvalidOperationException unless
+                ' WorkerSupportsCancellation is True, so the flag must be set before the cancel.
+                BackgroundWorkerHotkeys.WorkerSupportsCancellation = True
+                BackgroundWorkerHotkeys.CancelAsync()
+                exportHotkeysPending = True
+            Else
+                BackgroundWorkerHotkeys.RunWorkerAsync()
+            End If
+        End SyncLock
+    End Sub
+
+    Private Shared Sub BackgroundWorkerShortcuts_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        SyncLock exportHotkeysLock
+            If exportHotkeysPending AndAlso Not BackgroundWorkerHotkeys.IsBusy Then
+                exportHotkeysPending = False
+                BackgroundWorkerHotkeys.RunWorkerAsync()
+            End If
+        End SyncLock
     End Sub
     ''' <summary>
     ''' This runs on a thread pool thread, not the UI thread.
@@ -314,16 +334,17 @@ Partial Public Class Hotkeys
     Friend Shared Sub Load()
         Try
             Dim myShortcuts As New Shortcuts
-            ' Both dictionaries are emptied before the stored text is read, so if deserializing
-            ' throws, the add-in is left with no shortcuts at all rather than the previous set.
-            shortcutsByAction.Clear()
-            shortcutsByKeyCode.Clear()
+            ' Both dictionaries are emptied only after the stored text has been read, so if
+            ' deserializing throws or yields nothing, the previous set stays in place.
             Dim importedShortcuts As Shortcuts = DeserializeShortcutsFromString(My.Settings.shortcutsAsXML)
             Dim str As String = My.Settings.shortcutsAsXML
-            MyMsgBox(str, MsgBoxStyle.Information)
-            ' The imported dictionaries are used as they are, not copied.
-            shortcutsByAction = importedShortcuts.Action
-            shortcutsByKeyCode = importedShortcuts.KeyCode
+            If importedShortcuts IsNot Nothing AndAlso importedShortcuts.Action IsNot Nothing AndAlso importedShortcuts.KeyCode IsNot Nothing Then
+                shortcutsByAction.Clear()
+                shortcutsByKeyCode.Clear()
+                ' The imported dictionaries are used as they are, not copied.
+                shortcutsByAction = importedShortcuts.Action
+                shortcutsByKeyCode = importedShortcuts.KeyCode
+            End If
         Catch ex As Exception
             CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString)
         End Try
