@@ -32,7 +32,8 @@ Partial Public Class Hotkeys
                 My.Computer.FileSystem.MoveFile(ShortcutConfigFileFullPath, backupFN)
             End If
         Catch ex As Exception
-
+            CommonBL.SaveLog("ERROR", LogType.LogError, "Reseting shortcuts - backup failed. " & ex.ToString, False)
+            Return
         End Try
 
         ' The in-memory maps are cleared only after the file has been moved aside.
@@ -114,13 +115,16 @@ Partial Public Class Hotkeys
 
         ' This stays 0 when mapKey is False, so the error logs below then show 0.
         Dim KeyCode As Integer = Nothing
+        Dim actionKey As String = sc.Action
+        If sc.Action = "ColorFill" OrElse sc.Action = "ColorFont" OrElse sc.Action = "ColorOutline" Then actionKey &= GetColorCode(sc.ColorTag)
         Try
             If mapKey Then
                 KeyCode = GetKeyComboCodeAltCtrlShift(sc.Alt, sc.Ctrl, sc.Shift, sc.IndividualKey)
                 ' The action's previous key is released first, so rebinding an action never leaves
                 ' its old combo live.
-                If shortcutsByAction.ContainsKey(sc.Action) Then
-                    RemoveShortcut(shortcutsByAction(sc.Action).KeyCode)
+                If shortcutsByAction.ContainsKey(actionKey) Then
+                    RemoveShortcut(shortcutsByAction(actionKey).KeyCode)
+                    If Not actionKey = sc.Action Then shortcutsByAction.Remove(actionKey)
                 End If
                 ' Whatever other action held this combo loses it. That action keeps its entry in
                 ' shortcutsByAction, but unmapped.
@@ -130,8 +134,8 @@ Partial Public Class Hotkeys
             Select Case sc.Action
                 Case "ColorFill", "ColorFont", "ColorOutline"
                     ' The colour code suffix lets several colour shortcuts share one action name.
-                    ' A repeated suffix makes Add throw ArgumentException, which is logged below
-                    ' and returns False.
+                    ' Without mapKey, a repeated suffix makes Add throw ArgumentException, which is
+                    ' logged below and returns False.
                     shortcutsByAction.Add(sc.Action & GetColorCode(sc.ColorTag), sc)
                 Case Else
                     ' And evaluates both sides. An existing entry is kept only when
@@ -327,7 +331,7 @@ Partial Public Class Hotkeys
                     Dim description As String = ""
                     description = shortcutsByAction(name).KeyComboDescription
                     If Not description = "" Then
-                        If currentDesc.Contains(vbCrLf & vbCrLf) Then
+                        If currentDesc IsNot Nothing AndAlso currentDesc.Contains(vbCrLf & vbCrLf) Then
                             Dim longy As New Regex(vbCrLf & vbCrLf)
                             ' The combo is inserted before the first blank line, so "Align
                             ' Left\r\n\r\nbody" becomes "Align Left   (Ctrl+Shift+L)\r\n\r\nbody".
