@@ -114,11 +114,13 @@ Partial Public Class Hotkeys
                 ' Under Option Compare Text, Nothing equals an empty string, so the file counts as
                 ' valid only when the handler appended no message.
                 If validationErrors = Nothing Then
-                    ' The current config is renamed to a timestamped backup before the imported
+                    ' Any current config is renamed to a timestamped backup before the imported
                     ' XML replaces it. Spaces and colons in the timestamp are replaced by
                     ' underscores.
-                    My.Computer.FileSystem.MoveFile(ShortcutConfigFileFullPath, ShortcutConfigFileFullPath & Now().ToString("u").Replace(":", "_").Replace(" ", "_"))
-                    WriteDebugSettingsIssue(String.Format("ImportShortcutsFromFile MoveFile {0}", ShortcutConfigFileFullPath & Now().ToString("u").Replace(":", "_").Replace(" ", "_")))
+                    If System.IO.File.Exists(ShortcutConfigFileFullPath) Then
+                        My.Computer.FileSystem.MoveFile(ShortcutConfigFileFullPath, ShortcutConfigFileFullPath & Now().ToString("u").Replace(":", "_").Replace(" ", "_"))
+                        WriteDebugSettingsIssue(String.Format("ImportShortcutsFromFile MoveFile {0}", ShortcutConfigFileFullPath & Now().ToString("u").Replace(":", "_").Replace(" ", "_")))
+                    End If
                     File.WriteAllText(ShortcutConfigFileFullPath, strXml)
                     WriteDebugSettingsIssue(String.Format("ImportShortcutsFromFile {0} to {1}", scFile, ShortcutConfigFileFullPath))
                 Else
