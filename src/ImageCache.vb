@@ -64,12 +64,12 @@ Public Class ImageCache
 
     Public Function GetImage(key As String, Optional newColor As Color = Nothing) As Image
 
-        If Not _cache.ContainsKey(key) OrElse _cache.Item(key) Is Nothing Then
-            Dim placeholder = CreateImagePlaceholder(key, newColor:=newColor)
-            _cache(key) = placeholder
+        Dim cacheKey = GetImageKeyFromName(key)
+        If Not _cache.ContainsKey(cacheKey) OrElse _cache.Item(cacheKey) Is Nothing Then
+            Return CreateImagePlaceholder(key, newColor:=newColor)
         End If
 
-        Return _cache(key)
+        Return _cache(cacheKey)
     End Function
     Default Public ReadOnly Property Item(key As String) As Image
         Get
@@ -93,13 +93,13 @@ Public Class ImageCache
             Return
         End If
 
-        _cache.Item(key).Dispose()
+        _cache.Item(key)?.Dispose()
         _cache.Remove(key)
     End Sub
     Public Sub ClearCache()
 
         For Each cacheItem As Image In _cache.Values
-            cacheItem.Dispose()
+            cacheItem?.Dispose()
         Next
 
         _cache.Clear()
@@ -118,6 +118,7 @@ Public Class ImageCache
 
             If Not image Is Nothing Then
                 Dim themeColor = OfficeThemeColor.CurrentTheme
+                Dim sourceImage = image
 
                 ' Grey 121,121,121 is recoloured to suit the theme. For Black it becomes white,
                 ' and pixels of exactly 254,254,254 are then made transparent.
@@ -134,7 +135,9 @@ Public Class ImageCache
                 ' colour given and either the setting on or alwaysColor set.
                 If newColor <> Color.Empty Then
                     If My.Settings.ShapeFormatColouriseGroups OrElse alwaysColor Then
-                        image = RemapColor(image, If(oldColor <> Color.Empty, oldColor, ColorPalette2016Swap), newColor)
+                        Dim themedImage = image
+                        image = RemapColor(themedImage, If(oldColor <> Color.Empty, oldColor, ColorPalette2016Swap), newColor)
+                        If image IsNot themedImage AndAlso themedImage IsNot sourceImage Then themedImage.Dispose()
                     End If
                 End If
 
@@ -168,14 +171,16 @@ Public Class ImageCache
                 ' A fully transparent target goes through MakeTransparent instead of a remap
                 ' table.
                 If newColor.A = 0 Then
-                    Dim gifImageCopy As New Bitmap(image)
-                    gifImageCopy.MakeTransparent(oldColor)
-                    g.DrawImage(gifImageCopy, 0, 0, imageWidth, imageHeight)
+                    Using gifImageCopy As New Bitmap(image)
+                        gifImageCopy.MakeTransparent(oldColor)
+                        g.DrawImage(gifImageCopy, 0, 0, imageWidth, imageHeight)
+                    End Using
                 Else
-                    Dim remapper As New Imaging.ImageAttributes()
-                    Dim remapTable = {New Imaging.ColorMap() With {.OldColor = oldColor, .NewColor = newColor}}
-                    remapper.SetRemapTable(remapTable, Imaging.ColorAdjustType.[Default])
-                    g.DrawImage(image, New Rectangle(0, 0, imageWidth, imageHeight), 0, 0, imageWidth, imageHeight, GraphicsUnit.Pixel, remapper)
+                    Using remapper As New Imaging.ImageAttributes()
+                        Dim remapTable = {New Imaging.ColorMap() With {.OldColor = oldColor, .NewColor = newColor}}
+                        remapper.SetRemapTable(remapTable, Imaging.ColorAdjustType.[Default])
+                        g.DrawImage(image, New Rectangle(0, 0, imageWidth, imageHeight), 0, 0, imageWidth, imageHeight, GraphicsUnit.Pixel, remapper)
+                    End Using
                 End If
 
                 ' This runs after the remap, so a colour produced by the remap can also be made
@@ -183,10 +188,11 @@ Public Class ImageCache
                 If transparentColor.HasValue Then
                     'NOTE: 
                     'need to copy of original image as we cant reuse them elsewhere otherwise 
-                    Dim gifImageCopy As New Bitmap(gifImage)
-                    gifImageCopy.MakeTransparent(transparentColor.Value)
-                    g.Clear(Color.Transparent)
-                    g.DrawImage(gifImageCopy, 0, 0, imageWidth, imageHeight)
+                    Using gifImageCopy As New Bitmap(gifImage)
+                        gifImageCopy.MakeTransparent(transparentColor.Value)
+                        g.Clear(Color.Transparent)
+                        g.DrawImage(gifImageCopy, 0, 0, imageWidth, imageHeight)
+                    End Using
                 End If
 
             End Using
@@ -209,6 +215,7 @@ Public Class ImageCache
         ' would throw.
         For Each key In _cache.Keys.ToList()
             If key.StartsWithAny(namePrefix) Then
+                _cache(key)?.Dispose()
                 _cache.Remove(key)
             End If
         Next
