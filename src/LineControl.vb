@@ -44,9 +44,13 @@ Partial Public Class LineControl
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         ' An empty colour falls back to the light default.
         Dim l = New Pen(If(BorderColor.IsEmpty, defaultLineColor, BorderColor))
-        ' Height and Padding are the shadowed members, so the line sits at y = Height - 1 (2 by
-        ' default), not at the control's real bottom edge.
-        e.Graphics.DrawLine(l, New Point(Padding.Left, Height - 1), New Point(Me.Width, Height - 1))
+        ' Height and Padding are the shadowed members, so a horizontal line sits at y = Height - 1 (2 by
+        ' default), not at the control's real bottom edge; a vertical line sits at x = Height - 1.
+        If Horizontal Then
+            e.Graphics.DrawLine(l, New Point(Padding.Left, Height - 1), New Point(Me.Width, Height - 1))
+        Else
+            e.Graphics.DrawLine(l, New Point(Height - 1, Padding.Top), New Point(Height - 1, MyBase.Height))
+        End If
         l.Dispose()
     End Sub
 
