@@ -109,8 +109,8 @@ Public Class LineInspector
 
             res.X1 = src.Left  ' Top left of the non-rotated shape
             res.Y1 = src.Top
-            res.X2 = src.Width   ' width of the non-rotated shape
-            res.Y2 = src.Height ' height of the non-rotated shape
+            res.X2 = src.Left + src.Width   ' right of the non-rotated shape
+            res.Y2 = src.Top + src.Height ' bottom of the non-rotated shape
 
             ' === 7) Map hot corner -> Flip / Rotate (non-uniform spec) ===
             Select Case hotCorner
