@@ -15,12 +15,16 @@ Class MSAAHelper
             iChildCount = 0
         End Try
         ' With a count of 0 this makes an empty array, so callers loop zero times.
+        Dim rawChildren(iChildCount - 1) As Object
         Dim children(iChildCount - 1) As IAccessible
         Dim iObtained As Integer = 0
         If (iChildCount <> 0) Then
-            ' The HRESULT is ignored. Slots past iObtained stay Nothing, and callers rely on their
-            ' Try blocks to skip them.
-            NativeMethods.AccessibleChildren(accContainer, 0, iChildCount, children, iObtained)
+            ' The HRESULT is ignored. Slots past iObtained and simple elements reported as child ids
+            ' stay Nothing, and callers rely on their Try blocks to skip them.
+            NativeMethods.AccessibleChildren(accContainer, 0, iChildCount, rawChildren, iObtained)
+            For i As Integer = 0 To iObtained - 1
+                children(i) = TryCast(rawChildren(i), IAccessible)
+            Next
         End If
         Return children
     End Function
