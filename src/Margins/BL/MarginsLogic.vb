@@ -99,6 +99,10 @@ Public Class MarginsLogic
             g.DrawString(MarginsLogic.FormatSize(margins.Bottom), ftRegular, BlackBrush, 245 * scale, 36 * scale, sfRight)
         End Using
 
+        ftTitle.Dispose()
+        ftRegular.Dispose()
+        sfRight.Dispose()
+
         Return result
     End Function
 
