@@ -146,6 +146,8 @@ Public NotInheritable Class MemoryLogger
                     })
                 Catch
                     ' Ignore individual process access issues
+                Finally
+                    p.Dispose()
                 End Try
             Next
 
