@@ -64,11 +64,12 @@ Public Class MessageFilter
     Protected Overridable Sub Dispose(disposing As Boolean)
         If Not m_disposedValue Then
             Try
-                ' Passing Nothing removes this filter from the thread. m_disposedValue is set only
+                ' Passing the saved filter puts it back in place of this one. m_disposedValue is set only
                 ' after this succeeds, so a failed attempt leaves a later Dispose free to try
                 ' again.
-                Marshal.ThrowExceptionForHR(CoRegisterMessageFilter(Nothing,
-                   m_oldFilter))
+                Dim previous As IOleMessageFilter = Nothing
+                Marshal.ThrowExceptionForHR(CoRegisterMessageFilter(m_oldFilter,
+                   previous))
                 m_disposedValue = True
             Catch ex As InvalidCastException
             Catch ex As Exception
