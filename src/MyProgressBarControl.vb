@@ -50,7 +50,7 @@ Class MyProgressBarControl
         ' Rebuilding from R, G and B makes ToOle return a plain 0x00BBGGRR value rather than a
         ' system colour index. For example, RGB(255, 128, 0) gives &H80FF, which is 33023.
         Dim ConvertedColor As Integer = Convert.ToInt32(ColorTranslator.ToOle(Color.FromArgb(r, g, b)).ToString())
-        SendMessage(CommonBL.GetActiveWindowHwnd(), PBM_SETBKCOLOR, 0, ConvertedColor)
+        SendMessage(Me.Handle.ToInt32(), PBM_SETBKCOLOR, 0, ConvertedColor)
     End Sub
 
     Public Sub SetProgressForeColor(ByVal c As Color)
@@ -58,7 +58,7 @@ Class MyProgressBarControl
         Dim g As Integer = Convert.ToInt32(c.G.ToString)
         Dim b As Integer = Convert.ToInt32(c.B.ToString)
         Dim ConvertedColor As Integer = Convert.ToInt32(ColorTranslator.ToOle(Color.FromArgb(r, g, b)).ToString())
-        SendMessage(CommonBL.GetActiveWindowHwnd(), PBM_SETBARCOLOR, 0, ConvertedColor)
+        SendMessage(Me.Handle.ToInt32(), PBM_SETBARCOLOR, 0, ConvertedColor)
     End Sub
 
 End Class
