@@ -106,6 +106,7 @@ Imports System.Windows.Interop
             Me.Hide()
         Catch ex As Exception
             Call CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
+            MessageBox.Show(Me, "The download of the new version of " & CommonBL.ProductName & " could not be started.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Hide()
         End Try
 
