@@ -363,7 +363,7 @@ Partial Public Class PTRibbon
 
     ''' <summary>
     ''' Format priority is XML Spreadsheet (read as tab-separated text), then CSV, then HTML, then
-    ''' plain text. Any exception is swallowed, and the rows parsed so far are returned, possibly
+    ''' plain text. Any exception is logged and swallowed, and the rows parsed so far are returned, possibly
     ''' none. The caller does nothing when there are no rows.
     ''' </summary>
     Protected Friend Function GetClipboardData(ByVal textSeparator As String) As DataTable
@@ -415,29 +415,29 @@ Partial Public Class PTRibbon
                 If formatClipboard = System.Windows.Forms.DataFormats.CommaSeparatedValue Then
                     Using s As New StreamReader(CType(iData.GetData(formatClipboard), System.IO.Stream))
 
-                        ' Peek returns -1 at the end of the stream. Each line is parsed by its own
-                        ' parser.
-                        While s.Peek() > 0
-                            Using sr As New StringReader(s.ReadLine())
-                                Using r As Microsoft.VisualBasic.FileIO.TextFieldParser =
-                                          New Microsoft.VisualBasic.FileIO.TextFieldParser(sr)
-                                    r.TextFieldType = FileIO.FieldType.Delimited
-                                    r.Delimiters = New String() {delimiter}
-                                    r.HasFieldsEnclosedInQuotes = hasfieldsInQuotes
+                        ' Trailing null characters of the stream are removed. One parser reads the
+                        ' whole text, so quoted cells may span lines.
+                        Using sr As New StringReader(s.ReadToEnd().TrimEnd(ChrW(0)))
+                            Using r As Microsoft.VisualBasic.FileIO.TextFieldParser =
+                                      New Microsoft.VisualBasic.FileIO.TextFieldParser(sr)
+                                r.TextFieldType = FileIO.FieldType.Delimited
+                                r.Delimiters = New String() {delimiter}
+                                r.HasFieldsEnclosedInQuotes = hasfieldsInQuotes
+                                While Not r.EndOfData
                                     Dim currentRow() As String = r.ReadFields
 
                                     'Loop through all fields in the current row
+                                    If currentRow IsNot Nothing Then
+                                        For currentColumn = clipboardDt.Columns.Count + 1 To currentRow.Length
+                                            clipboardDt.Columns _
+                                                .Add(New DataColumn("Column_" & currentColumn, GetType(String)))
 
-                                    For currentColumn = clipboardDt.Columns.Count + 1 To currentRow.Length
-                                        clipboardDt.Columns _
-                                            .Add(New DataColumn("Column_" & currentColumn, GetType(String)))
-
-                                    Next
-                                    clipboardDt.Rows.Add(currentRow)
-
-                                End Using
+                                        Next
+                                        clipboardDt.Rows.Add(currentRow)
+                                    End If
+                                End While
                             End Using
-                        End While
+                        End Using
                         s.Close()
 
                     End Using
@@ -506,7 +506,7 @@ Partial Public Class PTRibbon
                     Dim tableMatch As Match = Regex.Match(dataTableString, pattern, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
 
                     ' Only the first <table> in the HTML fragment is used. The column count comes
-                    ' from its first row.
+                    ' from its widest row.
                     If tableMatch.Success Then
                         ' The extracted table content is stored in the first capture group.
                         Dim tableContent As String = tableMatch.Groups(1).Value
@@ -529,8 +529,8 @@ Partial Public Class PTRibbon
                             Dim cellMatches As MatchCollection = Regex.Matches(rowContent, cellPattern, RegexOptions.IgnoreCase Or RegexOptions.Singleline)
 
                             ' Add columns to the DataTable if they don't exist
-                            If clipboardDt.Columns.Count = 0 Then
-                                For j = 0 To cellMatches.Count - 1
+                            If clipboardDt.Columns.Count < cellMatches.Count Then
+                                For j = clipboardDt.Columns.Count To cellMatches.Count - 1
                                     clipboardDt.Columns.Add(String.Format("Column_{0}", j + 1), GetType(String))
                                 Next
                             End If
@@ -540,7 +540,7 @@ Partial Public Class PTRibbon
                             ' Loop through each matched cell and add the value to the DataTable
                             For j = 0 To cellMatches.Count - 1
                                 ' The cell content is stored in the first capture group.
-                                Dim cellValue As String = Regex.Replace(cellMatches(j).Groups(1).Value, "<[^>]*>", "")
+                                Dim cellValue As String = System.Net.WebUtility.HtmlDecode(Regex.Replace(cellMatches(j).Groups(1).Value, "<[^>]*>", ""))
 
                                 ' Set the cell value in the DataTable
                                 newRow(j) = cellValue
@@ -555,7 +555,7 @@ Partial Public Class PTRibbon
             End If
 
         Catch ex As Exception
-
+            SaveLog("ERROR", LogType.LogError, ex.ToString(), False)
         End Try
         Return clipboardDt
     End Function
@@ -611,19 +611,27 @@ Partial Public Class PTRibbon
             If (is64bitOfficeEnvironment) Then
                 SendMailOutlook(filename, subject, toName, body)
             Else
-                SendMailMAPI(filename, subject, toName, body)
+                If CStr(SendMailMAPI(filename, subject, toName, body)) <> "" Then
+                    SendMailOutlook(filename, subject, toName, body)
+                End If
             End If
         ElseIf sendMode = "outlook" Then
             SendMailOutlook(filename, subject, toName, body)
         ElseIf sendMode = "mapi" Then
-            SendMailMAPI(filename, subject, toName, body)
+            Dim mapiError As String = CStr(SendMailMAPI(filename, subject, toName, body))
+            If mapiError <> "" Then
+                MyMsgBox(mapiError, MsgBoxStyle.Exclamation, "", False, False)
+            End If
         ElseIf sendMode = "mailto" Then
             ' "mailto" is used only without an attachment. With a file, the mail goes through
             ' MAPI.
             If filename = "" Then
                 SendMailMailto(filename, subject, toName, body)
             Else
-                SendMailMAPI(filename, subject, toName, body)
+                Dim mapiError As String = CStr(SendMailMAPI(filename, subject, toName, body))
+                If mapiError <> "" Then
+                    MyMsgBox(mapiError, MsgBoxStyle.Exclamation, "", False, False)
+                End If
             End If
         End If
 
@@ -633,9 +641,9 @@ Partial Public Class PTRibbon
         Dim myMAPI = New MAPI
         If filename <> "" Then myMAPI.AddAttachment(filename)
         If toName <> "" Then myMAPI.AddRecipientTo(toName)
-        ' A result above 0 means failure. The last MAPI error text is returned in that case, and
-        ' an empty string on success.
-        If myMAPI.SendMailPopup(subject, body) > 0 Then
+        ' A result above 1 means failure (1 is the user's cancel). The last MAPI error text is
+        ' returned in that case, and an empty string on success or cancel.
+        If myMAPI.SendMailPopup(subject, body) > 1 Then
             Return myMAPI.GetLastError
         Else
             Return String.Empty
@@ -647,7 +655,7 @@ Partial Public Class PTRibbon
         body = CommonBL.StripHTML(body)
 
         system.diagnostics.process.start(String.Format("mailto:{0}?subject={1}&body={2}{3}", _
-            toName, subject, body, If(filename<>"", "&attachment=""" & filename.Replace(" ", "%20") & """","")))
+            toName, Uri.EscapeDataString(subject), Uri.EscapeDataString(body), If(filename<>"", "&attachment=""" & filename.Replace(" ", "%20") & """","")))
 
 
     End Sub
