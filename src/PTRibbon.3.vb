@@ -377,7 +377,11 @@ Partial Public Class PTRibbon
                 tempPres.Save()
                 tempPres.Close()
             Catch ex As Exception
-                app.ActiveWindow.Selection.ShapeRange.Copy()
+                Try
+                    app.ActiveWindow.Selection.ShapeRange.Copy()
+                Catch copyEx As Exception
+                    CommonBL.SaveLog("ERROR", LogType.LogError, copyEx.ToString, False)
+                End Try
                 ' The copy is marked as saved so Close does not prompt about unsaved changes.
                 tempPres.Saved = NetOffice.OfficeApi.Enums.MsoTriState.msoTrue
                 tempPres.Close()
