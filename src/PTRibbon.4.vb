@@ -626,7 +626,7 @@ Partial Public Class PTRibbon
 
                     If tShape.IsShapeType(NetOffice.OfficeApi.Enums.MsoShapeType.msoPlaceholder) _
                     AndAlso tShape.PlaceholderFormat.Type = PpPlaceholderType.ppPlaceholderBody _
-                    AndAlso tShape.Parent Is wn.View.Slide.NotesPage Then
+                    AndAlso tShape.Parent.UnderlyingObject Is wn.View.Slide.NotesPage.Item(1).UnderlyingObject Then
 
                         Return
                     End If

@@ -10,6 +10,13 @@ Namespace NetOffice
         ''' <summary>The object this one belongs to (a shape's slide, a format's shape, ...).</summary>
         Public Property ParentObject As Object
 
+        ''' <summary>The object itself: there is no COM proxy beneath a stand-in object.</summary>
+        Public ReadOnly Property UnderlyingObject As Object
+            Get
+                Return Me
+            End Get
+        End Property
+
         Public ReadOnly Property IsDisposed As Boolean
             Get
                 Return _disposed
