@@ -48,10 +48,12 @@ Partial Public Class PTRibbon
                         'rename old file
                         If My.Computer.FileSystem.FileExists(oldPath) Then
                             RenameFile(oldPath, CommonBL.MasterDLLFolder & "\" & oldNew)
+                            If My.Computer.FileSystem.FileExists(oldPath) Then OK = False : Exit While
                         End If
                         'then move the new one to the old filename
                         If My.Computer.FileSystem.FileExists(newPath) Then
                             RenameFile(newPath, CommonBL.MasterDLLFolder & "\" & proccFile.Key)
+                            If My.Computer.FileSystem.FileExists(newPath) Then OK = False : Exit While
                         Else
                             OK = False : Exit While
                         End If
@@ -64,10 +66,12 @@ Partial Public Class PTRibbon
                     CleanOldVersions(filelist, CommonBL.MasterDLLFolder, NewProcessed)
                 Else
                     UpdateFailedRetries()
+                    UndoCopy(filelist, CommonBL.MasterDLLFolder, NewProcessed)
                 End If
             Catch ex As WebException
                 CommonBL.SaveLog("DEBUG", LogType.Config, "InlineDownloadAndUpgrade:" & ex.ToString, False)
                 OK = False
+                UndoCopy(filelist, CommonBL.MasterDLLFolder, NewProcessed)
             Catch ex As Exception
                 CommonBL.SaveLog("DEBUG", LogType.Config, "InlineDownloadAndUpgrade Undoing copy", False)
                 UpdateFailedRetries()
@@ -87,7 +91,7 @@ Partial Public Class PTRibbon
             CommonBL.CheckFolderExists(newPath)
             My.Computer.FileSystem.MoveFile(oldPath, newPath, True)
         Catch ex As Exception
-
+            CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
         End Try
     End Sub
     ''' <summary>
@@ -143,7 +147,7 @@ Partial Public Class PTRibbon
                         Dim FileToDelete As IO.FileInfo = files(i)
                         Try
                             If timestampSuffix <> "" AndAlso
-                                FileToDelete.FullName <> My.Computer.FileSystem.CombinePath(masterFolder, flName.Key & timestampSuffix) Then
+                                Not FileToDelete.Name.EndsWith(timestampSuffix) Then
                                 My.Computer.FileSystem.DeleteFile(FileToDelete.FullName)
                             ElseIf timestampSuffix = "" Then
                                 If FileToDelete.CreationTime <= Date.Now.AddMinutes(timeMins) Then
