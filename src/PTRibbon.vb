@@ -204,7 +204,8 @@ Partial Public Class PTRibbon
                 .WindowStyle = ProcessWindowStyle.Hidden
             }
             ' The process is started without waiting for it or checking its exit code.
-            System.Diagnostics.Process.Start(psi)
+            Using proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(psi)
+            End Using
         Catch ex As Exception
             CommonBL.SaveLog("DEBUG", LogType.LogError, "RunInstallCertificateRcs error: " & ex.ToString(), False)
         End Try
@@ -312,10 +313,10 @@ Partial Public Class PTRibbon
                 ' sides. Example: a slide width of 960 and a left of 30 give a width of 900.
                 shape.Width = ps.SlideWidth - 2 * shape.Left
                 shape.TextFrame.TextRange.Font.Size *= 3
-                shape.Left = CInt(shape.Tags("LEFT"))
+                shape.Left = CSng(shape.Tags("LEFT"))
                 ' Keeps the bottom edge where it was, so the box grows upward. Example: saved top
                 ' 500 and height 20 with a new height of 80 give a top of 500 + 20 - 80 = 440.
-                shape.Top = CInt(shape.Tags("TOP")) + CInt(shape.Tags("HEIGHT")) - shape.Height
+                shape.Top = CSng(shape.Tags("TOP")) + CSng(shape.Tags("HEIGHT")) - shape.Height
                 shape.Fill.ForeColor.RGB = RGB(255, 192, 0)
                 ' The box is brought to the front so the enlarged footnote covers other content on
                 ' the slide.
@@ -341,9 +342,9 @@ Partial Public Class PTRibbon
                 shape.Tags.Delete("ENLARGEDFOOTER")
 
                 presSlide.Tags.Delete("ENLARGED_FOOTNOTE")
-                ' The box is sent behind text on restore, reversing the bring-to-front used while
+                ' The box is sent to the back on restore, reversing the bring-to-front used while
                 ' it was enlarged.
-                shape.ZOrder(NetOffice.OfficeApi.Enums.MsoZOrderCmd.msoSendBehindText)
+                shape.ZOrder(NetOffice.OfficeApi.Enums.MsoZOrderCmd.msoSendToBack)
 
             End If
             ps = Nothing
@@ -426,6 +427,9 @@ Partial Public Class PTRibbon
                                     selectedSlide.Tags.Delete("ENLARGED_FOOTNOTE")
                                 End If
                             End If
+
+                            hasFootnoteShape = False
+                            Continue For
 
                         Else
 
