@@ -106,8 +106,8 @@ Namespace ProofingLib.Converters
 
             ' A value that does not parse as "True" or "False" (case-insensitive) counts as False,
             ' e.g. DependencyProperty.UnsetValue.
-            Boolean.TryParse(values(0).ToString, bool1)
-            Boolean.TryParse(values(1).ToString, bool2)
+            Boolean.TryParse(values(0)?.ToString, bool1)
+            Boolean.TryParse(values(1)?.ToString, bool2)
 
             Dim combination As String = TryCast(parameter, String)
 
@@ -201,7 +201,7 @@ Namespace ProofingLib.Converters
 
         Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
             If TypeOf value Is Visibility Then
-                Return (CByte(value) = Visibility.Hidden)
+                Return (CByte(value) = Visibility.Visible)
             End If
             Return False
         End Function
@@ -235,7 +235,7 @@ Namespace ProofingLib.Converters
 
         Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
             If TypeOf value Is Visibility Then
-                Return (CByte(value) = Visibility.Collapsed)
+                Return (CByte(value) = Visibility.Visible)
             End If
             Return False
         End Function
@@ -303,8 +303,8 @@ Namespace ProofingLib.Converters
 
         Public Function ConvertBack(value As Object, targetType As Type, parameter As Object,
                                     culture As Globalization.CultureInfo) As Object Implements IValueConverter.ConvertBack
-            If TypeOf value Is Visibility Then
-                Return (CByte(value) = Visibility.Hidden)
+            If TypeOf value Is String Then
+                Return (CStr(value) = "1")
             End If
             Return False
         End Function
