@@ -19,8 +19,8 @@ Namespace ProofingLib.Converters
         End Function
 
         Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As System.Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.ConvertBack
-            ' Only a Visibility value can give True here. Any other input gives False.
-            Return If(TypeOf value Is Visibility, CByte(value) = 1, False)
+            ' Only the string "0" gives True here. Any other input gives False.
+            Return If(TypeOf value Is String, CStr(value) = "0", False)
         End Function
     End Class
 End Namespace
