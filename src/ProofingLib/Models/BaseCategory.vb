@@ -231,10 +231,10 @@ Namespace ProofingLib.Models
             ' For example, 3 rules with 2 running give a sum of 2, so Selected becomes False. With
             ' no rules, 0 equals 0 and Selected becomes True.
             Dim sum = Items.Sum(Function(item) If(item.RunRule, 1, 0))
-            ' The first = assigns and the second compares. Because assigning Selected also writes
-            ' every RunRule, a False result here sets RunRule to False on the rules that were
-            ' still running.
-            Me.Selected = sum = Items.Count
+            ' The first = assigns and the second compares. The backing field is set directly, so
+            ' the RunRule values of the rules are left as they are.
+            _Selected = sum = Items.Count
+            OnPropertyChanged("Selected")
         End Sub
 
 
