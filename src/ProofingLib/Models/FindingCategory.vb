@@ -68,6 +68,7 @@ Inherits BaseModel
             ' Collections other than our own Items are ignored.
             If Object.Equals(e.Collection, collection) Then
                 System.Windows.Data.BindingOperations.EnableCollectionSynchronization(collection, Me._syncLock)
+                RemoveHandler System.Windows.Data.BindingOperations.CollectionRegistering, AddressOf BindingOperations_CollectionRegistering
             End If
         End If
     End Sub
@@ -410,8 +411,8 @@ Implements INotifyPropertyChanged
     End Function
 
     ''' <summary>
-    ''' Breaks a line before any word that would push the line past 80 characters, counting its
-    ''' trailing space. Example: words of 50 and 40 characters give 51, then 51+41=92, so the second
+    ''' Breaks a line before any word that would push the line past maxLength characters (80 by
+    ''' default), counting its trailing space. Example: words of 50 and 40 characters give 51, then 51+41=92, so the second
     ''' word starts a new line. Runs of spaces collapse to one, and words are never split. Nothing
     ''' returns Nothing, and "" returns "".
     ''' </summary>
@@ -422,7 +423,7 @@ Implements INotifyPropertyChanged
         Dim sb As New System.Text.StringBuilder()
         Dim lineLength As Integer = 0
         For Each word As String In words
-            If lineLength + word.Length + 1 > 80 Then
+            If lineLength + word.Length + 1 > maxLength Then
                 sb.Append(Environment.NewLine)
                 lineLength = 0
             End If
@@ -493,14 +494,19 @@ Implements INotifyPropertyChanged
             If item.OnSelectionOpenToggle <> "" Then
                 Try
                     ' ExecuteMso flips the toggle, so it only runs when the toggle is not already
-                    ' pressed. If this fails, it waits 20 ms and executes once without checking
-                    ' the state.
+                    ' pressed. If this fails, it waits 20 ms and tries once more, and a second
+                    ' failure is ignored.
                     If Not AddinCore.Appl.CommandBars.GetPressedMso(item.OnSelectionOpenToggle) Then
                         AddinCore.Appl.CommandBars.ExecuteMso(item.OnSelectionOpenToggle)
                     End If
                 Catch ex As Exception
                     Threading.Thread.Sleep(20)
-                    AddinCore.Appl.CommandBars.ExecuteMso(item.OnSelectionOpenToggle)
+                    Try
+                        If Not AddinCore.Appl.CommandBars.GetPressedMso(item.OnSelectionOpenToggle) Then
+                            AddinCore.Appl.CommandBars.ExecuteMso(item.OnSelectionOpenToggle)
+                        End If
+                    Catch
+                    End Try
                 End Try
             End If
 
