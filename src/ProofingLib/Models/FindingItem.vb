@@ -391,6 +391,7 @@ Namespace ProofingLib.Models
                 ' to re-read as well.
                 OnPropertyChanged("Action")
                 OnPropertyChanged("FixState")
+                OnPropertyChanged("ButtonContent")
                 ' A finding may not belong to a slide group yet, so the parent is only refreshed
                 ' when it is set.
                 If ParentSlideBranch IsNot Nothing Then
@@ -425,6 +426,9 @@ Namespace ProofingLib.Models
             Set(value As Boolean)
                 _canUndo = value
                 OnPropertyChanged("CanUndo")
+                OnPropertyChanged("FixState")
+                OnPropertyChanged("Action")
+                OnPropertyChanged("ButtonContent")
             End Set
         End Property
 #End Region
