@@ -75,7 +75,7 @@ Partial Public Class vmProofing
                                                                timeoutReached = If(sw Is Nothing, True, sw.ElapsedMilliseconds > interval)
                                                            End While
                                                        Catch ex As Exception
-
+                                                           num += 1
                                                        End Try
                                                    End Sub
                             ' A 5 ms gap between ticks lets the UI process input. The
@@ -153,20 +153,23 @@ Partial Public Class vmProofing
                                                                                             ' one group.
                                                                                             While count < collection.Count AndAlso Not cancel AndAlso Not timeoutReached
                                                                                                 With collection(count)
-                                                                                                    ' This is 1 if any item is fixed, otherwise 0. In
-                                                                                                    ' the mixed case a group is skipped only when this
-                                                                                                    ' equals its item count. For example, 1 fixed item
-                                                                                                    ' out of 1 is skipped, while 1 fixed out of 3 is
-                                                                                                    ' run.
-                                                                                                    Dim visibleItemsCount As Integer = If(.Items.Where(Function(item) item.Fixed).Count() > 0, 1, 0)
+                                                                                                    ' This is the number of fixed items. In the mixed
+                                                                                                    ' case a group is skipped only when this equals its
+                                                                                                    ' item count. For example, 1 fixed item out of 1 is
+                                                                                                    ' skipped, while 1 fixed out of 3 is run.
+                                                                                                    Dim visibleItemsCount As Integer = .Items.Where(Function(item) item.Fixed).Count()
                                                                                                     Dim visibleMenuActionCount As Integer = .Items.Count
                                                                                                     If ((visibleItemsCount <> visibleMenuActionCount AndAlso kk) OrElse Not kk) Then
-                                                                                                        ' num stays 0 here, so only the first item of each
-                                                                                                        ' group is executed.
-                                                                                                        .Items(num).IsBatchMode = True
-                                                                                                        .Items(num).FixCommand.Execute(.Items(num))
-                                                                                                        .Items(num).IsBatchMode = False
-                                                                                                        Dim fixfalse = False
+                                                                                                        ' num walks every item of the group.
+                                                                                                        For num = 0 To visibleMenuActionCount - 1
+                                                                                                            .Items(num).IsBatchMode = True
+                                                                                                            Try
+                                                                                                                .Items(num).FixCommand.Execute(.Items(num))
+                                                                                                            Catch ex As Exception
+                                                                                                            End Try
+                                                                                                            .Items(num).IsBatchMode = False
+                                                                                                            Dim fixfalse = False
+                                                                                                        Next
                                                                                                     End If
                                                                                                 End With
                                                                                                 count += 1
