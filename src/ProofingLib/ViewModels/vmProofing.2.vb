@@ -158,10 +158,10 @@ Namespace ProofingLib.ViewModels
                     finding.Shape.Line.ForeColor.RGB = colorToApply.RGB
                 End If
 
-                finding.Fixed = True
+                finding.Fixed = Not finding.Fixed
                 finding.SelectedAction = "Fixed"
                 finding.SelectedColorAfter = colorToApply
-                finding.SelectedFixed = True
+                finding.SelectedFixed = finding.Fixed
             Catch ex As Exception
             End Try
         End Sub
@@ -190,9 +190,9 @@ Namespace ProofingLib.ViewModels
                     finding.Shape.Fill.ForeColor.RGB = colorToApply.RGB
                 End If
 
-                finding.Fixed = True
+                finding.Fixed = Not finding.Fixed
                 finding.SelectedColorAfter = colorToApply
-                finding.SelectedFixed = True
+                finding.SelectedFixed = finding.Fixed
                 finding.SelectedAction = "Fixed"
             Catch ex As Exception
             End Try
@@ -223,9 +223,9 @@ Namespace ProofingLib.ViewModels
                     finding.TextRange.Font.Color.RGB = colorToApply.RGB
                 End If
 
-                finding.Fixed = True
+                finding.Fixed = Not finding.Fixed
                 finding.SelectedColorAfter = colorToApply
-                finding.SelectedFixed = True
+                finding.SelectedFixed = finding.Fixed
                 finding.SelectedAction = "Fixed"
             Catch ex As Exception
             End Try
