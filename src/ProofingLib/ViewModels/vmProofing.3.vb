@@ -106,7 +106,7 @@ Namespace ProofingLib.ViewModels
                 ' Flipping Fixed lets the same command alternate between fix and undo.
                 finding.Fixed = Not finding.Fixed
             Catch ex As Exception
-
+                CommonBL.SaveLog("ERROR", LogType.Proofing, $"Proofing Fix_Border {ex.ToString}", False)
             End Try
         End Sub
 
