@@ -76,9 +76,9 @@ Namespace ProofingLib.ViewModels
                    {MsoBulletType.msoBulletPicture, CSng(FindConfigItemByKey(Id_BulletGap).Value) * sizeConverter}
                    }
 
-                ' One entry per bullet type, slide number and indent level, for example
-                ' "msoBulletUnnumbered~3~2". Paragraphs from every shape on that slide with the
-                ' same type and level merge into it.
+                ' One entry per bullet type, slide number, indent level, shape and paragraph, for
+                ' example "msoBulletUnnumbered~3~2~5~4". Each paragraph keeps its own captured
+                ' indents.
                 Dim results As New Dictionary(Of String, ParagraphIndents)
 
                 ' All is used here as a for-each. It stops at the first False, so both lambdas
@@ -109,7 +109,7 @@ Namespace ProofingLib.ViewModels
                                                     Dim para As TextRange2 = shape.TextFrame2.TextRange.Paragraphs(p)
 
                                                     ' Only paragraphs more than .15pt from their target indents are recorded.
-                                                    If Math.Abs(para.ParagraphFormat.LeftIndent - indentBullets(para.IndentLevel)) > .15 OrElse Math.Abs(para.ParagraphFormat.FirstLineIndent + bulletGap(para.ParagraphFormat.Bullet.Type)) > .15 Then
+                                                    If Math.Abs(para.ParagraphFormat.LeftIndent - If(para.ParagraphFormat.Bullet.Type = MsoBulletType.msoBulletNumbered, indentNumbers(para.IndentLevel), indentBullets(para.IndentLevel))) > .15 OrElse Math.Abs(para.ParagraphFormat.FirstLineIndent + bulletGap(para.ParagraphFormat.Bullet.Type)) > .15 Then
                                                         Dim indentLevel As Integer = para.IndentLevel
                                                         ' When the NoBulletListIndent setting is true,
                                                         ' nothing is recorded, so this rule reports no
@@ -118,7 +118,7 @@ Namespace ProofingLib.ViewModels
                                                             If para.ParagraphFormat.Bullet.Visible = MsoTriState.msoTrue Then
                                                                 bulletsCount = bulletsCount + 1
                                                                 ' NB: This may not be the final bullet type for this indent level, depending on other slides, etc
-                                                                Dim bulletKey As String = para.ParagraphFormat.Bullet.Type.ToString & "~" & slide.SlideNumber & "~" & indentLevel
+                                                                Dim bulletKey As String = para.ParagraphFormat.Bullet.Type.ToString & "~" & slide.SlideNumber & "~" & indentLevel & "~" & shape.Id & "~" & p
                                                                 ' A repeat of the same key moves TextRange and
                                                                 ' Paragraph to the latest matching paragraph. Shapes
                                                                 ' and the current indents stay those captured from
@@ -135,7 +135,7 @@ Namespace ProofingLib.ViewModels
                                                                 .IndentLevel = indentLevel,
                                                                 .CurrentLeftIndent = para.ParagraphFormat.LeftIndent,
                                                                 .CurrentFirstLineIndent = para.ParagraphFormat.FirstLineIndent,
-                                                                .TargetLeftIndent = indentBullets(indentLevel),
+                                                                .TargetLeftIndent = If(para.ParagraphFormat.Bullet.Type = MsoBulletType.msoBulletNumbered, indentNumbers(indentLevel), indentBullets(indentLevel)),
                                                                 .TargetFirstLineIndent = -bulletGap(para.ParagraphFormat.Bullet.Type),
                                                                 .TextRange = para.ToTextRange,
                                                                 .Count = 1,
@@ -175,7 +175,7 @@ Namespace ProofingLib.ViewModels
                         ' paragraphs with no bullet it is reduced by the gap. For example, 1.27 cm
                         ' (36.0 pt) minus a 0.5 cm gap (14.17 pt) gives 21.83 pt, shown as 0.77
                         ' cm.
-                        Dim value As Single = indentBullets(entry.Value.IndentLevel)
+                        Dim value As Single = If(entry.Value.BulletType = MsoBulletType.msoBulletNumbered, indentNumbers(entry.Value.IndentLevel), indentBullets(entry.Value.IndentLevel))
                         Dim slide = entry.Value.Slide
                         Select Case entry.Value.BulletType
                             Case MsoBulletType.msoBulletMixed
@@ -257,11 +257,11 @@ Namespace ProofingLib.ViewModels
                             End If
 
                         Catch ex As Exception
-
+                            Return
                         End Try
 
-                        ' Fixed flips whenever the check above passes, including when the inner
-                        ' Catch swallowed an error from setting the indents.
+                        ' Fixed flips only when the check above passes and the indents were set
+                        ' without error.
                         .Fixed = Not .Fixed
                     End If
                 End With
