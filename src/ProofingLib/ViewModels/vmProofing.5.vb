@@ -195,8 +195,8 @@ Namespace ProofingLib.ViewModels
                                         lastRunStart = Run.Font.Name
                                     Next
                                 End If
-                                'lastRunEnd < Length (last run wasn't included and must be now by getting Characters)
-                                If lastRunEnd < sh.TextFrame.TextRange.Length Then  'Bug for Shapes with 1 Run: Length is 0 it seems but shape name is returned
+                                'lastRunEnd <= Length (last run wasn't included and must be now by getting Characters)
+                                If lastRunEnd <= sh.TextFrame.TextRange.Length Then  'Bug for Shapes with 1 Run: Length is 0 it seems but shape name is returned
                                     Dim r2 = sh.TextFrame.TextRange.Characters(lastRunEnd, sh.TextFrame.TextRange.Length - lastRunEnd + 1)
                                     shapeRunList.Add(r2)
                                 End If
@@ -214,14 +214,16 @@ Namespace ProofingLib.ViewModels
                                 Next
 
                                 'CREATING DICTIONARY FOR EACH SHAPE 'G
-                                Dim slideFontsList0 As Dictionary(Of String, Integer) = ListOfFonts.GroupBy(Function(x) x.Name).Where(Function(g) g.Count() > 0).ToDictionary(Function(x) x.Key, Function(y) y.Count())
+                                Dim slideFontsList0 As Dictionary(Of String, Integer) = ListOfFonts.Skip(ListOfFonts.Count - shapeRunList.Count).GroupBy(Function(x) x.Name).Where(Function(g) g.Count() > 0).ToDictionary(Function(x) x.Key, Function(y) y.Count())
                                 Dim matchFontItem = slideFontsStatistic.Keys.Intersect(slideFontsList0.Keys).ToList
 
                                 'MERGE slideFontsStatistic (for each shape) and slideFontList (dic for each slide)
                                 If Not IsNothing(matchFontItem) AndAlso matchFontItem.Count > 0 Then
-                                    For Each mfi In matchFontItem.ToList
+                                    For Each mfi In slideFontsList0.Keys.ToList
                                         If slideFontsStatistic.ContainsKey(mfi) Then
                                             slideFontsStatistic(mfi) += slideFontsList0(mfi)
+                                        Else
+                                            slideFontsStatistic.Add(mfi, slideFontsList0(mfi))
                                         End If
                                     Next
                                 Else
