@@ -162,6 +162,7 @@ Partial Public Class vmProofing
                 ' factory reset, the current defaults are stored as compact JSON.
                 If (New String() {"", "{}"}).Contains(My.Settings.ProofingConfigSettings) OrElse factoryDefaults Then
                     My.Settings.ProofingConfigSettings = AddinCore.SerializeToJson(ConfigDictionary, Formatting.None)
+                    My.Settings.LastSessionMeasurementMetric = ismet
                 Else
                     Dim savesettings = GetSavedSettings()
                     ' Only keys that have a default are copied. Unknown stored keys are ignored,
@@ -217,12 +218,12 @@ Partial Public Class vmProofing
                 If footercache.Smallest > 0 Then ConfigDictionary(Id_MinFooterFontSize) = footercache.Smallest
                 If titlecache.Largest > 0 Then ConfigDictionary(Id_MaxTitleFontSize) = titlecache.Largest
                 If titlecache.Smallest > 0 Then ConfigDictionary(Id_MinTitleFontSize) = titlecache.Smallest
-                ConfigDictionary(Id_DefaultLanguageOverride) = CommonBL.LanguageAsString(AddinCore.Appl.ActivePresentation.DefaultLanguageID)
+                ConfigDictionary(Id_DefaultLanguageOverride) = If(AddinCore.Appl.Presentations.Count > 0, CommonBL.LanguageAsString(AddinCore.Appl.ActivePresentation.DefaultLanguageID), "")
 
                 ' When the presentation gives no language name, the fallback is the active
                 ' presentation's language, or the UI language when no presentation is open.
                 If ConfigDictionary(Id_DefaultLanguageOverride) = "" Then
-                    Dim deflangid = If(AddinCore.Appl.Presentations.Count > 0, CInt(AddinCore.Appl.ActivePresentation.DefaultLanguageID), CInt(MsoAppLanguageID.msoLanguageIDUI))
+                    Dim deflangid = If(AddinCore.Appl.Presentations.Count > 0, CInt(AddinCore.Appl.ActivePresentation.DefaultLanguageID), CInt(AddinCore.Appl.LanguageSettings.LanguageID(MsoAppLanguageID.msoLanguageIDUI)))
                     ConfigDictionary(Id_DefaultLanguageOverride) = CommonBL.LanguageAsString(deflangid)
                 End If
 
@@ -231,7 +232,7 @@ Partial Public Class vmProofing
                 ' The font list is rebuilt only when it lacks the theme fonts with their body and
                 ' heading suffixes. This ensures the options contain the entries assigned just
                 ' below.
-                If AllFontList Is Nothing OrElse Not AllFontList.Contains(ftheme.MinorFont(MsoFontLanguageIndex.msoThemeLatin).Name & CommonBL.bodyTextIdentifier) OrElse Not AllFontList.Contains(ftheme.MajorFont(MsoFontLanguageIndex.msoThemeLatin).Name & CommonBL.headingTextIdentifier) Then
+                If AllFontList Is Nothing OrElse (ftheme IsNot Nothing AndAlso (Not AllFontList.Contains(ftheme.MinorFont(MsoFontLanguageIndex.msoThemeLatin).Name & CommonBL.bodyTextIdentifier) OrElse Not AllFontList.Contains(ftheme.MajorFont(MsoFontLanguageIndex.msoThemeLatin).Name & CommonBL.headingTextIdentifier))) Then
                     AllFontList = CommonBL.FontListAll(True)
                 End If
 
@@ -263,6 +264,7 @@ Partial Public Class vmProofing
                     ' The probe shape is removed even when reading its style fails, so it does not
                     ' remain on the slide.
                     shp?.Delete()
+                    shp = Nothing
                 End Try
 
                 Try

@@ -34,6 +34,16 @@ Namespace NetOffice.OfficeApi
         Inherits NetOffice.OfficeApi._CommandBars
     End Class
 
+    Partial Public Class LanguageSettings
+        Inherits NetOffice.COMObject
+        ''' <summary>The stand-in runs in English (US) for every language setting.</summary>
+        Public ReadOnly Property LanguageID(id As NetOffice.OfficeApi.Enums.MsoAppLanguageID) As Integer
+            Get
+                Return NetOffice.OfficeApi.Enums.MsoLanguageID.msoLanguageIDEnglishUS
+            End Get
+        End Property
+    End Class
+
     Partial Public Class CustomXMLNode
         Inherits NetOffice.COMObject
     End Class

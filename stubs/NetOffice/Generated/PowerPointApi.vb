@@ -2203,6 +2203,13 @@ Namespace NetOffice.PowerPointApi
                 m_COMAddIns = value
             End Set
         End Property
+        Private m_LanguageSettings As NetOffice.OfficeApi.LanguageSettings
+        Public ReadOnly Property LanguageSettings As NetOffice.OfficeApi.LanguageSettings
+            Get
+                If m_LanguageSettings Is Nothing Then m_LanguageSettings = NewChild(Of NetOffice.OfficeApi.LanguageSettings)()
+                Return m_LanguageSettings
+            End Get
+        End Property
         Private m_CommandBars As NetOffice.OfficeApi.CommandBars
         Public Property CommandBars As NetOffice.OfficeApi.CommandBars
             Get
