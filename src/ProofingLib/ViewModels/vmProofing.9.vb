@@ -78,14 +78,14 @@ Partial Public Class vmProofing
             'the full slide/rule models are fully updated before that get in case it is called
 
             f.FindingItem.Level = 4
-            If ShowFindingsBySlide Then
+            If ShowFindingsBySlide AndAlso Not (f.Rule.RuleItemItemType = RuleItem.RuleItemType.Slide AndAlso f.Slide Is Nothing) Then
                 'add the FindingItem to all Models in SyncLock blocks to protect against simultaneous access from other threads
                 'check for siblings (rules for slides and groups for rules)  before adding it
                 SyncLock slideFindingsLock
                     Dim catSld As FindingCategory = Nothing
                     If f.Rule.RuleItemItemType = RuleItem.RuleItemType.Slide Then
-                        ' A slide-scoped finding with no slide leaves the whole Sub here, so it is
-                        ' added to neither tree.
+                        ' A slide-scoped finding with no slide is filtered out above, so it skips
+                        ' this tree and is still added to the by-rule tree.
                         If f.Slide Is Nothing Then Return
                         catSld = FindingsBySlides.FirstOrDefault(Function(a) a.Slide = f.Slide)
                         If catSld Is Nothing Then 'slide doesn't exist yet
@@ -202,7 +202,7 @@ Partial Public Class vmProofing
                 gItem.UpdateFixText()
             End SyncLock
         Catch ex As Exception
-
+            CommonBL.SaveLog("ERROR", LogType.Proofing, $"AddFindingToModels {ex.ToString}", False)
         End Try
 
     End Sub
