@@ -511,7 +511,7 @@ Namespace ProofingLib.ViewModels
                     End If
                 End If
             Catch ex As Exception
-
+                CommonBL.SaveLog("ERROR", LogType.Proofing, String.Format("Proofing CheckShapeColorLine {0}", ex.ToString), False)
             End Try
 
         End Sub
