@@ -57,12 +57,13 @@ Public Class RelayCommand
     End Event
 
     ''' <summary>
-    ''' Any exception from the action is caught here and is neither rethrown nor logged.
+    ''' Any exception from the action is caught and logged here, and is not rethrown.
     ''' </summary>
     Public Sub Execute(ByVal parameter As Object) Implements System.Windows.Input.ICommand.Execute
         Try
             _execute(parameter)
         Catch ex As Exception
+            SaveLog("ERROR", LogType.LogError, "RelayCommand.Execute: " & ex.ToString, False)
         End Try
     End Sub
 
