@@ -472,6 +472,9 @@ Public Class ReplaceFont
                 End If
 
             Catch ex As Exception
+                SaveLog("ERROR", LogType.LogError, $"ReplaceFont.FindReplace: {ex}", False)
+                If showMsg Then MyMsgBox("Replace Fonts stopped before finishing. Some fonts may not have been replaced.",
+                                         vbOKOnly + vbExclamation)
             End Try
             ' The progress bar is hidden only when showMsg is set; Using disposes it in either
             ' case.
@@ -1314,7 +1317,6 @@ Public Class ReplaceFont
                                                 End If
                                             Next
                                         End If
-                                        changed = changed Or ChangeFontSize(rangeRuns)
                                     End If
                                 End If
                             End If
@@ -1474,7 +1476,7 @@ Public Class ReplaceFont
         Catch
         End Try
         ShapesLocked += If(changed, 1, 0)
-        Return If(changeCount > 1, 1, 0)
+        Return If(changeCount > 0, 1, 0)
     End Function
 
     ''' <summary>
