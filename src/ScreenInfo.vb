@@ -42,10 +42,13 @@ Friend Class ScreenInfo
         Try
             _ctrl = ctrl
 
+            RemoveHandler SystemEvents.DisplaySettingsChanged,
+                AddressOf SystemEvents_DisplaySettingsChanged
             AddHandler SystemEvents.DisplaySettingsChanged,
                 AddressOf SystemEvents_DisplaySettingsChanged
 
             AddHandler _ctrl.Resize, AddressOf Resize
+            AddHandler _ctrl.Disposed, AddressOf Ctrl_Disposed
         Catch ex As Exception
 
         End Try
@@ -58,6 +61,15 @@ Friend Class ScreenInfo
 
         End Try
 
+    End Sub
+
+    Private Sub Ctrl_Disposed(ByVal sender As Object, ByVal e As EventArgs)
+        Try
+            RemoveHandler SystemEvents.DisplaySettingsChanged,
+                AddressOf SystemEvents_DisplaySettingsChanged
+        Catch ex As Exception
+
+        End Try
     End Sub
 
     Private Sub Resize(ByVal sender As Object, ByVal e As EventArgs)
