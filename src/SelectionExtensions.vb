@@ -90,7 +90,7 @@ Public Module SelectionExtensions
             Else
                 cs.Shapes = If(IsShapeOrText(AddinCore.CurrentSelection), AddinCore.CurrentSelection.ShapeRange.ToList, Nothing)
             End If
-            cs.ShapeCount = cs.Shapes.Count
+            cs.ShapeCount = If(cs.Shapes Is Nothing, 0, cs.Shapes.Count)
 
             Select Case AddinCore.CurrentSelection.Type
                 Case PpSelectionType.ppSelectionShapes
