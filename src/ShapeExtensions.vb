@@ -150,8 +150,8 @@ Public Module ShapeExtensions
         Dim newGroupBounds As New RectangleSingle With {
             .Left = Single.PositiveInfinity,
             .Top = Single.PositiveInfinity}
-        Dim RightMost As Single = 0
-        Dim BottomMost As Single = 0
+        Dim RightMost As Single = Single.NegativeInfinity
+        Dim BottomMost As Single = Single.NegativeInfinity
 
         For Each sh In sel
             Dim tmpShpRect As RectangleSingle
