@@ -257,6 +257,7 @@ Public Class ShapeGaps
                     totalArrowHeadVisibleLength += Me.ShapesToGap(i).Adjustments(1) * Math.Min(Me.ShapesToGap(i).Height, Me.ShapesToGap(i).Width)
                 End If
             Next
+            If Not allArrows Then totalArrowHeadVisibleLength = 0
             Dim currentPosition As Single = minTop
             Dim totalGapSpace As Single
             If Me.AutoGapDistribute Then
@@ -343,15 +344,17 @@ Public Class ShapeGaps
                 minLeft = Math.Min(minLeft, shapeStartingSizes.Item(i).Left)
                 maxRight = Math.Max(maxRight, shapeStartingSizes.Item(i).Left + shapeStartingSizes.Item(i).Width)
                 totalWidth += shapeStartingSizes.Item(i).Width
-                ' Unlike the vertical pass, rotation is not checked: chevrons and pentagons count
-                ' at any angle.
+                ' Only chevrons and pentagons pointing left or right count, mirroring the
+                ' vertical pass.
                 allArrowsOrRectangles = allArrowsOrRectangles AndAlso
                     (Me.ShapesToGap(i).AutoShapeType = MsoAutoShapeType.msoShapeChevron OrElse
-                     Me.ShapesToGap(i).AutoShapeType = MsoAutoShapeType.msoShapePentagon)
+                     Me.ShapesToGap(i).AutoShapeType = MsoAutoShapeType.msoShapePentagon) AndAlso
+                    {0, 180, -180}.Contains(CInt(Me.ShapesToGap(i).Rotation))
                 If allArrowsOrRectangles AndAlso i < Me.ShapesToGap.Count - 1 Then
                     totalArrowHeadVisibleLength += Me.ShapesToGap(i).Adjustments(1) * Math.Min(Me.ShapesToGap(i).Height, Me.ShapesToGap(i).Width)
                 End If
             Next
+            If Not allArrowsOrRectangles Then totalArrowHeadVisibleLength = 0
             Dim currentPosition As Single = minLeft
             Dim totalGapSpace As Single
             If Me.AutoGapDistribute Then
