@@ -71,9 +71,9 @@ Public Class ShortcutManager
     Public Shared Sub CenterForm(ByRef frm As ShortcutManager, Optional parent As Form = Nothing)
         Dim targetScreen As Screen = Screen.FromPoint(Cursor.Position)
         frm.StartPosition = FormStartPosition.Manual
+        frm.Width = frm.PanelDetails.Width + 10
         frm.Left = targetScreen.Bounds.Left + (targetScreen.Bounds.Width / 2) - (frm.Width / 2)
         frm.Top = targetScreen.Bounds.Top + (targetScreen.Bounds.Height / 2) - (frm.Height / 2)
-        frm.Width = frm.PanelDetails.Width + 10
     End Sub
     ''' <summary>
     ''' Diagnostic only. It logs mapping mismatches and every listed id whose FunctionNames value
@@ -550,8 +550,9 @@ Public Class ShortcutManager
             If msgButton = MsgBoxResult.Yes Then
                 Hotkeys.RemoveShortcut(Hotkeys.shortcutsByAction(SelectedAction).KeyCode)
                 If ShowSearch Then
+                    Dim action As String = SelectedAction
                     DoFilterWork()
-                    SelectListItem(SelectedAction)
+                    SelectListItem(action)
                 Else
                     ' Put the command back so ShowFormData shows the same command after the
                     ' change.
@@ -907,9 +908,9 @@ Public Class ShortcutManager
                 'reset if i.e. delete/backspace
                 If (Not Alt And Not Shift And Not Ctrl) AndAlso (Key = Keys.Delete Or Key = Keys.Back) Then
                     btnAssignShortcut.Enabled = False
-                    lastFilterSC = Nothing
+                    lastAssignSC = Nothing
                     tbNewShortcutKeys.Text = ""
-                ElseIf KeyComboDescription = "" OrElse KeyComboDescription(KeyComboDescription.Length - 1) = "+" OrElse KeyComboDescription(1) = "+" Then
+                ElseIf KeyComboDescription = "" OrElse KeyComboDescription(KeyComboDescription.Length - 1) = "+" OrElse (KeyComboDescription.Length > 1 AndAlso KeyComboDescription(1) = "+") Then
                     btnAssignShortcut.Enabled = False
                     lastAssignSC = Nothing
                 Else
