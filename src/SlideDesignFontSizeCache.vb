@@ -108,7 +108,7 @@ Public Class SlideDesignFontSizeCache
             If shape.IsPlaceholder(PpPlaceholderType.ppPlaceholderTitle) AndAlso
                                 title IsNot Nothing Then
                 GetFontSizeInfoFromShape(shape, title)
-            ElseIf shape.IsFooter OrElse shape.IsPlaceholder(PpPlaceholderType.ppPlaceholderFooter) AndAlso footer IsNot Nothing Then
+            ElseIf (shape.IsFooter OrElse shape.IsPlaceholder(PpPlaceholderType.ppPlaceholderFooter)) AndAlso footer IsNot Nothing Then
                 GetFontSizeInfoFromShape(shape, footer)
             ElseIf body IsNot Nothing Then
                 GetFontSizeInfoFromShape(shape, body)
@@ -119,16 +119,16 @@ Public Class SlideDesignFontSizeCache
                 If shape.IsPlaceholder(PpPlaceholderType.ppPlaceholderTitle) AndAlso
                                     title IsNot Nothing Then
                     GetFontSizeInfoFromShape(shape, title)
-                ElseIf shape.IsFooter OrElse shape.IsPlaceholder(PpPlaceholderType.ppPlaceholderFooter) AndAlso footer IsNot Nothing Then
+                ElseIf (shape.IsFooter OrElse shape.IsPlaceholder(PpPlaceholderType.ppPlaceholderFooter)) AndAlso footer IsNot Nothing Then
                     GetFontSizeInfoFromShape(shape, footer)
                 ElseIf body IsNot Nothing Then
                     GetFontSizeInfoFromShape(shape, body)
                 End If
             Next
         Next
-        title.CheckSmallest()
-        body.CheckSmallest()
-        footer.CheckSmallest()
+        title?.CheckSmallest()
+        body?.CheckSmallest()
+        footer?.CheckSmallest()
     End Sub
     ''' <summary>
     ''' Widens Largest/Smallest in place, so calls over many shapes build one range.
@@ -204,9 +204,8 @@ FoundFont:
                         'ignore any shape not the type..catch doesn't bubble
                     End Try
                 Next
-FoundFontLayout:
-
             Next
+FoundFontLayout:
         End If
 
         If primaryShapeFont <> "" Then
@@ -235,6 +234,7 @@ FoundFontLayout:
         Dim indents As New List(Of Single) From {0}
 
         For Each shape As Shape In slideMaster.Shapes
+            Dim masterChanged = False
             Try
                 If shape.IsPlaceholder(PpPlaceholderType.ppPlaceholderBody) Then
                     textRange = shape.TextFrame2.TextRange
@@ -243,9 +243,13 @@ FoundFontLayout:
 
                     ' The leading 0 lines index n up with 1-based paragraph n.
                     Dim leftIndentList As New List(Of Single) From {0}
+                    Dim bulletTypeList As New List(Of MsoBulletType) From {0}
                     For n = 1 To textRange.Paragraphs.Count
                         leftIndentList.Add(textRange.Paragraphs(n).ParagraphFormat.LeftIndent)
+                        bulletTypeList.Add(textRange.Paragraphs(n).ParagraphFormat.Bullet.Type)
                     Next
+                    masterChanged = True
+                    Try
 
                     ' The master's body placeholder is changed to the requested bullet type to
                     ' read its indents; bullets and left indents are set back further down.
@@ -268,14 +272,20 @@ FoundFontLayout:
                         If indents(0) = 0 AndAlso Para.ParagraphFormat.FirstLineIndent <> 0 Then indents(0) = -1 * Para.ParagraphFormat.FirstLineIndent
                         indents.Add(Para.ParagraphFormat.LeftIndent)
                     Next
-                    ' The whole range gets one type back, the one last replaced.
-                    If removeBullet Then textRange.ParagraphFormat.Bullet.Type = removedType
+                    Finally
+                    ' Each paragraph gets its own original type back.
+                    If removeBullet Then
+                        For n = 1 To textRange.Paragraphs.Count
+                            textRange.Paragraphs(n).ParagraphFormat.Bullet.Type = bulletTypeList(n)
+                        Next
+                    End If
 
                     'set back the indent values
                     For n = 1 To textRange.Paragraphs.Count
                         ' Writes back the left indents saved before any bullet change.
                         textRange.Paragraphs(n).ParagraphFormat.LeftIndent = leftIndentList(n)
                     Next
+                    End Try
 
                     'add buckets to maintain same consistency if PP does not define a 9th or acceptable bucket to check.
                     Dim increment = 36
@@ -293,7 +303,7 @@ FoundFontLayout:
                     ' Only the first body placeholder on the master is used.
                     GoTo FoundBODYShape
                 End If
-            Catch ex As Exception
+            Catch ex As Exception When Not masterChanged
                 'ignore if the shape is not the correct type
             End Try
         Next
