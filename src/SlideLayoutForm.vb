@@ -25,7 +25,17 @@ Public Class SlideLayoutForm
     End Sub
 
 
-    Protected Friend Property LayoutPanel As FlowLayoutPanel = ContentPanel
+    Private _layoutPanel As FlowLayoutPanel
+
+    Protected Friend Property LayoutPanel As FlowLayoutPanel
+        Get
+            If _layoutPanel Is Nothing Then Return ContentPanel
+            Return _layoutPanel
+        End Get
+        Set(value As FlowLayoutPanel)
+            _layoutPanel = value
+        End Set
+    End Property
 
     Protected Friend Sub SetLocationAndSize(ctrlWidth As Single)
         Dim newLocation As Point
@@ -34,7 +44,7 @@ Public Class SlideLayoutForm
         End If
         Dim maxFormHeight As Single = 300
         Dim currentScreen = Screen.FromPoint(Cursor.Position)
-        Dim parentButtonLocation = ParentButton.PointToScreen(ParentButton.Location)
+        Dim parentButtonLocation = ParentButton.PointToScreen(Point.Empty)
         Dim buttonLocation = ParentButton.PointToScreen(ParentButton.Location)
         Me.PointToClient(buttonLocation)
 
@@ -65,7 +75,7 @@ Public Class SlideLayoutForm
             ContentPanel.AutoSize = True
         End If
 
-        If parentButtonLocation.X + Me.Width > currentScreen.Bounds.Width Then
+        If parentButtonLocation.X + Me.Width > currentScreen.Bounds.Right Then
             newLocation.X = parentButtonLocation.X + ParentButton.Width - Me.Width - 1
         Else
             newLocation.X = parentButtonLocation.X - 3
