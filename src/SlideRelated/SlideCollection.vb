@@ -47,9 +47,9 @@ Namespace SlideRelated
         End Function
 
         Public Sub Repopulate()
-
+            Repopulate(True)
         End Sub
-        Public Sub Repopulate(Optional selectedSlides As Boolean = True)
+        Public Sub Repopulate(selectedSlides As Boolean)
             Dim oSel = AddinCore.Appl.ActiveWindow.Selection
 
             ' An empty presentation is skipped, so SelectView is not called when there are no
