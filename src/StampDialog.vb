@@ -55,6 +55,7 @@ Public Class StampDialog
         If updatingPreviewing = False Then
             updatingPreviewing = True
             Me.SuspendLayout()
+            Try
 
             TxtStamp.Text = Stamp.Text
 
@@ -121,16 +122,18 @@ Public Class StampDialog
                 i += 1
             Loop
 
+            Finally
             Me.ResumeLayout(False)
             Me.PerformLayout()
             updatingPreviewing = False
+            End Try
         End If
     End Sub
 
     Private Sub TxtStamp1_TextChanged(sender As Object, e As EventArgs) Handles TxtStamp.TextChanged
         ' Writing only when the text differs, and skipping while Stamp is Nothing, stops the echo
         ' from UpdatePreview and the designer-time events.
-        If Stamp IsNot Nothing AndAlso Stamp.Text <> TxtStamp.Text Then
+        If Stamp IsNot Nothing AndAlso Not String.Equals(Stamp.Text, TxtStamp.Text, StringComparison.Ordinal) Then
             Stamp.Text = TxtStamp.Text
             UpdatePreview()
         End If
