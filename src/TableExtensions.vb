@@ -77,7 +77,7 @@ Public Module TableExtensions
         For r As Integer = 1 To table.Rows.Count
             For c As Integer = 1 To table.Columns.Count
                 'iterate backward through paragraphs and delete blank paragraphs that have been entered to space out text horizontally in a column
-                For p As Integer = table.Cell(r, c).Shape.TextFrame.TextRange.Paragraphs.Count To 0 Step -1
+                For p As Integer = table.Cell(r, c).Shape.TextFrame.TextRange.Paragraphs.Count To 1 Step -1
                     Dim txtStr() As String = table.Cell(r, c).Shape.TextFrame.TextRange.Paragraphs(p).Text.Split(vbCr)
                     ' Paragraph text keeps its trailing carriage return. A blank paragraph
                     ' therefore splits into two empty parts, and a text paragraph into its text
@@ -169,7 +169,7 @@ Public Module TableExtensions
         'what is the largest width difference between different heights?
         Dim colToBeReduced As Integer = startCol
 
-        If endCol - startCol > 1 Then
+        If endCol - startCol >= 1 Then
             For i As Integer = startCol + 1 To endCol
                 ' The column that could lose the most width wins; ties go to the one with the
                 ' smaller height after its trial.
@@ -248,6 +248,11 @@ Public Module TableExtensions
 
                 Else
                     min_X = newWidth
+                    If newWidth = minSizes(i) Then
+                        ' The minimum itself raises the height, so keep the last width that held it.
+                        table.Columns.Item(i).Width = max_X
+                        isFound = True
+                    End If
 
                 End If
 
@@ -295,11 +300,12 @@ Public Module TableExtensions
                 ' tri-state value other than 0 counts as set.
                 Dim fontStyle As Drawing.FontStyle = If(CInt(tr.Paragraphs(i).Font.Bold) = 0, 0, 1) + If(CInt(tr.Paragraphs(i).Font.Italic) = 0, 0, 2)
                 For Each word As String In tr.Paragraphs(i).Text.Split(" ")
-                    Dim f As New Drawing.Font(tr.Paragraphs(i).Font.Name, tr.Paragraphs(i).Font.Size, fontStyle)
-                    Dim wordWidth As Single = g.MeasureString(word, f).Width
-                    ' The measured width is scaled by 0.92 and divided by scale, so a word
-                    ' measured at 100 with scale 2 counts as 46.
-                    GetLongestWord = Math.Max(GetLongestWord, wordWidth * 0.92 / scale)
+                    Using f As New Drawing.Font(tr.Paragraphs(i).Font.Name, tr.Paragraphs(i).Font.Size, fontStyle)
+                        Dim wordWidth As Single = g.MeasureString(word, f).Width
+                        ' The measured width is scaled by 0.92 and divided by scale, so a word
+                        ' measured at 100 with scale 2 counts as 46.
+                        GetLongestWord = Math.Max(GetLongestWord, wordWidth * 0.92 / scale)
+                    End Using
                 Next
             Next
 
