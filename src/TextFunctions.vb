@@ -288,6 +288,7 @@ Public Class TextFunctions
                         With AddinCore.Appl.ActiveWindow.Selection.ShapeRange
                             Dim i As Integer
                             For i = 1 To AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Count
+                                If Not CBool(AddinCore.Appl.ActiveWindow.Selection.ShapeRange(i).HasTextFrame) Then Continue For
                                 With AddinCore.Appl.ActiveWindow.Selection.ShapeRange(i).TextFrame.TextRange
                                     ' As with table cells, the first shape decides between adding
                                     ' and removing for all selected shapes.
@@ -446,6 +447,7 @@ Public Class TextFunctions
                         With AddinCore.Appl.ActiveWindow.Selection.ShapeRange
                             Dim i As Integer
                             For i = 1 To AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Count
+                                If Not CBool(AddinCore.Appl.ActiveWindow.Selection.ShapeRange(i).HasTextFrame) Then Continue For
                                 With AddinCore.Appl.ActiveWindow.Selection.ShapeRange(i).TextFrame.TextRange
                                     If bFirstRun Then
                                         ' The first shape decides between adding and removing
