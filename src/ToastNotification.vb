@@ -45,11 +45,11 @@ Public Class ToastNotification
                             toastVM.MessageKeyUsed <> messageKey) Then
                 toastVM = New ToastViewModel(messageType, messageKey, titleKey, autoCloseSeconds, position, backgroundColor, borderColor, foregroundColor, defaultbuttoncolor, cornerRadius, stack, images, args)
                 toaster = New ToastWindow With {.DataContext = toastVM}
-                ' The handler reads the shared toaster field when the event fires, so it closes
-                ' the newest toast window, not necessarily the one built with this view model.
+                Dim ownToaster As ToastWindow = toaster
+                ' The handler closes the toast window built with this view model.
                 AddHandler toastVM.RequestClose, Sub(ss, e)
                                                      CommonBL.LastNotification = Nothing
-                                                     toaster?.Close()
+                                                     ownToaster?.Close()
                                                  End Sub
                 ' IsShowable decides the return value; an unshowable toast is closed below without
                 ' ever being shown.
@@ -61,9 +61,11 @@ Public Class ToastNotification
 
                     ' Without stacking, every tracked toast is closed before the new one is added.
                     If stack = False Then
-                        ActiveToasts.ForEach(Sub(t)
-                                                 t.Close()
-                                             End Sub)
+                        Dim toClose As New List(Of Window)(ActiveToasts)
+                        ActiveToasts.Clear()
+                        toClose.ForEach(Sub(t)
+                                            t.Close()
+                                        End Sub)
                     End If
 
                     ' Add to active toasts 
@@ -75,8 +77,8 @@ Public Class ToastNotification
                 End If
             End If
         Catch ex As Exception
-            ' Failures are only logged; the caller gets whatever ret held when the exception
-            ' occurred.
+            ' Failures are logged and the caller gets False.
+            ret = False
             CommonBL.SaveLog("ERROR", LogType.Ribbon, "ToastWindow.Show: " + ex.ToString(), False)
         End Try
         Return ret
@@ -241,8 +243,11 @@ Public Class ToastNotification
             For i As Integer = idx To ActiveToasts.Count - 1
                 Dim t As Window = ActiveToasts(i)
 
-                ' Move up 
-                t.Top = t.Top - (toast.Height + ToastMargin)
+                ' Move toward the removed toast's slot 
+                Dim currentTop As Double = t.Top
+                Dim shift As Double = toast.Height + ToastMargin
+                t.BeginAnimation(Window.TopProperty, Nothing)
+                t.Top = If(currentTop < toast.Top, currentTop + shift, currentTop - shift)
                 If TypeOf t Is TransformToastWindow Then
                     CType(t, TransformToastWindow).AnimatePosition(0)
                 End If
