@@ -352,6 +352,10 @@ Namespace Toolbox
                             Dim sg As Guid = Guid.Parse(spe.Tags("PP_GUID"))
                             item = oc.FirstOrDefault(Function(i) i.GUID = sg)
                             index = oc.IndexOf(item)
+                            If item Is Nothing Then
+                                PopupNotification("Please select a shape that was created from a Slide Element", ToastMessageType.Error)
+                                Exit Sub
+                            End If
                             itemName = item.Name
                         End If
                     End If
@@ -395,7 +399,8 @@ Namespace Toolbox
                 PopupNotification("SlideElementUpdated", ToastMessageType.Info, {itemName})
 
             Catch ex As Exception
-
+                SaveLog("ERROR", LogType.LogError, ex.ToString, False)
+                PopupNotification("The slide element could not be updated", ToastMessageType.Error)
             End Try
 
         End Sub
