@@ -28,6 +28,9 @@ Public Class Section
         Try
             HasSection = False
             sourceSectionShape = Nothing
+            sourceTextShape = Nothing
+            sourceSectionText = ""
+            sourceBackgroundShape = Nothing
 
             ' A shape counts as the marker if its PP_GUID tag holds either value. The loop stops
             ' at the first match.
@@ -112,6 +115,8 @@ Public Class Section
         Try
             If newShapes(0).IsShapeType(MsoShapeType.msoGroup) Then
                 destinationTextShape = Nothing
+                destinationBackgroundShape = Nothing
+                destinationSubSectionShape = Nothing
                 For i As Integer = 1 To newShapes(0).GroupItems.Count
                     Try
                         If newShapes(0).GroupItems(i).IsShapeType(MsoShapeType.msoTextBox) Then
