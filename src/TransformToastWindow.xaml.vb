@@ -30,6 +30,11 @@ Public Class TransformToastWindow
     Public Sub New(message As String, title As String, autoCloseSeconds As Integer, position As ToastNotification.ToastPosition,
                    backgroundColor As String, foregroundColor As String, cornerRadius As Integer, stack As Boolean)
         Me._autoCloseSeconds = autoCloseSeconds
+        If autoCloseSeconds > 0 Then
+            CloseTimer = New Timer(autoCloseSeconds * 1000.0)
+            CloseTimer.AutoReset = False
+            CloseTimer.Start()
+        End If
         Me.Stack = stack
 
         ' Configure window properties
