@@ -80,11 +80,11 @@ Public Class ThemeColorWindowTitle
     '     Supplies the title text color, derived from the active Office theme.
     '
     ' Notes:
-    '     - Defaults to BackgroundColor of the current theme.
+    '     - Defaults to ForegroundColor of the current theme.
     '===================================================================================================
     Protected Overridable ReadOnly Property CaptionTextColor As Windows.Media.Color
         Get
-            Dim themeColor As Windows.Media.Color? = AddinCore.OfficeThemeColor?.BackgroundColor.ToWMColor()
+            Dim themeColor As Windows.Media.Color? = AddinCore.OfficeThemeColor?.ForegroundColor(False).ToWMColor()
             Return themeColor.Value
         End Get
     End Property
