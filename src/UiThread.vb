@@ -23,14 +23,14 @@ Public Module UiThread
         End If
 
         ' Post queues the action and returns at once, even when already on the UI thread.
-        ' Exceptions from the action are swallowed.
+        ' Exceptions from queued actions are logged; a synchronous run passes them to the caller.
         If _ctx IsNot Nothing Then
             ' WinForms / WPF detected OK.
             _ctx.Post(Sub(state)
                           Try
                               action.Invoke()
                           Catch ex As Exception
-
+                              CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
                           End Try
 
                       End Sub, Nothing)
@@ -43,7 +43,7 @@ Public Module UiThread
                                             Try
                                                 action.Invoke()
                                             Catch ex As Exception
-
+                                                CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
                                             End Try
 
                                         End Sub)
@@ -54,6 +54,7 @@ Public Module UiThread
                 ' With neither a context nor a dispatcher, the action runs on the caller's thread.
                 action.Invoke()
             Catch ex As Exception
+                Throw
             End Try
 
         End If
