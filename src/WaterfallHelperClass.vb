@@ -50,8 +50,13 @@ Public Class WaterfallHelperClass
                             ' Category count comes from the X values of series 1. The data sheet
                             ' is read as a header in row 1, categories from row 2 and series from
                             ' column B.
-                            noOfCategoryRows = CType(pChart.SeriesCollection(1), NetOffice.PowerPointApi.Series).XValues.Length
-                            noOfSeriesCols = pChart.SeriesCollection.Count
+                            If shp.Tags("CHARTTYPE") <> "" Then
+                                noOfCategoryRows = CInt(shp.Tags("CATEGORYROWS"))
+                                noOfSeriesCols = CInt(shp.Tags("SERIESCOLS"))
+                            Else
+                                noOfCategoryRows = CType(pChart.SeriesCollection(1), NetOffice.PowerPointApi.Series).XValues.Length
+                                noOfSeriesCols = pChart.SeriesCollection.Count
+                            End If
                             ' The helper copy sits past a gap that grows with the series count.
                             ' With 2 series this gives 15, which puts the right-hand copy in
                             ' columns P to R.
@@ -62,8 +67,9 @@ Public Class WaterfallHelperClass
 
                             eWorkbook = pChartData.Workbook
                             eWorksheet = eWorkbook.Worksheets(1)
-                            errorMessage = doesTheGraphGoNegative(eWorksheet, noOfCategoryRows, noOfSeriesCols)
-                            If errorMessage = "" Then
+                            Dim negativeMessage As String = doesTheGraphGoNegative(eWorksheet, noOfCategoryRows, noOfSeriesCols)
+                            errorMessage = errorMessage & negativeMessage
+                            If negativeMessage = "" Then
                                 pChart.ChartType = NetOffice.OfficeApi.Enums.XlChartType.xlColumnStacked
                                 CommonBL.SaveLog("DEBUG", LogType.Ribbon, "chartType final=" & pChart.ChartType, False)
                                 Select Case pChart.ChartType
@@ -79,7 +85,6 @@ Public Class WaterfallHelperClass
                                         ' below it are removed. This happens before any new helper
                                         ' formulas are written.
                                         resetDataSrcIfPreviousComplexChart(shp)
-                                        eWorksheet.Range("B8").Delete(NetOffice.ExcelApi.Enums.XlDeleteShiftDirection.xlShiftToLeft)
                                         CommonBL.SaveLog("DEBUG", LogType.Ribbon, "chartType after2=" & pChart.ChartType, False)
 
                                         iRowCount = noOfCategoryRows + 1
@@ -377,7 +382,6 @@ Public Class WaterfallHelperClass
         addLeaderLinesEntries(Sheet)
         Sheet.Application.ScreenUpdating = True
 
-        pChart.Axes(NetOffice.PowerPointApi.Enums.XlAxisType.xlValue).MaximumScale /= 2
 
         Sheet = Nothing
         GC.Collect()
