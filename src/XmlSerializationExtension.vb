@@ -46,8 +46,11 @@ Public NotInheritable Class XmlSerializationExtension
             'Deserialize XML to StringDictionary object 
             'and return back to save the app settings into Settings table.
             Dim strDicSerializer = New DataContractSerializer(GetType(Specialized.StringDictionary))
-            Dim reader As XmlDictionaryReader = XmlDictionaryReader.CreateTextReader(New FileStream(sFilePath, FileMode.Open), New XmlDictionaryReaderQuotas())
-            strDicSettings = CType(strDicSerializer.ReadObject(reader), Specialized.StringDictionary)
+            Using fs = New FileStream(sFilePath, FileMode.Open)
+                Using reader As XmlDictionaryReader = XmlDictionaryReader.CreateTextReader(fs, New XmlDictionaryReaderQuotas())
+                    strDicSettings = CType(strDicSerializer.ReadObject(reader), Specialized.StringDictionary)
+                End Using
+            End Using
         Else
             'If file path is not valid then initialize this object.
             strDicSettings = New Specialized.StringDictionary()
@@ -62,7 +65,7 @@ Public NotInheritable Class XmlSerializationExtension
     Public Shared Function DeserializeStringDictionaryFromString(xmlString As String) As Specialized.StringDictionary
         Dim strDicSerializer = New DataContractSerializer(GetType(Specialized.StringDictionary))
         Using strReader = New StringReader(xmlString)
-            Using stream_Renamed = New MemoryStream((System.Text.Encoding.Default.GetBytes(strReader.ReadToEnd())))
+            Using stream_Renamed = XmlReader.Create(strReader)
                 Return CType(strDicSerializer.ReadObject(stream_Renamed), Specialized.StringDictionary)
             End Using
         End Using
@@ -75,7 +78,7 @@ Public NotInheritable Class XmlSerializationExtension
     Public Shared Function DeserializeShortcutsFromString(xmlString As String) As Shortcuts
         Dim shortcutsSerializer = New DataContractSerializer(GetType(Shortcuts))
         Using strReader = New StringReader(xmlString)
-            Using stream_Renamed = New MemoryStream((System.Text.Encoding.Default.GetBytes(strReader.ReadToEnd())))
+            Using stream_Renamed = XmlReader.Create(strReader)
                 Return CType(shortcutsSerializer.ReadObject(stream_Renamed), Shortcuts)
             End Using
         End Using
