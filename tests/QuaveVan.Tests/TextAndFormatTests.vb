@@ -450,6 +450,19 @@ Public Class TextAndFormatTests
         Assert.Empty(pres.Slides(1).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp))
     End Sub
 
+    ' J52
+    <Fact>
+    Public Sub AStampsFileWithoutSomeStampsTakesTheOthersFromTheDefaults()
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "qv-stamps-" & Guid.NewGuid().ToString("N") & ".json")
+        IO.File.WriteAllText(file, "{""Stamp1"":{""Text"":""Mine"",""Offset"":{""X"":5,""Y"":5}}}")
+        Dim stamps As New Dictionary(Of BL.RibbonIcon.Icon, BL.Stamp)
+        Dim imported As Boolean
+        Assert.Empty(Answering("OK", Sub() imported = BL.RibbonIcon.ImportStampsFromFile(file, stamps)))
+        Assert.True(imported)
+        Assert.Equal(8, stamps.Count)
+        Assert.Equal("Mine", stamps(BL.RibbonIcon.Icon.Stamp1).Text)
+    End Sub
+
     ' J53
     <Fact>
     Public Sub FootnoteMagnifierEnlargesTheFootnoteAndRestoresIt()
