@@ -325,6 +325,26 @@ Public Class SettingsAndShortcutTests
         End Try
     End Sub
 
+    ' German is stored as the culture de-DE and shown as German when the Settings open again.
+    <Fact>
+    Public Sub GermanNotificationsAreStoredAsDeDEAndShownAgain()
+        NewDeck()
+        Licensed()
+        Dim shown = ""
+        Try
+            Driving(Sub() Click("ShowConfigForm"), Sub(f)
+                                                      DirectCast(f, Config).CbNotificationLanguage.Text = "German"
+                                                      DirectCast(f, Config).btnOK.PerformClick()
+                                                  End Sub)
+            Assert.Equal("de-DE", QuaveVan.My.Settings.LanguageNotifications)
+            Driving(Sub() Click("ShowConfigForm"), Sub(f) shown = DirectCast(f, Config).CbNotificationLanguage.Text)
+            Assert.Equal("German", shown)
+        Finally
+            QuaveVan.My.Settings.LanguageNotifications = ""
+            QuaveVan.My.Strings.Culture = Nothing
+        End Try
+    End Sub
+
     ' A setting a command changes is written soon after, not only when a deck closes.
     <Fact>
     Public Sub ASettingACommandChangesIsSavedSoonAfter()

@@ -274,6 +274,19 @@ Public Class SlideAndDeckTests
         Assert.DoesNotContain(shapes, Function(s) s.Tags("ASNS") <> "")
     End Sub
 
+    ' A title whose letter case alone is changed counts as a change not yet applied.
+    <Fact>
+    Public Sub ACaseOnlyEditOfTheAgendaTitleIsAPendingChange()
+        NewDeck(1)
+        Licensed()
+        Dim pending = False
+        AgendaWizard("btnCreateAgenda", Sub(p)
+                                            p.txtTitle.Text = p.txtTitle.Text.ToUpper()
+                                            pending = p.ChangesPending
+                                        End Sub)
+        Assert.True(pending)
+    End Sub
+
     ' J77: with the settings' defaults hidden slides are skipped; a move is followed only while auto-update is on.
     <Fact>
     Public Sub SlideNumberingSkipsAHiddenSlideAndFollowsAMoveWhileAutoUpdateIsOn()
