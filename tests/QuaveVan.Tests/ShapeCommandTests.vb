@@ -11,7 +11,7 @@ Public Class ShapeCommandTests
     ''' <summary>The settings these commands read; each test sets its own and they are put back after it.</summary>
     Private Shared ReadOnly Touched As String() = {"AlignToShape", "AlignToSlide", "VerticalMode", "HorizontalMode",
         "AutoNoFlyZone", "noFlyZoneTopOffset", "noFlyZoneBottomOffset", "noFlyZoneLeftOffset", "noFlyZoneRightOffset",
-        "SliceRows", "SliceColumns", "SliceGap", "SetGapLastGapValue", "SetGapLastGapMode", "promptForShapeLocking"}
+        "SliceRows", "SliceColumns", "SliceGap", "SetGapLastGapValue", "SetGapLastGapMode", "promptForShapeLocking", "NoFlyZoneGuidesAdd"}
     Private ReadOnly _saved As New Dictionary(Of String, Object)
 
     Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
@@ -155,6 +155,17 @@ Public Class ShapeCommandTests
         Click("Noflyzone")
         Assert.DoesNotContain(pres.SlideMaster.Shapes.Cast(Of Shape), Function(s) s.Name.StartsWith("NoFlyZone"))
         Assert.Equal("", pres.Tags("NOFLYZONE"))
+    End Sub
+
+    ' J31: with the guides option on, the zone's four guides come with it and go with it.
+    <Fact>
+    Public Sub TheNoFlyZonesGuidesGoWhenItIsTurnedOff()
+        Settings.NoFlyZoneGuidesAdd = True
+        Dim pres = NewDeck()
+        Click("Noflyzone")
+        Assert.Equal(4, pres.SlideMaster.Guides.Count)
+        Click("Noflyzone")
+        Assert.Equal(0, pres.SlideMaster.Guides.Count)
     End Sub
 
     ' J32

@@ -8,7 +8,7 @@ Public Class TextAndFormatTests
     ''' the declared defaults of the text ones.</summary>
     Private Shared ReadOnly Touched As String() = {"firstTitleFontSize", "restTitleFontSize", "TickCharacter", "TickFont", "TickSize",
         "TickColor", "CrossCharacter", "CrossFont", "CrossSize", "ReplaceTextMode", "ReplaceTextRedactChar",
-        "DefaultColorGreen", "DefaultColorAmber", "DefaultColorRed", "HarveyBallFillColour"}
+        "DefaultColorGreen", "DefaultColorAmber", "DefaultColorRed", "HarveyBallFillColour", "stickyNoteAddCallout"}
     Private ReadOnly _saved As New Dictionary(Of String, Object)
 
     Private Shared ReadOnly Property Settings As Global.QuaveVan.My.MySettings
@@ -433,6 +433,17 @@ Public Class TextAndFormatTests
         Assert.Contains(pres.Slides(1).Shapes.Cast(Of Shape)(), Function(s) s.IsStickyNote)
         Click("DeleteStickyNote")
         Assert.DoesNotContain(pres.Slides(1).Shapes.Cast(Of Shape)(), Function(s) s.IsStickyNote)
+    End Sub
+
+    ' J51: with the callout on, each selected slide gets a note and its callout.
+    <Fact>
+    Public Sub EachSelectedSlideGetsANoteWithItsCallout()
+        Settings.stickyNoteAddCallout = True
+        Dim pres = NewDeck(2)
+        pres.Slides.Range({1, 2}).Select()
+        Licensed()
+        Click("AddStickyNote")
+        Assert.Equal({2, 2}, {pres.Slides(1).Shapes.Count, pres.Slides(2).Shapes.Count})
     End Sub
 
     ' J52
