@@ -345,6 +345,20 @@ Public Class SettingsAndShortcutTests
         End Try
     End Sub
 
+    ' Shortcuts saved again while the last save still runs are saved once more when it ends.
+    <Fact>
+    Public Sub ASaveAskedForWhileTheLastStillRunsFollowsIt()
+        NewDeck()
+        WaitFor(Function() Not Hotkeys.BackgroundWorkerHotkeys.IsBusy)
+        Hotkeys.ExportAsync()
+        ' No messages are handled meanwhile, so that save counts as running until its end is handled.
+        Threading.Thread.Sleep(1000)
+        Dim firstWrite = File.GetLastWriteTimeUtc(Hotkeys.ShortcutConfigFileFullPath)
+        Hotkeys.ExportAsync()
+        WaitFor(Function() Not Hotkeys.BackgroundWorkerHotkeys.IsBusy)
+        Assert.True(File.GetLastWriteTimeUtc(Hotkeys.ShortcutConfigFileFullPath) > firstWrite)
+    End Sub
+
     ' A setting a command changes is written soon after, not only when a deck closes.
     <Fact>
     Public Sub ASettingACommandChangesIsSavedSoonAfter()
