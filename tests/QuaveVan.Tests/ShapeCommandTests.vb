@@ -195,6 +195,21 @@ Public Class ShapeCommandTests
         Assert.Equal({10.0F, 60.0F, 110.0F}, {r1.Top, r2.Top, r3.Top})
     End Sub
 
+    ' J33: chevrons turned to point down, gapped side by side, keep the gap (their heads point across the row).
+    <Fact>
+    Public Sub HorizontalGapsKeepTheGapBetweenChevronsPointingDown()
+        Dim sld = NewDeck().Slides(1)
+        Dim c = {10, 100, 200}.Select(Function(x) sld.Shapes.AddShape(MsoAutoShapeType.msoShapeChevron, x, 100, 100, 40)).ToArray()
+        For Each s In c
+            s.Rotation = 90
+        Next
+        SelectShapes(c)
+        Settings.SetGapLastGapValue = 10
+        Settings.SetGapLastGapMode = 2
+        Answering("OK", Sub() Click("HorizontalGaps"))
+        Assert.Equal({10.0F, 60.0F, 110.0F}, c.Select(Function(s) s.Left).ToArray())
+    End Sub
+
     ' J33
     <Fact>
     Public Sub TheAnchorLockStepsAndExpandKeepsTheMiddleInPlace()

@@ -64,6 +64,24 @@ Public Class TableTests
         Assert.Equal({62.0F, 82.0F, 82.0F}, Enumerable.Range(1, 3).Select(Function(c) t.Columns(c).Width).ToArray())
     End Sub
 
+    ' J69: a quoted CSV cell may hold a line break; the rows after it are kept.
+    <Fact>
+    Public Sub PastedCsvDataKeepsTheRowsAfterACellWithALineBreak()
+        Dim pres = NewDeck()
+        LicensedAndIdle()
+        Dim csv = """a" & vbCrLf & "b"",c" & vbCrLf & "1,2" & vbCrLf
+        Dim data As New DataObject()
+        data.SetData(DataFormats.Text, csv)
+        data.SetData(DataFormats.CommaSeparatedValue, New MemoryStream(Encoding.UTF8.GetBytes(csv & ChrW(0))))
+        Clipboard.SetDataObject(data)
+        pres.Slides(1).Select()
+        Dim seen = Answering("OK", Sub() Click("PasteDataAsATable"))
+        Assert.Empty(seen)
+        Dim t = OnlyTable(pres.Slides(1)).Table
+        Assert.Equal(2, t.Rows.Count)
+        Assert.Equal("1", t.Cell(2, 1).Shape.TextFrame.TextRange.Text)
+    End Sub
+
     ' J70
     <Fact>
     Public Sub ExportTableTextPutsTabSeparatedTextOnTheClipboard()

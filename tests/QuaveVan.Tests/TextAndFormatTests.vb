@@ -490,6 +490,24 @@ Public Class TextAndFormatTests
         Assert.Equal(20.0F, note.Height)
     End Sub
 
+    ' J53: with the first selected slide plain and the second enlarged, the press enlarges the one and
+    ' restores the other, and says nothing of a missing footnote.
+    <Fact>
+    Public Sub FootnoteMagnifierOverAnEnlargedAndAPlainSlideAsksNothing()
+        Dim pres = NewDeck(2)
+        For i = 1 To 2
+            Text(pres.Slides(i), "Source: a study", 20, pres.PageSetup.SlideHeight - 30)
+        Next
+        Licensed()
+        pres.Slides(2).Select()
+        Click("SetFootnotesButton")
+        pres.Slides.Range({1, 2}).Select()
+        Dim seen = Answering("OK", Sub() Click("SetFootnotesButton"))
+        Assert.Empty(seen)
+        Assert.Equal("ON", pres.Slides(1).Tags("ENLARGED_FOOTNOTE"))
+        Assert.Equal("", pres.Slides(2).Tags("ENLARGED_FOOTNOTE"))
+    End Sub
+
     ' J54
     <Fact>
     Public Sub CamouflageCoversTheFirstSlideAndIsRemovedAgain()
