@@ -582,6 +582,23 @@ Public Class PaneColourChartTests
             Settings.ProofingConfigSettings = stored
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EachMisIndentedParagraphIsFoundAndFixedToItsListsIndent()
+        If Settings.LastSessionMeasurementMetricSet = "" Then Settings.LastSessionMeasurementMetricSet = "False"
+        Dim body = NewDeck(0).Slides.Add(1, PpSlideLayout.ppLayoutText).Shapes(2)
+        body.TextFrame.TextRange.Text = "One" & vbCr & "Two" & vbCr & "Three"
+        Dim paras = Enumerable.Range(1, 3).Select(Function(p) body.TextFrame2.TextRange.Paragraphs(p).ParagraphFormat).ToList()
+        paras(2).Bullet.Type = MsoBulletType.msoBulletNumbered
+        paras.ForEach(Sub(f) f.LeftIndent = 100)
+        Licensed()
+
+        Dim indents = Found(Run(vmProofing.Id_BulletListIndentL1, "0.5", vmProofing.Id_NumberListIndentL1, "1"), "Indents")
+        Assert.Equal(3, indents.Count)
+        indents.ForEach(Sub(f) f.FixCommand.Execute(f))
+        Assert.Equal(paras(0).LeftIndent, paras(1).LeftIndent)
+        Assert.Equal(2 * paras(0).LeftIndent, paras(2).LeftIndent, 2)
+    End Sub
 #End Region
 
 #Region "Slide elements toolbox and guides (J27)"
