@@ -341,6 +341,34 @@ Public Class PaneColourChartTests
         Box(other.Slides(1), 10, 10, 50, 40)
         Assert.Contains(Said("waterfall_4"), Function(s) s.Contains("Waterfall"))
     End Sub
+
+    <Fact>
+    Public Sub AChartThatCannotBeAWaterfallIsReportedThoughTheNextOneInTheSelectionCan()
+        Dim pres = NewDeck()
+        Dim falling = ChartShape(pres.Slides(1), {-15.0, -30.0, -20.0, -10.0})
+        Dim fine = ChartShape(pres.Slides(1))
+        SelectShapes(falling, fine)
+        ' Straight through the converter: the chart pane, one for all decks here, is left as it was.
+        Assert.Contains("sum goes below zero", New WaterfallHelperClass(App).convertToWaterFall())
+        Assert.Equal("Waterfall", fine.Tags("CHARTTYPE"))
+    End Sub
+
+    ' Seven quarters: row 8 of the data sheet is the user's seventh quarter and stays as it was.
+    <Fact>
+    Public Sub AWaterfallOfSevenCategoriesLeavesTheirDataAsItWas()
+        Dim pres = NewDeck()
+        Dim shp = ChartShape(pres.Slides(1))
+        Dim sheet As NetOffice.ExcelApi.Worksheet = shp.Chart.ChartData.Workbook.Worksheets(1)
+        For r = 6 To 8
+            sheet.Range("A" & r).Value = "Q" & (r - 1)
+            sheet.Range("B" & r).Value = r * 2.0
+            sheet.Range("C" & r).Value = 1.0
+        Next
+        shp.Chart.SetSourceData("='Sheet1'!$A$1:$C$8", XlRowCol.xlColumns)
+        SelectShapes(shp)
+        Assert.Equal("", New WaterfallHelperClass(App).convertToWaterFall())
+        Assert.Equal({16.0, 1.0}, {CDbl(sheet.Range("B8").Value), CDbl(sheet.Range("C8").Value)})
+    End Sub
 #End Region
 
 #Region "Proofing (J26)"
