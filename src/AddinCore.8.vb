@@ -625,7 +625,7 @@ Partial Public Class AddinCore
                     MarginsLogic.SetMargins(My.Settings.MarginsLastUsed)
 'Harvey balls
                 Case "OpenSettings"
-                    PTR.ShowConfigForm(13, False)
+                    PTR.ShowConfigForm(Config.Tabs.ShapeMargins, False)
                 Case "LineWeightIncrease"
                     PTR.SetLineFormat(PTRibbon.LineType.WeightInc)
                 Case "LineWeightDecrease"
@@ -641,11 +641,11 @@ Partial Public Class AddinCore
                     ' This outer call then stores "HarveyBallReapply" as the last command.
                     ButtonActions(My.Settings.ShapeFormatLastHarveyBall, Nothing, False, False, Nothing, False)
                 Case "HarveyBallConfig"
-                    PTR.ShowConfigForm(8, False)
+                    PTR.ShowConfigForm(Config.Tabs.HarveyBalls, False)
                     Addin.LastPPPCommand = senderId
 'Status indicators
                 Case "StatusConfig", "ColorBoldTextConfig"
-                    PTR.ShowConfigForm(2, False)
+                    PTR.ShowConfigForm(Config.Tabs.ColorDefaults, False)
                 Case "Arrow1", "Arrow2", "Arrow3", "Arrow4", "Arrow5", "Tick", "Cross", "Plus", "Minus",
                         "CircleAmber", "CircleGreen", "CircleRed"
                     CustomShapes.InsertStatusIndicator(senderId)
@@ -775,7 +775,7 @@ Partial Public Class AddinCore
                 Case "DeleteStamp"
                     PTR.DeleteStamps()
                 Case "ConfigureStamps"
-                    PTR.ShowConfigForm(16, False)
+                    PTR.ShowConfigForm(Config.Tabs.Stamp, False)
                 Case "AddStickyNote", "AddStickyNote2", "AddStickyNote3", "AddStickyNote4", "AddStickyNote5", "AddStickyNote6",
                          "AddStickyNote1a", "AddStickyNote2a", "AddStickyNote3a", "AddStickyNote4a", "AddStickyNote5a", "AddStickyNote6a"
                     StickyNote.Add(senderId)
@@ -786,12 +786,12 @@ Partial Public Class AddinCore
                 Case "DeleteStickyNote"
                     StickyNote.Find(True, True)
                 Case "ConfigureStickyNotes"
-                    PTR.ShowConfigForm(17, False)
+                    PTR.ShowConfigForm(Config.Tabs.StickyNote, False)
                 Case "ConfigureNFZ"
-                    PTR.ShowConfigForm(9, False)
+                    PTR.ShowConfigForm(Config.Tabs.NoFlyZone, False)
                 Case "ConfigureAutoFooter",
                         "ConfigureAutoFooterRibbonInsert"
-                    PTR.ShowConfigForm(1, False)
+                    PTR.ShowConfigForm(Config.Tabs.AutoFooter, False)
                 Case "SetLanguageAll"
                     ' Exit Try leaves the outer Try, not just this Case. The LastPPPCommand update
                     ' and the upgrade prompt are skipped, but the timing is still recorded.
@@ -844,7 +844,7 @@ Partial Public Class AddinCore
                 Case "SendFeedback"
                     PTR.SendFeedback()
                 Case "ShowConfigForm", "ShowConfigForm2"
-                    PTR.ShowConfigForm(0, True)
+                    PTR.ShowConfigForm(Config.Tabs.General, True)
                 Case "ShowLicenceWindow"
                     PTR.ShowLicenceWindow()
                 Case "RelaunchRequired"
@@ -896,7 +896,7 @@ Partial Public Class AddinCore
                 Case "EditShortcuts"
                     Hotkeys.EditShortcuts()
                 Case "ShowShortcutConfig", "ShowShortcutConfig2"
-                    PTR.ShowConfigForm(7, False)
+                    PTR.ShowConfigForm(Config.Tabs.KeyboardShortcuts, False)
                 Case "EnableMcKShortcuts"
                     PromptMckShortcuts(Not (Config.McKinseyKeys), True)
                 Case "EnableBainShortcuts"

@@ -153,7 +153,7 @@ Partial Friend Class Config
             ' FormatException from deserialising gets its own message below.
             If newStamps.Count >= 5 Then
                 'now select Stamps config tab
-                If ListOfSettings.SelectedIndex <> 16 Then SelectIndex(16, True)
+                If ListOfSettings.SelectedIndex <> Tabs.Stamp Then SelectIndex(Tabs.Stamp, True)
                 ' Cancel is the default button, and only Yes replaces the working stamps.
                 If MyMsgBox("Overwrite Stamp settings with imported data?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton3, "") = MsgBoxResult.Yes Then
                     tmpStamps = newStamps

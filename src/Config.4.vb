@@ -122,7 +122,7 @@ Partial Class Config
         Dim bReturn As Object
         Try
             If (cbCheckCorpGalleryUpdates.Checked And tbCorpGalleryLocation.Text = "") Then
-                SelectIndex(14, False)
+                SelectIndex(Tabs.SlideGallery, False)
                 CommonBL.MyMsgBox("To check for Library updates please enter a Corporate Library location, " & vbCrLf & "Or uncheck 'Automatically download Library Updates'",
                                   vbInformation, "", False, False)
                 Return False

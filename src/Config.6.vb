@@ -393,7 +393,7 @@ Partial Friend Class Config
                 keyboardShortcutsItemOffset = -1
             Else
                 If Not ListOfSettings.Items.Contains("Keyboard Shortcuts") Then _
-                    ListOfSettings.Items.Insert(7, "Keyboard Shortcuts")
+                    ListOfSettings.Items.Insert(Tabs.KeyboardShortcuts, "Keyboard Shortcuts")
                 keyboardShortcutsItemOffset = 0
             End If
 

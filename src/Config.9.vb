@@ -26,7 +26,7 @@ Partial Friend Class Config
 
                         ' This fixed position has to stay the index of "Slide Library - Team" in
                         ' the list, or a failed validation lands on a different page.
-                        ListOfSettings.SelectedIndex = 14
+                        ListOfSettings.SelectedIndex = Tabs.SlideGallery
                     Finally
                         alreadySelectedIndexChange = False
                     End Try

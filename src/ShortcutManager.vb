@@ -938,7 +938,7 @@ Public Class ShortcutManager
     End Sub
 
     Private Sub BtnSettings_Click(sender As Object, e As EventArgs) Handles btnSettings.Click
-        AddinCore.PTR.ShowConfigForm(7, False)
+        AddinCore.PTR.ShowConfigForm(Config.Tabs.KeyboardShortcuts, False)
     End Sub
     ''' <summary>
     ''' The same muted reset as closing the dialog, followed by a single search.

@@ -789,14 +789,14 @@ Public Class ColorPanelControl2
     Private Sub OpenSettingsCloseEditPanel()
         Try
             DestroyEditPanel()
-            AddinCore.PTR.ShowConfigForm(3, False)
+            AddinCore.PTR.ShowConfigForm(Config.Tabs.ColorToolbar, False)
         Catch ex As Exception
             CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
         End Try
     End Sub
     Private Sub OpenSettings()
         Try
-            AddinCore.PTR.ShowConfigForm(3, False)
+            AddinCore.PTR.ShowConfigForm(Config.Tabs.ColorToolbar, False)
         Catch ex As Exception
             CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
         End Try
