@@ -152,7 +152,7 @@ Partial Public Class AddinCore
             ' Returns before ActiveWindow is touched when no window is open.
             If Appl.Windows.Count = 0 Then Return False
             ' Any view type other than 9 returns False.
-            If Appl.ActiveWindow.ViewType = 9 Then
+            If Appl.ActiveWindow.ViewType = PowerPointApi.Enums.PpViewType.ppViewNormal Then
                 Select Case Appl.ActiveWindow.Selection.Type
                     Case PowerPointApi.Enums.PpSelectionType.ppSelectionNone : Return False
                     Case PowerPointApi.Enums.PpSelectionType.ppSelectionSlides

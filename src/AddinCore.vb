@@ -85,7 +85,7 @@ Partial Public Class AddinCore
                     If Mid(control.Tag, 9, 1) = "Y" Then
                         GetEnabled = True
                     End If
-                ElseIf .Visible = 0 Then
+                ElseIf .Visible = MsoTriState.msoFalse Then
                     GetEnabled = False
                 ElseIf addinEnabled = True Then
                     Select Case .ActiveWindow.Selection.Type

@@ -17,7 +17,7 @@ Public Class FooterFileName
         Get
             ' A stored 3 (Placeholder) is read back as Auto, so this getter never returns
             ' Placeholder.
-            If My.Settings.FooterPosition = 3 Then
+            If My.Settings.FooterPosition = Location.Placeholder Then
                 Return Location.Auto
             Else
                 Return CType(My.Settings.FooterPosition, Location)

@@ -106,14 +106,14 @@ Partial Public Class PTRibbon
             Dim SelShape As Selection = app.ActiveWindow.Selection
             Try
                 If Not IsMasterSlideView() Then
-                    If SelShape.Type = 1 Then
+                    If SelShape.Type = PpSelectionType.ppSelectionSlides Then
                         ' For a slide selection, the code carries on only when the slide range is
                         ' empty; when slides are selected it leaves the Try, so the footnotes
                         ' button is not refreshed.
                         If Not (IsError(SelShape.SlideRange) OrElse IsNothing(SelShape.SlideRange) OrElse SelShape.SlideRange.Count <> 0) Then
                             Exit Try
                         End If
-                    ElseIf SelShape.Type = 0 Then
+                    ElseIf SelShape.Type = PpSelectionType.ppSelectionNone Then
                         Exit Try
                     End If
 

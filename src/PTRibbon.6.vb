@@ -235,15 +235,15 @@ Partial Public Class PTRibbon
                 Dim t = app.ActivePresentation.PageSetup.SlideWidth
                 Dim h = app.ActivePresentation.PageSetup.SlideHeight
                 Dim myHeight As Integer = 80
-                With appSld.Shapes.AddShape(1, 0, (h - myHeight) / 2, t, myHeight)
+                With appSld.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, 0, (h - myHeight) / 2, t, myHeight)
                     .TextFrame2.TextRange.Text = "Appendix"
                     .TextFrame2.TextRange.Font.Bold = True
                     .TextFrame2.MarginLeft = 50
-                    .TextFrame2.VerticalAnchor = 3
+                    .TextFrame2.VerticalAnchor = MsoVerticalAnchor.msoAnchorMiddle
                     .Fill.Solid()
                     .Fill.ForeColor.RGB = RGB(191, 191, 191)
-                    .Line.Visible = 0
-                    .TextFrame.TextRange.ParagraphFormat.Alignment = 1
+                    .Line.Visible = MsoTriState.msoFalse
+                    .TextFrame.TextRange.ParagraphFormat.Alignment = PpParagraphAlignment.ppAlignLeft
                 End With
                 appSld.Tags.Add("APPENDIX", "TRUE")
             End If

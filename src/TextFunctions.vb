@@ -625,7 +625,7 @@ Public Class TextFunctions
                             End If
                         Next
                         If bChanged = False Then
-                            AddinCore.Appl.ActiveWindow.Selection.TextRange.Font.Bold = -1 '  MsoTriState.msoTrue
+                            AddinCore.Appl.ActiveWindow.Selection.TextRange.Font.Bold = MsoTriState.msoTrue
                         End If
                         ChangeBoldToColorTextRange(AddinCore.Appl.ActiveWindow.Selection.TextRange, coldef)
                     ElseIf CBool(AddinCore.Appl.ActiveWindow.Selection.ShapeRange.HasTable) = True Then

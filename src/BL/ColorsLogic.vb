@@ -181,7 +181,7 @@ Public Class ColorsLogic
 
 
                 If info.Type = ChangeColorInfoType.Font Then
-                    clrFormat.SchemeColor = 2
+                    clrFormat.SchemeColor = PpColorSchemeIndex.ppForeground
                 Else
                     clrFormat.RGB = ColorTaskpane.BL.Toolkit.GetBgrIntegerFromColor(System.Windows.Media.Color.FromRgb(255, 255, 255))
 

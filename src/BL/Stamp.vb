@@ -413,20 +413,20 @@ Public Class Stamp
                     .LockAspectRatio = False
                     .SoftEdge.Type = False
                     .ThreeD.Visible = False
-                    .Reflection.Type = 0
+                    .Reflection.Type = NetOffice.OfficeApi.Enums.MsoReflectionType.msoReflectionTypeNone
                 Catch ex As Exception
 
                 End Try
 
 
                 .TextFrame.TextRange.Text = Me.Text
-                .Visible = -1
+                .Visible = NetOffice.OfficeApi.Enums.MsoTriState.msoTrue
                 ' RGB drops the alpha channel. Transparency comes only from FillTransparency.
                 .Fill.ForeColor.RGB = RGB(BackgroundColor.R, BackgroundColor.G, BackgroundColor.B)
                 ' FillTransparency is a percent: 25 gives 0.25.
                 .Fill.Transparency = FillTransparency / 100
                 .Fill.Solid()
-                .Fill.Visible = -1
+                .Fill.Visible = NetOffice.OfficeApi.Enums.MsoTriState.msoTrue
                 .Name = RibbonIcon.StampName
 
                 ' Text is bottom-anchored only for Bottom without Top; Middle counts as top.

@@ -14,10 +14,10 @@ Public Class Style
     ''' -2 is msoTriStateMixed in the Office MsoTriState enum, distinct from msoTrue (-1) and
     ''' msoFalse (0).
     ''' </summary>
-    Public DefaultSlideIndexChecked As NetOffice.OfficeApi.Enums.MsoTriState = -2
-    Public DefaultSlideNumbersChecked As NetOffice.OfficeApi.Enums.MsoTriState = -2
-    Public DefaultPresenterChecked As NetOffice.OfficeApi.Enums.MsoTriState = -2
-    Public DefaultTimeslotChecked As NetOffice.OfficeApi.Enums.MsoTriState = -2
+    Public DefaultSlideIndexChecked As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
+    Public DefaultSlideNumbersChecked As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
+    Public DefaultPresenterChecked As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
+    Public DefaultTimeslotChecked As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
     Public DefaultPrimaryFontColor As New ColorDef
     Public DefaultSecondaryFontColor As New ColorDef
     Public DefaultPrimaryFillColor As New ColorDef
@@ -36,8 +36,8 @@ Public Class Style
     ''' <summary>
     ''' 1 is msoAnchorTop.
     ''' </summary>
-    Public TextFrameVerticalAnchor As NetOffice.OfficeApi.Enums.MsoVerticalAnchor = 1
-    Public FontBold As NetOffice.OfficeApi.Enums.MsoTriState = 0
+    Public TextFrameVerticalAnchor As NetOffice.OfficeApi.Enums.MsoVerticalAnchor = NetOffice.OfficeApi.Enums.MsoVerticalAnchor.msoAnchorTop
+    Public FontBold As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoFalse
     Public FontSize As Single
     Public LeftMargin As Single = 0
     Public SlideNumberFirst As Boolean = False
@@ -57,34 +57,34 @@ Public Class Style
     ''' <summary>
     ''' 1 is msoTextOrientationHorizontal.
     ''' </summary>
-    Public TitleTextOrientation As NetOffice.OfficeApi.Enums.MsoTextOrientation = 1
+    Public TitleTextOrientation As NetOffice.OfficeApi.Enums.MsoTextOrientation = NetOffice.OfficeApi.Enums.MsoTextOrientation.msoTextOrientationHorizontal
     ''' <summary>
     ''' PowerPoint paragraph alignment: 1 is left, 2 is centre, 3 is right. The title starts
     ''' centred.
     ''' </summary>
-    Public TitleAlignment As NetOffice.PowerPointApi.Enums.PpParagraphAlignment = 2
+    Public TitleAlignment As NetOffice.PowerPointApi.Enums.PpParagraphAlignment = NetOffice.PowerPointApi.Enums.PpParagraphAlignment.ppAlignCenter
     ''' <summary>
     ''' -2 (msoTriStateMixed) is the starting bold state for each selected and non-selected text
     ''' part.
     ''' </summary>
-    Public NonSelectedFontBold As NetOffice.OfficeApi.Enums.MsoTriState = -2
+    Public NonSelectedFontBold As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
     Public NonSelectedFontSize As Single = 1
     Public NonSelectedFontName As String
-    Public SelectedIndexFontBold As NetOffice.OfficeApi.Enums.MsoTriState = -2
+    Public SelectedIndexFontBold As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
     Public SelectedIndexFontSize As Single = 1
     Public SelectedIndexFontName As String
-    Public NonSelectedIndexFontBold As NetOffice.OfficeApi.Enums.MsoTriState = -2
+    Public NonSelectedIndexFontBold As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
     Public NonSelectedIndexFontSize As Single
     Public NonSelectedIndexFontName As String
-    Public SelectedSlideNumberFontBold As NetOffice.OfficeApi.Enums.MsoTriState = -2
+    Public SelectedSlideNumberFontBold As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
     Public SelectedSlideNumberFontSize As Single = 1
     Public SelectedSlideNumberFontName As String
     ''' <summary>
     ''' Slide numbers start right-aligned and index text starts left-aligned.
     ''' </summary>
-    Public SlideNumberAlignment As NetOffice.PowerPointApi.Enums.PpParagraphAlignment = 3
-    Public IndexAlignment As NetOffice.PowerPointApi.Enums.PpParagraphAlignment = 1
-    Public NonSelectedSlideNumberFontBold As NetOffice.OfficeApi.Enums.MsoTriState = -2
+    Public SlideNumberAlignment As NetOffice.PowerPointApi.Enums.PpParagraphAlignment = NetOffice.PowerPointApi.Enums.PpParagraphAlignment.ppAlignRight
+    Public IndexAlignment As NetOffice.PowerPointApi.Enums.PpParagraphAlignment = NetOffice.PowerPointApi.Enums.PpParagraphAlignment.ppAlignLeft
+    Public NonSelectedSlideNumberFontBold As NetOffice.OfficeApi.Enums.MsoTriState = NetOffice.OfficeApi.Enums.MsoTriState.msoTriStateMixed
     Public NonSelectedSlideNumberFontSize As Single
     Public NonSelectedSlideNumberFontName As String
     Public SelectedPointer As NetOffice.OfficeApi.Enums.MsoAutoShapeType
@@ -111,8 +111,8 @@ Public Class Style
     ''' <summary>
     ''' 1 is msoShapeRectangle.
     ''' </summary>
-    Public IndexShapeType As NetOffice.OfficeApi.Enums.MsoAutoShapeType = 1
-    Public SlideNumberAutoShapeType As NetOffice.OfficeApi.Enums.MsoAutoShapeType = 1
+    Public IndexShapeType As NetOffice.OfficeApi.Enums.MsoAutoShapeType = NetOffice.OfficeApi.Enums.MsoAutoShapeType.msoShapeRectangle
+    Public SlideNumberAutoShapeType As NetOffice.OfficeApi.Enums.MsoAutoShapeType = NetOffice.OfficeApi.Enums.MsoAutoShapeType.msoShapeRectangle
     Public GapToAgendaText As Single
     Public SlideIndexLeadingZeros As Boolean
     Public SlideNumberLeadingZeros As Boolean
@@ -140,7 +140,7 @@ Public Class Style
     ''' <summary>
     ''' 3 is msoAnchorMiddle, unlike TextFrameVerticalAnchor, which starts at the top.
     ''' </summary>
-    Public SlideBoundsVerticalAnchor As NetOffice.OfficeApi.Enums.MsoVerticalAnchor = 3
+    Public SlideBoundsVerticalAnchor As NetOffice.OfficeApi.Enums.MsoVerticalAnchor = NetOffice.OfficeApi.Enums.MsoVerticalAnchor.msoAnchorMiddle
     Private _thumbnailCover As AgendaStyleThumbnail
     Private _thumbnailDividerRepeat As AgendaStyleThumbnail
     Private _thumbnailDividerSingle As AgendaStyleThumbnail

@@ -262,7 +262,7 @@ Public Class Tables
                         cl.Shape.Fill.Transparency = 1
                     End If
 
-                    If cl.Shape.TextFrame.HasText <> 0 AndAlso cl.Shape.TextFrame.TextRange.Font.Color.RGB = vbWhite Then
+                    If cl.Shape.TextFrame.HasText <> MsoTriState.msoFalse AndAlso cl.Shape.TextFrame.TextRange.Font.Color.RGB = vbWhite Then
                         cl.Shape.TextFrame.TextRange.Font.Color.ObjectThemeColor = OfficeApi.Enums.MsoThemeColorIndex.msoThemeColorDark1
                     End If
 
@@ -287,7 +287,7 @@ Public Class Tables
                 For c As Integer = 1 To tbl.Columns.Count
                     For r As Integer = 1 To tbl.Rows.Count
                         cl = tbl.Cell(r, c)
-                        If cl.Shape.Fill.Transparency = 1 AndAlso cl.Shape.TextFrame.HasText <> 0 AndAlso cl.Shape.TextFrame.TextRange.Font.Color.RGB = vbWhite Then
+                        If cl.Shape.Fill.Transparency = 1 AndAlso cl.Shape.TextFrame.HasText <> MsoTriState.msoFalse AndAlso cl.Shape.TextFrame.TextRange.Font.Color.RGB = vbWhite Then
                             cl.Shape.TextFrame.TextRange.Font.Color.ObjectThemeColor = OfficeApi.Enums.MsoThemeColorIndex.msoThemeColorDark1
                         End If
                     Next
