@@ -244,11 +244,11 @@ Partial Public Class CommonBL
                 End If
 
                 If clipboardSeparator Is Nothing Then
-                    If showMsg Then MyMsgBox("Clipboard data does not seem to be copied from Excel or tabular data!", 64, "", False, False)
+                    If showMsg Then MyMsgBox("Clipboard data does not seem to be copied from Excel or tabular data!", MsgBoxStyle.Information, "", False, False)
                 End If
 
             Else
-                If showMsg Then MyMsgBox("Clipboard is empty!", 64, "", False, False)
+                If showMsg Then MyMsgBox("Clipboard is empty!", MsgBoxStyle.Information, "", False, False)
             End If
         Catch ex As Exception
         End Try

@@ -159,7 +159,7 @@ Imports QuaveVan.Common
         Next
         ' Setting DialogResult to None keeps the dialog open despite the OK button's DialogResult.
         If selectedGalleries.Count = 0 Then
-            CommonBL.MyMsgBox("Please select one or more libraries to filter", 48, "", False, False)
+            CommonBL.MyMsgBox("Please select one or more libraries to filter", MsgBoxStyle.Exclamation, "", False, False)
             DialogResult = DialogResult.None
             Exit Sub
         Else
@@ -182,7 +182,7 @@ Imports QuaveVan.Common
     Private Sub Form1_Closing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Only a non-OK close with unapplied changes asks; any answer but Yes cancels the close.
         If Me.DialogResult <> Windows.Forms.DialogResult.OK AndAlso ListChanged Then
-            If vbYes = CommonBL.MyMsgBox("Are you sure you wish to exit without applying changes?", 35, "", False, False) Then
+            If vbYes = CommonBL.MyMsgBox("Are you sure you wish to exit without applying changes?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "", False, False) Then
                 ListChanged = False
             Else
                 e.Cancel = True

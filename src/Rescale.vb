@@ -100,7 +100,7 @@ Partial Public Class Rescale
                 Select Case .Type
                     Case PpSelectionType.ppSelectionText
                         If .ShapeRange.HasTable = MsoTriState.msoTrue Then
-                            CommonBL.MyMsgBox("Please select the text or image shape(s) you want to resize", 64, "", False, False)
+                            CommonBL.MyMsgBox("Please select the text or image shape(s) you want to resize", MsgBoxStyle.Information, "", False, False)
                             Return False
                         End If
                         ' A text selection resolves to the shape that contains the text; that
@@ -110,7 +110,7 @@ Partial Public Class Rescale
                         ' Comparing against msoFalse also rejects a range that only partly
                         ' contains tables.
                         If .ShapeRange.Count = 0 OrElse .ShapeRange.HasTable <> MsoTriState.msoFalse Then
-                            CommonBL.MyMsgBox("Please select the shape(s) you want to resize", 64, "", False, False)
+                            CommonBL.MyMsgBox("Please select the shape(s) you want to resize", MsgBoxStyle.Information, "", False, False)
                             Return False
                         End If
                         ShapeTaskpane.BL.CoreShapeTools.oSelection = .ShapeRange
