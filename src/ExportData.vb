@@ -44,10 +44,10 @@ Public Class PointsToDisplayConverter
         If CommonBL.IsMetric Then
             ' 28.346457 is points per centimetre (72 / 2.54), so 72 pt gives 2.54 cm or 1 in. The
             ' result is rounded to two decimals.
-            Return Math.Round(valueToConvert / 28.346457F, 2)
+            Return Math.Round(valueToConvert / CustomControls.Length.PointsToCm, 2)
         Else
             ' If not metric, convert from points to inches
-            Return Math.Round(valueToConvert / 72.0F, 2)
+            Return Math.Round(valueToConvert / CustomControls.Length.PointsToInch, 2)
         End If
     End Function
 
@@ -60,8 +60,8 @@ Public Class PointsToDisplayConverter
 
         ' Multiplies back to points, the inverse of Convert. Because Convert rounds, a round trip
         ' can drift, so 28 pt shows as 0.99 cm and returns as about 28.06 pt.
-        If CommonBL.IsMetric Then Return valueToConvert * 28.346457F
-        Return valueToConvert * 72.0
+        If CommonBL.IsMetric Then Return valueToConvert * CustomControls.Length.PointsToCm
+        Return valueToConvert * CustomControls.Length.PointsToInch
     End Function
 End Class
 Public Class ExportData

@@ -27,7 +27,7 @@ Namespace ProofingLib.ViewModels
                 ' indents are in points, so every config value is multiplied by this factor. For
                 ' example, 0.63 cm times 28.346457 gives about 17.86 pt, and 0.25 in times 72
                 ' gives 18 pt.
-                Dim sizeConverter As Single = If(CommonBL.IsMetric, 28.346457F, 72.0F)
+                Dim sizeConverter As Single = If(CommonBL.IsMetric, CustomControls.Length.PointsToCm, CustomControls.Length.PointsToInch)
 
                 ' Keys 1 to 9 match PowerPoint's nine indent levels. A paragraph whose IndentLevel
                 ' falls outside them throws KeyNotFoundException in the scan below, and that

@@ -55,7 +55,7 @@ Partial Public Class vmProofing
                 ' Points per centimetre or per inch. Defaults are given in points and divided by
                 ' this into the current unit: 40.5 pt gives 0.56 in (40.5 / 72 = 0.5625) or 1.43
                 ' cm (40.5 / 28.346457 = 1.42875).
-                Dim metFactor As Single = If(CommonBL.IsMetric, 28.346457, 72)
+                Dim metFactor As Single = If(CommonBL.IsMetric, CustomControls.Length.PointsToCm, CustomControls.Length.PointsToInch)
 
                 Dim default_IdTitleMaxFont As Integer = 44
                 Dim default_IdMinFont As Integer = 10
@@ -298,7 +298,7 @@ Partial Public Class vmProofing
 
     Private Sub LoadSlideMasterIndents()
         Try
-            Dim metFactor As Single = If(CommonBL.IsMetric, 28.346457, 72)
+            Dim metFactor As Single = If(CommonBL.IsMetric, CustomControls.Length.PointsToCm, CustomControls.Length.PointsToInch)
             ' Indents come from the master in points and are converted to the current unit. For
             ' example, 36 pt gives 0.5 in or 1.27 cm.
             Dim ldefPptListIndents = SlideDesignFontSizeCache.DefaultIndents(MsoBulletType.msoBulletNumbered, Nothing)
