@@ -431,7 +431,7 @@ CantGetSelection:
         ' An empty selection falls through to the plural branch and returns the prefix with "s "
         ' and nothing after it.
         If sS.Count = 1 Then
-            Return singularPrefix & " " & CType(AddinCore.Appl.ActiveWindow.Selection.SlideRange, SlideRange).SlideNumber
+            Return singularPrefix & " " & AddinCore.Appl.ActiveWindow.Selection.SlideRange.SlideNumber
         Else
             Return singularPrefix & "s " & String.Join(",", ToRanges(sS))
         End If

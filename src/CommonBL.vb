@@ -808,7 +808,7 @@ Partial Public Class CommonBL
                 ' The heading and body names come from whichever presentation is active when the
                 ' list is built. After switching presentations, call with refreshFonts True to
                 ' pick up the new theme.
-                Dim themeFont As OfficeApi.ThemeFontScheme = CType(AddinCore.Appl.ActivePresentation, NetOffice.PowerPointApi.Presentation).SlideMaster.Theme.ThemeFontScheme
+                Dim themeFont As OfficeApi.ThemeFontScheme = AddinCore.Appl.ActivePresentation.SlideMaster.Theme.ThemeFontScheme
                 temp.Insert(0, themeFont.MajorFont(MsoFontLanguageIndex.msoThemeLatin).Name & headingTextIdentifier)
                 temp.Insert(1, themeFont.MinorFont(MsoFontLanguageIndex.msoThemeLatin).Name & bodyTextIdentifier)
                 ' The two theme entries are inserted before Distinct, so they stay at index 0 and

@@ -578,8 +578,8 @@ Public Class LineInspector
             ' Width and height swap only when the rotation is exactly 90 or 270.
             Dim widths As Double = If({90, 270}.Contains(origRot), gTmp.Height, gTmp.Width)
             Dim heights As Double = If({90, 270}.Contains(origRot), gTmp.Width, gTmp.Height)
-            Dim pxW As Integer = CInt(Math.Round(CDbl(widths) * scalePxPerPoint))
-            Dim pxH As Integer = CInt(Math.Round(CDbl(heights) * scalePxPerPoint))
+            Dim pxW As Integer = CInt(Math.Round(widths * scalePxPerPoint))
+            Dim pxH As Integer = CInt(Math.Round(heights * scalePxPerPoint))
 
             ' Export exactly once from the temp group
             gTmp.Export(filePath, PpShapeFormat.ppShapeFormatPNG)

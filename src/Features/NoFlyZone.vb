@@ -410,7 +410,7 @@ Namespace Features
             For Each des As Design In Appl.ActivePresentation.Designs
                 Dim master As Master = des.SlideMaster
 
-                Dim frame As Shape = CType(master.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, 0, 0, Appl.ActivePresentation.PageSetup.SlideWidth, Appl.ActivePresentation.PageSetup.SlideHeight), Shape)
+                Dim frame As Shape = master.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, 0, 0, Appl.ActivePresentation.PageSetup.SlideWidth, Appl.ActivePresentation.PageSetup.SlideHeight)
 
                 frame.Name = "NoFlyZoneOutsideFrame"
                 frame.Fill.Visible = MsoTriState.msoTrue
@@ -450,7 +450,7 @@ Namespace Features
                 End If
 
 
-                Dim newFrame As Shape = CType(master.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, noFlyLeft, noFlyTop, Appl.ActivePresentation.PageSetup.SlideWidth - noFlyLeft - noFlyRight, Appl.ActivePresentation.PageSetup.SlideHeight - noFlyTop - noFlyBottom), Shape)
+                Dim newFrame As Shape = master.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, noFlyLeft, noFlyTop, Appl.ActivePresentation.PageSetup.SlideWidth - noFlyLeft - noFlyRight, Appl.ActivePresentation.PageSetup.SlideHeight - noFlyTop - noFlyBottom)
 
                 newFrame.Name = "NoFlyZoneInsideFrame"
                 newFrame.Fill.Visible = MsoTriState.msoTrue
