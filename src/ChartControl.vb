@@ -702,7 +702,6 @@ Partial Public Class ChartControl
         CommonBL.SaveLog("DEBUG", LogType.Ribbon, "ApplyFormat3 top", False)
 
         For sern = 2 To 3 * seriesCount
-            Dim multx As Integer = sern \ 3
             ' Keeps the series at positions 2, 5, 8, ... (sern Mod 3 = 2) and the last one, and
             ' deletes the others; series 1 is never visited. With seriesCount = 2: sern 2 keeps
             ' index 2, sern 3 and 4 both delete index 3, sern 5 keeps index 3, and sern 6 keeps

@@ -110,9 +110,7 @@ Partial Public Class CommonBL
             Return "Unknown"
         End If
 
-        Dim MyMethodName As String = MyMethodBase.Name
-
-        Return MyMethodName
+        Return MyMethodBase.Name
     End Function
 
     Friend Shared Sub SaveLog(pFunction As String, functiontype As LogType, Optional pValue As String = "", Optional keepCRLF As Boolean = False)

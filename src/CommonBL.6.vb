@@ -532,8 +532,7 @@ Partial Public Class CommonBL
     ''' <remarks></remarks>
     Protected Friend Shared Function GetFiles(path As String, Optional file_pattern As String = "*.*", Optional recurse As Boolean = False) As FileInfo()
         Try
-            Dim lFiles = EnumerateFilesSafe(path, file_pattern, recurse).ToArray
-            Return lFiles
+            Return EnumerateFilesSafe(path, file_pattern, recurse).ToArray
         Catch ex As Exception
             ' Any failure of EnumerateFilesSafe falls back to GetFilesLegacy, which passes
             ' file_pattern to EnumerateFiles unchanged.

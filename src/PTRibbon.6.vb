@@ -200,7 +200,7 @@ Partial Public Class PTRibbon
 
     Public Sub SendToAppendix()
         Try
-            Dim k As Integer, appendixexists As Boolean = False
+            Dim appendixexists As Boolean = False
             If Not CommonBL.CheckWindowIsOpen(False, True, False) Then Exit Sub
             Try
                 If app.ActiveWindow.Selection.SlideRange.Count = 0 Then

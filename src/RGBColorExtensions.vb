@@ -149,8 +149,7 @@ Module RGBColorExtensions
         Dim scb As System.Windows.Media.SolidColorBrush = TryCast(brush, SolidColorBrush)
         If scb Is Nothing Then Return Nothing
         Dim wColor As Windows.Media.Color = scb.Color
-        Dim ret As System.Drawing.Color = System.Drawing.Color.FromArgb(wColor.A, wColor.R, wColor.G, wColor.B)
-        Return ret
+        Return System.Drawing.Color.FromArgb(wColor.A, wColor.R, wColor.G, wColor.B)
     End Function
 
     ''' <summary>

@@ -336,9 +336,6 @@ Public Module TableExtensions
             Dim allCells As New List(Of CellPosition)
 
 
-            Dim row As Integer
-            Dim col As Integer
-
             Dim selCol As Integer = 0
             Dim selRow As Integer = 0
             ' Cells are visited column by column, top to bottom, so the first selected cell found

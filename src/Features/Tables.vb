@@ -699,9 +699,7 @@ Public Class Tables
         Try
             Dim selectedColumn As Integer = -1
             Dim selectedRow As Integer = 0
-            Dim cOffset As Integer
             Dim tbl As Table
-            Dim cl As Cell
 
             If CommonBL.CheckWindowIsOpen(False, True) = False Then Exit Sub
             Dim slideID = CType(AddinCore.Appl.ActiveWindow.Selection.SlideRange(1), _Slide).SlideIndex

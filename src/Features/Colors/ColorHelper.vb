@@ -230,9 +230,7 @@ Namespace Features.Colors
 
                 ' apply tint/shade (BASED ON LUMINANCE AND TINSMOD - or tintIndex 
                 Dim newHslColor = ApplyTintAndShade(hslColor, tintOrShade)
-                Dim newRgbColor = HSLtoRGB(newHslColor)
-
-                Return newRgbColor
+                Return HSLtoRGB(newHslColor)
             End If
 
             ' Transparent is ARGB 0x00FFFFFF. Read as an OLE colour, this is white.
@@ -262,9 +260,7 @@ Namespace Features.Colors
 
                 ' apply tint/shade (BASED ON LUMINANCE AND TINSMOD - or tintIndex 
                 Dim newHslColor = ApplyTintAndShade(hslColor, tintOrShade)
-                Dim newRgbColor = HSLtoRGB(newHslColor)
-
-                Return newRgbColor
+                Return HSLtoRGB(newHslColor)
             End If
 
             Return Color.Transparent.ToArgb
@@ -289,9 +285,7 @@ Namespace Features.Colors
 
             ' apply tint/shade (BASED ON LUMINANCE AND TINSMOD - or tintIndex 
             Dim newHslColor = ApplyTintAndShade(hslColor, tintOrShade)
-            Dim newRgbColor = HSLtoRGB(newHslColor)
-
-            Return newRgbColor
+            Return HSLtoRGB(newHslColor)
         End If
 
         Return Color.Transparent.ToArgb
@@ -308,9 +302,7 @@ Namespace Features.Colors
 
         ' apply tint/shade (BASED ON LUMINANCE AND TINSMOD - or tintIndex 
         Dim newHslColor = ApplyTintAndShade(hslColor, tintOrShade)
-        Dim newRgbColor = HSLtoRGB(newHslColor)
-
-        Return newRgbColor
+        Return HSLtoRGB(newHslColor)
     End Function
 
     ' get brightness from RGB
