@@ -450,7 +450,7 @@ Namespace ProofingLib.ViewModels
                         ' Flags a plain RGB fill only when its value is neither in AccentList nor
                         ' in ExcludeColorsList.
                         Case RuleVariant.ColorConfirmityNonThemeRGB
-                            'Themes can have colors that are not in the Accents - and they can be used as unnamed theme colors (issue 95)
+                            'Themes can have colors that are not in the Accents - and they can be used as unnamed theme colors
                             flaggedColor = (shp.Fill.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoNotThemeColor) AndAlso (Not AccentList.Contains(shp.Fill.ForeColor.RGB)) AndAlso (Not ExcludeColorsList.Contains(shp.Fill.ForeColor.RGB))
                     End Select
 
@@ -490,7 +490,7 @@ Namespace ProofingLib.ViewModels
                         Case RuleVariant.ColorConfirmityBW
                             flaggedColor = ExcludeColorsList.Contains(shp.Line.ForeColor.RGB)
                         Case RuleVariant.ColorConfirmityNonThemeRGB
-                            'Themes can have colors that are not in the Accents - and they can be used as unnamed theme colors (issue 95)
+                            'Themes can have colors that are not in the Accents - and they can be used as unnamed theme colors
                             flaggedColor = (shp.Line.ForeColor.ObjectThemeColor = MsoThemeColorIndex.msoNotThemeColor) AndAlso (Not AccentList.Contains(shp.Line.ForeColor.RGB)) AndAlso (Not ExcludeColorsList.Contains(shp.Line.ForeColor.RGB))
                     End Select
 
@@ -529,7 +529,7 @@ Namespace ProofingLib.ViewModels
                 Case RuleVariant.ColorConfirmityBW
                     flaggedColor = ExcludeColorsList.Contains(run.Font.Color.RGB)
                 Case RuleVariant.ColorConfirmityNonThemeRGB
-                    'Themes can have colors that are not in the Accents - and they can be used as unnamed theme colors (issue 95)
+                    'Themes can have colors that are not in the Accents - and they can be used as unnamed theme colors
                     flaggedColor = (run.Font.Color.ObjectThemeColor = MsoThemeColorIndex.msoNotThemeColor) AndAlso (Not AccentList.Contains(run.Font.Color.RGB)) AndAlso (Not ExcludeColorsList.Contains(run.Font.Color.RGB))
             End Select
 
