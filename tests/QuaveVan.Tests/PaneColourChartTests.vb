@@ -5,7 +5,7 @@ Imports QuaveVan.ProofingLib.Models
 Imports QuaveVan.ProofingLib.ViewModels
 Imports Shape = NetOffice.PowerPointApi.Shape
 
-' J09, J17-J21, J26, J27: the task panes, the colour commands and picker, the charts and their pane,
+' The task panes, the colour commands and picker, the charts and their pane,
 ' the proofing run and the slide-elements toolbox with its guides.
 Public Class PaneColourChartTests
     Implements IDisposable
@@ -68,7 +68,7 @@ Public Class PaneColourChartTests
         Return condition()
     End Function
 
-#Region "Panes (J20, issue 10; J09)"
+#Region "Panes"
     <Fact>
     Public Sub ThePaneTogglesShowAndHideTheirPanes()
         NewDeck()
@@ -106,7 +106,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-#Region "Colour commands (J19) and the colour picker"
+#Region "Colour commands and the colour picker"
     <Fact>
     Public Sub CycleAccentColorGivesTheFillTheNextAccent()
         Dim pres = NewDeck()
@@ -242,7 +242,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-#Region "Charts (J21)"
+#Region "Charts"
     <Fact>
     Public Sub TheWaterfallButtonTurnsTheSelectedChartIntoAWaterfall()
         Dim pres = NewDeck()
@@ -371,7 +371,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-#Region "Proofing (J26)"
+#Region "Proofing"
     ''' <summary>An empty shape and an invisible one on slide 1; a 6pt run and a sticky note on slide 2.</summary>
     Private Shared Function DeckWithFaults(ByRef small As Shape) As Presentation
         ' Mono's settings store loses unchanged values over repeated saves (see the report).
@@ -629,7 +629,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-#Region "Slide elements toolbox and guides (J27)"
+#Region "Slide elements toolbox and guides"
     <Fact>
     Public Sub GuidesToggleSwitchesTheToolboxAndItsSwitchTurnsTheGuidesOnAndOff()
         Dim pres = NewDeck()
@@ -787,7 +787,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-    ' J42: the chart painter goes through a chart template of the source chart.
+    ' The chart painter goes through a chart template of the source chart.
     <Fact>
     Public Sub PaintChartGivesTheNextSelectedChartTheSourceChartsFormatButNotItsData()
         Dim pres = NewDeck()
