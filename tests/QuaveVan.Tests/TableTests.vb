@@ -3,7 +3,7 @@ Imports System.Text
 Imports System.Windows.Forms
 Imports NetOffice.PowerPointApi.Enums
 
-' J69-J75: tables (paste, export, format, structure, sort, text box and shapes to table and back).
+' Tables (paste, export, format, structure, sort, text box and shapes to table and back).
 Public Class TableTests
 
     ''' <summary>
@@ -34,7 +34,6 @@ Public Class TableTests
         Return slide.Shapes.Cast(Of Shape)().Single(Function(s) s.HasTable = MsoTriState.msoTrue)
     End Function
 
-    ' J69
     <Fact>
     Public Sub PasteDataAsATableMakesATableFromCommaText()
         Dim pres = NewDeck()
@@ -46,7 +45,7 @@ Public Class TableTests
         Assert.Equal(2 * 28.8F, OnlyTable(pres.Slides(1)).Height, 2)
     End Sub
 
-    ' J69: Excel's XML Spreadsheet data sets the column widths (ss:Width + 2, ss:Span repeats it).
+    ' Excel's XML Spreadsheet data sets the column widths (ss:Width + 2, ss:Span repeats it).
     <Fact>
     Public Sub PastedSpreadsheetDataTakesItsColumnWidths()
         Dim pres = NewDeck()
@@ -64,7 +63,7 @@ Public Class TableTests
         Assert.Equal({62.0F, 82.0F, 82.0F}, Enumerable.Range(1, 3).Select(Function(c) t.Columns(c).Width).ToArray())
     End Sub
 
-    ' J69: a quoted CSV cell may hold a line break; the rows after it are kept.
+    ' A quoted CSV cell may hold a line break; the rows after it are kept.
     <Fact>
     Public Sub PastedCsvDataKeepsTheRowsAfterACellWithALineBreak()
         Dim pres = NewDeck()
@@ -82,7 +81,6 @@ Public Class TableTests
         Assert.Equal("1", t.Cell(2, 1).Shape.TextFrame.TextRange.Text)
     End Sub
 
-    ' J70
     <Fact>
     Public Sub ExportTableTextPutsTabSeparatedTextOnTheClipboard()
         Dim pres = NewDeck()
@@ -93,7 +91,6 @@ Public Class TableTests
         Assert.Equal("a" & vbTab & "b" & vbCrLf & "1" & vbTab & "2", Clipboard.GetText())
     End Sub
 
-    ' J71
     <Fact>
     Public Sub StripesGreyEveryOtherBodyRow()
         Dim pres = NewDeck()
@@ -106,7 +103,6 @@ Public Class TableTests
         Assert.Equal(MsoTriState.msoFalse, shp.Table.Cell(2, 1).Shape.Fill.Visible)
     End Sub
 
-    ' J71
     <Fact>
     Public Sub ColGapsAddNarrowEmptyColumns()
         Dim pres = NewDeck()
@@ -120,7 +116,6 @@ Public Class TableTests
         Assert.Equal("1", shp.Tags("ColGaps"))
     End Sub
 
-    ' J71
     <Fact>
     Public Sub DefaultFormatUnderlinesTheHeader()
         Dim pres = NewDeck()
@@ -134,7 +129,7 @@ Public Class TableTests
         Assert.Equal(MsoTriState.msoFalse, shp.Table.Cell(2, 1).Borders(PpBorderType.ppBorderBottom).Visible)
     End Sub
 
-    ' J71: the format options dialog, answered with its defaults (header on, the rest as tagged).
+    ' The format options dialog, answered with its defaults (header on, the rest as tagged).
     <Fact>
     Public Sub CustomFormatAppliesTheChosenOptions()
         Dim pres = NewDeck()
@@ -148,7 +143,7 @@ Public Class TableTests
         Assert.Equal("1", shp.Tags("Stripes"))
     End Sub
 
-    ' J71: Left Column Fill goes into the table's tags, so Stripes keeps the coloured first column and asks no header question.
+    ' Left Column Fill goes into the table's tags, so Stripes keeps the coloured first column and asks no header question.
     <Fact>
     Public Sub CustomFormatLeftColumnFillStaysThroughStripes()
         Dim pres = NewDeck()
@@ -170,7 +165,6 @@ Public Class TableTests
         Assert.Equal(fill, shp.Table.Cell(2, 1).Shape.Fill.ForeColor.RGB)
     End Sub
 
-    ' J72
     <Fact>
     Public Sub InsertColumnRightAddsAColumnAfterTheSelectedCell()
         Dim pres = NewDeck()
@@ -181,7 +175,6 @@ Public Class TableTests
         Assert.Equal("a,,b/1,,2", Texts(shp.Table))
     End Sub
 
-    ' J72
     <Fact>
     Public Sub CenterTableCentresItHorizontally()
         Dim pres = NewDeck()
@@ -193,7 +186,6 @@ Public Class TableTests
         Assert.Equal(50.0F, shp.Top)
     End Sub
 
-    ' J72
     <Fact>
     Public Sub OptimiseTableLayoutGivesTheLongerTextTheWiderColumn()
         Dim pres = NewDeck()
@@ -206,7 +198,6 @@ Public Class TableTests
         Assert.Equal(28.8F, shp.Table.Rows(1).Height, 2)
     End Sub
 
-    ' J72
     <Fact>
     Public Sub EquallyDistributeGivesColumnsTheSameWidth()
         Dim pres = NewDeck()
@@ -220,7 +211,6 @@ Public Class TableTests
         Assert.Equal(150.0F, shp.Table.Columns(2).Width)
     End Sub
 
-    ' J73
     <Fact>
     Public Sub SortTableAscendingSortsTheBodyRowsAndSavesTheOrder()
         Dim pres = NewDeck()
@@ -232,7 +222,6 @@ Public Class TableTests
         Assert.Equal("1|True", shp.Tags("PPP_SortOrder"))
     End Sub
 
-    ' J73
     <Fact>
     Public Sub SwapRowDownMovesTheSelectedRowWithItsFormat()
         Dim pres = NewDeck()
@@ -246,7 +235,6 @@ Public Class TableTests
         Assert.Equal(MsoTriState.msoFalse, shp.Table.Cell(2, 1).Shape.TextFrame.TextRange.Font.Bold)
     End Sub
 
-    ' J74
     <Fact>
     Public Sub ConvertTextBoxToTableSplitsParagraphsIntoRows()
         Dim pres = NewDeck()
@@ -259,7 +247,6 @@ Public Class TableTests
         Assert.Equal("a,b/1,2", Texts(OnlyTable(pres.Slides(1)).Table))
     End Sub
 
-    ' J75
     <Fact>
     Public Sub GroupTableTurnsAGridOfShapesIntoATable()
         Dim pres = NewDeck()
@@ -275,7 +262,6 @@ Public Class TableTests
         Assert.Equal("a,b/1,2", Texts(OnlyTable(s).Table))
     End Sub
 
-    ' J75
     <Fact>
     Public Sub UnGroupTableTurnsCellsIntoShapes()
         Dim pres = NewDeck()
@@ -291,7 +277,7 @@ Public Class TableTests
 
     ' Rules under the jobs: delimiter detection, pasting into a selected cell, the sort compare.
 
-    ' J69: plain tab-separated text (as J70 exports it) is split on its tabs.
+    ' Plain tab-separated text (as the table text export writes it) is split on its tabs.
     <Fact>
     Public Sub PastedTabSeparatedTextIsSplitOnTabs()
         Dim pres = NewDeck()
@@ -302,7 +288,7 @@ Public Class TableTests
         Assert.Equal("a,b/1,2", Texts(OnlyTable(pres.Slides(1)).Table))
     End Sub
 
-    ' J69: pasted at a selected cell, the data fills from that cell and the table grows to hold it.
+    ' Pasted at a selected cell, the data fills from that cell and the table grows to hold it.
     <Fact>
     Public Sub PasteIntoASelectedCellGrowsTheTable()
         Dim pres = NewDeck()
@@ -314,7 +300,7 @@ Public Class TableTests
         Assert.Equal("a,b,/1,x,y/,z,w", Texts(shp.Table))
     End Sub
 
-    ' J73: numbers with currency, thousands separators and k/m scales sort by value, not as text.
+    ' Numbers with currency, thousands separators and k/m scales sort by value, not as text.
     <Fact>
     Public Sub SortComparesCurrencyAndScaledNumbersByValue()
         Dim pres = NewDeck()
@@ -325,7 +311,7 @@ Public Class TableTests
         Assert.Equal("h/$50/$900/$1,200/$5k", Texts(shp.Table))
     End Sub
 
-    ' J73: an added sort column is appended to the saved order and breaks ties of the first.
+    ' An added sort column is appended to the saved order and breaks ties of the first.
     <Fact>
     Public Sub AddedSortColumnBreaksTiesOfTheSavedOrder()
         Dim pres = NewDeck()
@@ -339,7 +325,7 @@ Public Class TableTests
         Assert.Equal("1,2|True,False", shp.Tags("PPP_SortOrder"))
     End Sub
 
-    ' J69: with shapes selected, the clipboard rows and columns go into the grid of shapes.
+    ' With shapes selected, the clipboard rows and columns go into the grid of shapes.
     <Fact>
     Public Sub ImportTabularTextFillsAGridOfShapes()
         Dim pres = NewDeck()
@@ -352,7 +338,7 @@ Public Class TableTests
         Assert.Equal({"b", "a", "1", "2"}, boxes.Select(Function(b) b.TextFrame.TextRange.Text).ToArray())
     End Sub
 
-    ' J72: a row is added to a selected table that has more rows than columns.
+    ' A row is added to a selected table that has more rows than columns.
     <Fact>
     Public Sub InsertRowWorksOnATallTable()
         Dim pres = NewDeck()
@@ -362,7 +348,7 @@ Public Class TableTests
         Click("InsertRowAbove")
         Assert.Equal(4, shp.Table.Rows.Count)
     End Sub
-    ' J69: a pasted table taller than three quarters of the slide gets smaller text until it fits.
+    ' A pasted table taller than three quarters of the slide gets smaller text until it fits.
     <Fact>
     Public Sub ATallPastedTableGetsSmallerTextUntilItFits()
         Dim pres = NewDeck()

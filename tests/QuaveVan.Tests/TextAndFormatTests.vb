@@ -1,6 +1,6 @@
 Imports NetOffice.PowerPointApi.Enums
 
-' J40-J44, J48-J68: formatting, inserted shapes and text commands, each clicked as the ribbon does.
+' Formatting, inserted shapes and text commands, each clicked as the ribbon does.
 Public Class TextAndFormatTests
     Implements IDisposable
 
@@ -62,7 +62,6 @@ Public Class TextAndFormatTests
         Return slide.Shapes.Cast(Of Shape)().Where(Function(s) s.Tags(tag) <> "").ToList()
     End Function
 
-    ' J40
     <Fact>
     Public Sub SetArrowsPutsAnArrowheadOnTheLineEnd()
         Dim pres = NewDeck()
@@ -74,7 +73,6 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoArrowheadStyle.msoArrowheadNone, ln.Line.BeginArrowheadStyle)
     End Sub
 
-    ' J40
     <Fact>
     Public Sub SameAngleGivesTheSecondChevronTheFirstOnesAngle()
         Dim pres = NewDeck()
@@ -88,7 +86,7 @@ Public Class TextAndFormatTests
         Assert.Equal(0.3F, b.Adjustments(1), 3)
     End Sub
 
-    ' J40: freshly drawn shapes have their default adjustments; the chevron's point (25 pt) goes to the rounded rectangle.
+    ' Freshly drawn shapes have their default adjustments; the chevron's point (25 pt) goes to the rounded rectangle.
     <Fact>
     Public Sub SetAnglesCornersWorksOnFreshlyDrawnShapes()
         Dim pres = NewDeck()
@@ -100,7 +98,6 @@ Public Class TextAndFormatTests
         Assert.Equal(0.5F, rounded.Adjustments(1), 3)
     End Sub
 
-    ' J41
     <Fact>
     Public Sub RememberPositionThenSetPositionMovesSizesAndFormatsTheTarget()
         Dim pres = NewDeck()
@@ -118,7 +115,7 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoTriState.msoTrue, b.Shadow.Visible)
     End Sub
 
-    ' J41: a fresh chevron's default point goes to a fresh rounded rectangle as its corner.
+    ' A fresh chevron's default point goes to a fresh rounded rectangle as its corner.
     <Fact>
     Public Sub SetPositionGivesAFreshShapeTheRememberedDefaultCorner()
         Dim pres = NewDeck()
@@ -132,7 +129,6 @@ Public Class TextAndFormatTests
         Assert.Equal(0.5F, rounded.Adjustments(1))
     End Sub
 
-    ' J42
     <Fact>
     Public Sub PaintStylePaintsTheNextSelectedShape()
         Dim pres = NewDeck()
@@ -174,7 +170,7 @@ Public Class TextAndFormatTests
         Return src
     End Function
 
-    ' J42: a deck's gradient (stops' colour, position and transparency, angle) goes onto a plain shape.
+    ' A deck's gradient (stops' colour, position and transparency, angle) goes onto a plain shape.
     <Fact>
     Public Sub PaintStyleGivesAPlainShapeTheGradient()
         Dim pres = NewDeck()
@@ -191,7 +187,7 @@ Public Class TextAndFormatTests
         Assert.Equal({0F, 0.8F, 0F, 0.5F}, stops.Select(Function(g) g.Position).Concat(stops.Select(Function(g) g.Transparency)))
     End Sub
 
-    ' J42: a deck's pattern, in its fore and back colours, goes onto a plain shape.
+    ' A deck's pattern, in its fore and back colours, goes onto a plain shape.
     <Fact>
     Public Sub PaintStyleGivesAPlainShapeThePattern()
         Dim pres = NewDeck()
@@ -202,7 +198,7 @@ Public Class TextAndFormatTests
         Assert.Equal({RGB(200, 10, 10), RGB(10, 10, 200)}, {fill.ForeColor.RGB, fill.BackColor.RGB})
     End Sub
 
-    ' J42: a deck's tab stops go onto plain text, from the source shape (the ruler) and from its selected text (ParagraphFormat2).
+    ' A deck's tab stops go onto plain text, from the source shape (the ruler) and from its selected text (ParagraphFormat2).
     <Fact>
     Public Sub PaintTextFormatGivesPlainTextTheTabStops()
         Dim pres = NewDeck()
@@ -222,7 +218,7 @@ Public Class TextAndFormatTests
         Assert.Equal({72.0F, 144.0F}, {plain.TextFrame2.TextRange.ParagraphFormat.TabStops(1).Position, plain.TextFrame2.TextRange.ParagraphFormat.TabStops(2).Position})
     End Sub
 
-    ' J42 (PowerPoint 2007's ruler painter): the levels read the source's paragraph indents.
+    ' PowerPoint 2007's ruler painter: the levels read the source's paragraph indents.
     <Fact>
     Public Sub TheRulerPainterCopiesTheParagraphIndents()
         Dim pres = NewDeck()
@@ -244,7 +240,7 @@ Public Class TextAndFormatTests
         Assert.Equal({18.0F, -18.0F}, {dst.TextFrame2.TextRange.ParagraphFormat.LeftIndent, dst.TextFrame2.TextRange.ParagraphFormat.FirstLineIndent})
     End Sub
 
-    ' J42: an animation added in PowerPoint is painted onto the next selected shape, in place of that shape's own effect.
+    ' An animation added in PowerPoint is painted onto the next selected shape, in place of that shape's own effect.
     <Fact>
     Public Sub PaintAnimationsCopiesTheSourceShapesEffectOntoTheNextSelectedShape()
         Dim pres = NewDeck()
@@ -267,7 +263,7 @@ Public Class TextAndFormatTests
         Assert.Equal({2.0F, 2.0F}, {copy.Timing.Duration, copy.Behaviors(2).Timing.Duration})
     End Sub
 
-    ' J42: Paint Format Advanced with Append chosen in its dialog keeps the target's own effect and adds the source's.
+    ' Paint Format Advanced with Append chosen in its dialog keeps the target's own effect and adds the source's.
     <Fact>
     Public Sub PaintFormatAdvancedWithAppendKeepsTheTargetsEffect()
         Dim pres = NewDeck()
@@ -289,7 +285,6 @@ Public Class TextAndFormatTests
         Assert.Equal({MsoAnimEffect.msoAnimEffectFade, MsoAnimEffect.msoAnimEffectFly}, effects.Cast(Of Effect)().Where(Function(e) e.Shape.Id = dst.Id).Select(Function(e) e.EffectType).ToArray())
     End Sub
 
-    ' J43
     <Fact>
     Public Sub ResizeShapeLargerScalesBy110Percent()
         Dim pres = NewDeck()
@@ -301,7 +296,6 @@ Public Class TextAndFormatTests
         Assert.Equal(55.0F, a.Height, 1)
     End Sub
 
-    ' J44
     <Fact>
     Public Sub LineWeightStepsUpAndBackDown()
         Dim pres = NewDeck()
@@ -315,7 +309,6 @@ Public Class TextAndFormatTests
         Assert.Equal(1.0F, a.Line.Weight)
     End Sub
 
-    ' J44
     <Fact>
     Public Sub ToggleDashedBordersDashesTheLine()
         Dim pres = NewDeck()
@@ -326,7 +319,6 @@ Public Class TextAndFormatTests
         Assert.NotEqual(MsoLineDashStyle.msoLineSolid, a.Line.DashStyle)
     End Sub
 
-    ' J44
     <Fact>
     Public Sub GreyscaleSetsTheBlackAndWhiteModeOfTheSlidesShapes()
         Dim pres = NewDeck()
@@ -336,7 +328,6 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoBlackWhiteMode.msoBlackWhiteGrayScale, a.BlackWhiteMode)
     End Sub
 
-    ' J48
     <Fact>
     Public Sub ShapeChevronInsertsAChevron()
         Dim pres = NewDeck()
@@ -345,7 +336,7 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoAutoShapeType.msoShapeChevron, pres.Slides(1).Shapes(1).AutoShapeType)
     End Sub
 
-    ' J48 (first group: PowerPoint's own insert command)
+    ' First group: PowerPoint's own insert command
     <Fact>
     Public Sub ShapeRectangleRunsPowerPointsInsertCommand()
         Dim pres = NewDeck()
@@ -355,7 +346,6 @@ Public Class TextAndFormatTests
         Assert.Equal({"ShapeRectangle"}, App.CommandBars.ExecutedMso)
     End Sub
 
-    ' J49
     <Fact>
     Public Sub HarveyBallInsertsAndToggleStepsIt()
         Dim pres = NewDeck()
@@ -370,7 +360,6 @@ Public Class TextAndFormatTests
         Assert.Equal("HarveyBall75", balls(0).Tags("PP_HARVEYBALLTYPE"))
     End Sub
 
-    ' J50
     <Fact>
     Public Sub StatusArrowInsertsAndToggleTurnsIt()
         Dim pres = NewDeck()
@@ -424,7 +413,6 @@ Public Class TextAndFormatTests
         Assert.Equal(PpColorSchemeIndex.ppBackground, ball.GroupItems(1).Fill.ForeColor.SchemeColor)
     End Sub
 
-    ' J51
     <Fact>
     Public Sub StickyNoteIsAddedAndDeleted()
         Dim pres = NewDeck()
@@ -435,7 +423,7 @@ Public Class TextAndFormatTests
         Assert.DoesNotContain(pres.Slides(1).Shapes.Cast(Of Shape)(), Function(s) s.IsStickyNote)
     End Sub
 
-    ' J51: with the callout on, each selected slide gets a note and its callout.
+    ' With the callout on, each selected slide gets a note and its callout.
     <Fact>
     Public Sub EachSelectedSlideGetsANoteWithItsCallout()
         Settings.stickyNoteAddCallout = True
@@ -446,7 +434,6 @@ Public Class TextAndFormatTests
         Assert.Equal({2, 2}, {pres.Slides(1).Shapes.Count, pres.Slides(2).Shapes.Count})
     End Sub
 
-    ' J52
     <Fact>
     Public Sub StampTogglesAndDeleteRemovesIt()
         Dim pres = NewDeck()
@@ -461,7 +448,6 @@ Public Class TextAndFormatTests
         Assert.Empty(pres.Slides(1).Shapes.Cast(Of Shape)().Where(Function(s) s.IsStamp))
     End Sub
 
-    ' J52
     <Fact>
     Public Sub AStampsFileWithoutSomeStampsTakesTheOthersFromTheDefaults()
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "qv-stamps-" & Guid.NewGuid().ToString("N") & ".json")
@@ -474,7 +460,6 @@ Public Class TextAndFormatTests
         Assert.Equal("Mine", stamps(BL.RibbonIcon.Icon.Stamp1).Text)
     End Sub
 
-    ' J53
     <Fact>
     Public Sub FootnoteMagnifierEnlargesTheFootnoteAndRestoresIt()
         Dim pres = NewDeck()
@@ -490,7 +475,7 @@ Public Class TextAndFormatTests
         Assert.Equal(20.0F, note.Height)
     End Sub
 
-    ' J53: with the first selected slide plain and the second enlarged, the press enlarges the one and
+    ' With the first selected slide plain and the second enlarged, the press enlarges the one and
     ' restores the other, and says nothing of a missing footnote.
     <Fact>
     Public Sub FootnoteMagnifierOverAnEnlargedAndAPlainSlideAsksNothing()
@@ -508,7 +493,6 @@ Public Class TextAndFormatTests
         Assert.Equal("", pres.Slides(2).Tags("ENLARGED_FOOTNOTE"))
     End Sub
 
-    ' J54
     <Fact>
     Public Sub CamouflageCoversTheFirstSlideAndIsRemovedAgain()
         Dim pres = NewDeck()
@@ -520,7 +504,6 @@ Public Class TextAndFormatTests
         Assert.Empty(Tagged(pres.Slides(1), "CAMOUFLAGE"))
     End Sub
 
-    ' J55
     <Fact>
     Public Sub ImportImagesAddsASlideTitledWithEachImage()
         Dim pres = NewDeck()
@@ -537,7 +520,6 @@ Public Class TextAndFormatTests
         Assert.Single(pres.Slides(2).Shapes.Cast(Of Shape)().Where(Function(s) s.Type = MsoShapeType.msoPicture))
     End Sub
 
-    ' J56
     <Fact>
     Public Sub CreateMiniSlideTilesTheCopiedSlidesAsPictures()
         Dim pres = NewDeck(3)
@@ -550,7 +532,6 @@ Public Class TextAndFormatTests
         Assert.True(pics(1).Left >= pics(0).Left + pics(0).Width)
     End Sub
 
-    ' J57
     <Fact>
     Public Sub WrapAndResizeButtonsSetTheTextFrame()
         Dim pres = NewDeck()
@@ -569,7 +550,6 @@ Public Class TextAndFormatTests
         Assert.Equal(PpAutoSize.ppAutoSizeShapeToFitText, t.TextFrame.AutoSize)
     End Sub
 
-    ' J58
     <Fact>
     Public Sub TextAlignBottomAnchorsTheTextOrTheTablesCellsAndAlignRightRunsPowerPointsOwn()
         Dim pres = NewDeck()
@@ -586,7 +566,6 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoVerticalAnchor.msoAnchorBottom, tbl.Table.Cell(2, 2).Shape.TextFrame.VerticalAnchor)
     End Sub
 
-    ' J59
     <Fact>
     Public Sub SetBullets2AppliesTheSecondSavedStyle()
         Dim pres = NewDeck()
@@ -606,7 +585,6 @@ Public Class TextAndFormatTests
         Assert.Equal(54.0F, t.TextFrame2.TextRange.Paragraphs(1).ParagraphFormat.LeftIndent)
     End Sub
 
-    ' J60
     <Fact>
     Public Sub SetTickPutsATickBulletAndSetCrossACross()
         Dim pres = NewDeck()
@@ -621,7 +599,7 @@ Public Class TextAndFormatTests
         Assert.Equal(CInt(Settings.CrossCharacter), t.TextFrame.TextRange.Paragraphs(1).ParagraphFormat.Bullet.Character)
     End Sub
 
-    ' J60: with the whole table selected, every cell gets the tick.
+    ' With the whole table selected, every cell gets the tick.
     <Fact>
     Public Sub SetTickOnAWholeTableTicksEveryCell()
         Dim pres = NewDeck()
@@ -632,7 +610,6 @@ Public Class TextAndFormatTests
         Assert.All({table.Table.Cell(1, 1), table.Table.Cell(2, 2)}, Sub(c) Assert.Equal(CInt(Settings.TickCharacter), c.Shape.TextFrame.TextRange.ParagraphFormat.Bullet.Character))
     End Sub
 
-    ' J61
     <Fact>
     Public Sub ChangeCaseChangesTheText()
         Dim pres = NewDeck()
@@ -644,7 +621,6 @@ Public Class TextAndFormatTests
         Assert.Equal("hello world", t.TextFrame.TextRange.Text.ToLower())
     End Sub
 
-    ' J62
     <Fact>
     Public Sub SetSuperscriptTogglesTheSelectedCharacter()
         Dim pres = NewDeck()
@@ -658,7 +634,6 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoTriState.msoFalse, t.TextFrame.TextRange.Characters(2, 1).Font.Superscript)
     End Sub
 
-    ' J62
     <Fact>
     Public Sub MergeTextJoinsTwoShapesIntoOne()
         Dim pres = NewDeck()
@@ -671,7 +646,7 @@ Public Class TextAndFormatTests
         Assert.Equal("A" & vbCr & "B", pres.Slides(1).Shapes(1).TextFrame.TextRange.Text)
     End Sub
 
-    ' J62: the merged paragraph keeps its level and bullet, and its run the theme colour.
+    ' The merged paragraph keeps its level and bullet, and its run the theme colour.
     <Fact>
     Public Sub MergeTextKeepsTheParagraphFormatAndThemeColour()
         Dim pres = NewDeck()
@@ -689,7 +664,6 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoThemeColorIndex.msoThemeColorAccent2, para.Font.Color.ObjectThemeColor)
     End Sub
 
-    ' J62
     <Fact>
     Public Sub SplitJoinSplitsParagraphsIntoShapes()
         Dim pres = NewDeck()
@@ -701,7 +675,6 @@ Public Class TextAndFormatTests
         Assert.Equal({"One", "Two"}, texts)
     End Sub
 
-    ' J62
     <Fact>
     Public Sub DeleteTextBlanksTheSelectedShapesText()
         Dim pres = NewDeck()
@@ -714,7 +687,6 @@ Public Class TextAndFormatTests
         Assert.Equal("", t.TextFrame.TextRange.Text)
     End Sub
 
-    ' J63
     <Fact>
     Public Sub ColorBoldTextColoursOnlyTheBoldRun()
         Dim pres = NewDeck()
@@ -728,7 +700,6 @@ Public Class TextAndFormatTests
         Assert.Equal(0, t.TextFrame.TextRange.Characters(1, 5).Font.Color.RGB)
     End Sub
 
-    ' J64
     <Fact>
     Public Sub AlignTopAndGroupAlignsAndGroups()
         Dim pres = NewDeck()
@@ -742,7 +713,6 @@ Public Class TextAndFormatTests
         Assert.Equal(30.0F, pres.Slides(1).Shapes(1).Top)
     End Sub
 
-    ' J64
     <Fact>
     Public Sub PasteUnformattedAddsTheClipboardTextToTheShape()
         Dim pres = NewDeck()
@@ -754,7 +724,6 @@ Public Class TextAndFormatTests
         Assert.Equal("Start pasted", t.TextFrame.TextRange.Text)
     End Sub
 
-    ' J65
     <Fact>
     Public Sub SetLanguageAllSetsTheDefaultLanguageOnTheText()
         Dim pres = NewDeck()
@@ -766,7 +735,7 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoLanguageID.msoLanguageIDEnglishUK, t.TextFrame.TextRange.LanguageID)
     End Sub
 
-    ' J65: the language the text is set to is saved in the file and read back from it.
+    ' The language the text is set to is saved in the file and read back from it.
     <Fact>
     Public Sub TheTextsLanguageIsSavedAndOpened()
         Dim pres = NewDeck()
@@ -780,10 +749,9 @@ Public Class TextAndFormatTests
         Assert.Equal(MsoLanguageID.msoLanguageIDFrench, opened.Slides(1).Shapes(1).TextFrame.TextRange.LanguageID)
     End Sub
 
-    ' J66: the Replace Fonts window is WPF; its find/replace engine (ReplaceFont.FindReplace) is reached
+    ' The Replace Fonts window is WPF; its find/replace engine (ReplaceFont.FindReplace) is reached
     ' only from that window's view model, so the job is followed through the code.
 
-    ' J67
     <Fact>
     Public Sub FormatTitleSetsTheTitleSizeFromTheSettings()
         Dim pres = NewDeck(0)
@@ -795,7 +763,6 @@ Public Class TextAndFormatTests
         Assert.Equal(CSng(Val(Settings.firstTitleFontSize)), sld.Shapes.Title.TextFrame.TextRange.Font.Size)
     End Sub
 
-    ' J68
     <Fact>
     Public Sub MarginsNoneClearsTheTextFrameMargins()
         Dim pres = NewDeck()
@@ -806,7 +773,7 @@ Public Class TextAndFormatTests
         Assert.Equal({0.0F, 0.0F, 0.0F, 0.0F}, {t.TextFrame.MarginLeft, t.TextFrame.MarginRight, t.TextFrame.MarginTop, t.TextFrame.MarginBottom})
     End Sub
 
-    ' J68: with the whole table selected, every cell's margins are set.
+    ' With the whole table selected, every cell's margins are set.
     <Fact>
     Public Sub MarginsNoneOnAWholeTableClearsEveryCellsMargins()
         Dim pres = NewDeck()
@@ -1172,7 +1139,7 @@ Public Class TextAndFormatTests
         Assert.Equal({150.0F, 50.0F, 60.0F}, {dst.Table.Columns(1).Width, dst.Table.Columns(2).Width, dst.Table.Rows(2).Height})
     End Sub
 
-    ' J56: in place of a selected 300 x 200 shape, the mini slide keeps the slide's proportions.
+    ' In place of a selected 300 x 200 shape, the mini slide keeps the slide's proportions.
     <Fact>
     Public Sub AMiniSlideInPlaceOfAShapeKeepsTheSlidesProportions()
         Dim pres = NewDeck(2)
@@ -1184,7 +1151,7 @@ Public Class TextAndFormatTests
         Assert.Equal({300.0F, 168.75F, 115.625F}, {pic.Width, pic.Height, pic.Top})
     End Sub
 
-    ' J65: all the deck's text and notes take the deck's proofing language, English (US) for a new deck.
+    ' All the deck's text and notes take the deck's proofing language, English (US) for a new deck.
     <Fact>
     Public Sub SetLanguageAllGivesTextAndNotesTheDecksLanguage()
         Dim pres = NewDeck(2)
@@ -1198,7 +1165,7 @@ Public Class TextAndFormatTests
         Assert.All(texts, Sub(t) Assert.Equal(MsoLanguageID.msoLanguageIDEnglishUS, t.LanguageID))
     End Sub
 
-    ' J60: a tick in a table cell gets the cell's 10 pt hanging indent.
+    ' A tick in a table cell gets the cell's 10 pt hanging indent.
     <Fact>
     Public Sub ATickInATableCellIndentsTheCell()
         Dim pres = NewDeck()
@@ -1212,7 +1179,7 @@ Public Class TextAndFormatTests
         Assert.Equal({10.0F, -10.0F}, {para.LeftIndent, para.FirstLineIndent})
     End Sub
 
-    ' J59/J60: with the cursor in a table cell, a saved paragraph style and Increase Indent work on that cell's paragraphs.
+    ' With the cursor in a table cell, a saved paragraph style and Increase Indent work on that cell's paragraphs.
     <Fact>
     Public Sub SavedBulletsAndIncreaseIndentWorkInTheCellWithTheCursor()
         Dim pres = NewDeck()
@@ -1236,7 +1203,7 @@ Public Class TextAndFormatTests
     End Sub
 
 
-    ' J68 on fresh settings: the presets have their defaults once the add-in has started.
+    ' On fresh settings: the presets have their defaults once the add-in has started.
     <Fact>
     Public Sub AMarginsCommandWorksOnFreshSettings()
         Dim pres = NewDeck()
@@ -1250,7 +1217,7 @@ Public Class TextAndFormatTests
         Assert.Equal(0.38 * 28.346457, t.TextFrame.MarginLeft, 3)
     End Sub
 
-    ' J68: each item of the margins gallery (Normal, None, Narrow, Wide, Custom) applies its preset.
+    ' Each item of the margins gallery (Normal, None, Narrow, Wide, Custom) applies its preset.
     <Fact>
     Public Sub EachMarginsGalleryItemAppliesItsPreset()
         Dim pres = NewDeck()
