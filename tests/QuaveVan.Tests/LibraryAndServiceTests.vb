@@ -188,8 +188,8 @@ Friend Module LibraryTestSteps
     End Class
 End Module
 
-' J22-J25: the library pane (insert, save, search/rename/delete/pin, corporate sync and vendor
-' downloads); J10 and J11: uploads to and updates from the web service.
+' The library pane (insert, save, search/rename/delete/pin, corporate sync and vendor
+' downloads); uploads to and updates from the web service.
 Public Class LibraryAndServiceTests
 
     <Fact>
@@ -313,7 +313,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J24: an administrator copies a personal item into the corporate library chosen in the pane, and moves another;
+    ' An administrator copies a personal item into the corporate library chosen in the pane, and moves another;
     ' a Move whose copy fails keeps the item.
     <Fact>
     Public Sub CopyAndMoveToCorporatePutTheItemIntoTheChosenCorporateLibrary()
@@ -344,7 +344,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J25: with automatic download on, opening the pane copies a changed corporate library once the period has
+    ' With automatic download on, opening the pane copies a changed corporate library once the period has
     ' passed (not before), lists it and tells of it.
     <Fact>
     Public Sub OpeningThePaneCopiesTheCorporateLibraryOnceTheCheckPeriodHasPassed()
@@ -463,7 +463,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J22: "Use Source Formatting" pastes through PowerPoint's PasteSourceFormatting: the slide lands after
+    ' "Use Source Formatting" pastes through PowerPoint's PasteSourceFormatting: the slide lands after
     ' the current one, untagged, in the library's colours (its accent 1 here is green, the deck's blue).
     <Fact>
     Public Sub InsertingALibrarySlideWithSourceFormattingKeepsTheLibrarysColours()
@@ -488,7 +488,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J22: the ribbon's gallery inserts a pinned item with source formatting in its own library's colours, whichever
+    ' The ribbon's gallery inserts a pinned item with source formatting in its own library's colours, whichever
     ' library was pinned first (a vendor library's accent 1 is purple here, the personal library's blue).
     <Fact>
     Public Sub APinnedItemInsertedFromTheRibbonKeepsItsOwnLibrarysColours()
@@ -514,7 +514,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J23: a shape saved from a deck with a green theme keeps it in the (blue) library: inserted with source
+    ' A shape saved from a deck with a green theme keeps it in the (blue) library: inserted with source
     ' formatting into another deck, it is green.
     <Fact>
     Public Sub AShapeSavedToTheLibraryKeepsTheThemeOfItsDeck()
@@ -534,7 +534,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J22: a shape pasted with source formatting onto several slides asks first; No leaves the slides as they were.
+    ' A shape pasted with source formatting onto several slides asks first; No leaves the slides as they were.
     <Fact>
     Public Sub ANoToASourceFormatPasteOntoSeveralSlidesLeavesThemAsTheyWere()
         Dim a = App
@@ -555,7 +555,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J23, J77: a numbered slide is saved to the library without its number box.
+    ' A numbered slide is saved to the library without its number box.
     <Fact>
     Public Sub ANumberedSlideSavedToTheLibraryLeavesItsNumberBehind()
         Dim a = App
@@ -572,7 +572,7 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
-    ' J23: the saved item's picture is PowerPoint's export of the shape with a margin of 5 points around it.
+    ' The saved item's picture is PowerPoint's export of the shape with a margin of 5 points around it.
     <Fact>
     Public Sub SavingTheSelectedShapeStoresItsPictureWithTheItem()
         Dim a = App

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports PowerPointHost
 
-' J02-J05, J12, J13: the ribbon XML and its callbacks, built-in commands, the licence gate and the help links.
+' The ribbon XML and its callbacks, built-in commands, the licence gate and the help links.
 Public Class LicenceAndRibbonTests
 
     ' The licence tiers (LicenceMgt.LicenceMode) and a business licence with the tool bits it bought.
@@ -125,7 +125,7 @@ Public Class LicenceAndRibbonTests
         Assert.True(Allowed(Ctl("ActivateProduct")))
     End Sub
 
-    ' J01, J10, J12, J14: a second start on the settings folder reads the defaults of settings never changed
+    ' A second start on the settings folder reads the defaults of settings never changed
     ' (the start's own steps and the Settings dialog read them), and Forget Me clears the licence.
     <Fact>
     Public Sub ASecondStartReadsTheUnchangedDefaultsAndForgetMeClearsTheLicence()
@@ -342,7 +342,7 @@ Public Class LicenceAndRibbonTests
         Assert.Equal(0, LicenceMgt.licenceType)
     End Sub
 
-    ' J28: the Clipboard and Selection Pane toggles read whether PowerPoint shows the pane.
+    ' The Clipboard and Selection Pane toggles read whether PowerPoint shows the pane.
     <Fact>
     Public Sub TheClipboardAndSelectionPaneTogglesFollowTheirPanes()
         NewDeck()

@@ -1,8 +1,8 @@
 Imports System.IO
 Imports System.Windows.Forms
 
-' J14-J16 settings dialog, settings import/export/reset, new presentation from a template;
-' J84-J87 keyboard shortcuts: dispatch, editor, presets, cheat sheet.
+' Settings dialog, settings import/export/reset, new presentation from a template;
+' keyboard shortcuts: dispatch, editor, presets, cheat sheet.
 Public Class SettingsAndShortcutTests
 
     <Fact>
@@ -199,7 +199,7 @@ Public Class SettingsAndShortcutTests
         Assert.Contains("Ctrl+Alt+Shift+L", texts)
     End Sub
 
-    ' J87: without two of the default keys the Notes group heading ends page 1; its first entry opens page 2 and the
+    ' Without two of the default keys the Notes group heading ends page 1; its first entry opens page 2 and the
     ' first heading of page 1 stays.
     <Fact>
     Public Sub AnEntryAfterAHeadingAtThePageBreakOpensTheNextPage()
@@ -285,7 +285,7 @@ Public Class SettingsAndShortcutTests
     End Sub
 
 
-    ' J28: the add-in's context-menu entries show only while the dialog's context-menu option is on.
+    ' The add-in's context-menu entries show only while the dialog's context-menu option is on.
     <Fact>
     Public Sub TheContextMenuEntriesFollowTheSettingsOption()
         NewDeck()

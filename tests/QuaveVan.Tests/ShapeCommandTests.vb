@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports DocumentFormat.OpenXml.Packaging
 Imports NetOffice.PowerPointApi.Enums
 
-' J28-J39, J45-J47: views, aligning, distributing, sizing, swapping, grouping, slicing, selecting,
+' Views, aligning, distributing, sizing, swapping, grouping, slicing, selecting,
 ' flipping, moving and locking shapes; then the rules they rest on.
 Public Class ShapeCommandTests
     Implements IDisposable
@@ -83,7 +83,6 @@ Public Class ShapeCommandTests
                        End Sub, "OK", action)
     End Function
 
-    ' J28
     <Fact>
     Public Sub ViewCommandsSwitchTheViewAndRunTheBuiltInPane()
         NewDeck()
@@ -96,7 +95,7 @@ Public Class ShapeCommandTests
         Assert.Equal("SelectionPane", App.CommandBars.ExecutedMso.Last())
     End Sub
 
-    ' J29: each alignment option, and the commands that name their reference.
+    ' Each alignment option, and the commands that name their reference.
     <Theory>
     <InlineData(0, "ObjectsAlignRight", 0, 230.0F, 10.0F)>
     <InlineData(1, "ObjectsAlignTop", 2, 200.0F, 10.0F)>
@@ -114,7 +113,7 @@ Public Class ShapeCommandTests
         Assert.Equal({left, top}, {boxes(shape).Left, boxes(shape).Top})
     End Sub
 
-    ' J29: PowerPoint's own align buttons are taken over.
+    ' PowerPoint's own align buttons are taken over.
     <Fact>
     Public Sub TheBuiltInAlignButtonAlignsAsTheAddinDoes()
         Dim boxes = ThreeBoxes()
@@ -127,7 +126,6 @@ Public Class ShapeCommandTests
         Assert.Equal({150.0F, 150.0F, 150.0F}, boxes.Select(Function(b) b.Top))
     End Sub
 
-    ' J30
     <Fact>
     Public Sub AlignmentOptionsAreStoredAndAnOppositeChoiceOffersToChangeTheOther()
         NewDeck()
@@ -140,7 +138,6 @@ Public Class ShapeCommandTests
         Assert.Equal({0, 4}, {Settings.AlignToSlide, Settings.AlignToShape})
     End Sub
 
-    ' J31
     <Fact>
     Public Sub TheNoFlyZoneIsDrawnOnTheMasterAlignedToAndRemoved()
         Dim pres = NewDeck()
@@ -157,7 +154,7 @@ Public Class ShapeCommandTests
         Assert.Equal("", pres.Tags("NOFLYZONE"))
     End Sub
 
-    ' J31: with the guides option on, the zone's four guides come with it and go with it.
+    ' With the guides option on, the zone's four guides come with it and go with it.
     <Fact>
     Public Sub TheNoFlyZonesGuidesGoWhenItIsTurnedOff()
         Settings.NoFlyZoneGuidesAdd = True
@@ -168,7 +165,6 @@ Public Class ShapeCommandTests
         Assert.Equal(0, pres.SlideMaster.Guides.Count)
     End Sub
 
-    ' J32
     <Fact>
     Public Sub AShapeIsPlacedOverTheTableCellItLiesOn()
         Dim sld = NewDeck().Slides(1)
@@ -179,7 +175,6 @@ Public Class ShapeCommandTests
         Assert.Equal({200.0F, 140.0F, 100.0F, 40.0F}, Frame(r1))
     End Sub
 
-    ' J33
     <Fact>
     Public Sub DistributeSharesTheSpaceStackPutsShapesEdgeToEdgeAndGapsSetTheGap()
         Dim sld = NewDeck().Slides(1)
@@ -195,7 +190,7 @@ Public Class ShapeCommandTests
         Assert.Equal({10.0F, 60.0F, 110.0F}, {r1.Top, r2.Top, r3.Top})
     End Sub
 
-    ' J33: chevrons turned to point down, gapped side by side, keep the gap (their heads point across the row).
+    ' Chevrons turned to point down, gapped side by side, keep the gap (their heads point across the row).
     <Fact>
     Public Sub HorizontalGapsKeepTheGapBetweenChevronsPointingDown()
         Dim sld = NewDeck().Slides(1)
@@ -210,7 +205,6 @@ Public Class ShapeCommandTests
         Assert.Equal({10.0F, 60.0F, 110.0F}, c.Select(Function(s) s.Left).ToArray())
     End Sub
 
-    ' J33
     <Fact>
     Public Sub TheAnchorLockStepsAndExpandKeepsTheMiddleInPlace()
         Dim sld = NewDeck().Slides(1)
@@ -223,7 +217,6 @@ Public Class ShapeCommandTests
         Assert.Equal({8.0F, 20.0F, 32.0F}, {r1.Top, r2.Top, r3.Top})
     End Sub
 
-    ' J34
     <Fact>
     Public Sub SameHeightWidthTakesTheFirstSelectedShapesSize()
         Dim boxes = ThreeBoxes()
@@ -233,7 +226,6 @@ Public Class ShapeCommandTests
         Assert.All(boxes, Sub(b) Assert.Equal({50.0F, 40.0F}, {b.Width, b.Height}))
     End Sub
 
-    ' J34
     <Fact>
     Public Sub StretchAndFillMoveOneEdgeAndKeepTheOther()
         Dim sld = NewDeck().Slides(1)
@@ -250,7 +242,6 @@ Public Class ShapeCommandTests
         Assert.Equal({10.0F, 950.0F}, {r1.Left, r1.Width})
     End Sub
 
-    ' J35
     <Fact>
     Public Sub SwapExchangesThePlacesOfTwoShapes()
         Dim sld = NewDeck().Slides(1)
@@ -262,7 +253,6 @@ Public Class ShapeCommandTests
         Assert.Equal({0.0F, 110.0F, 190.0F, 0.0F}, {r1.Left, r1.Top, r2.Left, r2.Top})
     End Sub
 
-    ' J36
     <Fact>
     Public Sub ZOrderFlipAndRotateChangeTheSelectedShape()
         Dim boxes = ThreeBoxes()
@@ -275,7 +265,6 @@ Public Class ShapeCommandTests
         Assert.Equal(270.0F, boxes(0).Rotation)
     End Sub
 
-    ' J37
     <Fact>
     Public Sub GroupRowsThenUngroupAndRegroup()
         Dim sld = NewDeck().Slides(1)
@@ -298,7 +287,6 @@ Public Class ShapeCommandTests
         Assert.Equal({1, 2}, {sld.Shapes.Count, sld.Shapes(1).GroupItems.Count})
     End Sub
 
-    ' J38
     <Fact>
     Public Sub SliceCutsAShapeIntoAGridAndMultiplyCopiesIt()
         Dim sld = NewDeck().Slides(1)
@@ -312,7 +300,6 @@ Public Class ShapeCommandTests
         Assert.Equal({"10 10 100 60", "120 10 100 60", "230 10 100 60"}, Frames(sld2))
     End Sub
 
-    ' J39
     <Fact>
     Public Sub SelectShapesOfTheSameSizeColourOrChosenAttributes()
         Dim sld = NewDeck().Slides(1)
@@ -345,7 +332,6 @@ Public Class ShapeCommandTests
         Assert.Equal({"R1", "R2", "R3"}, Selected())
     End Sub
 
-    ' J39
     <Fact>
     Public Sub SelectTheNeighbourCountingTheOffsetAcrossTwice()
         Dim sld = NewDeck().Slides(1)
@@ -359,7 +345,6 @@ Public Class ShapeCommandTests
         Assert.Equal({"Across"}, Selected())
     End Sub
 
-    ' J45
     <Fact>
     Public Sub SlideFlipMirrorsTheSelectedShapesOrTheWholeSlideAndTurnsText()
         Dim boxes = ThreeBoxes()
@@ -380,7 +365,6 @@ Public Class ShapeCommandTests
         Assert.Equal(900.0F, boxes(0).Left)
     End Sub
 
-    ' J46
     <Fact>
     Public Sub EachShapeOfASlideGoesToASlideOfItsOwn()
         Dim pres = NewDeck()
@@ -397,7 +381,6 @@ Public Class ShapeCommandTests
         Assert.Equal("Beta", pres.Slides(3).Shapes(1).TextFrame.TextRange.Text)
     End Sub
 
-    ' J47
     <Fact>
     Public Sub LockingRewritesTheFileWithShapeLocksAndUnlockingRemovesThem()
         Dim pres = NewDeck()
@@ -559,7 +542,7 @@ Public Class ShapeCommandTests
         Assert.Equal(1, sld.Shapes.Count)
         Assert.Equal({10.0F, 10.0F, 100.0F, 60.0F}, Frame(r1))
     End Sub
-    ' J46: each picture goes to a slide of its own with the caption under it in the slide's notes.
+    ' Each picture goes to a slide of its own with the caption under it in the slide's notes.
     <Fact>
     Public Sub APicturesCaptionGoesToTheNotesOfItsSlide()
         Dim pres = NewDeck()

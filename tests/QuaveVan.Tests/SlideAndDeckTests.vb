@@ -1,8 +1,8 @@
 Imports System.Windows.Forms
 Imports PowerPointHost
 
-' J06-J08 (presentation, save/print and selection handlers), J76-J83 (agenda, slide numbers, footer, file-name
-' stamps, appendix, summary slide, save/print/e-mail/PDF of selected slides) and MyMsgBox's don't-show-again rule.
+' Presentation, save/print and selection handlers; agenda, slide numbers, footer, file-name
+' stamps, appendix, summary slide, save/print/e-mail/PDF of selected slides; and MyMsgBox's don't-show-again rule.
 Public Class SlideAndDeckTests
 
     Private Const NumberTag As String = TagConstants.SlideNumbering_TagPrefix
@@ -93,8 +93,6 @@ Public Class SlideAndDeckTests
                End Sub, Sub() Click("SlideNumbering"))
     End Sub
 
-    ' ---- J06-J08 ----
-
     <Fact>
     Public Sub ANewDeckShowsTheAddinTabAndAnOpenedOneIsRenumbered()
         Licensed(LicenceMgt.LicenceMode.Power)
@@ -161,8 +159,6 @@ Public Class SlideAndDeckTests
         End Try
     End Sub
 
-    ' ---- J76-J81 ----
-
     <Fact>
     Public Sub TheAgendaWizardBuildsCoverAndDividersAndUpdatesThemInPlace()
         Dim pres = NewDeck(3)
@@ -205,7 +201,7 @@ Public Class SlideAndDeckTests
         Return pres.Slides.Cast(Of Slide)().Single(Function(s) s.Tags("PPAGENDACONTENT") <> "")
     End Function
 
-    ' J76: a slide added to the cover styles is listed with its name and picture, and a cover in that style is built on it.
+    ' A slide added to the cover styles is listed with its name and picture, and a cover in that style is built on it.
     <Fact>
     Public Sub ASelectedSlideIsAddedToTheAgendaCoverStyles()
         Dim pres = NewDeck(2)
@@ -228,7 +224,7 @@ Public Class SlideAndDeckTests
         End Try
     End Sub
 
-    ' J76: Update gives the dividers already there the layout chosen in the pane.
+    ' Update gives the dividers already there the layout chosen in the pane.
     <Fact>
     Public Sub UpdateGivesTheDividersTheChosenLayout()
         Dim pres = NewDeck(3)
@@ -242,7 +238,7 @@ Public Class SlideAndDeckTests
         Assert.Equal({"Title Only", "Title Only", "Title Only"}, dividers.Select(Function(s) s.CustomLayout.Name))
     End Sub
 
-    ' J76: with autofit a single-item divider sets its one row at the style's own size (20 pt here); the cover shrinks
+    ' With autofit a single-item divider sets its one row at the style's own size (20 pt here); the cover shrinks
     ' its 24 rows to fit.
     <Fact>
     Public Sub ASingleItemDividerIsNotShrunkForAllTheItems()
@@ -259,7 +255,7 @@ Public Class SlideAndDeckTests
         Assert.True(size(AgendaCover(pres)) < 10)
     End Sub
 
-    ' J76: the meeting agenda is one column without slide numbers, even in a two-column style.
+    ' The meeting agenda is one column without slide numbers, even in a two-column style.
     <Fact>
     Public Sub TheMeetingAgendaIsOneColumnWithoutSlideNumbers()
         Dim pres = NewDeck(3)
@@ -287,7 +283,7 @@ Public Class SlideAndDeckTests
         Assert.True(pending)
     End Sub
 
-    ' J77: with the settings' defaults hidden slides are skipped; a move is followed only while auto-update is on.
+    ' With the settings' defaults hidden slides are skipped; a move is followed only while auto-update is on.
     <Fact>
     Public Sub SlideNumberingSkipsAHiddenSlideAndFollowsAMoveWhileAutoUpdateIsOn()
         Dim pres = NumberedDeck(5, "# of ##", hidden:=3)
@@ -356,8 +352,6 @@ Public Class SlideAndDeckTests
         Assert.Equal("Summary of selected slides", summary.Shapes.Title.TextFrame.TextRange.Text)
         Assert.Equal({"Beta", "Gamma"}, summary.Shapes(2).TextFrame.TextRange.Text.Split({vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries))
     End Sub
-
-    ' ---- J82, J83 ----
 
     <Fact>
     Public Sub SaveSelectedWritesAFileWithOnlyTheSelectedSlide()
@@ -474,7 +468,7 @@ Public Class SlideAndDeckTests
         Assert.Equal(5, pres.Slides.Count)
     End Sub
 
-    ' J06: closing a deck as a user does runs the add-in's close handlers, which save the settings.
+    ' Closing a deck as a user does runs the add-in's close handlers, which save the settings.
     <Fact>
     Public Sub ClosingADeckSavesTheSettings()
         Dim pres = NewDeck()
@@ -490,7 +484,7 @@ Public Class SlideAndDeckTests
         Assert.DoesNotContain(pres, App.Presentations.Cast(Of Presentation)())
     End Sub
 
-    ' J78: saving under a new name writes that name into the saved file's footer.
+    ' Saving under a new name writes that name into the saved file's footer.
     <Fact>
     Public Sub SavingUnderANewNameWritesThatNameInTheSavedFooter()
         Dim pres = NewDeck(2)
@@ -508,7 +502,7 @@ Public Class SlideAndDeckTests
         End Try
     End Sub
 
-    ' J80: slides 2 and 4 go behind the divider in their order.
+    ' Slides 2 and 4 go behind the divider in their order.
     <Fact>
     Public Sub SentSlidesKeepTheirOrderBehindTheDivider()
         Dim pres = NewDeck(5)
@@ -521,7 +515,7 @@ Public Class SlideAndDeckTests
     End Sub
 
 
-    ' J76: slide titles imported into the agenda keep their order, and so do the cover and its update; the cover comes
+    ' Slide titles imported into the agenda keep their order, and so do the cover and its update; the cover comes
     ' in front of the first divider, and the divider of an item added last goes after the slide of the item before it.
     <Fact>
     Public Sub ImportedSlideTitlesKeepTheirOrderInTheAgenda()
@@ -572,7 +566,7 @@ Public Class SlideAndDeckTests
         Return String.Join(",", Enumerable.Range(1, sp.Count).Select(Function(i) sp.Name(i) & "@" & sp.FirstSlide(i)))
     End Function
 
-    ' J76: with Create Sections ticked each item gets a section from its divider; the sections follow a renamed and an
+    ' With Create Sections ticked each item gets a section from its divider; the sections follow a renamed and an
     ' added item on Update (found by the ids kept with the agenda), and the items imported from the section names (the
     ' last one's section empty once its divider is replaced) on Update; they go when the box is unticked.
     <Fact>

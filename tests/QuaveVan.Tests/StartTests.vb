@@ -1,6 +1,6 @@
 Imports PowerPointHost
 
-' J01-J05: the start, the ribbon and its callbacks.
+' The start, the ribbon and its callbacks.
 Public Class StartTests
 
     <Fact>
