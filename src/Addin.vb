@@ -34,10 +34,10 @@ Public Class Addin
             ' caption on the next read means some other command ran, so the remembered add-in
             ' command is dropped. Under Option Compare Text the comparison ignores case.
             If My.Settings.redoRepeatShortcutEnabled Then
-                Dim reptstr As String = AddinCore.Appl.CommandBars("Standard").FindControl(Type:=MsoControlType.msoControlSplitDropdown, Id:=128).Caption
-                If _undotext <> reptstr Then
+                Dim undoText As String = AddinCore.Appl.CommandBars("Standard").FindControl(Type:=MsoControlType.msoControlSplitDropdown, Id:=128).Caption
+                If _undotext <> undoText Then
                     _lastPPPCommand = ""
-                    _undotext = reptstr
+                    _undotext = undoText
                 End If
             End If
             Return _lastPPPCommand

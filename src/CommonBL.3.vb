@@ -260,7 +260,7 @@ Partial Public Class CommonBL
   End Function
 
   Protected Friend Shared Function CheckViewToProceed(feature As String) As Boolean
-    Dim doit As Boolean = True
+    Dim proceed As Boolean = True
     Try
       Dim EditSlide As Boolean = False
       ' Master view inside Normal view is refused outright, without offering to switch.
@@ -298,7 +298,7 @@ Partial Public Class CommonBL
       Return False
     End Try
 
-    Return doit
+    Return proceed
   End Function
   Protected Friend Shared Function IsMasterSlideView() As Boolean
     Try

@@ -220,12 +220,12 @@ Partial Public Class DownloadGallery
 
         pb.PerformStep("Adding Library to filter")
         Dim downloadedFiles As New List(Of String)
-        Dim ddd = TryCast(sender, GalleryDownloadAsync)
+        Dim download = TryCast(sender, GalleryDownloadAsync)
         ' The lambda always returns True, so All visits every entry. Each path is data folder,
         ' then DirectoryName, then corporateGalleryPPTFile.
-        Dim yyy = ddd.FileData.All(Function(item)
-                                       If IsInsideDataFolder(ddd.FileData.Item(item.Key).DirectoryName) Then
-                                           Dim fldr = My.Computer.FileSystem.CombinePath(CommonBL.CommonDataFolder, ddd.FileData.Item(item.Key).DirectoryName)
+        Dim yyy = download.FileData.All(Function(item)
+                                       If IsInsideDataFolder(download.FileData.Item(item.Key).DirectoryName) Then
+                                           Dim fldr = My.Computer.FileSystem.CombinePath(CommonBL.CommonDataFolder, download.FileData.Item(item.Key).DirectoryName)
                                            downloadedFiles.Add(My.Computer.FileSystem.CombinePath(fldr, CommonBL.corporateGalleryPPTFile))
                                        End If
                                        Return True

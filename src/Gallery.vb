@@ -358,12 +358,12 @@ Public Class Gallery
             End If
 
             ' We access the raw file: The settings actually contain exactly what we need:
-            Dim setsstr As Dictionary(Of String, GalleryData) = New Dictionary(Of String, GalleryData)()
+            Dim savedGalleries As Dictionary(Of String, GalleryData) = New Dictionary(Of String, GalleryData)()
             Try
-                setsstr = JsonConvert.DeserializeObject(Of Dictionary(Of String, GalleryData))(
+                savedGalleries = JsonConvert.DeserializeObject(Of Dictionary(Of String, GalleryData))(
                            My.Settings.galleryFilterListJson)
             Catch ex As Exception
-                ' Unreadable JSON is cleared and saved. setsstr then stays the empty dictionary,
+                ' Unreadable JSON is cleared and saved. savedGalleries then stays the empty dictionary,
                 ' so the selection falls through to the fallback below.
                 My.Settings.galleryFilterListJson = ""
                 CommonBL.SaveMySettings(False)
@@ -373,12 +373,12 @@ Public Class Gallery
             _selectedItems.Clear()
 
             ' Deserializing "null" yields Nothing, and then no saved entries are kept.
-            If setsstr IsNot Nothing Then
+            If savedGalleries IsNot Nothing Then
                 If getAsIs Then
                     ' With getAsIs, saved entries are copied unchanged, and the favorite key must
                     ' be present because the indexer throws otherwise. Without getAsIs, each entry
                     ' is rebuilt from the file on disk and named after its parent folder.
-                    _selectedItems.Add(CommonBL.favoriteGalleryPathPPTFile, setsstr(CommonBL.favoriteGalleryPathPPTFile))
+                    _selectedItems.Add(CommonBL.favoriteGalleryPathPPTFile, savedGalleries(CommonBL.favoriteGalleryPathPPTFile))
                 ElseIf My.Computer.FileSystem.FileExists(CommonBL.favoriteGalleryPathPPTFile) Then
                     Dim myFile As New FileInfo(CommonBL.favoriteGalleryPathPPTFile)
                     _selectedItems.Add(CommonBL.favoriteGalleryPathPPTFile, New GalleryData() With {
@@ -388,9 +388,9 @@ Public Class Gallery
                                        .DisplayName = My.Computer.FileSystem.GetDirectoryInfo(CommonBL.favoriteGalleryPathPPTFile).Parent.Name})
                 End If
 
-                If setsstr.ContainsKey(CommonBL.shapesGalleryPathPPTFile) Then
+                If savedGalleries.ContainsKey(CommonBL.shapesGalleryPathPPTFile) Then
                     If getAsIs Then
-                        _selectedItems.Add(CommonBL.shapesGalleryPathPPTFile, setsstr(CommonBL.shapesGalleryPathPPTFile))
+                        _selectedItems.Add(CommonBL.shapesGalleryPathPPTFile, savedGalleries(CommonBL.shapesGalleryPathPPTFile))
                     ElseIf My.Computer.FileSystem.FileExists(CommonBL.shapesGalleryPathPPTFile) Then
                         Dim myFile As New FileInfo(CommonBL.shapesGalleryPathPPTFile)
                         _selectedItems.Add(CommonBL.shapesGalleryPathPPTFile, New GalleryData() With {
@@ -401,9 +401,9 @@ Public Class Gallery
                     End If
                 End If
 
-                If setsstr.ContainsKey(CommonBL.corporateGalleryPathPPTFile) Then
+                If savedGalleries.ContainsKey(CommonBL.corporateGalleryPathPPTFile) Then
                     If getAsIs Then
-                        _selectedItems.Add(CommonBL.corporateGalleryPathPPTFile, setsstr(CommonBL.corporateGalleryPathPPTFile))
+                        _selectedItems.Add(CommonBL.corporateGalleryPathPPTFile, savedGalleries(CommonBL.corporateGalleryPathPPTFile))
                     ElseIf My.Computer.FileSystem.FileExists(CommonBL.corporateGalleryPathPPTFile) Then
                         Dim myFile As New FileInfo(CommonBL.corporateGalleryPathPPTFile)
                         _selectedItems.Add(CommonBL.corporateGalleryPathPPTFile, New GalleryData() With {
@@ -415,11 +415,11 @@ Public Class Gallery
                 End If
 
                 ' Add the others because they could be selected:
-                For Each pptFile In setsstr.Keys
+                For Each pptFile In savedGalleries.Keys
                     ' The shapes and corporate entries were handled above.
                     If Not (pptFile = CommonBL.shapesGalleryPathPPTFile Or pptFile = CommonBL.corporateGalleryPathPPTFile) Then
                         If getAsIs Then
-                            _selectedItems.Add(pptFile, setsstr(pptFile))
+                            _selectedItems.Add(pptFile, savedGalleries(pptFile))
                         ElseIf My.Computer.FileSystem.FileExists(pptFile) Then
                             Dim myFile As New FileInfo(pptFile)
                             _selectedItems.Add(pptFile, New GalleryData() With {
@@ -452,8 +452,8 @@ Public Class Gallery
             ' If everything was removed, the first gallery enumerated from _allAvailable is
             ' selected. With none available, the selection stays empty.
             If Not getAsIs AndAlso _selectedItems.Count = 0 Then
-                For Each camefile In _allAvailable.Keys
-                    _selectedItems.Add(camefile, _allAvailable(camefile))
+                For Each pptFile In _allAvailable.Keys
+                    _selectedItems.Add(pptFile, _allAvailable(pptFile))
                     selectedItemsMutated = True
                     Exit For
                 Next

@@ -191,8 +191,8 @@ Partial Public Class GalleryControl
             Else
                 If Not IsNothing(shapesPres) Then
                     Try
-                        For countz = 1 To _application.Presentations.Count
-                            If _application.Presentations(countz).FullName = CommonBL.shapesGalleryPathPPTFile Then
+                        For presIndex = 1 To _application.Presentations.Count
+                            If _application.Presentations(presIndex).FullName = CommonBL.shapesGalleryPathPPTFile Then
                                 CommonBL.MyMsgBox("The Shape Library presentation is open. " & vbCrLf & "It must be closed before you add new items.", MsgBoxStyle.Information, "", False, False)
                                 Exit Function
                             End If
@@ -205,7 +205,7 @@ Partial Public Class GalleryControl
             ' slide pane is activated so SlideRange(1) below can resolve.
             If _application.ActiveWindow.Selection.Type = PowerPointApi.Enums.PpSelectionType.ppSelectionNone Then
                 Try
-                    Dim wownowgallwork As Integer = _application.ActiveWindow.Selection.SlideRange.Count
+                    Dim slideRangeCount As Integer = _application.ActiveWindow.Selection.SlideRange.Count
                 Catch
                     Try
                         CommonBL.ActivatePane(_application, PpViewType.ppViewSlide)

@@ -287,12 +287,12 @@ Partial Public Class Hotkeys
         ' Any earlier "   (combo)" suffix is stripped first so repeated calls do not stack
         ' suffixes. Short tooltips end with it; long ones have it before the first blank line.
         If Right(currentDesc, 1) = ")" Then
-            Dim shorty As New Regex("   \(.*\)")
-            currentDesc = shorty.Replace(currentDesc, "")
+            Dim comboSuffix As New Regex("   \(.*\)")
+            currentDesc = comboSuffix.Replace(currentDesc, "")
         Else
-            Dim longy As New Regex("   \(.*\)\r\n\r\n")
+            Dim comboSuffixBeforeBlankLine As New Regex("   \(.*\)\r\n\r\n")
             If currentDesc IsNot Nothing Then
-                currentDesc = longy.Replace(currentDesc, vbCrLf & vbCrLf, 1)
+                currentDesc = comboSuffixBeforeBlankLine.Replace(currentDesc, vbCrLf & vbCrLf, 1)
             End If
         End If
 
@@ -332,10 +332,10 @@ Partial Public Class Hotkeys
                     description = shortcutsByAction(name).KeyComboDescription
                     If Not description = "" Then
                         If currentDesc IsNot Nothing AndAlso currentDesc.Contains(vbCrLf & vbCrLf) Then
-                            Dim longy As New Regex(vbCrLf & vbCrLf)
+                            Dim blankLine As New Regex(vbCrLf & vbCrLf)
                             ' The combo is inserted before the first blank line, so "Align
                             ' Left\r\n\r\nbody" becomes "Align Left   (Ctrl+Shift+L)\r\n\r\nbody".
-                            currentDesc = longy.Replace(currentDesc, "   (" & description & ")" & vbCrLf & vbCrLf, 1)
+                            currentDesc = blankLine.Replace(currentDesc, "   (" & description & ")" & vbCrLf & vbCrLf, 1)
                         Else
                             currentDesc &= "   (" & description & ")"
                         End If

@@ -92,7 +92,7 @@ Public Class ShortcutManager
             SaveLog("DEBUG", LogType.Ribbon, "Control has control mapped to SBA: " & Hotkeys.shortcutsByAction.ContainsKey(o.Value.IdMso) & " " & o.Value.IdMso, False)
         Next
         Try
-            Dim commads() As String = {"IdTabProductivityTools",
+            Dim commandIds() As String = {"IdTabProductivityTools",
 "IdSameHeight",
 "IdSameWidth",
 "IdSameHeightWidth",
@@ -353,7 +353,7 @@ Public Class ShortcutManager
 "IdAddStamp8",
 "IdBoldToColour"}
             Dim F As New FunctionNames
-            For Each n As String In commads
+            For Each n As String In commandIds
                 Dim r As String = F.GetType.GetProperty(n).GetValue(F, Nothing)
                 If Not Hotkeys.shortcutsByAction.ContainsKey(r) Then
                     SaveLog("DEBUG", LogType.Ribbon, n, False)

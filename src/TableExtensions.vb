@@ -391,12 +391,12 @@ Public Module TableExtensions
             ' neither flag set, Last throws and the outer Catch returns Nothing instead of an
             ' empty list.
             Dim bottom As Integer = result.Last.Row
-            Dim rite As Integer = result.Last.Col
+            Dim rightCol As Integer = result.Last.Col
             For i As Integer = 0 To result.Count - 1
-                If result(i).Row = bottom Or result(i).Col = rite Then
+                If result(i).Row = bottom Or result(i).Col = rightCol Then
                     Dim tmp As CellPosition = result(i)
                     tmp.Bottom = tmp.Row = bottom
-                    tmp.Right = tmp.Col = rite
+                    tmp.Right = tmp.Col = rightCol
                     result(i) = tmp
                 End If
             Next

@@ -204,20 +204,20 @@ Public Class TemplateLocations
             ' A SaveFileDialog serves as a folder picker. The user navigates into the folder and
             ' clicks Save, and only the directory part is kept, e.g. "C:\Templates\x" gives
             ' "C:\Templates". No file is written.
-            Dim sdf As New SaveFileDialog
-            sdf.FileName = "Navigate into required folder and click Save button"
-            sdf.InitialDirectory = initialFolder
-            sdf.Title = "Navigate into required folder and click Save"
-            sdf.Filter = "Select Directory|Folder name"
-            If sdf.ShowDialog() = DialogResult.OK Then
-                folderSet = System.IO.Path.GetDirectoryName(sdf.FileName)
+            Dim saveDialog As New SaveFileDialog
+            saveDialog.FileName = "Navigate into required folder and click Save button"
+            saveDialog.InitialDirectory = initialFolder
+            saveDialog.Title = "Navigate into required folder and click Save"
+            saveDialog.Filter = "Select Directory|Folder name"
+            If saveDialog.ShowDialog() = DialogResult.OK Then
+                folderSet = System.IO.Path.GetDirectoryName(saveDialog.FileName)
                 If Not CommonBL.CanIterateFolder(folderSet, False, True) Then
                     folderSet = initialFolder
                 End If
             Else
                 folderSet = initialFolder
             End If
-            sdf.Dispose()
+            saveDialog.Dispose()
         Catch Exception As System.Exception
             CommonBL.SaveLog("ERROR", LogType.LogError, Exception.ToString, False)
         End Try

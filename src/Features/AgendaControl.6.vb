@@ -47,7 +47,7 @@ Partial Public Class AgendaControl
         flowPanel.Controls.CopyTo(_controls, 0)
         Dim mouse As Size = flowPanel.AutoScrollPosition
         Dim droppedIndex As Integer = -1
-        Dim smove As AgendaLine = CType(e.Data.GetData(GetType(AgendaLine)), AgendaLine)
+        Dim draggedLine As AgendaLine = CType(e.Data.GetData(GetType(AgendaLine)), AgendaLine)
 
         For i As Integer = 0 To _controls.Length - 1
 
@@ -65,14 +65,14 @@ Partial Public Class AgendaControl
                 For N As Integer = 0 To droppedIndex - 1
                     Dim sLine As AgendaLine = CType(_controls(N), AgendaLine)
 
-                    If sLine Is smove AndAlso _controls.Count = 0 Then
+                    If sLine Is draggedLine AndAlso _controls.Count = 0 Then
 
                         i = 0
 
                         Exit For
                     Else
-                        If sLine IsNot smove Then
-                            If smove.Selected = False OrElse sLine.Selected = False Then
+                        If sLine IsNot draggedLine Then
+                            If draggedLine.Selected = False OrElse sLine.Selected = False Then
                                 If sLine.DropBelow = True Then
                                     flowPanel.Controls.Add(_controls(N))
                                 Else
@@ -87,7 +87,7 @@ Partial Public Class AgendaControl
 
                 For NI As Integer = 0 To _controls.Length - 1
                     Dim sLine As AgendaLine = CType(_controls(NI), AgendaLine)
-                    If sLine Is smove OrElse (smove.Selected AndAlso sLine.Selected) Then
+                    If sLine Is draggedLine OrElse (draggedLine.Selected AndAlso sLine.Selected) Then
                         flowPanel.Controls.Add(_controls(NI))
 
                     End If
@@ -95,10 +95,10 @@ Partial Public Class AgendaControl
 
                 For N As Integer = droppedIndex To _controls.Length - 1
                     Dim sLine As AgendaLine = CType(_controls(N), AgendaLine)
-                    If sLine IsNot smove Then
+                    If sLine IsNot draggedLine Then
                         ' Lines that are selected along with a selected dragged line were already
                         ' added in the group above, so they are skipped here.
-                        If smove.Selected = False OrElse sLine.Selected = False Then
+                        If draggedLine.Selected = False OrElse sLine.Selected = False Then
                             flowPanel.Controls.Add(_controls(N))
 
                         End If

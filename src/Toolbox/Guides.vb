@@ -35,9 +35,9 @@ Namespace Toolbox
 
                 ' Any failure reading the settings or building a shape is swallowed here, and
                 ' nothing further is inserted.
-                Dim tnis As List(Of GuidesModel.ThumbnailItem) = JsonConvert.DeserializeObject(Of List(Of GuidesModel.ThumbnailItem))(My.Settings.ToolkitShapes)
+                Dim thumbnailItems As List(Of GuidesModel.ThumbnailItem) = JsonConvert.DeserializeObject(Of List(Of GuidesModel.ThumbnailItem))(My.Settings.ToolkitShapes)
 
-                For Each item In tnis
+                For Each item In thumbnailItems
                     ' A Guid parameter defaulting to Nothing is Guid.Empty, so only a non-empty
                     ' guidId switches the lookup from name to GUID.
                     If guidId <> Nothing Then

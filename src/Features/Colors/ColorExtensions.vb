@@ -37,16 +37,16 @@ Namespace Features.Colors
                 Get
                     'return the theme colour after prepping
                     Dim winCol As Integer? = theme?.Colors(ThemeIndex)
-                    Dim sddraco As System.Drawing.Color
+                    Dim drawingColor As System.Drawing.Color
                     ' A missing scheme leaves winCol as Nothing, and the default Color is
                     ' returned, with R, G and B all 0.
                     If winCol IsNot Nothing Then
                         ' The scheme value is read as a Win32 colour integer laid out &H00BBGGRR.
-                        sddraco = System.Drawing.ColorTranslator.FromWin32(CType(winCol, Integer))
+                        drawingColor = System.Drawing.ColorTranslator.FromWin32(CType(winCol, Integer))
                     Else
                         Return Nothing
                     End If
-                    Dim colPrepped = Features.Colors.ColorExtensions.CorrectColourShade(sddraco, CorrectionLevel, 0.4)
+                    Dim colPrepped = Features.Colors.ColorExtensions.CorrectColourShade(drawingColor, CorrectionLevel, 0.4)
 
                     Return colPrepped
                 End Get

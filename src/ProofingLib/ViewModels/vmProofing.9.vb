@@ -44,14 +44,14 @@ Partial Public Class vmProofing
     Private Sub AddFindingToModels(ByVal f As Finding)
 
         Try
-            Dim ggg As String
-            Dim rrr = f.Rule.ResultGroupName
+            Dim subCategoryName As String
+            Dim resultGroupName = f.Rule.ResultGroupName
             ' Under VB string comparison Nothing equals "", so a missing ResultGroupName also
             ' falls back to the rule name. The same group name keys both trees.
-            If rrr <> "" Then
-                ggg = rrr
+            If resultGroupName <> "" Then
+                subCategoryName = resultGroupName
             Else
-                ggg = f.Rule.Name
+                subCategoryName = f.Rule.Name
             End If
             ' At or above this many findings, newly created groups start collapsed.
             Dim maxNumFindingsToExpand = 25
@@ -121,10 +121,10 @@ Partial Public Class vmProofing
                     End If
                     ' Option Compare Text makes these name lookups case-insensitive.
                     ' "Presentation" and "presentation" therefore land in one node.
-                    Dim subCatSld As FindingSubCategory = catSld.Items.FirstOrDefault(Function(a) a.Name = ggg)
+                    Dim subCatSld As FindingSubCategory = catSld.Items.FirstOrDefault(Function(a) a.Name = subCategoryName)
                     If subCatSld Is Nothing Then
                         subCatSld = New FindingSubCategory With {
-                            .Name = ggg,
+                            .Name = subCategoryName,
                             .SortName = f.Rule.SortName,
                             .FixCommand = New ActionCommand(AddressOf Fix_AllChildren),
                             .Tooltip = f.Rule.Tooltip?.Replace(vbCrLf, ""),
@@ -170,10 +170,10 @@ Partial Public Class vmProofing
                     AddOrdered(FindingsByRules, catRule)
                 End If
                 Dim ruleName1 = f.Rule.Name
-                Dim subCat As FindingSubCategory = catRule.Items.FirstOrDefault(Function(p) p.Name = ggg)
+                Dim subCat As FindingSubCategory = catRule.Items.FirstOrDefault(Function(p) p.Name = subCategoryName)
                 If subCat Is Nothing Then
                     subCat = New FindingSubCategory With {
-                        .Name = ggg,
+                        .Name = subCategoryName,
                         .SortName = f.Rule.SortName,
                         .ShowFixAll = f.Rule.AllowFixAll,
                         .Tooltip = f.Rule.Tooltip?.Replace(vbCrLf, ""),
