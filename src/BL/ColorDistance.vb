@@ -6,9 +6,9 @@ Public Class ColorDistance
 
     Public Distance As Double = 0
 
-    Public Sub New(ByVal knwn As Color, ByVal tstColor As Color)
-        Color = knwn
-        TestColor = tstColor
+    Public Sub New(ByVal knownColor As Color, ByVal colorToTest As Color)
+        Color = knownColor
+        TestColor = colorToTest
 
         ' Widen to Integer so negative differences fit; alpha is ignored.
         Distance = ((CInt(TestColor.R) - CInt(Color.R)) ^ 2)

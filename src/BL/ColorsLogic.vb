@@ -895,31 +895,31 @@ ContinueNoSelection:
 
                         ' The fill and the outline both get the colour, whatever the requested
                         ' type.
-                        Dim thmeapplied = SetColorFormat(shp.Fill.ForeColor, info)
+                        Dim applied = SetColorFormat(shp.Fill.ForeColor, info)
                         ' A Nothing result converts to False, and so does msoNotThemeColor (value
                         ' 0). Only a real theme index passes this test and the one below.
-                        If thmeapplied?.ThemeColor Then
-                            If shp.Fill.ForeColor.ObjectThemeColor <> thmeapplied?.ThemeColor Then
-                                shp.Fill.ForeColor.ObjectThemeColor = thmeapplied.ThemeColor
+                        If applied?.ThemeColor Then
+                            If shp.Fill.ForeColor.ObjectThemeColor <> applied?.ThemeColor Then
+                                shp.Fill.ForeColor.ObjectThemeColor = applied.ThemeColor
                             End If
                         End If
-                        If thmeapplied?.ThemeColor Then
-                            If shp.Fill.ForeColor.Brightness <> thmeapplied.Brightness Then
+                        If applied?.ThemeColor Then
+                            If shp.Fill.ForeColor.Brightness <> applied.Brightness Then
 
-                                shp.Fill.ForeColor.Brightness = thmeapplied.Brightness
+                                shp.Fill.ForeColor.Brightness = applied.Brightness
                             End If
                         End If
-                        thmeapplied = SetColorFormat(shp.Line.ForeColor, info)
+                        applied = SetColorFormat(shp.Line.ForeColor, info)
 
-                        If thmeapplied?.ThemeColor Then
-                            If shp.Line.ForeColor.ObjectThemeColor <> thmeapplied?.ThemeColor Then
-                                shp.Line.ForeColor.ObjectThemeColor = thmeapplied.ThemeColor
+                        If applied?.ThemeColor Then
+                            If shp.Line.ForeColor.ObjectThemeColor <> applied?.ThemeColor Then
+                                shp.Line.ForeColor.ObjectThemeColor = applied.ThemeColor
                             End If
                         End If
-                        If thmeapplied?.ThemeColor Then
-                            If shp.Line.ForeColor.Brightness <> thmeapplied.Brightness Then
+                        If applied?.ThemeColor Then
+                            If shp.Line.ForeColor.Brightness <> applied.Brightness Then
 
-                                shp.Line.ForeColor.Brightness = thmeapplied.Brightness
+                                shp.Line.ForeColor.Brightness = applied.Brightness
                             End If
                         End If
                         harveyballupdate = True
@@ -1135,7 +1135,7 @@ Final2:
     Protected Friend Shared Function ChangeFeatureShapeColor(item As Shape, info As ChangeColorInfo) As Boolean
         Dim changed As Boolean = False
         Try
-            Dim lightlist As New List(Of Shape)
+            Dim fontList As New List(Of Shape)
             Dim arrowList As New List(Of Shape)
             Dim fillList As New List(Of Shape)
             Dim lineList As New List(Of Shape)
@@ -1182,7 +1182,7 @@ Final2:
                         fillList.Add(item.GroupItems.Item(iii))
                         arrowList.Add(item.GroupItems.Item(iii))
                     ElseIf item.GroupItems.Item(iii).IsShapeType(MsoShapeType.msoTextBox) AndAlso info.Type = ChangeColorInfoType.Font Then
-                        lightlist.Add(item.GroupItems.Item(iii))
+                        fontList.Add(item.GroupItems.Item(iii))
                     ElseIf item.GroupItems.Item(iii).IsAutoShapeType(MsoAutoShapeType.msoShapeParallelogram) AndAlso {ChangeColorInfoType.Fill, ChangeColorInfoType.Outline}.Contains(info.Type) Then
                         fillList.Add(item.GroupItems.Item(iii))
                         lineList.Add(item.GroupItems.Item(iii))
@@ -1195,12 +1195,12 @@ Final2:
                 arrowList.Add(item)
             ElseIf ShapeExtensions.IsTagged(item, "PP_GUID", "{afc1878e-8600-4cdd-9088-e4091d9a765e}") Then
                 arrowList.Add(item)
-                lightlist.Add(item)
+                fontList.Add(item)
             Else
                 If item.Type = MsoShapeType.msoGroup Then
                     For iii = 1 To item.GroupItems.Count
                         If item.GroupItems.Item(iii).IsShapeType(MsoShapeType.msoTextBox) Then
-                            lightlist.Add(item.GroupItems.Item(iii))
+                            fontList.Add(item.GroupItems.Item(iii))
 
 
                         ElseIf ShapeExtensions.IsTagged(item, "PP_GUID", "{74163654-2245-4f3e-983e-3d1943d19262}") Then
@@ -1209,7 +1209,7 @@ Final2:
                                 arrowList.Add(item.GroupItems.Item(iii))
 
                             ElseIf info.Type = ChangeColorInfoType.Font AndAlso item.GroupItems.Item(iii).IsAutoShapeType(MsoAutoShapeType.msoShapeOval) Then
-                                lightlist.Add(item.GroupItems.Item(iii))
+                                fontList.Add(item.GroupItems.Item(iii))
                             ElseIf info.Type = ChangeColorInfoType.Font AndAlso item.GroupItems.Item(iii).IsAutoShapeType(MsoAutoShapeType.msoShapeArc) Then
 
                                 arrowList.Add(item.GroupItems.Item(iii))
@@ -1218,7 +1218,7 @@ Final2:
                         Else
                             arrowList.Add(item.GroupItems.Item(iii))
                             If item.GroupItems.Item(iii).HasTextFrame AndAlso item.GroupItems.Item(iii).TextFrame.HasText Then
-                                lightlist.Add(item.GroupItems.Item(iii))
+                                fontList.Add(item.GroupItems.Item(iii))
                             End If
                         End If
 
@@ -1228,18 +1228,18 @@ Final2:
             If arrowList.Count > 0 AndAlso lineinfo IsNot Nothing Then
 
                 For iii = 0 To arrowList.Count - 1
-                    Dim thmeapplied = SetColorFormat(arrowList(iii).Line.ForeColor, lineinfo)
-                    If thmeapplied?.ThemeColor Then
-                        If arrowList(iii).Line.ForeColor.ObjectThemeColor <> thmeapplied?.ThemeColor Then
+                    Dim applied = SetColorFormat(arrowList(iii).Line.ForeColor, lineinfo)
+                    If applied?.ThemeColor Then
+                        If arrowList(iii).Line.ForeColor.ObjectThemeColor <> applied?.ThemeColor Then
 
-                            arrowList(iii).Line.ForeColor.ObjectThemeColor = ColorHelper.MapSchemeIndex(thmeapplied.ThemeColor)
+                            arrowList(iii).Line.ForeColor.ObjectThemeColor = ColorHelper.MapSchemeIndex(applied.ThemeColor)
 
                         End If
                     End If
-                    If thmeapplied?.ThemeColor Then
-                        If arrowList(iii).Line.ForeColor.Brightness <> thmeapplied.Brightness Then
+                    If applied?.ThemeColor Then
+                        If arrowList(iii).Line.ForeColor.Brightness <> applied.Brightness Then
 
-                            arrowList(iii).Line.ForeColor.Brightness = thmeapplied.Brightness
+                            arrowList(iii).Line.ForeColor.Brightness = applied.Brightness
                         End If
                     End If
                     ' Parts in both lists get a shifted brightness so they stand apart from the
@@ -1253,11 +1253,11 @@ Final2:
                     changed = True
                 Next
             End If
-            If lightlist.Count > 0 AndAlso fontinfo IsNot Nothing Then
-                For iii = 0 To lightlist.Count - 1
+            If fontList.Count > 0 AndAlso fontinfo IsNot Nothing Then
+                For iii = 0 To fontList.Count - 1
 
 
-                    SetColorFormat(lightlist(iii).TextFrame.TextRange.Font.Color, fontinfo)
+                    SetColorFormat(fontList(iii).TextFrame.TextRange.Font.Color, fontinfo)
 
                     changed = True
                 Next
@@ -1267,13 +1267,13 @@ Final2:
 
                 For iii = 0 To fillList.Count - 1
                     Dim fillShape = fillList(iii)
-                    Dim thmeapplied = SetColorFormat(fillShape.Fill.ForeColor, fillInfo)
+                    Dim applied = SetColorFormat(fillShape.Fill.ForeColor, fillInfo)
 
                     Try
-                        ' With no theme match, thmeapplied is Nothing, the access throws and the
+                        ' With no theme match, applied is Nothing, the access throws and the
                         ' brightness is left as set.
-                        If fillShape.Fill.ForeColor.Brightness <> thmeapplied.Brightness Then
-                            fillShape.Fill.ForeColor.Brightness = thmeapplied.Brightness
+                        If fillShape.Fill.ForeColor.Brightness <> applied.Brightness Then
+                            fillShape.Fill.ForeColor.Brightness = applied.Brightness
                         End If
                     Catch ex As Exception
                     End Try

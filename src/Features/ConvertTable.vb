@@ -1376,8 +1376,8 @@ Public Class ConvertTable
                     progressBar.Top = AddinCore.Appl.Top + (AddinCore.Appl.Height / 2)
 
                     Dim nCols As Integer
-                    Dim noBorderCounter As Boolean
-                    Dim overallGroup0 As Integer
+                    Dim bordersDrawn As Boolean
+                    Dim firstCellZOrder As Integer
 
                     For Each item As Shape In selectedShapeRange
                         If item.HasTable Then
@@ -1400,7 +1400,7 @@ Public Class ConvertTable
 
                                             ' The z-position of the first rectangle of the table
                                             ' becomes the floor for placing the later rectangles.
-                                            If r = 1 AndAlso c = 1 Then overallGroup0 = tempItem.ZOrderPosition
+                                            If r = 1 AndAlso c = 1 Then firstCellZOrder = tempItem.ZOrderPosition
 
                                             Try
                                                 ' The plain text is set first, so that the run and
@@ -1464,16 +1464,16 @@ Public Class ConvertTable
 
                                                     ' VB evaluates the loop bounds once. After
                                                     ' msoBringToFront the shape is stepped back
-                                                    ' ZOrderPosition - overallGroup0 + 1 times, which
+                                                    ' ZOrderPosition - firstCellZOrder + 1 times, which
                                                     ' takes it to or below the z-position recorded for
                                                     ' cell (1,1). Border lines added later stay above
                                                     ' the rectangles.
-                                                    For i As Integer = tempItem.ZOrderPosition To overallGroup0 Step -1
+                                                    For i As Integer = tempItem.ZOrderPosition To firstCellZOrder Step -1
                                                         tempItem.ZOrder(MsoZOrderCmd.msoSendBackward)
                                                     Next
 
                                                 Else
-                                                    For i As Integer = tempItem.ZOrderPosition To overallGroup0 Step -1
+                                                    For i As Integer = tempItem.ZOrderPosition To firstCellZOrder Step -1
                                                         tempItem.ZOrder(MsoZOrderCmd.msoSendBackward)
                                                     Next
                                                     If Not .IsMergedCell(r, c) Then
@@ -1483,7 +1483,7 @@ Public Class ConvertTable
                                                         ' right edge, which is drawn with that neighbour, so
                                                         ' shared edges get one line each.
                                                         DrawCellBorderLines(.Cell(r, c), c = 1, r = 1)
-                                                        noBorderCounter = True
+                                                        bordersDrawn = True
                                                     End If
                                                 End If
 
@@ -1498,7 +1498,7 @@ Public Class ConvertTable
                                         End If
                                     Next
                                 Next
-                                If noBorderCounter Then
+                                If bordersDrawn Then
                                     CommonBL.PopupNotification("TableDecontructLines", ToastMessageType.Info)
                                 End If
                                 ' The table is removed only after every cell has been turned into

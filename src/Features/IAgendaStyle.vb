@@ -107,7 +107,7 @@ Public Interface IAgenda
     ''' <summary>
     ''' status defaults to AgendaLine.Status.Inactive when the caller does not pass one.
     ''' </summary>
-    Sub UpdateItemStatus(ByVal exlusive As AgendaLine, removeSelectedItemsHighlighted As Boolean, Optional ByVal status As AgendaLine.Status = AgendaLine.Status.Inactive)
+    Sub UpdateItemStatus(ByVal current As AgendaLine, removeSelectedItemsHighlighted As Boolean, Optional ByVal status As AgendaLine.Status = AgendaLine.Status.Inactive)
     Sub SelectRows(ByVal line As AgendaLine)
     Function SelectedRowsDelete(ByVal showPrompt As Boolean) As Boolean
     Sub ExtendSelection(ByVal key As System.Windows.Forms.Keys)

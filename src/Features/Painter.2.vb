@@ -246,8 +246,8 @@ Partial Public Class Painter
 
                 Dim innerSw = Stopwatch.StartNew()
                 Dim innerSw2 = Stopwatch.StartNew()
-                Dim sourceforeColorB4 As Single = sourceShp.Fill.ForeColor.Brightness
-                Dim sourceforeColorT4 As Single = sourceShp.Fill.ForeColor.TintAndShade
+                Dim sourceBrightness As Single = sourceShp.Fill.ForeColor.Brightness
+                Dim sourceTintAndShade As Single = sourceShp.Fill.ForeColor.TintAndShade
 
                 Dim swtime = Stopwatch.StartNew()
 
@@ -300,8 +300,8 @@ Partial Public Class Painter
                 PerfMonitor.AddTime(System.Reflection.MethodBase.GetCurrentMethod().Name & "- Fill Color ForeColor CopyColorFormat", swtime.ElapsedMilliseconds)
 
                 Dim innerSw3 = Stopwatch.StartNew()
-                sourceforeColorB4 = sourceShp.Fill.BackColor.Brightness
-                sourceforeColorT4 = sourceShp.Fill.ForeColor.TintAndShade
+                sourceBrightness = sourceShp.Fill.BackColor.Brightness
+                sourceTintAndShade = sourceShp.Fill.ForeColor.TintAndShade
                 Try
                     Try
                         ' The back colour uses the same steps as the fore colour, and a failure in

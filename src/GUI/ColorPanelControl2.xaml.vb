@@ -997,10 +997,10 @@ Public Class ColorPanelControl2
     Private Sub SetBackgroundHoverColor(sender As Object, e As System.Windows.Input.MouseEventArgs)
         Try
             Dim b = DirectCast(sender, UserControl)
-            Dim browngray As New SolidColorBrush(System.Windows.Media.Color.FromArgb(255, 179, 215, 243))
+            Dim lightblue As New SolidColorBrush(System.Windows.Media.Color.FromArgb(255, 179, 215, 243))
             Dim darkblue As New SolidColorBrush(System.Windows.Media.Color.FromArgb(255, 0, 120, 215))
 
-            b.Background = browngray
+            b.Background = lightblue
             b.BorderBrush = darkblue
         Catch ex As Exception
             CommonBL.SaveLog("ERROR", LogType.LogError, ex.ToString, False)
