@@ -223,7 +223,7 @@ Partial Public Class DownloadGallery
         Dim download = TryCast(sender, GalleryDownloadAsync)
         ' The lambda always returns True, so All visits every entry. Each path is data folder,
         ' then DirectoryName, then corporateGalleryPPTFile.
-        Dim yyy = download.FileData.All(Function(item)
+        download.FileData.All(Function(item)
                                        If IsInsideDataFolder(download.FileData.Item(item.Key).DirectoryName) Then
                                            Dim fldr = My.Computer.FileSystem.CombinePath(CommonBL.CommonDataFolder, download.FileData.Item(item.Key).DirectoryName)
                                            downloadedFiles.Add(My.Computer.FileSystem.CombinePath(fldr, CommonBL.corporateGalleryPPTFile))
