@@ -62,7 +62,9 @@ Partial Public Class CommonBL
             End If
 
             If startUpComplete Then
-                My.Settings.Save()
+                SyncLock _saveLock
+                    My.Settings.Save()
+                End SyncLock
             End If
 
         Catch ex As Exception
@@ -72,7 +74,10 @@ Partial Public Class CommonBL
         ' immediate is an Object converted to Boolean here. The immediate path saves even before
         ' SaveMySettingsFlag has been called.
         If immediate Then
-            My.Settings.Save()
+            ' The same lock as the timer's save, so two saves never write the file at once.
+            SyncLock _saveLock
+                My.Settings.Save()
+            End SyncLock
         Else
             ' Set up a timer to save the changes in .5 second's time.
             ' If SaveMySettings is called again before the timer elapses
