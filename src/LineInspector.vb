@@ -109,8 +109,8 @@ Public Class LineInspector
 
             res.X1 = src.Left  ' Top left of the non-rotated shape
             res.Y1 = src.Top
-            res.X2 = src.Width   ' width of the non-rotated shape
-            res.Y2 = src.Height ' height of the non-rotated shape
+            res.X2 = src.Left + src.Width   ' right of the non-rotated shape
+            res.Y2 = src.Top + src.Height ' bottom of the non-rotated shape
 
             ' === 7) Map hot corner -> Flip / Rotate (non-uniform spec) ===
             Select Case hotCorner
@@ -578,8 +578,8 @@ Public Class LineInspector
             ' Width and height swap only when the rotation is exactly 90 or 270.
             Dim widths As Double = If({90, 270}.Contains(origRot), gTmp.Height, gTmp.Width)
             Dim heights As Double = If({90, 270}.Contains(origRot), gTmp.Width, gTmp.Height)
-            Dim pxW As Integer = CInt(Math.Round(CDbl(widths) * scalePxPerPoint))
-            Dim pxH As Integer = CInt(Math.Round(CDbl(heights) * scalePxPerPoint))
+            Dim pxW As Integer = CInt(Math.Round(widths * scalePxPerPoint))
+            Dim pxH As Integer = CInt(Math.Round(heights * scalePxPerPoint))
 
             ' Export exactly once from the temp group
             gTmp.Export(filePath, PpShapeFormat.ppShapeFormatPNG)

@@ -71,9 +71,9 @@ Public Class ShortcutManager
     Public Shared Sub CenterForm(ByRef frm As ShortcutManager, Optional parent As Form = Nothing)
         Dim targetScreen As Screen = Screen.FromPoint(Cursor.Position)
         frm.StartPosition = FormStartPosition.Manual
+        frm.Width = frm.PanelDetails.Width + 10
         frm.Left = targetScreen.Bounds.Left + (targetScreen.Bounds.Width / 2) - (frm.Width / 2)
         frm.Top = targetScreen.Bounds.Top + (targetScreen.Bounds.Height / 2) - (frm.Height / 2)
-        frm.Width = frm.PanelDetails.Width + 10
     End Sub
     ''' <summary>
     ''' Diagnostic only. It logs mapping mismatches and every listed id whose FunctionNames value
@@ -92,7 +92,7 @@ Public Class ShortcutManager
             SaveLog("DEBUG", LogType.Ribbon, "Control has control mapped to SBA: " & Hotkeys.shortcutsByAction.ContainsKey(o.Value.IdMso) & " " & o.Value.IdMso, False)
         Next
         Try
-            Dim commads() As String = {"IdTabProductivityTools",
+            Dim commandIds() As String = {"IdTabProductivityTools",
 "IdSameHeight",
 "IdSameWidth",
 "IdSameHeightWidth",
@@ -353,7 +353,7 @@ Public Class ShortcutManager
 "IdAddStamp8",
 "IdBoldToColour"}
             Dim F As New FunctionNames
-            For Each n As String In commads
+            For Each n As String In commandIds
                 Dim r As String = F.GetType.GetProperty(n).GetValue(F, Nothing)
                 If Not Hotkeys.shortcutsByAction.ContainsKey(r) Then
                     SaveLog("DEBUG", LogType.Ribbon, n, False)
@@ -550,8 +550,9 @@ Public Class ShortcutManager
             If msgButton = MsgBoxResult.Yes Then
                 Hotkeys.RemoveShortcut(Hotkeys.shortcutsByAction(SelectedAction).KeyCode)
                 If ShowSearch Then
+                    Dim action As String = SelectedAction
                     DoFilterWork()
-                    SelectListItem(SelectedAction)
+                    SelectListItem(action)
                 Else
                     ' Put the command back so ShowFormData shows the same command after the
                     ' change.
@@ -907,9 +908,9 @@ Public Class ShortcutManager
                 'reset if i.e. delete/backspace
                 If (Not Alt And Not Shift And Not Ctrl) AndAlso (Key = Keys.Delete Or Key = Keys.Back) Then
                     btnAssignShortcut.Enabled = False
-                    lastFilterSC = Nothing
+                    lastAssignSC = Nothing
                     tbNewShortcutKeys.Text = ""
-                ElseIf KeyComboDescription = "" OrElse KeyComboDescription(KeyComboDescription.Length - 1) = "+" OrElse KeyComboDescription(1) = "+" Then
+                ElseIf KeyComboDescription = "" OrElse KeyComboDescription(KeyComboDescription.Length - 1) = "+" OrElse (KeyComboDescription.Length > 1 AndAlso KeyComboDescription(1) = "+") Then
                     btnAssignShortcut.Enabled = False
                     lastAssignSC = Nothing
                 Else
@@ -937,7 +938,7 @@ Public Class ShortcutManager
     End Sub
 
     Private Sub BtnSettings_Click(sender As Object, e As EventArgs) Handles btnSettings.Click
-        AddinCore.PTR.ShowConfigForm(7, False)
+        AddinCore.PTR.ShowConfigForm(Config.Tabs.KeyboardShortcuts, False)
     End Sub
     ''' <summary>
     ''' The same muted reset as closing the dialog, followed by a single search.

@@ -5,7 +5,7 @@ Imports QuaveVan.ProofingLib.Models
 Imports QuaveVan.ProofingLib.ViewModels
 Imports Shape = NetOffice.PowerPointApi.Shape
 
-' J09, J17-J21, J26, J27: the task panes, the colour commands and picker, the charts and their pane,
+' The task panes, the colour commands and picker, the charts and their pane,
 ' the proofing run and the slide-elements toolbox with its guides.
 Public Class PaneColourChartTests
     Implements IDisposable
@@ -68,7 +68,7 @@ Public Class PaneColourChartTests
         Return condition()
     End Function
 
-#Region "Panes (J20, issue 10; J09)"
+#Region "Panes"
     <Fact>
     Public Sub ThePaneTogglesShowAndHideTheirPanes()
         NewDeck()
@@ -106,7 +106,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-#Region "Colour commands (J19) and the colour picker"
+#Region "Colour commands and the colour picker"
     <Fact>
     Public Sub CycleAccentColorGivesTheFillTheNextAccent()
         Dim pres = NewDeck()
@@ -242,7 +242,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-#Region "Charts (J21)"
+#Region "Charts"
     <Fact>
     Public Sub TheWaterfallButtonTurnsTheSelectedChartIntoAWaterfall()
         Dim pres = NewDeck()
@@ -341,9 +341,37 @@ Public Class PaneColourChartTests
         Box(other.Slides(1), 10, 10, 50, 40)
         Assert.Contains(Said("waterfall_4"), Function(s) s.Contains("Waterfall"))
     End Sub
+
+    <Fact>
+    Public Sub AChartThatCannotBeAWaterfallIsReportedThoughTheNextOneInTheSelectionCan()
+        Dim pres = NewDeck()
+        Dim falling = ChartShape(pres.Slides(1), {-15.0, -30.0, -20.0, -10.0})
+        Dim fine = ChartShape(pres.Slides(1))
+        SelectShapes(falling, fine)
+        ' Straight through the converter: the chart pane, one for all decks here, is left as it was.
+        Assert.Contains("sum goes below zero", New WaterfallHelperClass(App).convertToWaterFall())
+        Assert.Equal("Waterfall", fine.Tags("CHARTTYPE"))
+    End Sub
+
+    ' Seven quarters: row 8 of the data sheet is the user's seventh quarter and stays as it was.
+    <Fact>
+    Public Sub AWaterfallOfSevenCategoriesLeavesTheirDataAsItWas()
+        Dim pres = NewDeck()
+        Dim shp = ChartShape(pres.Slides(1))
+        Dim sheet As NetOffice.ExcelApi.Worksheet = shp.Chart.ChartData.Workbook.Worksheets(1)
+        For r = 6 To 8
+            sheet.Range("A" & r).Value = "Q" & (r - 1)
+            sheet.Range("B" & r).Value = r * 2.0
+            sheet.Range("C" & r).Value = 1.0
+        Next
+        shp.Chart.SetSourceData("='Sheet1'!$A$1:$C$8", XlRowCol.xlColumns)
+        SelectShapes(shp)
+        Assert.Equal("", New WaterfallHelperClass(App).convertToWaterFall())
+        Assert.Equal({16.0, 1.0}, {CDbl(sheet.Range("B8").Value), CDbl(sheet.Range("C8").Value)})
+    End Sub
 #End Region
 
-#Region "Proofing (J26)"
+#Region "Proofing"
     ''' <summary>An empty shape and an invisible one on slide 1; a 6pt run and a sticky note on slide 2.</summary>
     Private Shared Function DeckWithFaults(ByRef small As Shape) As Presentation
         ' Mono's settings store loses unchanged values over repeated saves (see the report).
@@ -582,9 +610,26 @@ Public Class PaneColourChartTests
             Settings.ProofingConfigSettings = stored
         End Try
     End Sub
+
+    <Fact>
+    Public Sub EachMisIndentedParagraphIsFoundAndFixedToItsListsIndent()
+        If Settings.LastSessionMeasurementMetricSet = "" Then Settings.LastSessionMeasurementMetricSet = "False"
+        Dim body = NewDeck(0).Slides.Add(1, PpSlideLayout.ppLayoutText).Shapes(2)
+        body.TextFrame.TextRange.Text = "One" & vbCr & "Two" & vbCr & "Three"
+        Dim paras = Enumerable.Range(1, 3).Select(Function(p) body.TextFrame2.TextRange.Paragraphs(p).ParagraphFormat).ToList()
+        paras(2).Bullet.Type = MsoBulletType.msoBulletNumbered
+        paras.ForEach(Sub(f) f.LeftIndent = 100)
+        Licensed()
+
+        Dim indents = Found(Run(vmProofing.Id_BulletListIndentL1, "0.5", vmProofing.Id_NumberListIndentL1, "1"), "Indents")
+        Assert.Equal(3, indents.Count)
+        indents.ForEach(Sub(f) f.FixCommand.Execute(f))
+        Assert.Equal(paras(0).LeftIndent, paras(1).LeftIndent)
+        Assert.Equal(2 * paras(0).LeftIndent, paras(2).LeftIndent, 2)
+    End Sub
 #End Region
 
-#Region "Slide elements toolbox and guides (J27)"
+#Region "Slide elements toolbox and guides"
     <Fact>
     Public Sub GuidesToggleSwitchesTheToolboxAndItsSwitchTurnsTheGuidesOnAndOff()
         Dim pres = NewDeck()
@@ -742,7 +787,7 @@ Public Class PaneColourChartTests
     End Sub
 #End Region
 
-    ' J42: the chart painter goes through a chart template of the source chart.
+    ' The chart painter goes through a chart template of the source chart.
     <Fact>
     Public Sub PaintChartGivesTheNextSelectedChartTheSourceChartsFormatButNotItsData()
         Dim pres = NewDeck()

@@ -1,8 +1,8 @@
 Imports System.IO
 Imports System.Windows.Forms
 
-' J14-J16 settings dialog, settings import/export/reset, new presentation from a template;
-' J84-J87 keyboard shortcuts: dispatch, editor, presets, cheat sheet.
+' Settings dialog, settings import/export/reset, new presentation from a template;
+' keyboard shortcuts: dispatch, editor, presets, cheat sheet.
 Public Class SettingsAndShortcutTests
 
     <Fact>
@@ -199,7 +199,7 @@ Public Class SettingsAndShortcutTests
         Assert.Contains("Ctrl+Alt+Shift+L", texts)
     End Sub
 
-    ' J87: without two of the default keys the Notes group heading ends page 1; its first entry opens page 2 and the
+    ' Without two of the default keys the Notes group heading ends page 1; its first entry opens page 2 and the
     ' first heading of page 1 stays.
     <Fact>
     Public Sub AnEntryAfterAHeadingAtThePageBreakOpensTheNextPage()
@@ -285,7 +285,7 @@ Public Class SettingsAndShortcutTests
     End Sub
 
 
-    ' J28: the add-in's context-menu entries show only while the dialog's context-menu option is on.
+    ' The add-in's context-menu entries show only while the dialog's context-menu option is on.
     <Fact>
     Public Sub TheContextMenuEntriesFollowTheSettingsOption()
         NewDeck()
@@ -323,6 +323,40 @@ Public Class SettingsAndShortcutTests
             QuaveVan.My.Settings.LanguageNotifications = ""
             QuaveVan.My.Strings.Culture = Nothing
         End Try
+    End Sub
+
+    ' German is stored as the culture de-DE and shown as German when the Settings open again.
+    <Fact>
+    Public Sub GermanNotificationsAreStoredAsDeDEAndShownAgain()
+        NewDeck()
+        Licensed()
+        Dim shown = ""
+        Try
+            Driving(Sub() Click("ShowConfigForm"), Sub(f)
+                                                      DirectCast(f, Config).CbNotificationLanguage.Text = "German"
+                                                      DirectCast(f, Config).btnOK.PerformClick()
+                                                  End Sub)
+            Assert.Equal("de-DE", QuaveVan.My.Settings.LanguageNotifications)
+            Driving(Sub() Click("ShowConfigForm"), Sub(f) shown = DirectCast(f, Config).CbNotificationLanguage.Text)
+            Assert.Equal("German", shown)
+        Finally
+            QuaveVan.My.Settings.LanguageNotifications = ""
+            QuaveVan.My.Strings.Culture = Nothing
+        End Try
+    End Sub
+
+    ' Shortcuts saved again while the last save still runs are saved once more when it ends.
+    <Fact>
+    Public Sub ASaveAskedForWhileTheLastStillRunsFollowsIt()
+        NewDeck()
+        WaitFor(Function() Not Hotkeys.BackgroundWorkerHotkeys.IsBusy)
+        Hotkeys.ExportAsync()
+        ' No messages are handled meanwhile, so that save counts as running until its end is handled.
+        Threading.Thread.Sleep(1000)
+        Dim firstWrite = File.GetLastWriteTimeUtc(Hotkeys.ShortcutConfigFileFullPath)
+        Hotkeys.ExportAsync()
+        WaitFor(Function() Not Hotkeys.BackgroundWorkerHotkeys.IsBusy)
+        Assert.True(File.GetLastWriteTimeUtc(Hotkeys.ShortcutConfigFileFullPath) > firstWrite)
     End Sub
 
     ' A setting a command changes is written soon after, not only when a deck closes.
