@@ -275,17 +275,12 @@ Partial Public Class Hotkeys
     End Sub
 
     Private Shared exportHotkeysPending As Boolean
-    Private Shared exportHotkeysCompletedHooked As Boolean
     Private Shared ReadOnly exportHotkeysLock As New Object
 
     Friend Shared Sub ExportAsync()
         ' A call while an export is running requests cancellation of that run and queues a new
         ' one, which starts when the running export completes.
         SyncLock exportHotkeysLock
-            If Not exportHotkeysCompletedHooked Then
-                AddHandler BackgroundWorkerHotkeys.RunWorkerCompleted, AddressOf BackgroundWorkerShortcuts_RunWorkerCompleted
-                exportHotkeysCompletedHooked = True
-            End If
             If BackgroundWorkerHotkeys.IsBusy Then
                 ' BackgroundWorker.CancelAsync throws InvalidOperationException unless
                 ' WorkerSupportsCancellation is True, so the flag must be set before the cancel.

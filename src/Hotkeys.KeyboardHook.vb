@@ -56,6 +56,7 @@ Partial Public Class Hotkeys
         tmpShortcutIconsFolderOld = IO.Path.Combine(IO.Path.GetTempPath(), "ShortcutIcons")
         BackgroundWorkerHotkeys = New BackgroundWorker With {.WorkerSupportsCancellation = True}
         AddHandler BackgroundWorkerHotkeys.DoWork, AddressOf BackgroundWorkerShortcuts_DoWork
+        AddHandler BackgroundWorkerHotkeys.RunWorkerCompleted, AddressOf BackgroundWorkerShortcuts_RunWorkerCompleted
     End Sub
 
     ''' <summary>
