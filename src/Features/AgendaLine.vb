@@ -413,9 +413,10 @@ Public Partial Class AgendaLine
 
     Public ReadOnly Property JsonFormat() As String
         Get
-            ' Builds the body of a JSON object without the enclosing braces. Values are inserted
-            ' as they stand; booleans become "True" or "False" and _Deep becomes its number.
-            Return String.Format(" ""AgendaItem"" : ""{0}"",
+            ' Builds the body of a JSON object without the enclosing braces. The item and presenter
+            ' texts are JSON-quoted; the other values are inserted as they stand, booleans as "True"
+            ' or "False" and _Deep as its number.
+            Return String.Format(" ""AgendaItem"" : {0},
 ""_Deep"" : ""{1}"",
 ""GUID"" : ""{2}"",
 ""GenerateSlide"" : ""{3}"",
@@ -425,7 +426,7 @@ Public Partial Class AgendaLine
 ""TimeslotEnabled"" : ""{7}"",
 ""PresenterEnabled"" : ""{8}"",
 ""TimeSlot"" : ""{9}"",
-""Presenter"" : ""{10}"",
+""Presenter"" : {10},
 ""StartTime"" : ""{11}"",
 ""Duration"" : ""{12}"",
 ""TimeFormat"" : ""{13}"",
@@ -433,7 +434,7 @@ Public Partial Class AgendaLine
 ""SlideID"" : ""{15}"",
 ""IndexTextShow"" : ""{16}""
 ",
-                                 AgendaItem,
+                                 JsonConvert.ToString(AgendaItem),
                                  CInt(_Deep),
                                  GUID,
                                  GenerateSlide,
@@ -443,7 +444,7 @@ Public Partial Class AgendaLine
                                  TimeslotEnabled,
                                  PresenterEnabled,
                                  If(AgendaFieldsVisible, TimeSlot, ""),
-                                  If(AgendaFieldsVisible, Presenter, ""),
+                                  JsonConvert.ToString(If(AgendaFieldsVisible, Presenter, "")),
                                   If(AgendaFieldsVisible, StartTime, "9:00"),
                                   If(AgendaFieldsVisible, Duration, "30"),
                                   TimeFormat,

@@ -283,6 +283,15 @@ Public Class SlideAndDeckTests
         Assert.True(pending)
     End Sub
 
+    ' An item with a double quote and a backslash is stored so that the wizard reads it back.
+    <Fact>
+    Public Sub AnAgendaItemWithAQuoteAndABackslashIsReadBack()
+        NewDeck(3)
+        Licensed()
+        AgendaWizard("btnCreateAgenda", Sub(p) AllControls(p).OfType(Of Features.AgendaLine)().First().AgendaItem = "Plan ""A"" \ B")
+        Assert.StartsWith("Plan ""A"" \ B" & Environment.NewLine, New Features.Agenda(Nothing).ReadAgendaWizardCreatedSlidesText())
+    End Sub
+
     ' With the settings' defaults hidden slides are skipped; a move is followed only while auto-update is on.
     <Fact>
     Public Sub SlideNumberingSkipsAHiddenSlideAndFollowsAMoveWhileAutoUpdateIsOn()
