@@ -348,7 +348,7 @@ Partial Public Class AgendaControl
     End Property
 
     Public Sub Initialise(agenda As Agenda) Implements IAgenda.Initialise
-        m_agenda = agenda
+        m_agenda = If(agenda, New Agenda(Me))
         ' While initialised is False, UpdateHeadingLayout exits early, so setters fired during
         ' loading do not lay out half-built lines.
         initialised = False

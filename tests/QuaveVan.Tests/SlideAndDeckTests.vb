@@ -292,6 +292,17 @@ Public Class SlideAndDeckTests
         Assert.StartsWith("Plan ""A"" \ B" & Environment.NewLine, New Features.Agenda(Nothing).ReadAgendaWizardCreatedSlidesText())
     End Sub
 
+    ' Initialised with no agenda, the pane starts from its three placeholder items and builds them.
+    <Fact>
+    Public Sub ThePaneInitialisedWithNoAgendaBuildsThePlaceholderItems()
+        NewDeck(1)
+        Licensed()
+        Dim err As Exception = Nothing
+        AgendaWizard("btnCreateAgenda", Sub(p) err = Record.Exception(Sub() p.Initialise(Nothing)))
+        Assert.Null(err)
+        Assert.Equal("Agenda item A,Agenda item B,Agenda item C", New Features.Agenda(Nothing).ReadAgendaWizardCreatedSlidesText().Replace(Environment.NewLine, ",").TrimEnd(","c))
+    End Sub
+
     ' With the settings' defaults hidden slides are skipped; a move is followed only while auto-update is on.
     <Fact>
     Public Sub SlideNumberingSkipsAHiddenSlideAndFollowsAMoveWhileAutoUpdateIsOn()
