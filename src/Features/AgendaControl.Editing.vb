@@ -494,7 +494,7 @@ Partial Public Class AgendaControl
             oldControl = sender
         Else
             If oldControl IsNot Nothing Then
-                ToolTip1.Hide(sender)
+                ToolTip1.Hide(Me)
                 oldControl = Nothing
             End If
 
