@@ -461,6 +461,39 @@ Public Class PaneColourChartTests
         Assert.Equal(6.0F, small.TextFrame.TextRange.Font.Size)
     End Sub
 
+    <Fact>
+    Public Sub AThemeColourSetAsRGBIsFoundOnASlideOfTheSecondDesign()
+        Dim pres = NewDeck(2)
+        ' A second design with its own Accent 1 for slide 2 (the stand-in adds a design only from within).
+        Dim friendCall = Function(o As Object, name As String) o.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(o, {"Blank"})
+        Dim second = DirectCast(friendCall(pres.Designs, "NewDesign"), NetOffice.PowerPointApi.Design)
+        friendCall(second.SlideMaster.CustomLayouts, "AddLayout")
+        pres.Slides(2).Design = second
+        second.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent1).RGB = &H563412
+        ' A picture with a background fill: the colour rules check the fills of shapes without text.
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "dot.png")
+        Using bmp As New Drawing.Bitmap(2, 2)
+            bmp.Save(file, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim pic = pres.Slides(2).Shapes.AddPicture(file, MsoTriState.msoFalse, MsoTriState.msoTrue, 10, 10, 100, 60)
+        pic.Fill.Visible = MsoTriState.msoTrue
+        pic.Fill.ForeColor.RGB = &H563412
+        Licensed()
+
+        Dim vm As New vmProofing With {.ShowFindingsBySlide = True}
+        vm.AllSlidesOption = True
+        vm.LoadRules()
+        Dim rule = vm.Rules.SelectMany(Function(c) c.Items).Single(Function(r) r.Id = "ColorThemeRGB")
+        rule.RunRule = True
+        Try
+            vm.RunProofFindings.Execute(Nothing)
+            Assert.Contains(rule.FindingsItems, Function(f) f.Shape Is pic)
+        Finally
+            rule.RunRule = False
+            vm.SaveRuleSelection()
+        End Try
+    End Sub
+
     ''' <summary>A fault for each rule the Inspect categories added hold, on three slides.</summary>
     Private Shared Sub DeckForEveryRule()
         If Settings.LastSessionMeasurementMetricSet = "" Then Settings.LastSessionMeasurementMetricSet = "False"

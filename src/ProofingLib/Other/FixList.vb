@@ -162,7 +162,7 @@ Public Class FixList
                         Dim _color As MsoThemeColorSchemeIndex = CType(enumItem, MsoThemeColorSchemeIndex)
                         Dim InitiatedColorsWithTint = New List(Of QuaveVan.Features.Colors.ColorExtensions.ColorDef)
                         For ind As Integer = 0 To 4
-                            InitiatedColorsWithTint.Add(New QuaveVan.Features.Colors.ColorExtensions.ColorDef(QuaveVan.Features.Colors.ColorHelper.GetThemeVariationRGBFromTheme(_color, ind), True))
+                            InitiatedColorsWithTint.Add(New QuaveVan.Features.Colors.ColorExtensions.ColorDef(QuaveVan.Features.Colors.ColorHelper.GetThemeVariationRGBFromTheme(design.SlideMaster.Theme.ThemeColorScheme, _color, ind), True))
                         Next
                         AllColorsWithTints.Add(New KeyValuePair(Of MsoThemeColorSchemeIndex, List(Of QuaveVan.Features.Colors.ColorExtensions.ColorDef))(_color, InitiatedColorsWithTint))
                     Next
