@@ -623,22 +623,22 @@ Public Module ShapeExtensions
                     PpPlaceholderType.ppPlaceholderSlideNumber, PpPlaceholderType.ppPlaceholderHeader,
                     PpPlaceholderType.ppPlaceholderFooter, PpPlaceholderType.ppPlaceholderDate,
                     PpPlaceholderType.ppPlaceholderVerticalObject
-                    Return MsoShapeType.msoAutoShape
+                    Return shp.AutoShapeType
 
                 Case PpPlaceholderType.ppPlaceholderChart, PpPlaceholderType.ppPlaceholderOrgChart
-                    Return MsoShapeType.msoChart
+                    Return MsoAutoShapeType.msoShapeMixed
 
                 Case PpPlaceholderType.ppPlaceholderBitmap, PpPlaceholderType.ppPlaceholderPicture
-                    Return MsoShapeType.msoPicture
+                    Return MsoAutoShapeType.msoShapeMixed
 
                 Case PpPlaceholderType.ppPlaceholderMediaClip
-                    Return MsoShapeType.msoMedia
+                    Return MsoAutoShapeType.msoShapeMixed
 
                 Case PpPlaceholderType.ppPlaceholderTable
-                    Return MsoShapeType.msoTable
+                    Return MsoAutoShapeType.msoShapeMixed
 
             End Select
-            Return shp.PlaceholderFormat.ContainedType
+            Return shp.AutoShapeType
         Else
             Return shp.AutoShapeType
         End If

@@ -254,6 +254,15 @@ Public Class ShapeCommandTests
     End Sub
 
     <Fact>
+    Public Sub APlaceholdersAutoShapeTypeIsItsOwnOrMixedForAChartPlaceholder()
+        Dim sld = NewDeck(0).Slides.Add(1, PpSlideLayout.ppLayoutText)
+        Dim title = sld.Shapes(1), chart = sld.Shapes(2)
+        title.AutoShapeType = MsoAutoShapeType.msoShapeRoundedRectangle
+        chart.PlaceholderFormat.Type = PpPlaceholderType.ppPlaceholderChart ' as a deck's chart placeholder reads
+        Assert.Equal({MsoAutoShapeType.msoShapeRoundedRectangle, MsoAutoShapeType.msoShapeMixed}, {title.GetAutoShapeType(), chart.GetAutoShapeType()})
+    End Sub
+
+    <Fact>
     Public Sub ZOrderFlipAndRotateChangeTheSelectedShape()
         Dim boxes = ThreeBoxes()
         SelectShapes(boxes(0))
