@@ -389,12 +389,12 @@ Namespace Features
 
                 Private Sub SetAttributes(tcsi As NetOffice.OfficeApi.Enums.MsoThemeColorSchemeIndex, Optional tintIdx As Integer = 0, Optional design As Design = Nothing)
                     ' A slot that is not positive leaves every value at its default but still
-                    ' marks the object set.
+                    ' marks the object set. With a design, its own theme gives the colour.
                     If tcsi > 0 Then
                         _ThemeColorSchemeIndex = tcsi
                         _Brightness = tintIdx
-                        _RGB = ColorHelper.GetThemeVariationRGBFromTheme(tcsi, tintIdx)
-                        _Colour = ColorHelper.GetThemeColor(tcsi, tintIdx)
+                        _RGB = If(design Is Nothing, ColorHelper.GetThemeVariationRGBFromTheme(tcsi, tintIdx), ColorHelper.GetThemeVariationRGBFromTheme(design.SlideMaster.Theme.ThemeColorScheme, tcsi, tintIdx))
+                        _Colour = If(design Is Nothing, ColorHelper.GetThemeColor(tcsi, tintIdx), ColorHelper.GetThemeColor(design.SlideMaster.Theme.ThemeColorScheme, tcsi, tintIdx))
                     End If
                     _IsSet = True
                 End Sub

@@ -488,6 +488,12 @@ Public Class PaneColourChartTests
         Try
             vm.RunProofFindings.Execute(Nothing)
             Assert.Contains(rule.FindingsItems, Function(f) f.Shape Is pic)
+            Assert.Equal(&H563412, CInt(ProofingLib.Other.FixList.GetDesignMasterColors(pres.Slides(2))(4).Value.RGB))
+            ' The theme changed since: the next inspection reads the new colour.
+            second.SlideMaster.Theme.ThemeColorScheme.Colors(MsoThemeColorSchemeIndex.msoThemeAccent1).RGB = &H123456
+            pic.Fill.ForeColor.RGB = &H123456
+            vm.RunProofFindings.Execute(Nothing)
+            Assert.Contains(rule.FindingsItems, Function(f) f.Shape Is pic)
         Finally
             rule.RunRule = False
             vm.SaveRuleSelection()

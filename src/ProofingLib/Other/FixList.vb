@@ -79,13 +79,14 @@ Public Class FixList
 
     ''' <summary>
     ''' Cache of the ten theme colours for each design of the active presentation, built on first
-    ''' use. It is not tied to one presentation, so ResetDesignMasterColors has to run after the
-    ''' presentation or its designs change, or old colours are returned.
+    ''' use. It is not tied to one presentation, so ResetDesignMasterColors runs at the start of
+    ''' each inspection, or old colours would be returned.
     ''' </summary>
     Private Shared _PresentationMasterColors As List(Of KeyValuePair(Of PowerPointApi.Design, List(Of KeyValuePair(Of String, QuaveVan.Features.Colors.ColorExtensions.ColorDef))))
 
     Protected Friend Shared Sub ResetDesignMasterColors()
         _PresentationMasterColors = Nothing
+        _PresentationMasterColorsWithTint = Nothing
     End Sub
     Protected Friend Shared Function GetDesignMasterColors(slide As PowerPointApi.Slide) As List(Of KeyValuePair(Of String, QuaveVan.Features.Colors.ColorExtensions.ColorDef))
         ' Designs are matched by Index; if none matches, the result is Nothing.
@@ -121,7 +122,7 @@ Public Class FixList
 
     ''' <summary>
     ''' Holds five tint variants for every MsoThemeColorSchemeIndex value, per design.
-    ''' ResetDesignMasterColors does not clear this cache.
+    ''' ResetDesignMasterColors clears this cache too.
     ''' </summary>
     Private Shared _PresentationMasterColorsWithTint As List(Of KeyValuePair(Of PowerPointApi.Design, List(Of KeyValuePair(Of MsoThemeColorSchemeIndex, List(Of QuaveVan.Features.Colors.ColorExtensions.ColorDef)))))
 

@@ -210,6 +210,7 @@ Namespace ProofingLib.ViewModels
                 Inspected = False
                 ClearResults()
                 FindingCategory.ResetID()
+                FixList.ResetDesignMasterColors()
 
                 SlideStrategy.OnlySelection = Not AllSlidesOption
                 Dim slides As SlideRelated.SlideCollection = SlideStrategy.GetSlides()
