@@ -243,20 +243,14 @@ Partial Public Class ChartControl
 
             Try
 
-                If oAxis.Border.LineStyle = PowerPointApi.Enums.XlBorderWeight.xlHairline Then
-                    BorderX.Checked = True
-                End If
+                BorderX.Checked = (oAxis.Border.LineStyle = PowerPointApi.Enums.XlBorderWeight.xlHairline)
 
             Catch ex As Exception
             End Try
 
-            If Not oAxis.TickLabelPosition = PowerPointApi.Enums.XlConstants.xlNone Then
-                LabelsX.Checked = True
-            End If
+            LabelsX.Checked = Not oAxis.TickLabelPosition = PowerPointApi.Enums.XlConstants.xlNone
 
-            If Not oAxis.MajorTickMark = PowerPointApi.Enums.XlTickMark.xlTickMarkNone Then
-                TicksX.Checked = True
-            End If
+            TicksX.Checked = Not oAxis.MajorTickMark = PowerPointApi.Enums.XlTickMark.xlTickMarkNone
             LabelFormatX.Text = oAxis.TickLabels.numberformat
 
             If oAxis.HasTitle Then

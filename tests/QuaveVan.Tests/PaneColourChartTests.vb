@@ -318,6 +318,30 @@ Public Class PaneColourChartTests
         Assert.Equal("150", shp.CustomerData.Cast(Of CustomXMLPart).Single().SelectSingleNode("//BarGap").Text)
     End Sub
 
+    ''' <summary>The chart pane shown for a chart with axis borders and tick marks, then for a chart with neither and no axis labels.</summary>
+    Private Shared Function PaneAfterAPlainChart() As ChartControl
+        Dim pres = NewDeck()
+        Dim marked = ChartShape(pres.Slides(1)), plain = ChartShape(pres.Slides(1))
+        For Each t In {XlAxisType.xlCategory, XlAxisType.xlValue}
+            Dim ax As Axis = marked.Chart.Axes(t)
+            ax.Border.LineStyle = XlBorderWeight.xlHairline
+            ax.MajorTickMark = CType(3, XlTickMark) ' xlTickMarkOutside
+            CType(plain.Chart.Axes(t), Axis).TickLabelPosition = XlTickLabelPosition.xlTickLabelPositionNone
+        Next
+        LicensedForCharts()
+        For Each shp In {marked, plain}
+            SelectShapes(shp)
+            AddinCore.coreChartTools.Show()
+        Next
+        Return AddinCore.coreChartTools.GetActiveWindowTaskPaneControl()
+    End Function
+
+    <Fact>
+    Public Sub TheCategoryAxisBoxesClearForAChartWithoutBorderLabelsOrTicks()
+        Dim cc = PaneAfterAPlainChart()
+        Assert.False(cc.BorderX.Checked Or cc.LabelsX.Checked Or cc.TicksX.Checked)
+    End Sub
+
     ''' <summary>The texts of the message boxes the click shows.</summary>
     Private Shared Function Said(id As String) As List(Of String)
         ' The start leaves a quit message behind that would close the next modal window at once.
