@@ -283,17 +283,11 @@ Partial Public Class ChartControl
             GridlinesY.Checked = oYAxis.HasMajorGridlines
 
             CommonBL.SaveLog("DEBUG", LogType.ChartTools, "setControlPanelProperties grid lines", False)
-            If oYAxis.Border.LineStyle = PowerPointApi.Enums.XlBorderWeight.xlHairline Then
-                BorderY.Checked = True
-            End If
+            BorderY.Checked = (oYAxis.Border.LineStyle = PowerPointApi.Enums.XlBorderWeight.xlHairline)
 
-            If Not oYAxis.TickLabelPosition = PowerPointApi.Enums.XlConstants.xlNone Then
-                LabelsY.Checked = True
-            End If
+            LabelsY.Checked = Not oYAxis.TickLabelPosition = PowerPointApi.Enums.XlConstants.xlNone
 
-            If Not oYAxis.MajorTickMark = PowerPointApi.Enums.XlTickMark.xlTickMarkNone Then
-                TicksY.Checked = True
-            End If
+            TicksY.Checked = Not oYAxis.MajorTickMark = PowerPointApi.Enums.XlTickMark.xlTickMarkNone
 
             CommonBL.SaveLog("DEBUG", LogType.ChartTools, "setControlPanelProperties font size", False)
             FontSize.Text = oYAxis.TickLabels.Font.Size

@@ -342,6 +342,12 @@ Public Class PaneColourChartTests
         Assert.False(cc.BorderX.Checked Or cc.LabelsX.Checked Or cc.TicksX.Checked)
     End Sub
 
+    <Fact>
+    Public Sub TheValueAxisBoxesClearForAChartWithoutBorderLabelsOrTicks()
+        Dim cc = PaneAfterAPlainChart()
+        Assert.False(cc.BorderY.Checked Or cc.LabelsY.Checked Or cc.TicksY.Checked)
+    End Sub
+
     ''' <summary>The texts of the message boxes the click shows.</summary>
     Private Shared Function Said(id As String) As List(Of String)
         ' The start leaves a quit message behind that would close the next modal window at once.
