@@ -818,7 +818,9 @@ Partial Public Class ChartControl
         Next
     End Sub
     Public Sub changeFontSize(up As Boolean)
-        ' CSng parses with the current culture and throws when FontSize is empty or not a number.
+        ' CSng parses with the current culture; an empty FontSize or one that is not a number leaves
+        ' the size as it is.
+        If Not IsNumeric(FontSize.Text) Then Exit Sub
         Dim fontSizeNow = CSng(FontSize.Text)
         Dim standardDecimalPoint As Object
         If NumberDecimalSeparator = "," Then

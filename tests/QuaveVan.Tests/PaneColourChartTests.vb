@@ -348,6 +348,19 @@ Public Class PaneColourChartTests
         Assert.False(cc.BorderY.Checked Or cc.LabelsY.Checked Or cc.TicksY.Checked)
     End Sub
 
+    <Fact>
+    Public Sub TheFontSpinButtonWithAnEmptyFontSizeDoesNothingAndIsReadyAgain()
+        Dim pres = NewDeck()
+        SelectShapes(ChartShape(pres.Slides(1)))
+        LicensedForCharts()
+        AddinCore.coreChartTools.Show()
+        Dim cc = AddinCore.coreChartTools.GetActiveWindowTaskPaneControl()
+        cc.FontSize.Text = ""
+        cc.NumericUpDown1.Value = 1
+        Assert.Equal(0D, cc.NumericUpDown1.Value)
+        Assert.Equal("", cc.FontSize.Text)
+    End Sub
+
     ''' <summary>The texts of the message boxes the click shows.</summary>
     Private Shared Function Said(id As String) As List(Of String)
         ' The start leaves a quit message behind that would close the next modal window at once.
