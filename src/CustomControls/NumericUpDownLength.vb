@@ -142,7 +142,7 @@ Public Class NumericUpDownLength
             If CType(Math.Round(TextValue, Me.DecimalPlaces), Double) = Math.Round(Cm.Centimeters, Me.DecimalPlaces) Then
                Exit Sub
             End If
-            Me.Value = Length.GetValueFromText(Me.Text)
+            Me.Value = TextValue
             Me.Value = Math.Max(Minimum, Math.Min(Maximum, Me.Value))
             UpdateEditText()
          End If
