@@ -177,7 +177,7 @@ Public Class NumericUpDownLength
 
    Public Property ValueInPts() As Single
       Get
-         Return CType(If(CommonBL.IsMetric, CType(Me.Value, Single) * Length.PointsToCm, CType(Me.Value, Single) * Length.InchToCm * Length.PointsToInch), Single)
+         Return CType(If(CommonBL.IsMetric, CType(Me.Value, Single) * Length.PointsToCm, CType(Me.Value, Single) * Length.PointsToInch), Single)
       End Get
       Set(ByVal value As Single)
          Me.Value = CType(Math.Max(CType(Me.Minimum, Single), Math.Min(CType(Me.Maximum, Single), value / Length.PointsToCm)), Decimal)
