@@ -180,7 +180,7 @@ Public Class NumericUpDownLength
          Return CType(If(CommonBL.IsMetric, CType(Me.Value, Single) * Length.PointsToCm, CType(Me.Value, Single) * Length.PointsToInch), Single)
       End Get
       Set(ByVal value As Single)
-         Me.Value = CType(Math.Max(CType(Me.Minimum, Single), Math.Min(CType(Me.Maximum, Single), value / Length.PointsToCm)), Decimal)
+         Me.Value = CType(Math.Max(CType(Me.Minimum, Single), Math.Min(CType(Me.Maximum, Single), value / If(CommonBL.IsMetric, Length.PointsToCm, Length.PointsToInch))), Decimal)
       End Set
    End Property
 
