@@ -30,7 +30,7 @@ Public Class ImageCache
 
 
         Try
-            Dim key = GetImageKeyFromName(name)
+            Dim key = GetImageKeyFromName(name, newColor)
             ' Any exception during lookup or conversion is swallowed, and the caller gets Nothing.
             Dim img As Image = If(Not _cache.ContainsKey(key) OrElse _cache(key) Is Nothing, GetImage(name, newColor), _cache(key))
 
@@ -64,7 +64,7 @@ Public Class ImageCache
 
     Public Function GetImage(key As String, Optional newColor As Color = Nothing) As Image
 
-        Dim cacheKey = GetImageKeyFromName(key)
+        Dim cacheKey = GetImageKeyFromName(key, newColor)
         If Not _cache.ContainsKey(cacheKey) OrElse _cache.Item(cacheKey) Is Nothing Then
             Return CreateImagePlaceholder(key, newColor:=newColor)
         End If
@@ -82,11 +82,11 @@ Public Class ImageCache
         Return _cache.ContainsKey(key)
     End Function
     ''' <summary>
-    ''' The key joins the name, the group colour setting and the current theme, so changing either
-    ''' gives new keys. Entries made under the old setting or theme stay until removed.
+    ''' The key joins the name, the group colour setting, the current theme and any colour given, so
+    ''' changing either gives new keys. Entries made under the old setting or theme stay until removed.
     ''' </summary>
-    Public Function GetImageKeyFromName(name As String) As String
-        Return name & "_" & My.Settings.ShapeFormatColouriseGroups & "_" & OfficeThemeColor.CurrentTheme
+    Public Function GetImageKeyFromName(name As String, Optional newColor As Color = Nothing) As String
+        Return name & "_" & My.Settings.ShapeFormatColouriseGroups & "_" & OfficeThemeColor.CurrentTheme & If(newColor <> Color.Empty, "_" & newColor.ToArgb, "")
     End Function
     Public Sub RemoveImage(key As String)
         If Not _cache.ContainsKey(key) Then
@@ -113,7 +113,7 @@ Public Class ImageCache
 
             Dim image = GetRibbonImage(imageName)
 
-            Dim key = GetImageKeyFromName(imageName)
+            Dim key = GetImageKeyFromName(imageName, newColor)
             Dim isContained = _cache.ContainsKey(key)
 
             If Not image Is Nothing Then
