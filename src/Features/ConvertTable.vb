@@ -170,9 +170,9 @@ Public Class ConvertTable
                     Catch ex As System.Exception
                     End Try
 
-                    ' Only shapes with a text frame can be anchors, but every shape on the slide
-                    ' counts as a neighbour.
-                    If shp.HasTextFrame Then
+                    ' Only rectangles with a text frame, the shapes a conversion takes and deletes,
+                    ' can be anchors, but every shape on the slide counts as a neighbour.
+                    If shp.HasTextFrame AndAlso shp.AutoShapeType = MsoAutoShapeType.msoShapeRectangle Then
                         For i As Integer = 1 To sld.Shapes.Count
                             Try
                                 Dim nextBelow As Shape = sld.Shapes(i)

@@ -262,6 +262,19 @@ Public Class TableTests
         Assert.Equal("a,b/1,2", Texts(OnlyTable(s).Table))
     End Sub
 
+    ' With nothing selected, a grid of text shapes that are not rectangles is left as it is (and the command ends).
+    <Fact>
+    Public Sub GroupTableWithNoSelectionLeavesAGridOfRoundedBoxes()
+        Dim pres = NewDeck()
+        Dim s = pres.Slides(1)
+        For i = 0 To 3
+            s.Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 100 + 100 * (i Mod 2), 100 + 40 * (i \ 2), 100, 40).TextFrame.TextRange.Text = "x"
+        Next
+        LicensedAndIdle()
+        Click("GroupTable")
+        Assert.Equal(4, s.Shapes.Count)
+    End Sub
+
     <Fact>
     Public Sub UnGroupTableTurnsCellsIntoShapes()
         Dim pres = NewDeck()
