@@ -288,10 +288,14 @@ Public Class ConvertTable
                     shapes2TableCount = 0
 
                     ' Groups in the selection are ungrouped on the slide itself, recursively, and
-                    ' their leaves are counted. Table shapes are not counted.
+                    ' their leaves are counted and read below in the group's place. Table shapes
+                    ' are not counted.
                     For Each item As Shape In selectedshapeRange
                         If item.Type = MsoShapeType.msoGroup Then
+                            Dim firstLeaf As Integer = shapes2TableCount
+                            selectedShapesInRange.RemoveAll(Function(s) s.Id = item.Id)
                             UngroupItem(item)
+                            selectedShapesInRange.AddRange(shapes2Table.Skip(firstLeaf).Take(shapes2TableCount - firstLeaf))
                         ElseIf item.HasTable = False Then
                             ' The array grows by one slot once it is full: ReDim Preserve x(n)
                             ' gives upper bound n, that is n + 1 slots.

@@ -262,6 +262,22 @@ Public Class TableTests
         Assert.Equal("a,b/1,2", Texts(OnlyTable(s).Table))
     End Sub
 
+    ' A selected group of boxes becomes a table of the boxes it holds.
+    <Fact>
+    Public Sub GroupTableTurnsAGroupOfShapesIntoATable()
+        Dim pres = NewDeck()
+        Dim s = pres.Slides(1)
+        Dim boxes = {Box(s, 100, 100, 100, 40, "a"), Box(s, 200, 100, 100, 40, "b"), Box(s, 100, 140, 100, 40, "1"), Box(s, 200, 140, 100, 40, "2")}
+        For Each b In boxes
+            b.TextFrame.TextRange.Text = b.Name
+        Next
+        s.Shapes.Range(New Object() {"a", "b", "1", "2"}).Group().Select()
+        LicensedAndIdle()
+        Click("GroupTable")
+        Assert.Equal(1, s.Shapes.Count)
+        Assert.Equal("a,b/1,2", Texts(OnlyTable(s).Table))
+    End Sub
+
     ' With nothing selected, a grid of text shapes that are not rectangles is left as it is (and the command ends).
     <Fact>
     Public Sub GroupTableWithNoSelectionLeavesAGridOfRoundedBoxes()
