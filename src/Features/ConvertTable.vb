@@ -577,7 +577,7 @@ Public Class ConvertTable
                                             CopyBorderFormatting(rc.Line, targetCell.Borders(PpBorderType.ppBorderRight), False)
 
                                             pictures.Remove(rc)
-                                        ElseIf startRow > 1 AndAlso Math.Abs(rcTop - (tbTop + tbHeight)) < borderTol _
+                                        ElseIf Math.Abs(rcTop - (tbTop + tbHeight)) < borderTol _
                                         AndAlso Math.Abs(rcBottom - (tbTop + tbHeight)) < borderTol AndAlso Math.Abs(rcLeft - tbLeft) < borderTol _
                                         AndAlso Math.Abs(rcRight - (tbLeft + tbWidth)) < borderTol Then
 
@@ -585,7 +585,7 @@ Public Class ConvertTable
                                             targetCell.Borders(PpBorderType.ppBorderBottom).Visible = MsoTriState.msoTrue
                                             CopyBorderFormatting(rc.Line, targetCell.Borders(PpBorderType.ppBorderBottom), False)
                                             pictures.Remove(rc)
-                                        ElseIf startCol > 1 AndAlso Math.Abs(rcLeft - tbLeft) < borderTol _
+                                        ElseIf Math.Abs(rcLeft - tbLeft) < borderTol _
                                             AndAlso Math.Abs(rcRight - tbLeft) < borderTol _
                                             AndAlso Math.Abs(rcTop - tbTop) < borderTol AndAlso Math.Abs(rcBottom - (tbTop + tbHeight)) < borderTol Then
 

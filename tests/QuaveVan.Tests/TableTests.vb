@@ -291,6 +291,23 @@ Public Class TableTests
         Assert.Equal(4, s.Shapes.Count)
     End Sub
 
+    ' A table turned into shapes and back keeps the first column's left border and its single row's bottom border.
+    <Fact>
+    Public Sub UnGroupTableAndBackKeepsTheLeftAndBottomBorders()
+        Dim pres = NewDeck()
+        Dim s = pres.Slides(1)
+        NewTable(s, {"a", "b"}).Table.Cell(1, 1).Borders(PpBorderType.ppBorderLeft).Weight = 3
+        OnlyTable(s).Select()
+        LicensedAndIdle()
+        Click("UnGroupTable")
+        SelectShapes(s.Shapes.Cast(Of Shape)().ToArray())
+        Click("GroupTable")
+        Dim cell = OnlyTable(s).Table.Cell(1, 1)
+        Assert.Equal(MsoTriState.msoTrue, cell.Borders(PpBorderType.ppBorderLeft).Visible)
+        Assert.Equal(3.0F, cell.Borders(PpBorderType.ppBorderLeft).Weight)
+        Assert.Equal(MsoTriState.msoTrue, cell.Borders(PpBorderType.ppBorderBottom).Visible)
+    End Sub
+
     <Fact>
     Public Sub UnGroupTableTurnsCellsIntoShapes()
         Dim pres = NewDeck()
