@@ -416,8 +416,8 @@ Public Class Gallery
 
                 ' Add the others because they could be selected:
                 For Each pptFile In savedGalleries.Keys
-                    ' The shapes and corporate entries were handled above.
-                    If Not (pptFile = CommonBL.shapesGalleryPathPPTFile Or pptFile = CommonBL.corporateGalleryPathPPTFile) Then
+                    ' The favorite, shapes and corporate entries were handled above.
+                    If Not (pptFile = CommonBL.favoriteGalleryPathPPTFile Or pptFile = CommonBL.shapesGalleryPathPPTFile Or pptFile = CommonBL.corporateGalleryPathPPTFile) Then
                         If getAsIs Then
                             _selectedItems.Add(pptFile, savedGalleries(pptFile))
                         ElseIf My.Computer.FileSystem.FileExists(pptFile) Then

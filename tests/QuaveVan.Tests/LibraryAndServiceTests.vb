@@ -293,6 +293,28 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
+    ' A filter saved with the pinned library in it (as adding a library to the filter saves it) lists its other libraries too.
+    <Fact>
+    Public Sub AFilterHoldingThePinnedLibraryListsItsOtherLibraries()
+        Dim a = App
+        Dim maps = Path.Combine(CommonBL.CommonDataFolder, "Maps", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(CommonBL.favoriteGalleryPathPPTFile, "Pinned cover")
+        MakeLibrary(maps, "World map")
+        Dim selectAll = Settings.galleryFilterListSelectAll
+        Try
+            Dim pane = PaneOnNewDeck(maps)
+            Settings.galleryFilterListSelectAll = False
+            Settings.galleryFilterListJson = Newtonsoft.Json.JsonConvert.SerializeObject(New Dictionary(Of String, Object) From {{CommonBL.favoriteGalleryPathPPTFile, New Object()}, {maps, New Object()}})
+            pane.Refresh()
+            Assert.Equal({"Pinned cover", "World map"}, Listed(pane))
+        Finally
+            Settings.galleryFilterListSelectAll = selectAll
+            Settings.galleryFilterListJson = ""
+            Delete(CommonBL.favoriteGalleryPathPPTFile)
+            Directory.Delete(Path.GetDirectoryName(maps), True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CheckCorpGalleryCopiesTheCorporateLibraryIntoTheDataFolder()
         Dim a = App
@@ -309,6 +331,36 @@ Public Class LibraryAndServiceTests
             Assert.Equal({"_whole Org chart"}, LibraryItems(copy))
         Finally
             Settings.corpGalleryServerLocation = before
+            If Directory.Exists(Path.GetDirectoryName(copy)) Then Directory.Delete(Path.GetDirectoryName(copy), True)
+        End Try
+    End Sub
+
+    ' The library copied in joins the saved filter, which keeps the libraries already in it (the pinned one among them).
+    <Fact>
+    Public Sub CheckCorpGalleryKeepsTheLibrariesAlreadyInTheFilter()
+        Dim a = App
+        Dim server = NewFolder("corporate")
+        Dim copy = Path.Combine(CommonBL.CommonDataFolder, "Org", CommonBL.corporateGalleryPPTFile)
+        Dim maps = Path.Combine(CommonBL.CommonDataFolder, "Maps", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(Path.Combine(server, "Org", CommonBL.corporateGalleryPPTFile), "Org chart")
+        MakeLibrary(CommonBL.favoriteGalleryPathPPTFile, "Pinned cover")
+        MakeLibrary(maps, "World map")
+        Dim before = Settings.corpGalleryServerLocation
+        Dim selectAll = Settings.galleryFilterListSelectAll
+        Try
+            Settings.corpGalleryServerLocation = server
+            Settings.galleryFilterListSelectAll = False
+            Settings.galleryFilterListJson = Newtonsoft.Json.JsonConvert.SerializeObject(New Dictionary(Of String, Object) From {{CommonBL.favoriteGalleryPathPPTFile, New Object()}, {maps, New Object()}})
+            NewDeck()
+            Licensed()
+            Pressing("OK", Sub() Click("CheckCorpGallery"))
+            Assert.Equal({CommonBL.favoriteGalleryPathPPTFile, maps, copy}, Newtonsoft.Json.JsonConvert.DeserializeObject(Of Dictionary(Of String, Object))(Settings.galleryFilterListJson).Keys)
+        Finally
+            Settings.corpGalleryServerLocation = before
+            Settings.galleryFilterListSelectAll = selectAll
+            Settings.galleryFilterListJson = ""
+            Delete(CommonBL.favoriteGalleryPathPPTFile)
+            Directory.Delete(Path.GetDirectoryName(maps), True)
             If Directory.Exists(Path.GetDirectoryName(copy)) Then Directory.Delete(Path.GetDirectoryName(copy), True)
         End Try
     End Sub
