@@ -375,10 +375,10 @@ Public Class Gallery
             ' Deserializing "null" yields Nothing, and then no saved entries are kept.
             If savedGalleries IsNot Nothing Then
                 If getAsIs Then
-                    ' With getAsIs, saved entries are copied unchanged, and the favorite key must
-                    ' be present because the indexer throws otherwise. Without getAsIs, each entry
-                    ' is rebuilt from the file on disk and named after its parent folder.
-                    _selectedItems.Add(CommonBL.favoriteGalleryPathPPTFile, savedGalleries(CommonBL.favoriteGalleryPathPPTFile))
+                    ' With getAsIs, saved entries are copied unchanged, the favorite only if it was
+                    ' saved. Without getAsIs, each entry is rebuilt from the file on disk and named
+                    ' after its parent folder.
+                    If savedGalleries.ContainsKey(CommonBL.favoriteGalleryPathPPTFile) Then _selectedItems.Add(CommonBL.favoriteGalleryPathPPTFile, savedGalleries(CommonBL.favoriteGalleryPathPPTFile))
                 ElseIf My.Computer.FileSystem.FileExists(CommonBL.favoriteGalleryPathPPTFile) Then
                     Dim myFile As New FileInfo(CommonBL.favoriteGalleryPathPPTFile)
                     _selectedItems.Add(CommonBL.favoriteGalleryPathPPTFile, New GalleryData() With {
