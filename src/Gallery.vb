@@ -201,7 +201,10 @@ Public Class Gallery
             ' blocked while GetGalleries runs and the fields are replaced.
             _rw.EnterWriteLock()
             Try
-                _allAvailable = Me.GetGalleries()
+                ' A failed read (Nothing) keeps the last cache and leaves it dirty.
+                Dim galleries = Me.GetGalleries()
+                If galleries Is Nothing Then Return
+                _allAvailable = galleries
                 _oldList = files
                 _fingerprint = fp
                 Interlocked.Exchange(_lastRefreshTicks, nowTicks)

@@ -315,6 +315,39 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
+    ' A library file the list can't read (dated past 2038) leaves the libraries read before in Select libraries.
+    <Fact>
+    Public Sub ALibraryTheListCannotReadLeavesTheOthersInSelectLibraries()
+        Dim a = App
+        Dim maps = Path.Combine(CommonBL.CommonDataFolder, "Maps", CommonBL.corporateGalleryPPTFile)
+        Dim late = Path.Combine(CommonBL.CommonDataFolder, "Late", CommonBL.corporateGalleryPPTFile)
+        MakeLibrary(maps, "World map")
+        Dim layouts = Settings.LastGalleryList
+        Try
+            Dim pane = PaneOnNewDeck(maps)
+            Settings.LastGalleryList = "null"
+            Dim listed As New List(Of String)
+            Dim selecting = Sub() Replying(Sub() pane.BtnSelectGallery.PerformClick(),
+                                           Sub(f)
+                                               Dim filter = TryCast(f, GalleryFilterSelector)
+                                               If filter IsNot Nothing Then listed = filter.CheckedListBox.Items.Cast(Of String)().ToList()
+                                               f.Close()
+                                           End Sub)
+            selecting()
+            MakeLibrary(late, "Late map")
+            File.SetLastWriteTimeUtc(late, New Date(2040, 1, 1))
+            ' Past the half second the list of library files is kept.
+            Threading.Thread.Sleep(600)
+            listed.Clear()
+            selecting()
+            Assert.Contains("Maps", listed)
+        Finally
+            Settings.LastGalleryList = layouts
+            Directory.Delete(Path.GetDirectoryName(maps), True)
+            If Directory.Exists(Path.GetDirectoryName(late)) Then Directory.Delete(Path.GetDirectoryName(late), True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub CheckCorpGalleryCopiesTheCorporateLibraryIntoTheDataFolder()
         Dim a = App
