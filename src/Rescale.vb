@@ -63,6 +63,7 @@ Partial Public Class Rescale
                 ShapeTaskpane.BL.CoreShapeTools.oSelection = Nothing
             Else
                 ShapeTaskpane.BL.CoreShapeTools.oSelectionShape = Nothing
+                ShapeTaskpane.BL.CoreShapeTools.slideSelection = Nothing
             End If
             Me.Close()
         Catch ex As Exception

@@ -297,6 +297,19 @@ Public Class TextAndFormatTests
     End Sub
 
     <Fact>
+    Public Sub ResizeWithNothingSelectedLeavesTheLastScaledSlideAlone()
+        Dim pres = NewDeck()
+        Dim a = Box(pres.Slides(1), 10, 10, 100, 50)
+        pres.Slides(1).Select()
+        Licensed()
+        Click("ResizeShapeLarger")
+        Assert.Equal(110.0F, a.Width, 1)
+        App.ActiveWindow.Selection.Unselect()
+        Click("ResizeShapeLarger")
+        Assert.Equal(110.0F, a.Width, 1)
+    End Sub
+
+    <Fact>
     Public Sub LineWeightStepsUpAndBackDown()
         Dim pres = NewDeck()
         Dim a = Box(pres.Slides(1), 10, 10, 100, 50)
