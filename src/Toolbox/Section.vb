@@ -159,13 +159,9 @@ Public Class Section
                 Dim sourceShape As NetOffice.PowerPointApi.Shape = sourceSectionShape
                 If sourceSectionShape.IsShapeType(MsoShapeType.msoGroup) Then
 
-                    ' The last freeform in the source group gives the position. With no freeform,
-                    ' the whole marker shape is used.
-                    For i As Integer = 1 To sourceSectionShape.GroupItems.Count
-                        If sourceSectionShape.GroupItems(i).IsShapeType(MsoShapeType.msoFreeform) Then
-                            sourceShape = sourceSectionShape.GroupItems(i)
-                        End If
-                    Next
+                    ' The background chosen in SaveSectionData gives the position. With no
+                    ' freeform, the whole marker shape is used.
+                    If sourceBackgroundShape IsNot Nothing Then sourceShape = sourceBackgroundShape
 
                 End If
                 ' The height comes from the new text box. Top and Left come from the old

@@ -820,6 +820,28 @@ Public Class PaneColourChartTests
         IO.File.Delete(file)
     End Sub
 
+    ' The new section marker goes where the old one's background (its first freeform from the left) was.
+    <Fact>
+    Public Sub ANewSectionMarkerTakesThePlaceOfTheOldMarkersBackground()
+        Dim sl = NewDeck().Slides(1)
+        Dim marker = Function(left As Single)
+                         Dim parts As New List(Of String)
+                         For Each x In {left, left + 150}
+                             Dim b = sl.Shapes.BuildFreeform(MsoEditingType.msoEditingCorner, x, 200)
+                             b.AddNodes(MsoSegmentType.msoSegmentLine, MsoEditingType.msoEditingCorner, x + 100, 220)
+                             parts.Add(b.ConvertToShape().Name)
+                         Next
+                         parts.Add(sl.Shapes.AddTextbox(MsoTextOrientation.msoTextOrientationHorizontal, left + 10, 200, 80, 20).Name)
+                         Return sl.Shapes.Range(parts.ToArray()).Group()
+                     End Function
+        marker(300).Tags.Add("PP_GUID", "{b0e64b3b-f642-4324-9059-3ab0fdc99ae5}")
+        Dim made = marker(20)
+        Dim sec As New Global.QuaveVan.Toolbox.Section
+        sec.SaveSectionData(sl)
+        sec.ReplaceSection(New List(Of Shape) From {made})
+        Assert.Equal(300.0F, made.Left)
+    End Sub
+
     <Fact>
     Public Sub AShapeLeftNearAGuideSnapsOntoIt()
         Dim pres = NewDeck()
