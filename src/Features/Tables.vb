@@ -1809,17 +1809,17 @@ Public Class Tables
     End Function
 
     ''' <summary>
-    ''' A dot followed by three digits is read as a German-style thousands separator: dots are
-    ''' dropped and the comma becomes the decimal point. So "1.234,50" gives "1234.50" and "1.234"
-    ''' gives "1234". Otherwise commas are read as thousands separators and dropped, so "1,234.50"
-    ''' gives "1234.50".
+    ''' Dots that split the whole number into groups of three digits are read as German-style
+    ''' thousands separators: dots are dropped and the comma becomes the decimal point. So
+    ''' "1.234,50" gives "1234.50" and "1.234" gives "1234", but "3.14159" is kept. Otherwise
+    ''' commas are read as thousands separators and dropped, so "1,234.50" gives "1234.50".
     ''' </summary>
     Private Shared Function NormalizeNumberFormatting(input As String) As String
         ' Trim whitespace
         input = input.Trim()
 
         ' Handle comma as thousands separator
-        If Text.RegularExpressions.Regex.IsMatch(input, "\d+\.\d{3}(,\d+)?") Then
+        If Text.RegularExpressions.Regex.IsMatch(input, "^\D*\d+(\.\d{3})+(,\d+)?\D*$") Then
             input = input.Replace(".", "").Replace(",", ".")
         Else
             input = input.Replace(",", "")

@@ -357,6 +357,17 @@ Public Class TableTests
         Assert.Equal("h/$50/$900/$1,200/$5k", Texts(shp.Table))
     End Sub
 
+    ' A decimal with more than three places keeps its decimal point.
+    <Fact>
+    Public Sub SortKeepsTheDecimalPointOfLongDecimals()
+        Dim pres = NewDeck()
+        Dim shp = NewTable(pres.Slides(1), {"h"}, {"3.14159"}, {"10"}, {"2.5"})
+        shp.Table.Cell(2, 1).Select()
+        LicensedAndIdle()
+        Click("SortTableAscending")
+        Assert.Equal("h/2.5/3.14159/10", Texts(shp.Table))
+    End Sub
+
     ' An added sort column is appended to the saved order and breaks ties of the first.
     <Fact>
     Public Sub AddedSortColumnBreaksTiesOfTheSavedOrder()
