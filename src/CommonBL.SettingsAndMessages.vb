@@ -246,6 +246,8 @@ Partial Public Class CommonBL
                 Using sw As New StreamWriter(LogFileFullPath, True)
                     sw.WriteLine(logString)
                 End Using
+            Catch
+                ' The log file itself cannot be written, so the entry is dropped.
             Finally
                 logLock.ExitWriteLock()
             End Try

@@ -359,6 +359,15 @@ Public Class SettingsAndShortcutTests
         Assert.True(File.GetLastWriteTimeUtc(Hotkeys.ShortcutConfigFileFullPath) > firstWrite)
     End Sub
 
+    ' A log file that can't be written (here held by another program) drops the entry; the code that logs goes on.
+    <Fact>
+    Public Sub ALogThatCannotBeWrittenDoesNotStopTheCodeThatLogs()
+        NewDeck()
+        Using New FileStream(CommonBL.LogFileFullPath, FileMode.OpenOrCreate, FileAccess.Read, FileShare.Read)
+            CommonBL.SaveLog("ERROR", LogType.LogError, "an entry")
+        End Using
+    End Sub
+
     ' A setting a command changes is written soon after, not only when a deck closes.
     <Fact>
     Public Sub ASettingACommandChangesIsSavedSoonAfter()
