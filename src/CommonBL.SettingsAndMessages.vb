@@ -423,12 +423,13 @@ Partial Public Class CommonBL
 
     Public Shared Function DownloadUrlsInParallel(urls As List(Of String)) As List(Of String)
         ' Each URL travels as the task state and is saved under a random file name in the temp
-        ' folder.
+        ' folder, whose path is returned in the URL's place.
         Dim tasks = urls.[Select](Function(url) Task.Factory.StartNew(Function(state)
                                                                           Using client As WebClient = New WebClient()
                                                                               Dim myUrl As String = CType(state, String)
-                                                                              client.DownloadFile(New Uri(myUrl), Path.Combine(Path.GetTempPath(), $"MyFilename{GetRandom(100000, 999999)}.txt"))
-                                                                              Return True
+                                                                              Dim myFile As String = Path.Combine(Path.GetTempPath(), $"MyFilename{GetRandom(100000, 999999)}.txt")
+                                                                              client.DownloadFile(New Uri(myUrl), myFile)
+                                                                              Return myFile
                                                                           End Using
                                                                       End Function, url)).ToArray()
 
@@ -437,8 +438,7 @@ Partial Public Class CommonBL
         Dim datas As List(Of String) = New List(Of String)()
 
         For Each downloadTask In tasks
-            ' Result is the Boolean True, so every entry is the text "True". The file paths are
-            ' not returned.
+            ' Result is the path of the file the URL was saved to.
             datas.Add(downloadTask.Result)
         Next
 

@@ -526,6 +526,21 @@ Public Class LibraryAndServiceTests
         End Try
     End Sub
 
+    ' Each URL downloaded in parallel comes back as the file it was saved to.
+    <Fact>
+    Public Sub DownloadingUrlsInParallelGivesTheFileOfEachUrl()
+        Dim a = App
+        Dim root = NewFolder("service")
+        Directory.CreateDirectory(Path.Combine(root, "upgrade", "1"))
+        File.WriteAllText(Path.Combine(root, "upgrade", "1", "a.txt"), "first")
+        File.WriteAllText(Path.Combine(root, "upgrade", "1", "b.txt"), "second")
+        Dim url = Environment.GetEnvironmentVariable("QUAVEVAN_SERVICE_URL") & "/v3/upgrade/1/"
+        Using StartService(root)
+            Dim files = CommonBL.DownloadUrlsInParallel(New List(Of String) From {url & "a.txt", url & "b.txt"})
+            Assert.Equal({"first", "second"}, files.Select(Function(f) File.ReadAllText(f)))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SwitchingToTheBetaUploadsTheChoiceToTheService()
         Dim a = App
