@@ -319,6 +319,9 @@ Public Class Tables
             ctrlPressed = Global.System.Windows.Forms.Control.ModifierKeys = Keys.Control
             If Not enable.HasValue Then enable = Not IsFeatureOn("Stripes")
             If enable <> False Then
+                ' With nothing or only a slide selected, GetTable selects the slide's only table, so the
+                ' header tag below is read from it.
+                If (AddinCore.Appl.ActiveWindow.Selection.Type = PpSelectionType.ppSelectionNone OrElse AddinCore.Appl.ActiveWindow.Selection.Type = PpSelectionType.ppSelectionSlides) AndAlso GetTable() Is Nothing Then Exit Sub
                 ' The header question is asked only when turning stripes on, and only when no
                 ' "HEADER" tag is stored or Ctrl is held, so Ctrl-click asks again.
                 If AddinCore.Appl.ActiveWindow.Selection.ShapeRange.Tags("HEADER") = "" Or ctrlPressed = True Then

@@ -101,6 +101,11 @@ Public Class TableTests
         Assert.Equal("1", shp.Tags("Stripes"))
         Assert.Equal(RGB(226, 226, 226), shp.Table.Cell(3, 1).Shape.Fill.ForeColor.RGB)
         Assert.Equal(MsoTriState.msoFalse, shp.Table.Cell(2, 1).Shape.Fill.Visible)
+        ' With nothing selected, the slide's only table is the one striped.
+        Dim other = NewTable(NewDeck().Slides(1), {"h", "h"}, {"1", "1"}, {"2", "2"})
+        App.ActiveWindow.Selection.Unselect()
+        Answering("Yes", Sub() Click("Stripes"))
+        Assert.Equal(RGB(226, 226, 226), other.Table.Cell(3, 1).Shape.Fill.ForeColor.RGB)
     End Sub
 
     <Fact>
