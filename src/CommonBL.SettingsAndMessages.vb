@@ -526,8 +526,7 @@ Partial Public Class CommonBL
     End Function
 
     Public Shared Function CanIterateFolder(uri As String, Optional showMsg As Boolean = False, Optional allowEmptyDirectory As Boolean = False) As Boolean
-        ' This is outside the Try, so a malformed or relative string throws to the caller.
-        Dim uriRep As Uri = New Uri(uri)
+        Dim uriRep As Uri = Nothing
         Try
             uriRep = New Uri(uri)
             ' The diagnostics have their own Try, so a failing probe such as GetAttributes on a
