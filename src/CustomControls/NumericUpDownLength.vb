@@ -97,7 +97,7 @@ Public Class NumericUpDownLength
    End Function
 
    Private Shared Function GetTextString(valInCm As Single, Optional showSuffix As Boolean = True) As String
-      Return (Math.Round(valInCm, 2) / 1).ToString & If(showSuffix, If(System.Globalization.RegionInfo.CurrentRegion.IsMetric, CommonBL.MetricString, CommonBL.ImperialString), "")
+      Return (Math.Round(valInCm, 2) / 1).ToString & If(showSuffix, CommonBL.MetricString, "")
    End Function
 
    Private Sub NumericUpDownLength_ValueChanged(sender As Object, e As EventArgs) Handles Me.ValueChanged
